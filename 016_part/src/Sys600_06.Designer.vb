@@ -1,0 +1,107 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class Sys600_06
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControlAは、コントロールの一覧のクリーンアップを行うために dispose をオーバーライドします。
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Windows フォーム デザイナで必要です。
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents Sys606Menu08 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents l_help1 As System.Windows.Forms.Label
+    Friend WithEvents Label13 As System.Windows.Forms.Label
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+
+    'メモ: 以下のプロシージャは、Windows フォーム デザイナで必要です。
+    'Windows フォーム デザイナを使用して変更できます。  
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Sys600_06))
+        Me.Sys606Menu08 = New System.Windows.Forms.Label()
+        Me.Panel1 = New System.Windows.Forms.Panel()
+        Me.l_help1 = New System.Windows.Forms.Label()
+        Me.Label13 = New System.Windows.Forms.Label()
+        Me.TabControl1 = New System.Windows.Forms.TabControl()
+        Me.TabPage1 = New System.Windows.Forms.TabPage()
+        Me.Panel1.SuspendLayout()
+        Me.TabControl1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'Sys606Menu08
+        '
+        Me.Sys606Menu08.Image = CType(resources.GetObject("Sys606Menu08.Image"), System.Drawing.Image)
+        Me.Sys606Menu08.Location = New System.Drawing.Point(880, 8)
+        Me.Sys606Menu08.Name = "Sys606Menu08"
+        Me.Sys606Menu08.Size = New System.Drawing.Size(120, 50)
+        Me.Sys606Menu08.TabIndex = 24
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Panel1.Controls.Add(Me.l_help1)
+        Me.Panel1.Location = New System.Drawing.Point(24, 96)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(960, 104)
+        Me.Panel1.TabIndex = 31
+        '
+        'l_help1
+        '
+        Me.l_help1.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.l_help1.Location = New System.Drawing.Point(24, 16)
+        Me.l_help1.Name = "l_help1"
+        Me.l_help1.Size = New System.Drawing.Size(912, 72)
+        Me.l_help1.TabIndex = 0
+        '
+        'Label13
+        '
+        Me.Label13.Font = New System.Drawing.Font("MS UI Gothic", 21.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label13.Location = New System.Drawing.Point(8, 8)
+        Me.Label13.Name = "Label13"
+        Me.Label13.Size = New System.Drawing.Size(368, 40)
+        Me.Label13.TabIndex = 114
+        Me.Label13.Text = "メディア設定"
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Location = New System.Drawing.Point(24, 208)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(784, 440)
+        Me.TabControl1.TabIndex = 115
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Location = New System.Drawing.Point(4, 21)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(776, 415)
+        Me.TabPage1.TabIndex = 0
+        Me.TabPage1.Text = "1-20"
+        '
+        'Sys600_06
+        '
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.Label13)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.Sys606Menu08)
+        Me.DockPadding.All = 12
+        Me.Name = "Sys600_06"
+        Me.Size = New System.Drawing.Size(1016, 741)
+        Me.Panel1.ResumeLayout(False)
+        Me.TabControl1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

@@ -1,0 +1,105 @@
+Partial Public Class Sys500_02
+    Inherits System.Windows.Forms.UserControl
+
+    'UserControl はコンポーネント一覧をクリーンアップするために dispose をオーバーライドします。
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    Private components As System.ComponentModel.IContainer
+
+    Friend WithEvents TabControl1 As System.Windows.Forms.TabControl
+    Friend WithEvents TabPage1 As System.Windows.Forms.TabPage
+    Friend WithEvents Sys602Menu08 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents l_help1 As System.Windows.Forms.Label
+
+    'メモ: 以下のプロシージャは、Windows フォーム デザイナで必要です。
+    'コンポーネント デザイナを使用して変更できます。
+    'コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> _
+        Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Sys500_02))
+        Me.TabControl1 = New System.Windows.Forms.TabControl
+        Me.TabPage1 = New System.Windows.Forms.TabPage
+        Me.Sys602Menu08 = New System.Windows.Forms.Label
+        Me.Label1 = New System.Windows.Forms.Label
+        Me.Panel1 = New System.Windows.Forms.Panel
+        Me.l_help1 = New System.Windows.Forms.Label
+        Me.TabControl1.SuspendLayout()
+        Me.Panel1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'TabControl1
+        '
+        Me.TabControl1.Controls.Add(Me.TabPage1)
+        Me.TabControl1.Location = New System.Drawing.Point(24, 208)
+        Me.TabControl1.Name = "TabControl1"
+        Me.TabControl1.SelectedIndex = 0
+        Me.TabControl1.Size = New System.Drawing.Size(960, 448)
+        Me.TabControl1.TabIndex = 27
+        '
+        'TabPage1
+        '
+        Me.TabPage1.Location = New System.Drawing.Point(4, 21)
+        Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(952, 423)
+        Me.TabPage1.TabIndex = 0
+        '
+        'Sys602Menu08
+        '
+        Me.Sys602Menu08.Image = CType(resources.GetObject("Sys602Menu08.Image"), System.Drawing.Image)
+        Me.Sys602Menu08.Location = New System.Drawing.Point(880, 8)
+        Me.Sys602Menu08.Name = "Sys602Menu08"
+        Me.Sys602Menu08.Size = New System.Drawing.Size(120, 50)
+        Me.Sys602Menu08.TabIndex = 26
+        '
+        'Label1
+        '
+        Me.Label1.Font = New System.Drawing.Font("MS UI Gothic", 21.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.Label1.Location = New System.Drawing.Point(8, 8)
+        Me.Label1.Name = "Label1"
+        Me.Label1.Size = New System.Drawing.Size(368, 40)
+        Me.Label1.TabIndex = 112
+        Me.Label1.Text = "クラス名設定"
+        '
+        'Panel1
+        '
+        Me.Panel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.Panel1.Controls.Add(Me.l_help1)
+        Me.Panel1.Location = New System.Drawing.Point(24, 96)
+        Me.Panel1.Name = "Panel1"
+        Me.Panel1.Size = New System.Drawing.Size(960, 104)
+        Me.Panel1.TabIndex = 28
+        '
+        'l_help1
+        '
+        Me.l_help1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
+        Me.l_help1.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.l_help1.Location = New System.Drawing.Point(24, 16)
+        Me.l_help1.Name = "l_help1"
+        Me.l_help1.Size = New System.Drawing.Size(912, 72)
+        Me.l_help1.TabIndex = 0
+        '
+        'Sys500_02
+        '
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
+        Me.Controls.Add(Me.Label1)
+        Me.Controls.Add(Me.Panel1)
+        Me.Controls.Add(Me.TabControl1)
+        Me.Controls.Add(Me.Sys602Menu08)
+        Me.Name = "Sys500_02"
+        Me.Size = New System.Drawing.Size(1016, 741)
+        Me.TabControl1.ResumeLayout(False)
+        Me.Panel1.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+
+End Class

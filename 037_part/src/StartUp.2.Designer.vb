@@ -1,0 +1,52 @@
+Partial Class StartUp
+    Inherits System.Windows.Forms.Form
+
+#Region " Windows フォーム デザイナで生成されたコード "
+
+    'Form がコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
+    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing Then
+            If Not (components Is Nothing) Then
+                components.Dispose()
+            End If
+        End If
+        ' Form のクリーンアップ処理を実行します。
+        Fin2()
+        MyBase.Dispose(disposing)
+    End Sub
+
+    ' Windows フォーム デザイナで必要です。
+
+    ' メモ: 以下のプロシージャは Windows フォーム デザイナで必要です。
+    ' Windows フォーム デザイナを使用して変更できます。  
+    ' コード エディタを使って変更しないでください。
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(StartUp))
+        Me.StartMsg = New System.Windows.Forms.Label
+        Me.SuspendLayout()
+        '
+        'StartMsg
+        '
+        Me.StartMsg.Font = New System.Drawing.Font("MS UI Gothic", 14.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.StartMsg.Location = New System.Drawing.Point(32, 88)
+        Me.StartMsg.Name = "StartMsg"
+        Me.StartMsg.Size = New System.Drawing.Size(320, 72)
+        Me.StartMsg.TabIndex = 0
+        Me.StartMsg.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'StartUp
+        '
+        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
+        Me.ClientSize = New System.Drawing.Size(392, 273)
+        Me.Controls.Add(Me.StartMsg)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "StartUp"
+        Me.Text = "情報BOX 起動中"
+        Me.ResumeLayout(False)
+
+    End Sub
+
+#End Region
+
+End Class

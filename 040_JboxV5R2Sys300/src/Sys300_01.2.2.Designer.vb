@@ -1,0 +1,4 @@
+Partial Class Sys300_01
+    Inherits System.Windows.Forms.UserControl
+
+End Class
