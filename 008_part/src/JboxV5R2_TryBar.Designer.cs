@@ -4,7 +4,7 @@ using System.Diagnostics;
 using System.Drawing;
 using System.Runtime.CompilerServices;
 using System.Windows.Forms;
-public class JboxV5R2_TryBar : System.Windows.Forms.UserControl
+public partial class JboxV5R2_TryBar : System.Windows.Forms.UserControl
 {
 
     public JboxV5R2_TryBar()
