@@ -38,7 +38,7 @@ Partial Public Class JboxStartup
     Dim fn_rslt1 As String = ""
     Dim fn_fnsh1 As String = ""
 
-    Private Sub JboxStartup_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Load
+    Private Sub JboxStartup_Load(ByVal sender As System.Object, ByVal e As EventArgs) Handles MyBase.Shown
         l_main.Text = "情報BOX運行管理プログラム"
         Me.Show()
 

@@ -17,8 +17,8 @@ Module ZenviVex_Lib3_d01
         ' deletion blocks share them for the codes the server must confirm.
         ReDim db_d01_codes(SyncCount_d01_data)
         Ge_d01_code_max_lendtime()
-        ' A nonzero db_m57_sync_flag skips the run and only reports that status.
-        If db_m57_sync_flag = 0 Then
+        ' A nonzero NET_syncFlg skips the run and only reports that status.
+        If NET_syncFlg = 0 Then
             resF_d01_Force = GoForce
             Status_d01_run()
             ' Rounds are spaced by TimeDBSync_d01 ms, and SyncMeCheckOff can end the run between
@@ -456,7 +456,7 @@ Module ZenviVex_Lib3_d01
         ' The step number picks the server script: 1 status, 2 data, 3 no data, 4 code list, 6
         ' reset, 9 deletions. With base "sync" and step 4, "sync.php" becomes "sync_d01_4.php",
         ' followed by ?ID= and db_m13_code.
-        Dim i_uri As String = Replace(db_m57_sync_uri, sync_uri_base & ".php", sync_uri_base & "_d01_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
+        Dim i_uri As String = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_d01_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
         Dim sendstr As String = "PW=" & db_m13_password & "&SV=" & DB_Server & "&DB=" & DB_Name & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
         If 0 < PostName.Length Then
             ' PostStr is appended as is, without URL encoding.

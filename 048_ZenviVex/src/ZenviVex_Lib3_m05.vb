@@ -1,8 +1,8 @@
 Imports System.Data.SqlClient
 Module ZenviVex_Lib3_m05
     Public Sub DBSync_m05(ByVal GoForce As Integer)
-        ' While db_m57_sync_flag is set, the whole run is skipped and only the status is shown.
-        If db_m57_sync_flag <> 0 Then
+        ' While NET_syncFlg is set, the whole run is skipped and only the status is shown.
+        If NET_syncFlg <> 0 Then
             Status_m05_non()
             Exit Sub
         End If
@@ -402,7 +402,7 @@ Module ZenviVex_Lib3_m05
     Private Function Server_IO_m05(ByVal stp As Integer, ByVal url_opt As String, ByRef PostName As String, ByRef PostStr As String) As String
         ' Each step number picks its own script. For example, stp 4 turns base ".php" into base
         ' "_m05_4.php".
-        Dim url As String = Replace(db_m57_sync_uri, sync_uri_base & ".php", sync_uri_base & "_m05_" & stp.ToString & ".php") &
+        Dim url As String = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_m05_" & stp.ToString & ".php") &
                                 "?ID=" & db_m13_code & url_opt
         Dim PostingStr As String = "PW=" & db_m13_password &
                                    "&SV=" & DB_Server &

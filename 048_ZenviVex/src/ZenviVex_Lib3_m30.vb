@@ -19,9 +19,9 @@ Module ZenviVex_Lib3_m30
 
     Public Sub DBSync_m30(ByVal GoForce As Integer)
 
-        ' Sync runs only while db_m57_sync_flag is 0. Any other value reports the non-run status
+        ' Sync runs only while NET_syncFlg is 0. Any other value reports the non-run status
         ' and sends nothing.
-        If db_m57_sync_flag = 0 Then
+        If NET_syncFlg = 0 Then
 
             resF_m30_Force = GoForce '### 97/02/12 Add データ再送信問い合わせ
 
@@ -1333,7 +1333,7 @@ Module ZenviVex_Lib3_m30
     End Function
 
     ''' <summary>
-    ''' The step number picks the endpoint: sync_uri_base.php in db_m57_sync_uri is replaced by
+    ''' The step number picks the endpoint: sync_uri_base.php in NET_syncUri is replaced by
     ''' sync_uri_base_m30_&lt;step&gt;.php. Example: step 2 targets
     ''' ..._m30_2.php?ID=&lt;db_m13_code&gt;&amp;RF=&lt;resF&gt;. Steps used here are 1, 2, 3, 4, 6
     ''' and 9.
@@ -1356,7 +1356,7 @@ Module ZenviVex_Lib3_m30
         '     count: 置き換えを行う回数 
         '     comparemode: 大文字と小文字の区別方法
 
-        url_str = Replace(db_m57_sync_uri, sync_uri_base & ".php", sync_uri_base & "_m30_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
+        url_str = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_m30_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
 
         post_str = "PW=" & db_m13_password & "&SV=" & DB_Server & "&DB=" & DB_Name & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
 

@@ -7,9 +7,9 @@ Module ZenviVex_Lib3_m31
     Dim resF_m31_Force As Integer = 0
 
     Public Sub DBSync_m31(ByVal GoForce As Integer)
-        ' A run starts only when db_m57_sync_flag is 0; otherwise only the "not run" status is
+        ' A run starts only when NET_syncFlg is 0; otherwise only the "not run" status is
         ' reported.
-        If (db_m57_sync_flag = 0) Then
+        If (NET_syncFlg = 0) Then
             resF_m31_Force = GoForce
             ' A VB array bound is the upper index, so this gives SyncCount_m31_data + 1 slots.
             ' That covers the TOP SyncCount_m31_data rows read by send_m31_data_block_LP.
@@ -422,7 +422,7 @@ Module ZenviVex_Lib3_m31
     Private Function Server_IO_m31(ByVal stp As Integer, ByVal url_opt As String, ByRef PostName As String, ByRef PostStr As String) As String
         ' Each step has its own script: "<base>.php" becomes "<base>_m31_<stp>.php". Step 1 is
         ' status, 2 data, 3 none, 4 codes, 6 reset and 9 deletions.
-        Dim urid As String = Replace(db_m57_sync_uri, sync_uri_base + ".php", sync_uri_base + "_m31_" + stp.ToString + ".php") + "?ID=" + db_m13_code + url_opt
+        Dim urid As String = Replace(NET_syncUri, sync_uri_base + ".php", sync_uri_base + "_m31_" + stp.ToString + ".php") + "?ID=" + db_m13_code + url_opt
         Dim nvc As String = "PW=" + db_m13_password + "&SV=" + DB_Server + "&DB=" + DB_Name + "&PC=" + Cl_NAME + "&IP=" + Cl_IP
         If (PostName.Length > 0) Then
             ' A payload is posted only when a post name is given.

@@ -19,7 +19,7 @@ Partial Public Class StartUp
     ''' </summary>
     Private DbConnectionString1 As String = _
         "user id=sa;password=sa;server=(local);database=master;Trusted_Connection=no;" & _
-        "connection reset = false;connection timeout=5"
+        "connection timeout=5"
 
     ''' <summary>
     ''' Uses the password that sp_password sets below, so a rerun after that change can still log
@@ -27,7 +27,7 @@ Partial Public Class StartUp
     ''' </summary>
     Private DbConnectionString2 As String = _
         "user id=sa;password=<SA_PASSWORD>;server=(local);database=master;Trusted_Connection=no;" & _
-        "connection reset = false;connection timeout=5"
+        "connection timeout=5"
 
     ''' <summary>
     ''' データベース初期化
