@@ -81,7 +81,7 @@ Public Class JboxV5xlsCopy
             'ファイル名が6文字以上か判定（0文字～5文字は対象外とする）
             If fi.Name.Length > 5 Then
 
-                fname = Path.GetFileName(fi.Name)
+                fname = Path.GetFileNameWithoutExtension(fi.Name)
                 '拡張子取得
                 ext = Path.GetExtension(fi.Name)
                 '拡張子が.xlsの時
