@@ -4,20 +4,8 @@ Imports System.Collections
 Imports System.Data.OleDb
 Imports System.Data.SqlClient
 
-Module MSDE_DBIO
+Partial Module MSDE_DBIO
   Public in_gakkouid As String = "", in_gakkoupw As String = ""
-
-	'ローカルコンピュータ名およびインスタンスをコレクションに追加
-  Public Function ListAvailableSQLServers(ByRef msg As Label) As ArrayList
-    Dim SqlCommand As SqlCommand = Nothing
-    Dim SqlReader As SqlDataReader = Nothing
-		Dim SqlConnection As SqlConnection = Nothing
-		Dim Servers As New ArrayList
-
-		Servers.Add("(local)")
-
-		Return (Servers)
-	End Function
 
 	'MSDEインスタンス選択ダイアログボックス表示
 	Public Function DbSelect(ByRef msg As Label) As SystemVarStruct.DbCnTstRes
@@ -30,11 +18,11 @@ Module MSDE_DBIO
 
 		JboxV5R2_ConfigIO.ConfigVar.dbServer = ""
 
-		DbSelect = SystemVarStruct.DbCnTstRes.NotConnected
+		DbSelect = SystemVarStruct.DbCnTstRes.CanntConnect
 
 		If sv.SelectFlag = 1 Then
 			JboxV5R2_ConfigIO.ConfigVar.dbServer = sv.i_serverList.Text
-			DbSelect = SystemVarStruct.DbCnTstRes.Connected
+			DbSelect = SystemVarStruct.DbCnTstRes.OK
 			in_gakkouid = sv.i_lib_code.Text
       in_gakkoupw = sv.i_lib_pswd.Text
 
@@ -55,9 +43,9 @@ Module MSDE_DBIO
 		in_gakkoupw = ""
 
 		sv.ShowDialog()
-		DbIdPw = SystemVarStruct.DbCnTstRes.NotConnected
+		DbIdPw = SystemVarStruct.DbCnTstRes.CanntConnect
 		If sv.SelectFlag = 1 Then
-			DbIdPw = SystemVarStruct.DbCnTstRes.Connected
+			DbIdPw = SystemVarStruct.DbCnTstRes.OK
 			in_gakkouid = sv.i_lib_code.Text
 			in_gakkoupw = sv.i_lib_pswd.Text
 		End If
@@ -76,17 +64,17 @@ Module MSDE_DBIO
 		sqlCon = JboxV5R2_Lib.DbConnectionString
     ret = DbConnectionTest2(sqlCon)
 
-		DbConnectionTest = SystemVarStruct.DbCnTstRes.Connected
+		DbConnectionTest = SystemVarStruct.DbCnTstRes.OK
 
-		If ret = SystemVarStruct.DbCnTstRes.NotConnected Then
+		If ret = SystemVarStruct.DbCnTstRes.CanntConnect Then
 			'リトライ
 			ret = DbConnectionTest2(sqlCon)
-			If ret = SystemVarStruct.DbCnTstRes.NotConnected Then
+			If ret = SystemVarStruct.DbCnTstRes.CanntConnect Then
 				'リトライ
 				ret = DbConnectionTest2(sqlCon)
-				If ret = SystemVarStruct.DbCnTstRes.NotConnected Then
+				If ret = SystemVarStruct.DbCnTstRes.CanntConnect Then
           MsgBox("通信が不安定です。ネットワークケーブル等の接続機器の確認をお願いします。")
-					DbConnectionTest = SystemVarStruct.DbCnTstRes.NotConnected
+					DbConnectionTest = SystemVarStruct.DbCnTstRes.CanntConnect
 				End If
 			End If
 		End If
@@ -107,7 +95,7 @@ Module MSDE_DBIO
     Dim SqlReader As SqlDataReader
 		Dim SqlConnection As SqlConnection
 
-		DbConnectionTest2 = SystemVarStruct.DbCnTstRes.NotConnected
+		DbConnectionTest2 = SystemVarStruct.DbCnTstRes.CanntConnect
     sqlNotConnect = True
 
     SqlConnection = New SqlConnection(SqlConS)
@@ -121,14 +109,14 @@ Module MSDE_DBIO
 					SqlReader = SqlCommand.ExecuteReader()
 					SqlReader.Close()
 
-					DbConnectionTest2 = SystemVarStruct.DbCnTstRes.Connected
+					DbConnectionTest2 = SystemVarStruct.DbCnTstRes.OK
 
 			Catch ex As SqlClient.SqlException
-        DbConnectionTest2 = SystemVarStruct.DbCnTstRes.NotConnected
+        DbConnectionTest2 = SystemVarStruct.DbCnTstRes.CanntConnect
       End Try
 
 		Catch ex As SqlClient.SqlException
-      DbConnectionTest2 = SystemVarStruct.DbCnTstRes.NotConnected
+      DbConnectionTest2 = SystemVarStruct.DbCnTstRes.CanntConnect
 
     Finally
       SqlConnection.Close()
@@ -145,7 +133,7 @@ Module MSDE_DBIO
     Dim SqlReader As SqlDataReader
 		Dim SqlConnection As SqlConnection
 
-		DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.NotConnected
+		DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.CanntConnect
 
 		ret_sid = ""
 		ret_pw = ""
@@ -176,7 +164,7 @@ Module MSDE_DBIO
       If access_start = True Then
       If id = ret_sid And pw = ret_pw Then
         MainIdPwInput = False
-        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.Connected
+        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.OK
       ElseIf id = ret_sid And ret_pw = "" Then
         'ログインＩＤあり、パスワードなし
         MsgBox("「パスワード」を設定しました。", , "学校コード・パスワード設定")
@@ -184,7 +172,7 @@ Module MSDE_DBIO
         SqlCommand.Parameters.AddWithValue("@pw", If(pw, ""))
         SqlCommand.ExecuteNonQuery()
         MainIdPwInput = False
-        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.Connected
+        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.OK
 
       ElseIf ret_sid = "" And ret_pw = "" Then
         'ログインＩＤ・パスワードともになし
@@ -194,7 +182,7 @@ Module MSDE_DBIO
         SqlCommand.Parameters.AddWithValue("@pw", If(pw, ""))
         SqlCommand.ExecuteNonQuery()
         MainIdPwInput = False
-        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.Connected
+        DbConnectionTestIDPW = SystemVarStruct.DbCnTstRes.OK
       End If
       End If
 

@@ -15,7 +15,7 @@ Public Class SelectDB
         t_sqlmsg.Text = "データベースを検索中です。"
         t_sqlmsg.Visible = True
         ' Lets the searching message paint before the server search runs on this thread.
-        Application.DoEvents()
+        System.Windows.Forms.Application.DoEvents()
         '   接続サーバー一覧の表示
         Dim serverList As ArrayList = ListAvailableSQLServers(msg)
         Dim ServerName As String
@@ -123,7 +123,7 @@ Public Class SelectDB
         ' Split on an empty string gives one empty element, so keys(0) being empty means no keys
         ' are registered on this computer.
         If ((keys.Length > 0) And (keys(0).Length > 0)) Then
-            Dim csb As String = DbConnectionStringServer(i_serverList.Text, DB_Sql_Con_Db, TryModeFlag)
+            Dim csb As String = DbConnectionStringServer(i_serverList.Text, DB_Sql_Con_Db, TryModeFlag, 5)
             Try
                 SqlCon = New SqlConnection(csb)
                 SqlCon.Open()

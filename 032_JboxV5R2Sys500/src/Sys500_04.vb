@@ -306,6 +306,24 @@ Public Class Sys500_04
         lb.Cursor = Cursors.Default
     End Sub
 
+    '一覧のデータ欄を１行作成
+    Private Sub MakeUserListdata1Line(ByRef pnl As Panel, ByRef lbs(,) As Label, ByVal l As Integer, ByRef tls() As Label, ByRef y As Integer)
+        Dim i As Integer
+
+        For i = 0 To TitleCount - 1
+            MakeUserListdata1(pnl, lbs(l, i), tls(i), l, y)
+        Next
+    End Sub
+
+    '一覧のデータ欄を１行クリア
+    Private Sub ClearUserListdata1Line(ByRef lbs(,) As Label, ByVal l As Integer)
+        Dim i As Integer
+
+        For i = 0 To TitleCount - 1
+            ClearUserListdata1(lbs(l, i))
+        Next
+    End Sub
+
     '一覧のタイトルを作成
     Private Sub MakeUserListTitle(ByRef List_Pnl As Panel)
         Dim i As Integer

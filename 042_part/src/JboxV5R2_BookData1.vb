@@ -19,7 +19,7 @@ Partial Public Class JboxV5R2_BookData1
 
 
         'データベースを開く
-        Dim db_con As New SqlConnection(SystemVarStruct.DB_Sql_Cons)
+        Dim db_con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         db_con.Open()
 
         ' ISNULL turns a missing j23_book1 row into an empty string, so GetSqlString(1) and (3)

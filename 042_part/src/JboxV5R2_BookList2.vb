@@ -53,7 +53,7 @@ Public Class JboxV5R2_BookList2
         Dim p_date As DateTime
 
         ' One connection serves the whole page, with one query per visible row.
-        Dim conDB As New SqlConnection(SystemVarStruct.DB_Sql_Cons) : conDB.Open()
+        Dim conDB As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons) : conDB.Open()
 
         For i As Integer = 1 To DataListMax
 
@@ -343,6 +343,14 @@ Public Class JboxV5R2_BookList2
         Next i
 
     End Sub
+
+    ''' <summary>
+    ''' The copy code of list entry i (1 to DataCountN); "" outside the list.
+    ''' </summary>
+    Public Function zousyo_modlist_get_m30_code(ByVal i As Integer) As String
+        If i < 1 Or i > DataCountN Then Return ""
+        Return d_m30_code(i)
+    End Function
 
     Private Sub bt_Edit_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
 

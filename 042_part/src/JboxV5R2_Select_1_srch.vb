@@ -447,7 +447,7 @@ Public Class JboxV5R2_Select_1_srch
         End Select
         If SelectSQL.Length > 0 Then
             'SQL-SERVER接続文字列、DB接続オープン
-            Cn = New Data.SqlClient.SqlConnection(SystemVarStruct.DB_Sql_Cons)
+            Cn = New Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             Cn.Open()
             'コマンド処理
             Cm = New Data.SqlClient.SqlCommand(SelectSQL, Cn)

@@ -500,6 +500,88 @@ Public Class BookDetail
 
     End Sub
     ''' <summary>
+    ''' Shows the counts (ZousyoCountDisp) and lists the title's copies, one per row up to
+    ''' ZousyoDispMax: status, copy code, shelf, location, call number, and for a copy on loan its
+    ''' lend and due dates. "新" marks a new book, "確" a copy checked in the stock check. The
+    ''' copies are those the counts take (same m30_search_flg1), withdrawn copies left out.
+    ''' </summary>
+    Friend Sub ZousyoListDisp(ByVal i_m23_code As String, ByVal i_j23_code As Integer)
+        Dim SQL_Con As SqlClient.SqlConnection
+        Dim cmd As SqlClient.SqlCommand
+        Dim ret As SqlClient.SqlDataReader
+        Dim st As Label
+        Dim i As Integer
+        Dim j As Integer
+
+        For j = 1 To ZousyoDispMax
+            For i = 0 To ZousyoLabelW.Length - 1
+                ZousyoLabel(j, i).Text = ""
+            Next
+            ZousyoLabel(j, 0).BackColor = ZousyoLabel(j, 1).BackColor
+            ZousyoLabelSt(j).Visible = False
+            ZousyoLabelNk(j).Visible = False
+        Next
+
+        SQL_Con = New SqlClient.SqlConnection(DB_Sql_Cons)
+        SQL_Con.Open()
+        If i_j23_code <= 0 Then
+            cmd = New SqlClient.SqlCommand("SELECT j23_code FROM j23_book1 WHERE j23_ksno_code=@ksno_code AND j23_ksno_code_sub=0", SQL_Con)
+            cmd.Parameters.AddWithValue("@ksno_code", If(i_m23_code, ""))
+            ret = cmd.ExecuteReader
+            If ret.Read Then i_j23_code = ret.GetSqlInt32(0).Value
+            ret.Close()
+            cmd.Dispose()
+        End If
+
+        ZousyoCountDisp(SQL_Con, i_j23_code)
+
+        cmd = New SqlClient.SqlCommand("SELECT m30_code,m31_name,m05_name,m30_askmarc_str,m30_lendflg,m30_lendingflg," & _
+                                       "m30_lossflg,m30_unknownflg,m30_newbook,m30_checkflg,d01_lendflg,d01_lendday,d01_planday" & _
+                                       " FROM m30_collection" & _
+                                       " LEFT JOIN m05_location ON m05_code=m30_m05_code" & _
+                                       " LEFT JOIN m31_bookshelf ON m31_m05_code=m30_m05_code AND m31_code=m30_m31_code" & _
+                                       " LEFT JOIN d01_lend ON d01_m30_code=m30_code AND d01_valid=0 AND d01_d02_code<1" & _
+                                       " WHERE m30_j23_code=@j23_code AND m30_valid=0 AND m30_remove<0 AND m30_search_flg1=@searchflg" & _
+                                       " ORDER BY m30_code", SQL_Con)
+        cmd.Parameters.AddWithValue("@j23_code", i_j23_code)
+        cmd.Parameters.AddWithValue("@searchflg", If(Read_m18_library_SystemValue_int16(SQL_Con, "m18_searchflg01", menu_m18_code) = 0, 1, 2))
+        ret = cmd.ExecuteReader
+        j = 0
+        Do While ret.Read And j < ZousyoDispMax
+            j += 1
+            If CInt(ret("m30_lossflg")) <> 0 Then
+                st = zdf_Loss
+            ElseIf CInt(ret("m30_unknownflg")) <> 0 Then
+                st = zdf_Unknown
+            ElseIf CInt(ret("m30_lendingflg")) = 1 Then
+                st = If(Not IsDBNull(ret("d01_lendflg")) AndAlso CInt(ret("d01_lendflg")) = 1, zdf_LendStop, zdf_Lend)
+            ElseIf CInt(ret("m30_lendingflg")) = 2 Then
+                st = zdf_Keep
+            ElseIf CInt(ret("m30_lendflg")) <> 0 Then
+                st = zdf_NoLend
+            Else
+                st = zdf_Normal
+            End If
+            ZousyoLabel(j, 0).Text = st.Text
+            ZousyoLabel(j, 0).BackColor = st.BackColor
+            ZousyoLabel(j, 0).ForeColor = st.ForeColor
+            ZousyoLabel(j, 1).Text = ret("m30_code").ToString
+            ZousyoLabel(j, 2).Text = ret("m31_name").ToString
+            ZousyoLabel(j, 3).Text = ret("m05_name").ToString
+            ZousyoLabel(j, 4).Text = ret("m30_askmarc_str").ToString
+            If Not IsDBNull(ret("d01_lendday")) Then
+                ZousyoLabel(j, 5).Text = MakeDispDateMin(CDate(ret("d01_lendday")))
+                ZousyoLabel(j, 6).Text = MakeDispDateMin(CDate(ret("d01_planday")))
+            End If
+            ZousyoLabelSt(j).Visible = (CInt(ret("m30_newbook")) <> 0)
+            ZousyoLabelNk(j).Visible = (CInt(ret("m30_checkflg")) <> 0)
+        Loop
+        ret.Close()
+        cmd.Dispose()
+        SQL_Con.Close()
+        SQL_Con.Dispose()
+    End Sub
+    ''' <summary>
     ''' The panels must exist before any display call writes into BookData or ZousyoLabel.
     ''' </summary>
     Private Sub Init2()

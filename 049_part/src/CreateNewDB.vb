@@ -18,9 +18,6 @@ Public Module CreateNewDB
         Dim SqlCom As SqlCommand, SqlCon As SqlConnection
         Dim DbmeiR As String, SqlConR As String = ""
         Dim SqlComR As String
-        ' A non-empty system number gets an underscore prefix before the database name is built,
-        ' so "3" becomes "_3"; an empty one adds nothing.
-        If id.Length > 0 Then id = "_" & id
         DbmeiR = DbConnectionStringServerDbn(id, True)
         SqlConR = DbConnectionStringServerSa1_Exec(svn, 5, "jboxv2")
 

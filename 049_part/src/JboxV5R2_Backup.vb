@@ -11,7 +11,7 @@ Imports ICSharpCode.SharpZipLib.Zip
 Imports ICSharpCode.SharpZipLib.Zip.Compression.Streams
 Imports System.IO  'for FileStream,File,MemoryStream
 
-Module JboxV5R2_Backup
+Public Module JboxV5R2_Backup
 
     Const zbs_size = 8388608
 
@@ -184,7 +184,7 @@ Module JboxV5R2_Backup
         Dim checknm As String
 
         DbTableList.Clear()
-        For Each checknm In JboxV2R2_DbDef.TblSqlDef
+        For Each checknm In SoltatroV2R2_DbDef.TblSqlDef
             tbl_def = Regex.Match(checknm, "(CREATE TABLE) ([^ ]+)\(")
             If tbl_def.Success Then
                 ' "del_" and "w0" match anywhere in the name, not only as a prefix. Any table
@@ -202,7 +202,7 @@ Module JboxV5R2_Backup
     End Sub
 
     Public Sub DbDump(ByVal fn As String, ByRef BackupStatusMsg As Label)
-        Dim TblDefSqlVer As String = JboxV2R2_DbDef.TblSqlDefVerBase & JboxV2R2_DbDef.TblSqlDefVerDBv.ToString
+        Dim TblDefSqlVer As String = SoltatroV2R2_DbDef.TblSqlDefVerBase & SoltatroV2R2_DbDef.TblSqlDefVerDBv.ToString
         Dim clc_crc As New Crc32
         Dim BackupStream As FileStream
         Dim table As String
@@ -328,15 +328,15 @@ Module JboxV5R2_Backup
                     ' A name that does not match this pattern is accepted. Only a matching number
                     ' above TblSqlDefVerPGv is refused. Example: a backup numbered 7 is refused
                     ' when TblSqlDefVerPGv is 6.
-                    bff = Regex.Match(tn.Name, "^" & JboxV2R2_DbDef.TblSqlDefVerBase & "(\d+)$")
+                    bff = Regex.Match(tn.Name, "^" & SoltatroV2R2_DbDef.TblSqlDefVerBase & "(\d+)$")
                     If bff.Success Then
                         ' A digit run too large for Integer throws here and is then handled as the
                         ' legacy-format case below.
                         tnum = bff.Groups(1).Value
-                        If tnum > JboxV2R2_DbDef.TblSqlDefVerPGv Then
+                        If tnum > SoltatroV2R2_DbDef.TblSqlDefVerPGv Then
                             MsgBox("このバックアップデータは「情報ＢＯＸ V5R2.1." & tnum.ToString & "」以降のバージョンでサポートされます。" & vbCrLf & _
                                    "情報ＢＯＸのバージョンアップをお願いします。" & vbCrLf & _
-                                   "現在のバージョンは「情報ＢＯＸ V5R2.1." & JboxV2R2_DbDef.TblSqlDefVerPGv.ToString() & "」です。", MsgBoxStyle.OkOnly, "データリストア")
+                                   "現在のバージョンは「情報ＢＯＸ V5R2.1." & SoltatroV2R2_DbDef.TblSqlDefVerPGv.ToString() & "」です。", MsgBoxStyle.OkOnly, "データリストア")
                         Else
                             rtn = True
                         End If

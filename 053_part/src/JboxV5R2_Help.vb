@@ -1,4 +1,4 @@
-Module JboxV5R2_Help
+Public Module JboxV5R2_Help
     Sub HelpWinOpen(ByVal url As String)
 
         ' url names a topic inside JboxV5R2.chm in the executable's startup folder.

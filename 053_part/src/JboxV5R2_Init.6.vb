@@ -308,9 +308,9 @@ Partial Public Module JboxV5R2_Init
     Dim MsgControl_Time As Integer
     Dim MsgControl_Count As Integer
     Dim MsgControl_Work As Boolean
-    Dim SkipFrmLb As Label
+    Dim SkipFrmLb As New Label
 
-    Dim MsgTimer As Timer
+    Dim MsgTimer As New Timer
     Private Sub SkipFrm_Init()
         SkipFrmLb.Text = ""
         MsgControl_Count = 0

@@ -99,6 +99,9 @@ Public Module JboxV5R2_Lib
     Public NET_libsearchUri As String = ""
     Public NET_proxyAddr As String = ""
     Public NET_proxyPort As String = ""
+    Public NET_proxyId As String = ""
+    Public NET_proxyPw As String = ""
+    Public NET_evratraUri As String = ""
     Public NET_Protocol As String = ""
     Public NET_syncFlg As Integer = 0
     Public NET_m13_code As String = ""
@@ -354,18 +357,18 @@ Public Module JboxV5R2_Lib
             dbn = dbn & "_try"
         End If
         ' TimeOut is the connection timeout in seconds; it does not limit how long commands run.
-        Return "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & sv & ";Trusted_Connection=no;database=" & dbn & ";connection reset = false;connection timeout=" & TimeOut.ToString
+        Return "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & sv & ";Trusted_Connection=no;database=" & dbn & ";connection timeout=" & TimeOut.ToString
     End Function
 
     ''' <summary>
     ''' Same layout with the sa login and a database named by the caller; no suffix is added.
     ''' </summary>
     Public Function DbConnectionStringServerSa1_Exec(ByVal svn As String, ByVal TimeOut As Integer, ByVal dbn As String) As String
-        Return "user id=sa;password=YOUR_SA_PASSWORD;server=" & svn & ";Trusted_Connection=no;database=" & dbn & ";connection reset = false;connection timeout=" & TimeOut.ToString
+        Return "user id=sa;password=YOUR_SA_PASSWORD;server=" & svn & ";Trusted_Connection=no;database=" & dbn & ";connection timeout=" & TimeOut.ToString
     End Function
 
     Public Function DbConnectionStringServerjbx_Exec(ByVal svn As String, ByVal TimeOut As Integer, ByVal dbn As String) As String
-        Return "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & svn & ";Trusted_Connection=no;database=" & dbn & ";connection reset = false;connection timeout=" & TimeOut.ToString
+        Return "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & svn & ";Trusted_Connection=no;database=" & dbn & ";connection timeout=" & TimeOut.ToString
     End Function
 
     ''' <summary>

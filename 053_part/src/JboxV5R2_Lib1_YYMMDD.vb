@@ -6,9 +6,6 @@ Imports System.Globalization
 
 Public Module JboxV5R2_Lib1_YYMMDD
 
-    Public DataMinConst1 As Date = New DateTime(1799, 1, 1, 0, 0, 0)     '  Minimum of datetime in DB
-    Public DataMaxConst1 As Date = New DateTime(2100, 1, 1, 23, 59, 59)    '
-    Public DataMaxConst2 As Date = New DateTime(2100, 1, 1, 0, 0, 0)    '
 
     Public MyDateCal As Calendar = CultureInfo.InvariantCulture.Calendar
     Private DateErrorTip As ToolTip = Nothing         ' Tooltip
@@ -16,99 +13,6 @@ Public Module JboxV5R2_Lib1_YYMMDD
     Private DateBackColorError As Color = Color.LightPink
     Private DateBackColorInact As Color = SystemColors.InactiveBorder
     Private DateBackColorLSB As Color = Color.LightSteelBlue
-
-    ' ----------------------------------------------- 日付終了時刻取得
-    ' ---------------------------------------------------------
-    Public Function DateEnd(ByVal in_date As Date) As Date
-        Dim wkdate As Date
-        wkdate = New Date(DatePart(DateInterval.Year, in_date),
-            DatePart(DateInterval.Month, in_date),
-            DatePart(DateInterval.Day, in_date),
-            23, 59, 59)
-        Return wkdate
-    End Function
-
-    ' ----------------------------------------------- 日付開始時刻取得
-    ' ---------------------------------------------------------
-    Public Function DateStart(ByVal in_date As Date) As Date
-
-        Dim wkdate As Date
-        wkdate = New Date(DatePart(DateInterval.Year, in_date),
-                          DatePart(DateInterval.Month, in_date),
-                          DatePart(DateInterval.Day, in_date),
-                          0, 0, 0)
-        Return wkdate
-    End Function
-
-    ' ------------------------------------ 表示用 日付  Min用
-    ' 小さい場合はブランクにする
-    Public Function MakeDispDateMin(ByVal in_date As Date) As String
-        ' Years below 1800, such as DataMinConst1, display as blank.
-        If in_date.ToString("yyyy") < "1800" Then
-            MakeDispDateMin = ""
-        Else
-            MakeDispDateMin = in_date.ToString("yyyy/MM/dd")
-        End If
-
-    End Function
-
-    ' -----------------------------------  価格表示 文字列
-    Public Function MakeDispKakaku(ByVal in_kakaku As Integer) As String
-        ' Negative prices display as blank.
-        If in_kakaku < 0 Then
-            MakeDispKakaku = ""
-        Else
-            MakeDispKakaku = in_kakaku.ToString
-        End If
-    End Function
-
-    ' ------------------------------- 日付チェック
-    Public Function Check_date(ByVal dts As String) As Boolean
-        ' 未入力は 正常とする 
-        If dts = "____/__/__" Then
-            Return True
-        End If
-        If IsDate(dts) Then
-            ' Accepts years 1800 to 2100 by comparing the first four characters as text. The empty
-            ' mask counts as valid.
-            If ("1800" <= Mid(dts, 1, 4)) And (Mid(dts, 1, 4) <= "2100") Then
-                Return True
-            End If
-        End If
-        Return False
-    End Function
-
-    ' ------------------------------- 日付チェック  DB用
-    Public Function Check_date_for_Date_YYYYMMDD(ByVal dts As String) As Boolean
-        If IsDate(dts) Then
-            Return True
-        End If
-        Return False
-    End Function
-
-    ' ---------------------------------------------------
-    '  次 期日  日付
-    Public Function Make_newbookday1(ByVal dts As String, ByVal ndy As Integer) As String
-        If IsDate(dts) Then
-            If ("1800" <= Mid(dts, 1, 4)) And (Mid(dts, 1, 4) <= "2100") Then
-                Dim wkDate1 As Date = CDate(dts).AddDays(ndy)
-                Return wkDate1.ToString("yyyy/MM/dd")
-            End If
-        End If
-        Return ""
-    End Function
-
-    Public Function w_Make_newbookday2(ByVal dts As String, ByVal ndy As Integer) As String
-        If IsDate(dts) Then
-            If ("1800" <= Mid(dts, 1, 4)) And (Mid(dts, 1, 4) <= "2100") Then
-                Dim wkDate1 As Date = CDate(dts).AddDays(ndy)
-                Return wkDate1.ToString("yyyy/MM/dd")
-            End If
-        End If
-        ' Failure returns the clear marker "1799/01/01" instead of "", so passing it to
-        ' TextboxDateSetStr empties the box.
-        Return "1799/01/01"
-    End Function
 
     Private Sub InitDateTextbox()
         InitDateErrorTip()
