@@ -130,7 +130,7 @@ Partial Class JboxV5backupCopy
         Catch ex As Exception
         End Try
         ' This runs whatever happened above, so a startup run never stays open.
-        Me.Close()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close)) ' Mono disposes the form if it closes inside Load, so the close is posted.
     End Sub
 
     ''' <summary>
