@@ -55,7 +55,7 @@ Public Class JboxV5backup
 
         DbTableList.Clear()
 
-        For Each sql In JboxV2R2_DbDef.TblSqlDef
+        For Each sql In SoltatroV2R2_DbDef.TblSqlDef
             ' Only a name followed directly by "(" with no space matches; other definitions are
             ' skipped.
             m = Regex.Match(sql, "(CREATE TABLE) ([^ ]+)\(")
@@ -331,7 +331,7 @@ Public Class JboxV5backup
 
         ' No server name gives an empty string, and Form1_Load then skips the backup.
         If sn.Length > 0 Then
-            Return "user id=jboxv2;password=<db-password>;server=" + sn + ";Trusted_Connection=no;database=jboxv2;connection reset = false;connection timeout=5"
+            Return "user id=jboxv2;password=<db-password>;server=" + sn + ";Trusted_Connection=no;database=jboxv2;connection timeout=5"
         Else
             Return ""
         End If

@@ -24,7 +24,7 @@ Imports JboxV5R2_Config
 ''' writing progress into the caller's label. All the HTTP tests apply the same protocol and proxy
 ''' rules.
 ''' </summary>
-Public Module JboxV5R2_Net
+Partial Public Module JboxV5R2_Net
 
     Private enc_SJIS As System.Text.Encoding = System.Text.Encoding.GetEncoding("shift_jis")
 

@@ -167,7 +167,7 @@ Public Module JboxV5R2_VerUp
                 "&MVS=" & Mem_VS.ToString & "&MVF=" & Mem_VF.ToString & _
                 "&DTS=" & Dsk_TS.ToString & "&DAS=" & Dsk_AS.ToString & _
                 "&DFS=" & Dsk_FS.ToString
-            Strb = JboxV5R2_DbSync.Server_IO_Verup_application(VersionURI_Check, Param)
+            Strb = JboxV5R2_DbSync.Server_IO_application(VersionURI_Check, Param)
 
             re = Regex.Match(Strb, "JboxV5Ver=([0-9A-Za-z_\-\.]+)<BR>([0-9]+)<BR>")
             If re.Success Then
@@ -229,7 +229,7 @@ Public Module JboxV5R2_VerUp
         Try
             READ_STRS = VersionURI_Download & "?DL=" & VersionCAB & "&IDW=" & UserID
             READ_NAME = "ID=" & UserID & "&PC=" & UserPC & "&UN=" & UserNM & "&UA=" & UserAD
-            READ_STRS = JboxV5R2_DbSync.Server_IO_Verup_application(READ_STRS, READ_NAME)
+            READ_STRS = JboxV5R2_DbSync.Server_IO_application(READ_STRS, READ_NAME)
             READ_NAME = System.Windows.Forms.Application.StartupPath & "\JboxV51\" & VersionCAB
             If WriteForce Or (Not File.Exists(READ_NAME)) Then
                 If VersionSIZ > 100 Then

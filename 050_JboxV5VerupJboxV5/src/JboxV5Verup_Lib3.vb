@@ -45,7 +45,7 @@ Module JboxV5Verup_Lib3
         '   -- connectionstring (SQL SERVER AUTHENTICATION)
         If DB_Server.Length = 0 Then Return False
         DB_Sql_Cons = "user id=jboxv2;password=<DB_PASSWORD>;server=" & DB_Server & ";Trusted_Connection=no;" _
-                        & "database=" & DB_Name & ";connection reset = false;connection timeout=5"
+                        & "database=" & DB_Name & ";connection timeout=5"
         Return True
     End Function
 
@@ -169,8 +169,8 @@ Module JboxV5Verup_Lib3
         End If
         UserPT = UrlEncode(Application.StartupPath, enc)
         UserPV = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\" & "JboxV5R2.exe").FileVersion
-        UserSV = dbServer
-        UserDB = dbIdName
+        UserSV = ConfigVar.dbServer
+        UserDB = ConfigVar.dbIdName
     End Sub
     Public Sub JboxV5R2_VerUp_Check()
         Dim myWebClient As WebClient = New WebClient()

@@ -107,6 +107,7 @@ Public Class JboxLunch
 
         ' ロード
         JboxV5R2_ConfigIO.LoadConfigLunch(True)
+        Lunch_Lib.exec_err = JboxV5R2_ConfigIO.LunchVar.exec_err
 
         ' exec_err may already be True after LoadConfigLunch. In that case the work folder and
         ' Setup_Form are skipped as well.
