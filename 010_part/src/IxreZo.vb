@@ -217,6 +217,7 @@ Public Class IxreZo
 
         TopMost = True
         ' The form is shown and painted before the blocking SQL work, so progress is visible.
+        Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Show()
         Application.DoEvents()
 

@@ -122,6 +122,7 @@ Public Class JboxV5DbCompId
 
         'フォームの表示
         Me.TopMost = True
+        Me.Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Me.Show()
         ' Load runs before the form is first shown, so the window is painted here, ahead of the
         ' blocking database calls.

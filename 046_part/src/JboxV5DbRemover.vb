@@ -341,6 +341,7 @@ Public Class JboxV5DbRemover
 	End Sub
 	Private Sub JboxV5DbRemover_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 		Me.TopMost = True
+		Me.Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
 		Me.Show()
 		' Lets the window paint before the blocking database work on the UI thread.
 		Application.DoEvents()
