@@ -27,6 +27,8 @@ Public Class MARC_Search
     ''' </summary>
     Public NET_proxyAddr As String = ""
     Public NET_proxyPort As String = ""
+    Public NET_proxyId As String = ""
+    Public NET_proxyPw As String = ""
     Public NET_Protocol As String = ""
     Public NET_m13_code As String = ""
     Public NET_m13_password As String = ""
@@ -321,6 +323,9 @@ Public Class MARC_Search
             ' system proxy. A non-numeric port throws in CInt and ends up in the Catch.
             If NET_proxyPort.Length > 0 AndAlso Mid(NET_proxyPort, 1, 1) <> "-" Then
                 req.Proxy = New System.Net.WebProxy(NET_proxyAddr, CInt(NET_proxyPort))
+                If (NET_proxyId.Length > 0) Then
+                    req.Proxy.Credentials = New System.Net.NetworkCredential(NET_proxyId, NET_proxyPw)
+                End If
             Else
                 req.Proxy = System.Net.GlobalProxySelection.GetEmptyWebProxy()
             End If

@@ -262,9 +262,9 @@ Partial Public Class MARC_SearchSel
         ' created here.
         Pnl_MakeTitle()
         ' Runs ahead of DispBookData, which calls name_m36_writerdiv for each author's role.
-        Dim SqlCon As New SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SqlCon As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SqlCon.Open()
-        SoltatroV5R2_Lib.Read_m36_writerdiv(SqlCon)
+        JboxV5R2_Lib.Read_m36_writerdiv(SqlCon)
         SqlCon.Close()
         SqlCon.Dispose()
 
@@ -324,7 +324,7 @@ Partial Public Class MARC_SearchSel
                     ' Appending "0" and then dividing by 10 gives back the same role code, but an
                     ' empty code turns into "0" and yields 0 instead of failing in CInt. For
                     ' example, "12" becomes 120, then 12.
-                    ss = SoltatroV5R2_Lib.name_m36_writerdiv(CInt(dt.Rows(i).Item("m24_m36_code").ToString & "0") \ 10)
+                    ss = JboxV5R2_Lib.name_m36_writerdiv(CInt(dt.Rows(i).Item("m24_m36_code").ToString & "0") \ 10)
                     If ss.Length > 0 Then
                         wn = wn & "【" & ss & "】 "
                     Else

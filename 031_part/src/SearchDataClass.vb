@@ -29,6 +29,12 @@ Public Class SearchDataClass
     Public i_j23_code As Int32 = 0
     ''' <summary> コメント </summary>
     Public i_j23_ksno_code As String = ""
+    ''' <summary> 書誌idコード1 (Sys300_01_lib1.SearchLocalData_* が設定) </summary>
+    Public j23_code As Int32 = 0
+    Public j23_ksno_code As String = ""
+    Public j23_bnamey2 As String = ""
+    Public j23_rname As String = ""
+    Public j23_rnamey As String = ""
     ''' <summary> 書名 </summary>
     Public j23_bname As String = ""
     ''' <summary> 書名読みガナ </summary>
@@ -125,6 +131,11 @@ Public Class SearchDataClass
         i_m23_bnamey = ""                                     '(j23item.j23m21_bnamey) 
         i_j23_code = 0                                        'コメント(j23item.j23i06_code) 
         i_j23_ksno_code = ""                                  'コメント(j23item.j23i07_code) 
+        j23_code = 0
+        j23_ksno_code = ""
+        j23_bnamey2 = ""
+        j23_rname = ""
+        j23_rnamey = ""
         j23_bname = ""                                        '書名(j37items.j21m21_bname、j23item.j23m21_bname) 
         j23_bnamey = ""                                       '書名読みガナ(j37items.j21m21_bnamey、j23item.j23m21_bnamey) 
         j23_fname = ""                                        '副書名(j37items.j21m22_bname、j23item.j23m21_bname) 

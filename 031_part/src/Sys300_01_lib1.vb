@@ -9,7 +9,7 @@ Imports JboxV5R2_Sys300_Work
 ''' These helpers share state through SearchData, SearchAccessData, the ISBN_ arrays and
 ''' Sys300_Work. Each lookup overwrites what the previous one stored.
 ''' </summary>
-Module Sys300_01_lib1
+Public Module Sys300_01_lib1
 
     Public Function input_zousyono(ByVal in_m30_code As String, ByRef db_m30_code As String, ByVal m30_code_manual As Boolean) As Integer
 

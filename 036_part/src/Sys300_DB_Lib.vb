@@ -1,6 +1,6 @@
 Imports System.Data.SqlClient
 
-Module Sys300_DB_Lib
+Public Module Sys300_DB_Lib
 
     Public Sub ReadKeywordData(ByRef SQL_Con As SqlConnection, ByVal in_j23_code As Integer)
         Dim Cmd As SqlCommand

@@ -32,14 +32,14 @@ Partial Public Class Sys300_01
             ' remains.
             If Sys300_01_lib1.ISBN_MultiN = 1 Then
                 Sys300_01_lib1.SearchLocalData_ISBN_j23_book2(SQL_Con, Sys300_01_lib1.SearchData.j23_code)
-                SoltatroV5R2_Lib2.Read_m24_bookwriter_all(SQL_Con, Sys300_01_lib1.SearchData.j23_code, Sys300_01_lib1.SearchData.m24_m25_name_all, Sys300_01_lib1.SearchData.m24_m25_namey1, Sys300_01_lib1.SearchData.m24_m25_namey_all)
+                JboxV5R2_Lib2.Read_m24_bookwriter_all(SQL_Con, Sys300_01_lib1.SearchData.j23_code, Sys300_01_lib1.SearchData.m24_m25_name_all, Sys300_01_lib1.SearchData.m24_m25_namey1, Sys300_01_lib1.SearchData.m24_m25_namey_all)
 
 
                 i_j23_rname.Text = Sys300_01_lib1.SearchData.j23_rname
                 i_j23_rnamey.Text = Sys300_01_lib1.SearchData.j23_rnamey
                 Sys300_01_lib1.SearchData.j23_bnamey = Sys300_01_lib1.SearchData.j23_bnamey
                 i_j23_fname.Text = Sys300_01_lib1.SearchData.j23_fname
-                i_j23_cnote.Text = SoltatroV5R2_Lib.StrtoDisp(Sys300_01_lib1.SearchData.j23_cnote)
+                i_j23_cnote.Text = JboxV5R2_Lib.StrtoDisp(Sys300_01_lib1.SearchData.j23_cnote)
                 i_j23_pname.Text = Sys300_01_lib1.SearchData.j23_pname
                 i_j23_ndc.Text = Sys300_01_lib1.SearchData.j23_ndc
                 i_j23_MARC_ndc.Text = Sys300_01_lib1.SearchData.j23_MARC_ndc
@@ -343,7 +343,7 @@ Partial Public Class Sys300_01
         i_j23_rnamey.Text = Sys300_Work.db_j23_rnamey
 
         i_j23_fname.Text = Sys300_Work.db_j23_fname
-        i_j23_cnote.Text = SoltatroV5R2_Lib.StrtoDisp(Sys300_Work.db_j23_cnote)
+        i_j23_cnote.Text = JboxV5R2_Lib.StrtoDisp(Sys300_Work.db_j23_cnote)
         i_m23_year.Text = Sys300_Work.db_j23_year
         i_j23_pname.Text = Sys300_Work.db_j23_pname
 
@@ -514,7 +514,7 @@ Partial Public Class Sys300_01
         i_j23_rname.Text = Sys300_Work.db_j23_rname
 
         i_j23_fname.Text = Sys300_Work.db_j23_fname
-        i_j23_cnote.Text = SoltatroV5R2_Lib.StrtoDisp(Sys300_Work.db_j23_cnote)
+        i_j23_cnote.Text = JboxV5R2_Lib.StrtoDisp(Sys300_Work.db_j23_cnote)
         i_m23_year.Text = Sys300_Work.db_j23_year
         i_j23_pname.Text = Sys300_Work.db_j23_pname
 

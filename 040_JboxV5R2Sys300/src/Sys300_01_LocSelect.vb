@@ -211,7 +211,7 @@ Partial Public Class Sys300_01_LocSelect
         SelectLoc_S1(in_m05_name)
     End Sub
     Private Sub SelectLoc_S1(in_m05_name As String)
-        Dim SQL_Con As New SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
         SQL_Con.Open()
 

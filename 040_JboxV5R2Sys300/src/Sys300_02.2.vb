@@ -264,7 +264,7 @@ Partial Public Class Sys300_02
 
     End Sub
 
-    Private Sub VScrBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs)
+    Private Sub VScrBar1_Scroll(ByVal sender As Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VScrBar1.Scroll
         ' Scroll events that arrive before Init2 has built the row labels are ignored. InitFin is
         ' only set after MakeDispListarea.
         If InitFin = False Then Exit Sub

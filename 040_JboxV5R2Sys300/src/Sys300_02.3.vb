@@ -21,7 +21,7 @@ Partial Public Class Sys300_02
         Return False
     End Function
 
-    Private Sub SelDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SelDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SelDir.Click
         Dim openFileDialog1 As New OpenFileDialog()
         ' The control stays disabled while the dialog is open and is re-enabled afterwards,
         ' whether or not a file was chosen. Cancel leaves ReadFileName and TagFileName as they
@@ -576,7 +576,7 @@ Partial Public Class Sys300_02
     '  更新      : 
     ' ***************************************************************
     Private Function DataConvCheck_writerK(ByRef l_err As Integer, ByRef f_err As Integer, ByRef dat As String, ByRef d As String, ByRef v As String, ByVal erc As Boolean, ByVal wrc As Integer) As Boolean
-        If (DtCnvChck_writerK(dat, d, v, erc, wrc) = True) Then
+        If (DtCnvChck_writerK(dat, d, v, erc) = True) Then
             Return True
         Else
             l_err += 1
@@ -595,7 +595,7 @@ Partial Public Class Sys300_02
     '  更新      : 
     ' ***************************************************************
     Private Function DataConvCheck_writerY(ByRef l_err As Integer, ByRef f_err As Integer, ByRef dat As String, ByRef d As String, ByRef v As String, ByVal wrc As Integer) As Boolean
-        If (DtCnvChck_writerY(dat, d, v, wrc) = True) Then
+        If (DtCnvChck_writerY(dat, d, v) = True) Then
             Return True
         Else
             l_err += 1

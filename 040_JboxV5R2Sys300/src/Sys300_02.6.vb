@@ -465,6 +465,39 @@ Partial Public Class Sys300_02
 
     End Function
 
+    '***************************************************************************
+    '機能　　：除籍事由名からコードを求める（未登録は -1）
+    '***************************************************************************
+    Private Function Get_m06_code2(ByVal m06_name As String) As Integer
+        ' Get_m06_code gives 0 for an unknown name, and 0 is also a real code: tell them apart by name.
+        Dim c As Integer = JboxV5R2_Lib.Get_m06_code(m06_name)
+        If c = 0 AndAlso StrComp(JboxV5R2_Lib.Get_m06_name(0), m06_name) <> 0 Then
+            Return (-1)
+        End If
+        Return (c)
+    End Function
+
+    '***************************************************************************
+    '機能　　：除籍事由を空いているコード(0-99)で追加する
+    '***************************************************************************
+    Private Function New_m06_code(ByRef SQL_Con As SqlConnection, ByRef new_code As Integer, ByVal new_name As String) As Boolean
+        Dim sqlcmd As New SqlClient.SqlCommand("SELECT ISNULL(MIN(n.c),-1) FROM (SELECT 0 AS c UNION ALL SELECT m06_code+1 FROM m06_cause) n" _
+            & " WHERE n.c<100 AND n.c NOT IN (SELECT m06_code FROM m06_cause)", SQL_Con)
+        new_code = CInt(sqlcmd.ExecuteScalar())
+        sqlcmd.Dispose()
+        If new_code < 0 Then
+            Return False
+        End If
+        sqlcmd = New SqlClient.SqlCommand("INSERT INTO m06_cause (m06_code,m06_name)VALUES(@code,@name)", SQL_Con)
+        sqlcmd.Parameters.AddWithValue("@code", new_code)
+        sqlcmd.Parameters.AddWithValue("@name", Strings.Left(If(new_name, ""), 40))
+        sqlcmd.ExecuteNonQuery()
+        sqlcmd.Dispose()
+        '再読み込み
+        JboxV5R2_Lib.Read_m06_code(SQL_Con)
+        Return True
+    End Function
+
     '//2008/04/17  追加
     '***************************************************************************
     '機能　　：所蔵更新データを登録

@@ -274,7 +274,7 @@ Partial Public Class Sys300_02
         ' This also runs after a cancel or an error exit, because Exit For leads here.
         DataConv_Notuse_j23Group(SQL_Con)
 
-        SoltatroV5R2_Search.Search_Lib.NewbookFlgMod(SQL_Con, "")
+        Search_lib.NewbookFlgMod(SQL_Con, "")
 
         '切断
         SQL_Con.Close()
@@ -450,7 +450,7 @@ Partial Public Class Sys300_02
             ' The new-book flag of this item is refreshed before m30_newbook is read, so the loan
             ' copies the current value. Quotes are doubled because the filter is concatenated into
             ' SQL.
-            SoltatroV5R2_Search.Search_Lib.NewbookFlgMod(SQL_Con, " AND m30_code='" & If(w_m30_code, "").Replace("'", "''") & "'")
+            Search_lib.NewbookFlgMod(SQL_Con, " AND m30_code='" & If(w_m30_code, "").Replace("'", "''") & "'")
 
             w_sql = "SELECT m30_j23_ksno_code,m30_j23_code,m30_m15_code,m30_m05_code,m30_stopflg,m30_newbook FROM m30_collection WHERE m30_code=@m30_code"
             w_com = New SqlClient.SqlCommand(w_sql, SQL_Con)
@@ -722,7 +722,7 @@ Partial Public Class Sys300_02
 #Region "ｸﾗｽ 内 イベント処理"
 
 
-    Private Sub bt_ReadTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_ReadTest_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_ReadTest.Click
         Dim DLG_Cout As New Sys300_02_progress
         Dim ChekOk As Boolean = True
 
@@ -793,7 +793,7 @@ Partial Public Class Sys300_02
 
     End Sub
 
-    Private Sub cb_OnlyErrorDisp_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_OnlyErrorDisp_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_OnlyErrorDisp.CheckedChanged
         ' Redrawing is skipped during setup and while a read or import is running.
         If InitFin = False Then Exit Sub
         If ConvertNow = False Then
@@ -801,7 +801,7 @@ Partial Public Class Sys300_02
         End If
     End Sub
 
-    Private Sub bt_ReadGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_ReadGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_ReadGo.Click
         Dim DLG_Cout As New Sys300_02_progress
         Dim ChekOk As Boolean = True
 

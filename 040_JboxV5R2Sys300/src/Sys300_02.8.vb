@@ -27,48 +27,48 @@ Partial Public Class Sys300_02
         End If
     End Sub
 
-    Private Sub cb_m30_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_m30_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_m30_code_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_ISBN_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_ISBN_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_ISBN_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_m05_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_m05_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_m05_code_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_m04_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_m04_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_m04_code_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_m03_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_m03_code_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_m03_code_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_KSNO_NN_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_KSNO_NN_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_KSNO_NN_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub cb_KSNO_ZZ_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cb_KSNO_ZZ_Check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_KSNO_ZZ_Check.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub rb_KSNO_Only_Check1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rb_KSNO_Only_Check1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_KSNO_Only_Check1.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub rb_KSNO_Only_Check2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rb_KSNO_Only_Check2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_KSNO_Only_Check2.CheckedChanged
         CheckCheck()
     End Sub
 
-    Private Sub rb_KSNO_Only_Check3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub rb_KSNO_Only_Check3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb_KSNO_Only_Check3.CheckedChanged
         CheckCheck()
     End Sub
 
     Private Sub Sys300_02_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Controls.Add(JboxV5R2_Lib.JboxV5R2_ConfigIO.DebugVerDisp)
+        Me.Controls.Add(JboxV5R2_ConfigIO.DebugVerDisp)
     End Sub
 
     Private Sub rb_KSNO_NN_Not_Overwrite_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -79,11 +79,11 @@ Partial Public Class Sys300_02
     Private Sub rb_KSNO_NN_Overwrite_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
         CheckCheck()
     End Sub
-    Private Sub bt_OptOther_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub bt_OptOther_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_OptOther.Click
         Dim dlg As New Sys300_02_OptOther(rd_moji_code, _
                                          ResFileOut_none, _
                                          ResFileOut_error, ResFileOut_both, Lend_Check_on, _
-                                         Reserve1_res, WiterTermChar, OptPlandayDays, OPtDelayDays)
+                                         Reserve1_res, OptPlandayDays, OPtDelayDays)
 
         Me.Enabled = False
         dlg.ShowDialog()
@@ -93,7 +93,7 @@ Partial Public Class Sys300_02
         dlg.GetOptVar(rd_moji_code, _
                                          ResFileOut_none, _
                                          ResFileOut_error, ResFileOut_both, Lend_Check_on, _
-                                         Reserve1_res, WiterTermChar, OptPlandayDays, OPtDelayDays)
+                                         Reserve1_res, OptPlandayDays, OPtDelayDays)
 
         Me.Enabled = True
     End Sub
@@ -103,7 +103,7 @@ Partial Public Class Sys300_02
 
         ' The encoding is resolved before the control is disabled, so an unknown code page name
         ' throws while the screen is still enabled.
-        base_code = Text.Encoding.GetEncoding(rd_moji_code)
+        base_code = System.Text.Encoding.GetEncoding(rd_moji_code)
 
         Me.Enabled = False
 

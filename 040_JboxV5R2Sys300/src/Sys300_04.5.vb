@@ -85,7 +85,7 @@ Partial Public Class Sys300_04
                         '1段目にNDCを表示する場合
                         '一致する場合
                         If StrComp(Mid(Selabel1 & " ", 1, 1), NDC1) = 0 Then
-                            Selabel1 = Mid(Selabel_1, 2)
+                            Selabel1 = Mid(Selabel1, 2)
                         End If
                     End If
                 End If

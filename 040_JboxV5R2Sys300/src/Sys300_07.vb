@@ -14,12 +14,12 @@ Public Class Sys300_07
     ''' System values are read once, when the screen is built.
     ''' </summary>
     Private Sub new2()
-        Dim SQL_Con As New System.Data.SqlClient.SqlConnection(JboxV5R2_Const.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQL_Con As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
         SQL_Con.Open()
         ' システム定数の取り出し
 
-        Call JboxV5R2_Lib.JboxV5R2_Lib.Read_SystemValue(SQL_Con)
+        Call JboxV5R2_Lib.Read_SystemValue(SQL_Con)
 
 
         SQL_Con.Close()
@@ -126,7 +126,7 @@ Public Class Sys300_07
         Dim wo_m30_code = ""
 
         'cal_Zousyono起動
-        If JboxV5R2_Lib.JboxV5R2_Lib.cal_Zousyono(ot_m30_code, wo_m30_code, True) Then
+        If JboxV5R2_Lib.cal_Zousyono(ot_m30_code, wo_m30_code, True) Then
             ' If old and new convert to the same number, this finds the item itself and reports
             ' the new number as already in use.
             If check_m30_code_InDB(SQL_Con, wo_m30_code) Then
@@ -155,16 +155,16 @@ Public Class Sys300_07
         Dim wi_m30_code = ""
         Dim wo_m30_code = ""
 
-        Dim SQL_Con As New System.Data.SqlClient.SqlConnection(JboxV5R2_Const.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQL_Con As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
         SQL_Con.Open()
         '
         '   入力された蔵書番号文字列の処理
         '
-        wi_m30_code = JboxV5R2_Lib.JboxV5R2_Lib.Str_m30_code(in_m30_code)
+        wi_m30_code = JboxV5R2_Lib.Str_m30_code(in_m30_code)
         ' The new number is not checked here; TransGo2 validates it through cal_Zousyono before
         ' use.
-        wo_m30_code = JboxV5R2_Lib.JboxV5R2_Lib.Str_m30_code(ot_m30_code)
+        wo_m30_code = JboxV5R2_Lib.Str_m30_code(ot_m30_code)
 
         ' Only proceeds when Str_m30_code returns the old number unchanged; any altered input is
         ' rejected as containing invalid characters.
@@ -178,7 +178,7 @@ Public Class Sys300_07
                 TransGo2(SQL_Con, wi_m30_code, wo_m30_code)
             Else
                 'cal_Zousyono起動
-                If JboxV5R2_Lib.JboxV5R2_Lib.cal_Zousyono(in_m30_code, wi_m30_code, True) Then
+                If JboxV5R2_Lib.cal_Zousyono(in_m30_code, wi_m30_code, True) Then
                     If check_m30_code_InDB(SQL_Con, wi_m30_code) Then
                         '!!!蔵書番号引継
                         TransGo2(SQL_Con, wi_m30_code, wo_m30_code)

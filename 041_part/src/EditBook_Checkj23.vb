@@ -5,7 +5,7 @@
 ''' silently with mf = False. Limits count characters (String.Length), not bytes, and a value of
 ''' exactly the limit passes.
 ''' </summary>
-Module EditBook_Checkj23
+Public Module EditBook_Checkj23
 
     ''' <summary>
     ''' Holding title, limit 180. The limit is applied to what TexttoName returns, not to what was

@@ -4,7 +4,7 @@ Imports System.Text.RegularExpressions
 ''' Holding-record checks. Unlike the title checks, these can reject input by character class or
 ''' reshape it, and the mark fields are widened after their length check.
 ''' </summary>
-Module EditBook_Checkm30
+Public Module EditBook_Checkm30
 
     ''' <summary>
     ''' Only the first character survives, after narrowing and upper-casing; the rest of the entry
