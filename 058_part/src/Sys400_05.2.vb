@@ -82,8 +82,8 @@ Partial Public Class Sys400_05
     End Sub
 
     ''' <summary>
-    ''' This fills the returned-items list only when wh3_m30_code has text. Otherwise it shows an
-    ''' empty list. The SQL text is built in either case.
+    ''' This fills the returned-items list only when wh3_m30_code or wh3_m23_code has text.
+    ''' Otherwise it shows an empty list. The SQL text is built in either case.
     ''' </summary>
     Private Sub ReadDispData3(ByRef SQL_Con As SqlConnection)
 
@@ -95,7 +95,7 @@ Partial Public Class Sys400_05
         SQLtxt = MakeSql_DispData3()
 
         '検索終了データが空ならば処理を終了
-        If wh3_m30_code.Length > 0 Or wh3_m30_code.Length > 0 Then
+        If wh3_m30_code.Length > 0 Or wh3_m23_code.Length > 0 Then
             SQL_Com = New SqlCommand(SQLtxt, SQL_Con)
             rd = SQL_Com.ExecuteReader()
             'レコード反映

@@ -607,4 +607,13 @@ Partial Public Class Sys400_05
         wh3_m23_code = StrChkAlpNum(StrToHankaku(tx3_m23_code.Text), 30)
         RefreshDataList3_DispPage()
     End Sub
+
+    ''' <summary>
+    ''' The stored form of a typed book number (cal_Zousyono), or "" when it is not a valid one.
+    ''' </summary>
+    Private Function get_Zousyono(ByVal in_m30_code As String) As String
+        Dim db_m30_code As String = ""
+        JboxV5R2_Lib.cal_Zousyono(in_m30_code, db_m30_code, True)
+        Return db_m30_code
+    End Function
 End Class

@@ -128,10 +128,7 @@ Partial Public Class Sys400_06
 
     Private components As System.ComponentModel.IContainer
 #End Region
-    Dim m13_dateflg As Integer
 
-    Dim InputXlsPath As String
-    Dim OutputXlsPath As String
 
     Const List_1_Fn As String = "list290.xls"
     Const List_1_Sh As String = "list290"
@@ -141,92 +138,25 @@ Partial Public Class Sys400_06
     Const List_2_Sh As String = "list260"
     Const List_2_Xl As String = "Xls260.xls"
 
-    Dim BackColor_Normal As System.Drawing.Color
-    Dim BackColor_Error As System.Drawing.Color
 
     '************************************************************************************
     Const DataListMax1 As Integer = 25   '表示行数
-    ''' <summary>
-    ''' One label per visible row, DataListMax1 rows in all; data rows are mapped onto them starting
-    ''' at DataDispD1.
-    ''' </summary>
-    Dim lst1_rank_1 As Label()
-    Dim lst1_rank_2 As Label()
-    Dim lst1_rank_3 As Label()
-    Dim lst1_m01_code As Label()
-    Dim lst1_m02_code As Label()
-    Dim lst1_m22_number As Label()
-    Dim lst1_m22_code As Label()
-    Dim lst1_m22_name As Label()
-    Dim lst1_m22_sex As Label()
-    Dim lst1_lend As Label()
-    Dim lst1_page As Label()
 
     '************************************************************************************
     Const DataCountMax1 As Integer = 16000
-    Dim DataCountN1 As Integer   '読み込んだデータ数
-    Dim DataDispD1 As Integer   '表示データ開始位置
 
-    ''' <summary>
-    ''' Parallel arrays that share one row index; every array must hold index DataCountMax1, because
-    ''' rows are stored from 1 to DataCountN1.
-    ''' </summary>
-    Dim d1_rank_1 As Integer()
-    Dim d1_rank_2 As Integer()
-    Dim d1_rank_3 As Integer()
-    Dim d1_m01_code As Integer()
-    Dim d1_m02_code As Integer()
-    Dim d1_m22_number As Integer()
-    Dim d1_m22_code As String()
-    Dim d1_m22_name As String()
-    Dim d1_m22_sex As Integer()
-    Dim d1_lend As Long()
-    Dim d1_page As Long()
 
     '************************************************************************************
     Const DataListMax2 As Integer = 25   '表示行数
-    Dim lst2_rank As Label()
-    Dim lst2_rname As Label()
-    Dim lst2_note As Label()
-    Dim lst2_writer As Label()
-    Dim lst2_pname As Label()
-    Dim lst2_askmarc As Label()
-    Dim lst2_count As Label()
-    Dim lst2_page As Label()
 
     '************************************************************************************
     Const DataCountMax2 As Integer = 48000
-    Dim DataCountN2 As Integer   '読み込んだデータ数
-    Dim DataDispD2 As Integer   '表示データ開始位置
 
-    ''' <summary>
-    ''' Parallel arrays that share one row index, holding up to DataCountMax2 rows for the second
-    ''' list.
-    ''' </summary>
-    Dim d2_rank As Integer()
-    Dim d2_rname As String()
-    Dim d2_note As String()
-    Dim d2_writer As String()
-    Dim d2_pname As String()
-    Dim d2_askmarc As String()
-    Dim d2_count As Integer()
-    Dim d2_page As Integer()
 
-    Dim PrintSQL_1 As String
-    Dim PrintSQL_2 As String
 
-    Dim VScrlBar_DataList1Active As Boolean
-    Dim VScrlBar_DataList2Active As Boolean
-    Dim InitFin As Boolean
 
     '通常ユーザー 
-    Private bt_job1_executing As Boolean
-    Private i1_CountS_w As String
-    Private i1_CountE_w As String
     '通常ユーザー 
-    Private bt_job2_executing As Boolean
-    Private i2_CountS_w As String
-    Private i2_CountE_w As String
 
 #Region "Private Sub   ReadDispData1 Final"
     ''' <summary>

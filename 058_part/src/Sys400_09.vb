@@ -12,17 +12,8 @@ Partial Public Class Sys400_09
     Private SetCellWidth As Integer = 85
 
     '# Print File/Sheet/XlsSheet
-    Private Const Prnt_1_Fn As String = "list352.xls" : Private Const Prnt_1_Sh As String = "list352" : Private Const Prnt_1_Xl As String = "Xls352.xls" '# 分野別（性・年齢別 学級）
-    Private Const Prnt_2_Fn As String = "list353.xls" : Private Const Prnt_2_Sh As String = "list353" : Private Const Prnt_2_Xl As String = "Xls353.xls" '# 分野別（性・年齢別 個人）
-    Private Const Prnt_3_Fn As String = "list341.xls" : Private Const Prnt_3_Sh As String = "list341" : Private Const Prnt_3_Xl As String = "Xls341.xls" '# 図書貸し出し（曜日別集計）
-    Private Const Prnt_4_Fn As String = "list365.xls" : Private Const Prnt_4_Sh As String = "list365" : Private Const Prnt_4_Xl As String = "Xls365.xls" '# 図書貸し出し（月別統計 学級）
-    Private Const Prnt_5_Fn As String = "list366.xls" : Private Const Prnt_5_Sh As String = "list366" : Private Const Prnt_5_Xl As String = "Xls366.xls" '# 図書貸し出し（月別統計 個人）
+    Private Const Prnt_3_Xl As String = "Xls341.xls" '# 図書貸し出し（曜日別集計）
 
-    ''' <summary>
-    ''' Used once more below as SexDay_NDCn, so changing it changes the weekday report's NDC set
-    ''' count as well.
-    ''' </summary>
-    Private Const NdcKindNforPrn As Integer = 12 '# 図書貸し出し（曜日別集計）のNDC&小説部数/総部数印字
 #End Region
 
 #Region "SetupSelectors"

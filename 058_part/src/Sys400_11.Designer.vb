@@ -21,10 +21,10 @@ Partial Public Class Sys400_11
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
     Friend WithEvents i_1_m30_code As System.Windows.Forms.TextBox
     Friend WithEvents bt_tuika_1 As System.Windows.Forms.Button
-    Friend WithEvents SelectBook As JboxV5R2_SelectBook.JboxV5R2_SelectBook
+    Friend WithEvents SelectBook As JboxV5R2_SelectBook
     Friend WithEvents i_sql As System.Windows.Forms.TextBox
     Friend WithEvents i_m30_code_disp As System.Windows.Forms.TextBox
-    Friend WithEvents BookList2_1 As JboxV5R2_BookList2.JboxV5R2_BookList2
+    Friend WithEvents BookList2_1 As JboxV5R2_BookList2
     Friend WithEvents i_m30_removeday As System.Windows.Forms.TextBox
     Friend WithEvents i_cmd As System.Windows.Forms.TextBox
     Friend WithEvents Panel1 As System.Windows.Forms.Panel
@@ -44,11 +44,11 @@ Partial Public Class Sys400_11
         Me.GroupBox1 = New System.Windows.Forms.GroupBox
         Me.i_1_m30_code = New System.Windows.Forms.TextBox
         Me.bt_tuika_1 = New System.Windows.Forms.Button
-        Me.SelectBook = New JboxV5R2_SelectBook.JboxV5R2_SelectBook
+        Me.SelectBook = New JboxV5R2_SelectBook
         Me.i_cmd = New System.Windows.Forms.TextBox
         Me.i_sql = New System.Windows.Forms.TextBox
         Me.i_m30_code_disp = New System.Windows.Forms.TextBox
-        Me.BookList2_1 = New JboxV5R2_BookList2.JboxV5R2_BookList2
+        Me.BookList2_1 = New JboxV5R2_BookList2
         Me.cb_disp_bt_jyoseki = New System.Windows.Forms.CheckBox
         Me.cb_m30_remove = New System.Windows.Forms.ComboBox
         Me.lb_m30_remove = New System.Windows.Forms.Label

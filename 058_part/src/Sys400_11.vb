@@ -7,17 +7,17 @@ Partial Public Class Sys400_11
 
         ' This call is made on its own connection before SetupSelect_m06_code_2 and Get_m06_code,
         ' which take no connection.
-        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQLConn.Open()
-        Call JboxV5R2_Lib.JboxV5R2_Lib.Read_m06_code(SQLConn)
+        Call JboxV5R2_Lib.Read_m06_code(SQLConn)
         SQLConn.Close()
         SQLConn.Dispose()
 
         '除籍事由
-        Call JboxV5R2_Lib.JboxV5R2_Lib.SetupSelect_m06_code_2(Me.cb_m30_remove)
+        Call JboxV5R2_Lib.SetupSelect_m06_code_2(Me.cb_m30_remove)
 
         '除籍日
-        Call JboxV5R2_Lib.JboxV5R2_Lib1_YYMMDD.TextboxDateSetDay(Me.i_m30_removeday, Today)
+        Call JboxV5R2_Lib1_YYMMDD.TextboxDateSetDay(Me.i_m30_removeday, Today)
 
     End Sub
 
@@ -56,9 +56,9 @@ Partial Public Class Sys400_11
         If w_m30_code.Length > 1 AndAlso Mid(w_m30_code, 1, 1) = "-" Then
             w_zousyo = Mid(w_m30_code, 2)
 
-            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQLConn.Open()
-            If JboxV5R2_Lib.JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
+            If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
                 Me.BookList2_1.zousyo_modlist_add(w_zousyo)
                 Call Me.BookList2_1.DispDataList()
             Else
@@ -67,10 +67,10 @@ Partial Public Class Sys400_11
             SQLConn.Close()
             SQLConn.Dispose()
 
-        ElseIf JboxV5R2_Lib.JboxV5R2_Lib.cal_Zousyono(w_m30_code, w_zousyo, True) Then
-            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        ElseIf JboxV5R2_Lib.cal_Zousyono(w_m30_code, w_zousyo, True) Then
+            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQLConn.Open()
-            If JboxV5R2_Lib.JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
+            If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
                 Me.BookList2_1.zousyo_modlist_add(w_zousyo)
                 Call Me.BookList2_1.DispDataList()
             Else
@@ -108,7 +108,7 @@ Partial Public Class Sys400_11
     End Sub
 
     Private Sub m30_list_add(ByVal sql As String)
-        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQLConn.Open()
 
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, SQLConn)
@@ -125,7 +125,7 @@ Partial Public Class Sys400_11
         Call Me.BookList2_1.DispDataList()
     End Sub
     Private Sub m30_list_del(ByVal sql As String)
-        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQLConn.Open()
 
         Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, SQLConn)
@@ -172,7 +172,7 @@ Partial Public Class Sys400_11
             Me.Enabled = False
 
             Dim rireki As Sys400_11_rireki
-            rireki = New Sys400_11_rireki(Me.i_m30_code_disp.Text, Me.cb_disp_bt_jyoseki, Me.cb_m30_remove, Me.i_m30_removeday)
+            rireki = New Sys400_11_rireki(Me.i_m30_code_disp.Text, Me.cb_disp_bt_jyoseki)
             rireki.ShowDialog()
             rireki.Dispose()
 
@@ -203,8 +203,8 @@ Partial Public Class Sys400_11
 
     Private Sub bt_jyoseki_all_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_jyoseki_all.Click
         ' The date is checked before anything is written, so an invalid date changes no book.
-        If JboxV5R2_Lib.JboxV5R2_Lib1_YYMMDD.TextboxDateCheck(Me.i_m30_removeday) Then
-            Dim w_removeday As String = JboxV5R2_Lib.JboxV5R2_Lib1_YYMMDD.TextboxDateGetStr(Me.i_m30_removeday)
+        If JboxV5R2_Lib1_YYMMDD.TextboxDateCheck(Me.i_m30_removeday) Then
+            Dim w_removeday As String = JboxV5R2_Lib1_YYMMDD.TextboxDateGetStr(Me.i_m30_removeday)
 
             Cursor.Current = Cursors.WaitCursor
             Me.Enabled = False
@@ -212,7 +212,7 @@ Partial Public Class Sys400_11
             Me.l_remove_count.Text = ""
             Me.l_remove_count.Visible = True
 
-            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_Config.JboxV5R2_ConfigIO.DB_Sql_Cons)
+            Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQLConn.Open()
 
             Dim w_m30_code As String
@@ -226,7 +226,7 @@ Partial Public Class Sys400_11
                 If w_m30_code.Length > 0 Then
                     Call Sys400_11_jyoseki.m30_code_jyoseki1(SQLConn, _
                         w_m30_code, _
-                        JboxV5R2_Lib.JboxV5R2_Lib.Get_m06_code(Me.cb_m30_remove.Text), _
+                        JboxV5R2_Lib.Get_m06_code(Me.cb_m30_remove.Text), _
                         w_removeday)
                 End If
                 Me.l_remove_count.Text = "(" + i.ToString + "/" + w_i_max.ToString + ")"
@@ -250,6 +250,6 @@ Partial Public Class Sys400_11
     End Sub
 
     Private Sub Sys400_11_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Me.Controls.Add(JboxV5R2_Config.JboxV5R2_ConfigIO.DebugVerDisp())
+        Me.Controls.Add(JboxV5R2_ConfigIO.DebugVerDisp())
     End Sub
 End Class

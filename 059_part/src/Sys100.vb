@@ -8,7 +8,7 @@ Public Class Sys100
     Private CurMd As Integer = 1
     Private Sub Sys100_0X_Disp(ByVal md As Integer)
         CurMd = md
-        Sys100Res = New Sys100_Res
+        Sys100Res = New Sys100_Res(menu_m18_code)
         Sys100_01_frm = New Sys100_01(Me)
         Sys100_02_frm = New Sys100_02(Me)
         ' Both panels must exist before linking, since each receives the other plus the shared

@@ -378,7 +378,7 @@ Partial Class Sys100_02
         'CbKnd3
         '
         Me.CbKnd3.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.CbKnd3.Items.AddRange(New Object() {"タイトル", "作者", "キーワード", "出版社"})
+        Me.CbKnd3.Items.AddRange(New Object() {"", "タイトル", "作者", "キーワード", "出版社"})
         Me.CbKnd3.Location = New System.Drawing.Point(48, 128)
         Me.CbKnd3.Name = "CbKnd3"
         Me.CbKnd3.Size = New System.Drawing.Size(88, 24)

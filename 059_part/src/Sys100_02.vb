@@ -222,7 +222,7 @@ Public Class Sys100_02
     End Sub
 
     Private Sub CbKnd3_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CbKnd3.SelectedIndexChanged
-        If Me.CbKnd3.SelectedIndex < 3 Then
+        If Me.CbKnd3.SelectedIndex < 1 Then
             Me.CbKnj3.Enabled = False
             Me.TxKey3.Enabled = False
             Me.CbSmd3.Enabled = False

@@ -289,6 +289,73 @@ Public Class Sys100_Books
 
     End Sub
 
+    ''' <summary>
+    ''' 蔵書一覧表示: shows the counts (ZousyoCountDisp), then the title's copies, withdrawn ones
+    ''' left out, one per row up to ZousyoDispMax: status, copy code, location, shelf, call number,
+    ''' and for a copy on loan its lend and due dates. "新" marks a new book.
+    ''' </summary>
+    Sub ZousyoListDisp(ByRef SQL_Con As SqlConnection, ByVal j23_code As Integer)
+        Dim SQL_Cmd As SqlClient.SqlCommand
+        Dim SQL_DR As SqlClient.SqlDataReader
+        Dim st As Label
+        Dim s As String
+        Dim I As Integer
+        Dim J As Integer
+
+        ZousyoCountDisp(SQL_Con, j23_code)
+
+        For I = 1 To ZousyoDispMax
+            For J = 0 To ZousyoLabelW.Length - 1
+                ZousyoLabel(I, J).Text = ""
+            Next
+            ZousyoLabel(I, 0).BackColor = ZousyoLabel(I, 1).BackColor
+            ZousyoLabelSt(I).Visible = False
+        Next
+
+        SQL_Cmd = New SqlClient.SqlCommand("SELECT m30_code,m05_name,m31_name,m30_askmarc_str,m30_lendingflg,m30_stopflg," & _
+                                           "m30_lossflg,m30_unknownflg,m30_newbook,d01_lendflg,d01_lendday,d01_planday" & _
+                                           " FROM m30_collection" & _
+                                           " LEFT JOIN m05_location ON m05_code=m30_m05_code" & _
+                                           " LEFT JOIN m31_bookshelf ON m31_m05_code=m30_m05_code AND m31_code=m30_m31_code" & _
+                                           " LEFT JOIN d01_lend ON d01_m30_code=m30_code AND d01_valid=0 AND d01_d02_code<1" & _
+                                           " WHERE m30_j23_code=@j23_code AND m30_valid=0 AND m30_remove<0" & _
+                                           " ORDER BY m30_code", SQL_Con)
+        SQL_Cmd.Parameters.AddWithValue("@j23_code", j23_code)
+        SQL_DR = SQL_Cmd.ExecuteReader
+        I = 0
+        Do While I < ZousyoDispMax AndAlso SQL_DR.Read
+            I = I + 1
+            s = ""
+            If CInt(SQL_DR("m30_lossflg")) <> 0 Then
+                st = zdf_Loss
+            ElseIf CInt(SQL_DR("m30_unknownflg")) <> 0 Then
+                st = zdf_Unknown
+            ElseIf CInt(SQL_DR("m30_lendingflg")) = 1 Then
+                st = If(Not IsDBNull(SQL_DR("d01_lendflg")) AndAlso CInt(SQL_DR("d01_lendflg")) = 1, zdf_LendStop, zdf_Lend)
+            ElseIf CInt(SQL_DR("m30_lendingflg")) = 2 Then
+                st = zdf_Keep
+            ElseIf CInt(SQL_DR("m30_stopflg")) = 1 Then
+                st = zdf_Stop : s = "禁帯出"
+            Else
+                st = zdf_Normal : s = "貸出可能"
+            End If
+            ZousyoLabel(I, 0).Text = If(s.Length > 0, s, st.Text)
+            ZousyoLabel(I, 0).BackColor = st.BackColor
+            ZousyoLabel(I, 1).Text = SQL_DR("m30_code").ToString
+            ZousyoLabel(I, 2).Text = SQL_DR("m05_name").ToString
+            ZousyoLabel(I, 3).Text = SQL_DR("m31_name").ToString
+            ZousyoLabel(I, 4).Text = SQL_DR("m30_askmarc_str").ToString
+            If Not IsDBNull(SQL_DR("d01_lendday")) Then
+                ZousyoLabel(I, 5).Text = MakeDispDateMin(CDate(SQL_DR("d01_lendday")))
+                ZousyoLabel(I, 6).Text = MakeDispDateMin(CDate(SQL_DR("d01_planday")))
+            End If
+            ZousyoLabelSt(I).Visible = (CInt(SQL_DR("m30_newbook")) <> 0)
+        Loop
+        SQL_DR.Close()
+        SQL_Cmd.Dispose()
+
+    End Sub
+
     Private Sub New_AddDalaPanel()
         Dim _I As Integer
         Dim H_No As Integer
