@@ -69,6 +69,7 @@ Public Class JboxV5DbLoader
         TopMost = True
         ' The window is shown and painted before the blocking work starts, because the UI thread
         ' is busy until it finishes.
+        Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Show()
         Application.DoEvents()
         If ExecCode = 0 Then
@@ -128,7 +129,6 @@ Public Class JboxV5DbLoader
                 ";server=(local)" + _
                 ";Trusted_Connection=no" + _
                 ";database=jboxv2" + _
-                ";connection reset = false" + _
                 ";connection timeout=5"
         Return (cnstr)
     End Function
@@ -140,7 +140,6 @@ Public Class JboxV5DbLoader
                 ";server=(local)" + _
                 ";Trusted_Connection=no" + _
                 ";database=jbox" + _
-                ";connection reset = false" + _
                 ";connection timeout=5"
         Return (cnstr)
     End Function

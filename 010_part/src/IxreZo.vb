@@ -112,12 +112,12 @@ Public Class IxreZo
 
     Public Function DbConnectionStringLocalServerSa1(ByVal svn As String, ByVal TimeOut As Integer) As String
         DbConnectionStringLocalServerSa1 = "user id=sa;password=YOUR_SA_PASSWORD;server=(local);" & _
-                     "Trusted_Connection=no;database=jboxv2;connection reset = false;connection timeout=5"
+                     "Trusted_Connection=no;database=jboxv2;connection timeout=5"
     End Function
 
     Public Function DbConnectionStringLocalServerSa2() As String
         DbConnectionStringLocalServerSa2 = "user id=sa;password=YOUR_SA_PASSWORD;server=(local);" & _
-                     "Trusted_Connection=no;database=soltatro;connection reset = false;connection timeout=5"
+                     "Trusted_Connection=no;database=soltatro;connection timeout=5"
     End Function
 
     Private Function SoltatroV1_CreateV1DB(ByVal msg As String) As Integer

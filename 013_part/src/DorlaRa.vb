@@ -3913,6 +3913,7 @@ Public Class DorlaRa
     ''' </summary>
     Private Sub DorlaRa_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TopMost = True
+        Me.Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Me.Show()
         Application.DoEvents()
         If ExecCode = 0 Then

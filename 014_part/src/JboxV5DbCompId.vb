@@ -8,10 +8,10 @@ Public Class JboxV5DbCompId
     Private ExecCode As Integer = 0                 '実行コード(0:通常実行 1:エラー発生)
     Private Sql_Cons_jboxv1_1 As String = "user id=jbox;password=YOUR_PASSWORD;" & _
                                           "server=(local);Trusted_Connection=no;database=jbox;" & _
-                                          "connection reset = false;connection timeout=5"
+                                          "connection timeout=5"
     Private Sql_Cons_jboxv2_1 As String = "user id=jboxv2;password=YOUR_PASSWORD;" & _
                                           "server=(local);Trusted_Connection=no;database=jboxv2;" & _
-                                          "connection reset = false;connection timeout=5"
+                                          "connection timeout=5"
     Private RsPath As String = ""                   '記録ファイルのフォルダ
     Private RsFileId As String = "JboxV1V2Id.res"   'ファイルID
 

@@ -132,7 +132,6 @@ Public Class JboxV5DbConvR1
                 "server=(local);" & _
                 "Trusted_Connection=no;" & _
                 "database=jbox;" & _
-                "connection reset = false;" & _
                 "connection timeout=5"
     End Function
     ''' <summary>
@@ -146,7 +145,6 @@ Public Class JboxV5DbConvR1
                 "server=(local);" & _
                 "Trusted_Connection=no;" & _
                 "database=jboxv2;" & _
-                "connection reset = false;" & _
                 "connection timeout=5"
     End Function
 
@@ -3783,6 +3781,7 @@ Public Class JboxV5DbConvR1
     ''' </summary>
     Private Sub JboxV5DbConvR1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TopMost = True '前面に表示固定
+        Me.Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Me.Show()
         Application.DoEvents()
 

@@ -170,6 +170,7 @@ Public Class JboxV5R2_j23_book6
 
     Private Sub JJboxV5R2_j23_book6_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Load runs the whole rebuild synchronously, so the window is shown and painted first.
+        Me.Visible = False ' Mono maps the window only when Visible changes, so Show() below then opens it.
         Me.Show()
         Application.DoEvents()
         Rebuild_j23_book6()

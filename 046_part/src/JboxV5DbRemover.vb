@@ -126,7 +126,7 @@ Public Class JboxV5DbRemover
 
 #Region "DB接続文字列（ＳＡ権限1）"
 	Public Function DbConnectionStringServerSa1(ByVal svn As String, ByVal TimeOut As Integer) As String
-		Return ("user id=sa;password=YOUR_SA_PASSWORD" & ";server=" & svn & ";Trusted_Connection=no;database=jboxv2;connection reset = false;connection timeout=5")
+		Return ("user id=sa;password=YOUR_SA_PASSWORD" & ";server=" & svn & ";Trusted_Connection=no;database=jboxv2;connection timeout=5")
 	End Function
 #End Region
 

@@ -243,7 +243,7 @@ Module ZenviVex_Lib3
 
         ' The database name is fixed in this string; DB_Name is not used. connection timeout=5
         ' makes an unreachable server fail after 5 seconds.
-        str = "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & DB_Server & ";Trusted_Connection=no;database=jboxv2;connection reset = false;connection timeout=5"
+        str = "user id=jboxv2;password=YOUR_DB_PASSWORD;server=" & DB_Server & ";Trusted_Connection=no;database=jboxv2;connection timeout=5"
         DB_Sql_Cons = str
 
         Return (True)
