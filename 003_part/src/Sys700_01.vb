@@ -343,7 +343,7 @@ Public Class Sys700_01
     End Sub
 
     Private Sub b_ChageColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles b_ChageColor.Click
-        Dim Form03 As New SoltatroV5R2_SelectColor.SelectBarColor( _
+        Dim Form03 As New SelectBarColor( _
                            i_m13_equipflg11b_w, _
                            i_m13_equipflg11m_w, _
                            i_m13_libname.Text)

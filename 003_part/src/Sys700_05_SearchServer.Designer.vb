@@ -1,4 +1,4 @@
-Public Class Sys700_05_SearchServer
+Partial Public Class Sys700_05_SearchServer
     Inherits System.Windows.Forms.Form
 
 #Region " Windows フォーム デザイナで生成されたコード "

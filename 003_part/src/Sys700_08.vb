@@ -13,7 +13,7 @@ Public Class Sys700_08
 
     Public Sub Init()
 
-        SoltatroV5R2_Lib2.Stop_j23_book6_remaker()
+        JboxV5R2_Lib2.Stop_j23_book6_remaker()
 
         ' Centers the status panel, e.g. (1016 - 440) \ 2 = 288 and (741 - 224) \ 2 = 258.
         RestoreStatus.Location = New Point((Me.Width - RestoreStatus.Width) \ 2, (Me.Height - RestoreStatus.Height) \ 2)
@@ -53,7 +53,7 @@ Public Class Sys700_08
                     ' before it is overwritten.
                     DbRestoreBackup(BackupRestorePath, RestoreStatusTtl, RestoreStatusMsg)
                     If DbRestoreData(BackupFile.Text, RestoreStatusTtl, RestoreStatusMsg) Then
-                        SoltatroV5R2_Init.SoltatroV5R2_InitSub(pnl_ConvData, status_msg)
+                        JboxV5R2_Init.JboxV5R2_InitSub(pnl_ConvData, status_msg)
                         MsgBox("リストアが完了しました", CType(MsgBoxStyle.OkOnly + MsgBoxStyle.MsgBoxSetForeground, MsgBoxStyle), "データリストア")
                     End If
                     RestoreStatus.Visible = False

@@ -103,10 +103,10 @@ Public Class Sys700_09
         If (SystemVarStruct.DB_ServerConnectable) Then
             ' Two connections are used because the reader on SQL_CONNb stays open while each
             ' INSERT runs on SQL_CONNw.
-            SQL_CONNb = New SqlConnection(SystemVarStruct.DB_Sql_Cons)
+            SQL_CONNb = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQL_CONNb.Open()
             '
-            SQL_CONNw = New SqlConnection(SystemVarStruct.DB_Sql_Cons)
+            SQL_CONNw = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQL_CONNw.Open()
 
             Try

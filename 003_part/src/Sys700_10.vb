@@ -121,7 +121,7 @@ Public Class Sys700_10
     ''' <remarks></remarks>
     Private Sub Init2()
         ' The design height of the result label is recorded before any text is added to it.
-        JboxV5R2_Net.JboxV5R2_Net.TestResult_height1 = l_TestResult.Height
+        JboxV5R2_Net.JboxV5R2_Net.set_TestResult_height1(l_TestResult.Height)
         JboxV5R2_Net.JboxV5R2_Net.read_ProxyData()         'Net設定を読み込み
         SetupDisp()
         ' The snapshot is taken after SetupDisp so it matches the loaded values. CheckSave calls

@@ -19,7 +19,7 @@ Public Class Sys200_01
     Dim j23_bk_n_keeping As Label
 
     'Windowsフォーム デザイナで行われた設定
-    Sub New(ByVal in_m18_code As Integer, ByVal j23_code As Integer, ByRef n_forlend As Label, ByRef n_lending As Label, ByRef n_reserve As Label, ByRef n_keeping As Label)
+    Sub New(ByVal in_m18_code As Integer, ByVal j23_code As Integer, ByRef n_forlend As Label, ByRef n_lending As Label, ByRef n_reserve As Label, Optional ByRef n_keeping As Label = Nothing)
         InitializeComponent()
         Cur_m18_code = in_m18_code
         j23_code_val = j23_code
@@ -32,7 +32,7 @@ Public Class Sys200_01
         j23_bk_n_keeping = n_keeping
 
         Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con_Open(SQL_Con)
+        SqlLog.SQL_Con_Open(SQL_Con)
 
         ' Must run before the check below, since it sets m18_counter01.
         read_SystemVar(SQL_Con)
@@ -418,13 +418,13 @@ Public Class Sys200_01
 
         d2 = Today.Date
 
-        ' Called with today's date before reserve_all_max and get_reserve_m15_max are read below.
+        ' Called with today's date before get_reserve_all_max and get_reserve_m15_max are read below.
         JboxV5R2_Lib9_m11.GetLendLimit(SQL_Con, d2, ret_m22_m14_code)
 
         Dim nn As Integer = JboxV5R2_Lib3.get_reserve_all(SQL_Con, m22_code)
         Dim nn2 As Integer = JboxV5R2_Lib3.get_reserve_m15(SQL_Con, m22_code, j23_m15_code)
 
-        Dim alln As Integer = reserve_all_max
+        Dim alln As Integer = get_reserve_all_max()
 
         Dim alln2 As Integer = get_reserve_m15_max(j23_m15_code)
 
@@ -461,7 +461,7 @@ Public Class Sys200_01
 
 
             Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_Con_Open(SQL_Con)
+            SqlLog.SQL_Con_Open(SQL_Con)
 
             Try
                 ' Fills ret_m22_code. An empty result means no patron matched and ends in
@@ -596,7 +596,9 @@ Public Class Sys200_01
         Else
             j23_bk_n_reserve.Text = "0"
         End If
-        If tmp_Keeping > 0 Then
+        ' A caller without a keeping label (Sys100_Books) passes none.
+        If j23_bk_n_keeping Is Nothing Then
+        ElseIf tmp_Keeping > 0 Then
             j23_bk_n_keeping.Text = tmp_Keeping.ToString
         Else
             j23_bk_n_keeping.Text = "0"

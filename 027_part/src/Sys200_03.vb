@@ -467,7 +467,7 @@ Public Class Sys200_03
 
         'タイトルバー内容変更
         Try
-            Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+            Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SqlLog.SQL_Con_Open(SQL_Con)
             m18_counter35 = SystemVarStruct.Read_m18_authoperate_int16(SQL_Con, SystemVarStruct.menu_m18_code, "m18_counter35")
             SqlLog.SQL_Con_Close(SQL_Con)
@@ -577,14 +577,14 @@ Public Class Sys200_03
                 Try
                     d01_code = LlD00(ListNo)
 
-                    Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+                    Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
                     SqlLog.SQL_Con_Open(SQL_Con)
 
                     'データ取得
                     Call get_j23_code_m30_code_m22_code_from_d01_code(SQL_Con, d01_code, j23_code, m30_code, m22_code)
 
                     '取消処理
-                    Call SoltatroV5R2_Book.d01_can(SQL_Con, d01_code)
+                    Call JboxV5R2_Book.d01_can(SQL_Con, d01_code)
 
                     '予約チェック処理
                     If JobLendCan_BookBarcode2_CheckReserveBook(SQL_Con, j23_code, m30_code, m22_code) Then
@@ -618,10 +618,10 @@ Public Class Sys200_03
         If ListNo <= ListLogN Then
             If DispLend_Bt_RetForcel() Then
                 Try
-                    Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+                    Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
                     SqlLog.SQL_Con_Open(SQL_Con)
 
-                    Call SoltatroV5R2_Book.d01_frc(SQL_Con, LlD00(ListNo))
+                    Call JboxV5R2_Book.d01_frc(SQL_Con, LlD00(ListNo))
                     Call BtD0X_RedispList(SQL_Con, ret_m22_code)
 
                     Call SqlLog.SQL_Con_Close(SQL_Con)
@@ -646,10 +646,10 @@ Public Class Sys200_03
         If ListNo <= ListLogN Then
             If DispLend_Bt_Loss() Then
                 Try
-                    Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+                    Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
                     SqlLog.SQL_Con_Open(SQL_Con)
 
-                    Call SoltatroV5R2_Book.d01_los(SQL_Con, LlD00(ListNo))
+                    Call JboxV5R2_Book.d01_los(SQL_Con, LlD00(ListNo))
                     Call BtD0X_RedispList(SQL_Con, ret_m22_code)
 
                     Call SqlLog.SQL_Con_Close(SQL_Con)
@@ -774,7 +774,7 @@ Public Class Sys200_03
         ' Result 1 means another patron holds the reservation. If staff confirm,
         ' Remake_d03_FourceMe hands it to the current patron and lending goes ahead; if they
         ' decline, the result is False.
-        Select Case SoltatroV5R2_Lib3.CheckReserveBook_m30(SQL_Con, m30_code, m22_code)
+        Select Case JboxV5R2_Lib3.CheckReserveBook_m30(SQL_Con, m30_code, m22_code)
 
             Case 0
                 Return True
@@ -943,7 +943,7 @@ Public Class Sys200_03
     Private Sub Bt_SearchUser_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bt_SearchUser.Click
         ' The dialog writes the chosen code into i_m22_code. SearchUser_flg is read before Dispose
         ' and, when True, the code is processed as if it had been scanned.
-        Dim SelectUser_Naibu As New SoltatroV5R2_SelectM22user.SoltatroV5R2_SelectUser(i_m22_code)
+        Dim SelectUser_Naibu As New JboxV5R2_SelectUser(i_m22_code)
         Dim SearchUser_flg As Boolean
 
         SelectUser_Naibu.ShowDialog()
@@ -1150,9 +1150,9 @@ Public Class Sys200_03
         ' using ret_m30_j23_code.
         Call BookLend_dropReady(SQL_Con, m30_code)
 
-        Call SoltatroV5R2_Book.BookReserve_d03_keep_remake(SQL_Con, ret_m30_j23_code, "")
-        Call SoltatroV5R2_Book.BookReserve_d03_total_remake(SQL_Con, ret_m30_j23_code, "")
-        Call SoltatroV5R2_Book.BookReserve_d03_order_remake(SQL_Con, ret_m30_j23_code, "")
+        Call JboxV5R2_Book.BookReserve_d03_keep_remake(SQL_Con, ret_m30_j23_code, "")
+        Call JboxV5R2_Book.BookReserve_d03_total_remake(SQL_Con, ret_m30_j23_code, "")
+        Call JboxV5R2_Book.BookReserve_d03_order_remake(SQL_Con, ret_m30_j23_code, "")
     End Sub
 
     '蔵書バーコード読み込み確認
@@ -1221,7 +1221,7 @@ Public Class Sys200_03
             Else
                 '他の利用者が貸出中の場合は、現在の貸出を返却して、今回の利用者に貸出を行う。
                 If Sys200_Lib.DispLend_LenddingBook(False) Then
-                    Call SoltatroV5R2_Book.d01_npr_m30_code(SQL_Con, m30_code)
+                    Call JboxV5R2_Book.d01_npr_m30_code(SQL_Con, m30_code)
 
 
                     '利用者貸出制限数確認
@@ -1286,7 +1286,7 @@ Public Class Sys200_03
 
 
         Try
-            Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+            Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SqlLog.SQL_Con_Open(SQL_Con)
 
             Try
@@ -1348,7 +1348,7 @@ Public Class Sys200_03
                         End If
 
                     End If
-                ElseIf SoltatroV5R2_Lib9_m22.GetUserData_WithBar(SQL_Con, m30_code) Then
+                ElseIf JboxV5R2_Lib9_m22.GetUserData_WithBar(SQL_Con, m30_code) Then
                     ' The scanned code is a patron code, not a book. Returning to patron mode with
                     ' BookLoop set makes i_m22_code_keyPress_2 run the same text again as a patron
                     ' scan.
@@ -1428,7 +1428,7 @@ Public Class Sys200_03
     ''' </summary>
     Private Function JobLend_UserBarcode2(ByRef SQL_Con As SqlClient.SqlConnection, ByRef m22_code As String) As Integer
         Dim DispMode As Integer = -1
-        If SoltatroV5R2_Lib9_m22.GetUserData_WithBar(SQL_Con, m22_code) Then
+        If JboxV5R2_Lib9_m22.GetUserData_WithBar(SQL_Con, m22_code) Then
             m22_code = ret_m22_code
             l_m22_code.Text = ret_m22_code
 
@@ -1474,7 +1474,7 @@ Public Class Sys200_03
 
             Try
 
-                Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+                Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
                 SqlLog.SQL_Con_Open(SQL_Con)
 
 
@@ -1483,7 +1483,7 @@ Public Class Sys200_03
                     DispMode = JobLend_UserBarcode2(SQL_Con, m22_code)
                     LendableN = ret_d01_media_1_limit - ret_d01_media_1_count
                     If DispFlag Then
-                        ReserveKeep = SoltatroV5R2_Lib3.CheckReserveBookKeep_m22(SQL_Con, ret_m22_code, "")
+                        ReserveKeep = JboxV5R2_Lib3.CheckReserveBookKeep_m22(SQL_Con, ret_m22_code, "")
                         Select Case DispMode
                             Case 0
                                 LendOk = True
@@ -1515,14 +1515,14 @@ Public Class Sys200_03
 
                         If LendOk Then
                             Call GetLendLimit(SQL_Con, Date.Today, ret_m22_m14_code)
-                            Call CheckUserLend(SQL_Con, l_m22_name.Text)
+                            Call CheckUserLend(SQL_Con, l_m22_code.Text)
                         End If
 
                         If ReserveKeep Then
                             Call DispReserveBookKeep(ret_m22_name, ret_d03_code_list_n)
                         End If
 
-                        ' pnl_torioki_setup reads SoltatroV5R2_Lib3's keep count and list, so it
+                        ' pnl_torioki_setup reads JboxV5R2_Lib3's keep count and list, so it
                         ' runs after CheckReserveBookKeep_m22 above.
                         If ReserveKeep Then
                             Call pnl_torioki_init()
@@ -1645,7 +1645,7 @@ Public Class Sys200_03
                     bac = i_m22_code_Text
                     ' When cal_Zousyono returns True, SqlData holds the converted collection code;
                     ' otherwise the scanned text is used unchanged.
-                    If SoltatroV5R2_Lib.cal_Zousyono(bac, SqlData, True) Then
+                    If JboxV5R2_Lib.cal_Zousyono(bac, SqlData, True) Then
                         i_m22_code_Text = SqlData
                     End If
 
@@ -1904,14 +1904,14 @@ Public Class Sys200_03
 
         Try
 
-            Dim SQL_Con As New SqlClient.SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+            Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SqlLog.SQL_Con_Open(SQL_Con)
 
             Try
 
-                For cnt = 0 To SoltatroV5R2_Lib3.d03_code_keep_n - 1
+                For cnt = 0 To JboxV5R2_Lib3.d03_code_keep_n - 1
 
-                    SqlText = "SELECT j23_rname FROM j23_book1 WHERE j23_code=" & SoltatroV5R2_Lib3.w_j23_code_keep(cnt).ToString
+                    SqlText = "SELECT j23_rname FROM j23_book1 WHERE j23_code=" & JboxV5R2_Lib3.w_j23_code_keep(cnt).ToString
                     SQL_com = SqlLog.SQL_Con_NewSqlCommand(SqlText, SQL_Con)
                     SQL_dtr = SqlLog.SQL_Con_ExecuteReader(SQL_com)
                     If SqlLog.SQL_Con_rdrRead(SQL_dtr) Then
@@ -1974,7 +1974,7 @@ Public Class Sys200_03
 
     Private Sub Sys200_03_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Adds the environment-version label when the control loads.
-        Me.Controls.Add(SoltatroV5R2_ConfigIO.DebugVerDisp())
+        Me.Controls.Add(JboxV5R2_ConfigIO.DebugVerDisp())
     End Sub
 
 #End Region

@@ -17,6 +17,10 @@ Public Class Sys200_04
     '貸出期間 m18_counter35 bit0:通常期間有
     Dim m18_counter35 As Integer = 0
 
+    Public Sound_In As String = ""      ' 入力受信音のファイル名（サウンドなしの場合はファイル名なし）
+    Public Sound_Ok As String = ""      ' 正常終了時の音のファイル名
+    Public Sound_Ng As String = ""      ' エラー発生時の音のファイル名
+
     'タイトル切り替えタイプ
     ' 0: 通常タイトル
     ' 1: 特別貸出
