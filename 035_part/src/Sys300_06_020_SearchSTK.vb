@@ -55,7 +55,7 @@ Partial Public Class Sys300_06
 	Private Sub ReadDispData_SqlOpen()
 
 
-		Dim SQL_Con As New SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+		Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
 		SQL_Con.Open()
 
@@ -116,7 +116,7 @@ Partial Public Class Sys300_06
 		Dim k As Integer
 		Dim k1 As Integer
 
-		SQL_Con = New SqlConnection(SoltatroV5R2_ConfigIO.DB_Sql_Cons)
+		SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 		SQL_Con.Open()
 
 		' One query per visible slot runs over a single connection. It is opened for the page and

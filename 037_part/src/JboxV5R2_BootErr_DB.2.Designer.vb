@@ -3,16 +3,6 @@ Partial Class JboxV5R2_BootErr_DB
 
 #Region " Windows フォーム デザイナーで生成されたコード "
 
-    'フォームがコンポーネントの一覧をクリーンアップするために dispose をオーバーライドします。
-    Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
-        If disposing Then
-            If Not components Is Nothing Then
-                components.Dispose()
-            End If
-        End If
-        MyBase.Dispose(disposing)
-    End Sub
-
     'Windows フォーム デザイナで必要です。
 
     Friend WithEvents bt_No As System.Windows.Forms.Button
@@ -22,6 +12,8 @@ Partial Class JboxV5R2_BootErr_DB
         Me.bt_Yes = New System.Windows.Forms.Button
         Me.bt_No = New System.Windows.Forms.Button
         Me.TextBox2 = New System.Windows.Forms.TextBox
+        Me.bt_FreeMem = New System.Windows.Forms.Button
+        Me.bt_FreeHDD = New System.Windows.Forms.Button
         Me.SuspendLayout()
         '
         'TextBox1
@@ -64,10 +56,34 @@ Partial Class JboxV5R2_BootErr_DB
         Me.TextBox2.TabIndex = 0
         Me.TextBox2.Text = "TextBox2"
         '
+        'bt_FreeMem
+        '
+        Me.bt_FreeMem.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.bt_FreeMem.Location = New System.Drawing.Point(424, 504)
+        Me.bt_FreeMem.Name = "bt_FreeMem"
+        Me.bt_FreeMem.Size = New System.Drawing.Size(248, 20)
+        Me.bt_FreeMem.TabIndex = 4
+        Me.bt_FreeMem.Text = "メモリ空容量の確認"
+        Me.bt_FreeMem.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.bt_FreeMem.Visible = False
+        '
+        'bt_FreeHDD
+        '
+        Me.bt_FreeHDD.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
+        Me.bt_FreeHDD.Location = New System.Drawing.Point(424, 528)
+        Me.bt_FreeHDD.Name = "bt_FreeHDD"
+        Me.bt_FreeHDD.Size = New System.Drawing.Size(248, 20)
+        Me.bt_FreeHDD.TabIndex = 5
+        Me.bt_FreeHDD.Text = "ハードディスク空容量の確認"
+        Me.bt_FreeHDD.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        Me.bt_FreeHDD.Visible = False
+        '
         'JboxV5R2_BootErr_DB
         '
         Me.AutoScaleBaseSize = New System.Drawing.Size(7, 16)
         Me.ClientSize = New System.Drawing.Size(504, 157)
+        Me.Controls.Add(Me.bt_FreeHDD)
+        Me.Controls.Add(Me.bt_FreeMem)
         Me.Controls.Add(Me.TextBox2)
         Me.Controls.Add(Me.bt_No)
         Me.Controls.Add(Me.bt_Yes)

@@ -1,18 +1,5 @@
 Partial Class JboxV5R2_BootErr_DB
 
-    Private Sub Init2(ByVal Sql_Cons_in As String)
-        Sql_Cons = Sql_Cons_in
-    End Sub
-    Sub New(ByVal Sql_Cons_in As String)
-        MyBase.New()
-
-        'この呼び出しは Windows フォーム デザイナで必要です。
-        InitializeComponent()
-
-        'InitializeComponent() 呼び出しの後で初期化
-        Init2(Sql_Cons_in)
-    End Sub
-
     ''' <summary>
     ''' Runs SqlDef as batches: consecutive lines are joined with CRLF, and a blank line sends the
     ''' batch. A batch is sent only when a blank line follows it, so one still pending at "END" or
@@ -53,8 +40,8 @@ Partial Class JboxV5R2_BootErr_DB
     Private Sub bt_Yes_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_Yes.Click
         ' Tables are dropped before being recreated from the same definitions, and the blank data
         ' is restored only once they exist.
-        CreateNewDB.JboxV5R2_DropTableDB(Sql_Cons, JboxV2R2_DbDef.TblSqlDef)
-        JboxV5R2_MakeTableDB(Sql_Cons, JboxV2R2_DbDef.TblSqlDef)
+        CreateNewDB.JboxV5R2_DropTableDB(Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
+        JboxV5R2_MakeTableDB(Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
         ' These labels take the restore status but are never added to the form's controls.
         JboxV5R2_Backup.DbRestoreData(Application.StartupPath & "\jboxV5R2_R2.29_NullDB.jzp", RestoreStatusTtl_w, RestoreStatusMsg_w)
         Me.Close()

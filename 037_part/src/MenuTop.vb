@@ -403,6 +403,7 @@ Public Class MenuTop
             ' ES00001.
             Case Else
                 MenuHook = True
+                MenuMask.Dispose()
                 MessageBox.Show("機能が実装されていません", "メニュー (ES00001)", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Select
     End Sub

@@ -152,12 +152,12 @@ Public Class StartUp
 
 #Region " メッセージ・起動チェック "
     ''' <summary>StartUp Load </summary>
-    Private Sub StartUp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub StartUp_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Dim JboxV5R2_BootErr_DB As JboxV5R2_BootErr_DB
         Dim err_v2toR2 As Boolean = False
 
-        ' Load runs before the form is shown. Making it visible here lets the splash appear while
-        ' all the work runs inside this handler.
+        ' Runs once the splash is on screen, so it stays up while all the work runs inside this
+        ' handler (under Mono a form is not mapped until its Load handler returns).
         StartUpWin.Visible = True
         '文字変換準備
         CvIMEv1.CvStrConvCheck()
@@ -208,8 +208,9 @@ Public Class StartUp
 
         ' Reached on every path. Application.Exit does not leave this handler, so the remaining
         ' lines still run. Closing the splash ends the first Application.Run.
+        ' No DoEvents between hiding and closing: under Mono it would take the quit message that
+        ' Application.Exit posted, and this Application.Run would then never return.
         StartUpWin.Visible = False
-        Application.DoEvents()
         StartUpWin.Close()
     End Sub
 
@@ -230,13 +231,13 @@ Public Class StartUp
         Dim DbServer_key As String = ConfigVar.dbServer
         w_msg = msg.Text
 
-        ' An empty server string skips the retries and is treated as DbSvCanConnect.
+        ' An empty server string skips the retries and is treated as CanntConnect.
         If DbServer_key.Length > 0 Then
             'DBサーバーアドレスが入力されている場合はDB接続チェック 
             DbCnTstRes = MSDE_DBIO.DbConnectionTest()
-            ' Only a DbSvCanConnect result from the first test opens the cancel dialog and
+            ' Only a CanntConnect result from the first test opens the cancel dialog and
             ' retries. Any other result skips the loop.
-            If DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect Then
+            If DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect Then
                 JboxChkSVCan = New JboxChkSVCan
                 JboxChkSVCan.StartPosition = FormStartPosition.CenterParent
                 JboxChkSVCan.Visible = True
@@ -251,7 +252,7 @@ Public Class StartUp
 
                     DbCnTstRes = MSDE_DBIO.DbConnectionTest()
 
-                    If DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvConnect Then Exit For
+                    If DbCnTstRes = SystemVarStruct.DbCnTstRes.OK Then Exit For
 
                     '中断命令を受けたかどうかチェック
                     Application.DoEvents()
@@ -278,24 +279,24 @@ Public Class StartUp
             End If
         Else
             'データベースサーバーが未指定ならデータベースチェックでエラー処理へ
-            DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect
+            DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect
         End If
 
         '設定フォルダにデータが入っているときの判定
-        If DbCnTstRes <> SystemVarStruct.DbCnTstRes.DbSvConnect Then
+        If DbCnTstRes <> SystemVarStruct.DbCnTstRes.OK Then
             ' Also reached after a cancel, because cancelling leaves DbCnTstRes unchanged. The
-            ' loop ends only on a DbSvCanConnect from DbSelect or a DbSvConnect from the test.
+            ' loop ends only on a CanntConnect from DbSelect or an OK from the test.
             Do
                 ' MSDE　TO　SqlServer対応
                 ' データベース有無の判定
-                If MSDE_DBIO.DbSelect(msg) = SystemVarStruct.DbCnTstRes.DbSvCanConnect Then
-                    DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect
+                If MSDE_DBIO.DbSelect(msg) = SystemVarStruct.DbCnTstRes.CanntConnect Then
+                    DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect
                     Exit Do
                 End If
                 '設定フォルダにデータがある状態でDB接続チェック
                 DbCnTstRes = MSDE_DBIO.DbConnectionTest()
 
-                If DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvConnect Then
+                If DbCnTstRes = SystemVarStruct.DbCnTstRes.OK Then
                     '接続成功
                     DB_Sql_Cons = DbConnectionString()
                     Exit Do
@@ -304,7 +305,7 @@ Public Class StartUp
         End If
 
         '要求した結果がだめな場合
-        If DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect Then
+        If DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect Then
             If TryModeFlag Then
                 If MsgBox("練習モードのデータベースが見つかりません。" &
                     vbCrLf & "練習モードを解除して再起動しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "情報ＢＯＸ起動") = MsgBoxResult.Yes Then
@@ -338,17 +339,17 @@ Public Class StartUp
         If MSDE_DBIO.in_gakkouid.Length > 0 Then
             Do
                 DbCnTstRes = MSDE_DBIO.DbConnectionTestIDPW(MSDE_DBIO.in_gakkouid, MSDE_DBIO.in_gakkoupw, hint_kokyuu, MainIdPwInput)
-                If DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect Then
+                If DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect Then
                     MsgBox("データベースに設定されている「学校コード」または「パスワード」と異なるため、" &
                         "情報ＢＯＸが起動できません。" &
                          vbCrLf &
                          "　　　学校コードヒント「" &
                             Strings.Right(hint_kokyuu, 3) & "」", MsgBoxStyle.OkOnly, "情報ＢＯＸ起動")
 
-                    ' A DbSvCanConnect result aborts startup. Any other result repeats the ID and
+                    ' A CanntConnect result aborts startup. Any other result repeats the ID and
                     ' password test.
-                    If MSDE_DBIO.DbIdPw() = SystemVarStruct.DbCnTstRes.DbSvCanConnect Then
-                        DbCnTstRes = SystemVarStruct.DbCnTstRes.DbSvCanConnect
+                    If MSDE_DBIO.DbIdPw() = SystemVarStruct.DbCnTstRes.CanntConnect Then
+                        DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect
                         Return False
                     End If
                 Else
