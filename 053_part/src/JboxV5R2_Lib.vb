@@ -2116,7 +2116,7 @@ Public Module JboxV5R2_Lib
         i = i + 1
 
         Do Until Not SqlReader_t.Read
-            If i < m06_code_up Then
+            If i <= m06_code_up Then
                 lc_m06_code(i) = SqlReader_t.GetSqlInt16(0).Value
                 lc_m06_name(i) = SqlReader_t.GetSqlString(1).Value
                 i = i + 1

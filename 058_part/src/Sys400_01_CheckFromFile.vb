@@ -445,7 +445,8 @@ Public Class Sys400_01_CheckFromFile
         Else
             ' Bit 8 is the title cell, the same bit ResList_DispPage uses to turn lst_j23_rname
             ' pink.
-            pFrm.lst_backcolors_w = pFrm.lst_backcolors_w Or 8
+            pFrm.lst_isbn_w = "" : pFrm.lst_m05_name_w = "" : pFrm.lst_m31_name_w = "" : pFrm.lst_status_w = ""
+            pFrm.lst_backcolors_w = 8
             pFrm.lst_j23_rname_w = "該当する蔵書番号がありません。"
         End If
 

@@ -352,10 +352,6 @@ Public Class Sys400_01_ListAll
     ''' Setup_SortSelect.
     ''' </summary>
     Private Function MakeSqlOrder1(ByVal idx As Integer, ByRef odrFlg() As Boolean) As String
-        ' Overwrites the values set by MakeSqlOrder0 on every call. MakeSql reads LastModDate and
-        ' LastModFlag only after MakeSqlOrder returns.
-        LastModDate = "m30_checkday"
-        LastModFlag = "0"
         If odrFlg(idx) Then
             odrFlg(idx) = False
             Select Case idx

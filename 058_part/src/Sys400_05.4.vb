@@ -350,7 +350,7 @@ Partial Public Class Sys400_05
         Loop
 
         'Open Excel WorkSheet
-        XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_2_Xl
+        XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_3_Xl
         XlsReportCtrlWrk.Option.ViewZoom = VBReport.XlsReportCtrl.xlViewZoom.xlWidthPages
         XlsReportCtrlWrk.Option.ViewWindowState = FormWindowState.Maximized
         XlsReportCtrlWrk.Option.ProgressDialog = False

@@ -644,7 +644,7 @@ Partial Public Class Sys400_09
                 End If
                 '新月の処理
                 print_KikanMonth_NewPage(CalSumCnt, DayOnly1, _
-                Get_ClassNameNumber(LastGrade, LastClass, -1), Not cb3_NotDispZero.Checked)
+                Get_ClassNameNumber(cGrade, cClass, -1), Not cb3_NotDispZero.Checked)
 
             End If
 
@@ -692,7 +692,7 @@ Partial Public Class Sys400_09
             .Option.ViewZoom = xlViewZoom.xlFit
             .Option.ViewWindowState = FormWindowState.Maximized
             .Option.ProgressDialog = False
-            .Option.SaveName = OutputXlsPath & Prnt_2_Xl
+            .Option.SaveName = OutputXlsPath & Prnt_3_Xl
             .Option.ViewCaption = "貸出集計表"
             .Option.ViewUseExcelHide = True
             If cnt > 0 Then

@@ -35,7 +35,7 @@ Namespace XlsReportCtrl
         Friend Marks As Dictionary(Of String, Integer())
         Friend Outputs As New List(Of ISheet)
         Friend Areas As New Dictionary(Of ISheet, Integer()), Widen As Integer   ' print area columns of each output sheet
-        Private Styles As New Dictionary(Of String, ICellStyle)
+        Friend Styles As New Dictionary(Of String, ICellStyle)      ' styles made in the loaded book
         Friend PathPts As New List(Of PointF), PenWidth As Single, PenColor As Color
         Friend TextArea As RectangleF, TextHorz, TextVert As Integer
 
@@ -257,7 +257,7 @@ Namespace XlsReportCtrl
 
         ' Loads the template book named in FileName; what an earlier report left is dropped.
         Public Sub File()
-            c.Design = Nothing : c.Sheet = Nothing : c.Marks = Nothing : c.Outputs.Clear() : c.Areas.Clear()
+            c.Design = Nothing : c.Sheet = Nothing : c.Marks = Nothing : c.Outputs.Clear() : c.Areas.Clear() : c.Styles.Clear()
             Try
                 Using fs As New FileStream(XlsReportCtrl.Native(c.FileName), FileMode.Open, FileAccess.Read)
                     c.Book = New HSSFWorkbook(fs)
@@ -412,6 +412,9 @@ Namespace XlsReportCtrl
                 Select Case If(v Is Nothing, TypeCode.Empty, Type.GetTypeCode(v.GetType()))
                     Case TypeCode.Byte, TypeCode.Int16, TypeCode.Int32, TypeCode.Int64, TypeCode.Single, TypeCode.Double, TypeCode.Decimal
                         cl.SetCellValue(CDbl(v))
+                    Case TypeCode.DateTime      ' a date cell, shown as a date where the template gives no date format
+                        cl.SetCellValue(CDate(v))
+                        If Not DateUtil.IsCellDateFormatted(cl) Then c.Restyle(cl, "date", Sub(st) st.DataFormat = c.Book.CreateDataFormat().GetFormat("yyyy/mm/dd"))
                     Case Else
                         cl.SetCellValue(If(v Is Nothing OrElse IsDBNull(v), "", v.ToString()))
                 End Select
