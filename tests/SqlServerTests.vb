@@ -37,6 +37,14 @@ Public Class SqlStandIn
         Return "user id=sa;password=sa;server=127.0.0.1," & Port & ";database=" & db & ";connection timeout=5"
     End Function
 
+    ''' <summary>Runs each statement on db through a connection of its own (not pooled).</summary>
+    Public Sub Exec(ByVal db As String, ByVal ParamArray sql() As String)
+        Using c As New SqlConnection(ConnectionString(db) & ";pooling=false")
+            c.Open()
+            For Each s As String In sql : Call New SqlCommand(s, c).ExecuteNonQuery() : Next
+        End Using
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
@@ -64,6 +72,59 @@ Public Class SqlServerTests
                 ' A second run finds the database there and fails as SQL Server does.
                 Dim ex = Assert.Throws(Of SqlException)(Sub() Call New SqlCommand("create database jboxv2", conn).ExecuteNonQuery())
                 Assert.Equal(1801, ex.Number)
+            End Using
+        End Using
+    End Sub
+
+    ' Calls a private member of a job's form made without its window (its steps need no screen).
+    Private Shared Function Calls(ByVal job As Object, ByVal name As String, ByVal ParamArray args() As Object) As Object
+        Return job.GetType().GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(job, args)
+    End Function
+    Private Shared Function NewJob(ByVal t As Type, ByVal ParamArray fields() As Object) As Object
+        Dim job As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
+        t.GetProperty("l_status", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, New Label())
+        For i As Integer = 0 To fields.Length - 1 Step 2
+            t.GetField(CStr(fields(i)), BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, fields(i + 1))
+        Next
+        Return job
+    End Function
+
+    ' JboxV5DbRemover (046) removes the V5R1 database jbox: the sysprocesses/KILL cursor batch,
+    ' DROP DATABASE, sp_droplogin. Its own connection string adds
+    ' "connection reset", which Mono's SqlClient refuses, so its RemoveV5R1 steps run in order here.
+    <Fact> Public Sub DbRemoverDropsV5R1Database()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2", "CREATE DATABASE jbox")
+            Dim cs As String = srv.ConnectionString("jboxv2")
+            Dim job As Object = NewJob(GetType(JboxV5DbRemover), "Sql_Cons_sa1", cs)
+            Assert.Equal(0, Calls(job, "KillProcess", cs, "jbox"))
+            Assert.Equal(0, Calls(job, "JboxV1_DropDB", "jbox", ""))
+            Assert.Equal(0, Calls(job, "JboxV1_DropUser", ""))
+            Dim ex = Assert.Throws(Of SqlException)(Sub() srv.Exec("jbox"))
+            Assert.Equal(4060, ex.Number)
+        End Using
+    End Sub
+
+    ' JboxV5DbLoader (009) restores jbox from DbPath\JboxV1Temp.dat through SQLDMO, after its
+    ' KILL batch ends the sessions still on jbox. Its connection strings name (local); the test
+    ' points them (and SQLDMO's "(local)") at the stand-in's port.
+    <Fact> Public Sub DbLoaderRestoresV5R1Backup()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2", "CREATE DATABASE jbox")
+            srv.Exec("jbox", "CREATE TABLE m22_user (m22_code VARCHAR(10))", "INSERT INTO m22_user VALUES ('U1')",
+                     "BACKUP DATABASE jbox TO DISK = '" & Path.Combine(srv.DataDir, "JboxV1Temp.dat") & "'", "DELETE FROM m22_user")
+            Dim job As Object = NewJob(GetType(JboxV5DbLoader), "Sql_Cons_sa1", srv.ConnectionString("jboxv2"), "Sql_Cons_sa2", srv.ConnectionString("jbox"),
+                                       "DbName", "jbox", "DbFile", "JboxV1Temp.dat", "UsName", "jbox", "UsPass", "pw")
+            job.GetType().GetField("DbPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, Calls(job, "GetJboxV5R2_DbPath"))
+            Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", "127.0.0.1," & srv.Port)
+            Using held As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
+                held.Open()   ' the old program still on jbox
+                Assert.Equal(0, Calls(job, "RestoreV5R1"))
+                Assert.ThrowsAny(Of Exception)(Sub() Call New SqlCommand("SELECT 1", held).ExecuteScalar())
+            End Using
+            Using c As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
+                c.Open()
+                Assert.Equal("U1", New SqlCommand("SELECT m22_code FROM m22_user", c).ExecuteScalar())
             End Using
         End Using
     End Sub

@@ -143,7 +143,7 @@ Public Class JboxV5DbRemover
 		Dim sqlCom As System.Data.SqlClient.SqlCommand = Nothing
 
 		' プロセスチェック
-		sql = sql & " DECLARE @p smallint"
+		sql = sql & " DECLARE @p varchar(10)"
 		sql = sql & "    DECLARE cur CURSOR FAST_FORWARD FOR"
 		sql = sql & "     SELECT spid FROM master..sysprocesses WITH(NOLOCK)"
 		' Sessions are found by database id, and the name is passed as a parameter, not spliced

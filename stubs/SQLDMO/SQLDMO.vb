@@ -84,7 +84,10 @@ Public Class SQLServer
         Logins = New Logins(Me)
     End Sub
     Public Sub Connect(Optional ByVal serverName As Object = "(local)", Optional ByVal login As Object = "sa", Optional ByVal password As Object = "")
-        ConnectionString = "server=" & CStr(serverName) & ";user id=" & CStr(login) & ";password=" & CStr(password) & ";database=master;connection timeout=5"
+        ' "(local)" is the default instance (port 1433), or the SQL stand-in that JBOX_SQL_LOCAL names (tests run it on a free port).
+        Dim sv As String = CStr(serverName)
+        If sv = "(local)" OrElse sv = "." Then sv = If(Environment.GetEnvironmentVariable("JBOX_SQL_LOCAL"), sv)
+        ConnectionString = "server=" & sv & ";user id=" & CStr(login) & ";password=" & CStr(password) & ";database=master;connection timeout=5"
         Using c As New SqlConnection(ConnectionString)
             c.Open()
         End Using

@@ -103,6 +103,7 @@ Public Module Conv
                 s = ToText(v)
             End If
             If t.Len > 0 AndAlso s.Length > t.Len Then s = s.Substring(0, t.Len)
+            If t.IsFixed AndAlso s.Length < t.Len Then s = s.PadRight(t.Len)
             Return s
         End If
         If t.Name = "decimal" Then Return Math.Round(ToDouble(v), t.Scale, MidpointRounding.AwayFromZero)

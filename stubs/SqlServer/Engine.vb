@@ -306,7 +306,9 @@ Public Class Engine
         If x.Success Then Return New SqlError(515, "Cannot insert the value NULL into column '" & x.Groups(2).Value & "', table '" & x.Groups(1).Value & "'; column does not allow nulls.")
         x = Regex.Match(m, "(?:table|index) [`""]?([^`"" ]+)[`""]? already exists")
         If x.Success Then Return New SqlError(2714, "There is already an object named '" & x.Groups(1).Value & "' in the database.")
-        If m.Contains("Conversion failed") Then Return New SqlError(245, m.Substring(m.IndexOf("Conversion failed")))
+        x = Regex.Match(m, "duplicate column name: (\S+?)'")
+        If x.Success Then Return New SqlError(2705, "Column names in each table must be unique. Column name '" & x.Groups(1).Value & "' is specified more than once.")
+        If m.Contains("Conversion failed") Then Return New SqlError(245, m.Substring(m.IndexOf("Conversion failed")).TrimEnd("."c, "'"c) & ".")
         Return New SqlError(50000, m)
     End Function
 
@@ -579,8 +581,8 @@ Public Class Engine
             Dim rs As New ResultSet
             rs.Names.AddRange({"LogicalName", "PhysicalName", "Type", "FileGroupName", "Size", "MaxSize", "DatabaseName"})
             rs.Types.AddRange({New SqlT("nvarchar", 128), New SqlT("nvarchar", 260), New SqlT("char", 1), New SqlT("nvarchar", 128), New SqlT("decimal", 17, 20, 0), New SqlT("decimal", 17, 20, 0), New SqlT("nvarchar", 128)})
-            rs.Rows.Add({orig, DbFile(orig), "D", "PRIMARY", CDbl(New FileInfo(f).Length), 35184372080640.0, orig})
-            rs.Rows.Add({orig & "_log", Path.ChangeExtension(DbFile(orig), ".ldf"), "L", DBNull.Value, 0.0, 2199023255552.0, orig})
+            rs.Rows.Add({orig, MdfName(orig, ".mdf"), "D", "PRIMARY", CDbl(New FileInfo(f).Length), 35184372080640.0, orig})
+            rs.Rows.Add({orig & "_log", MdfName(orig, "_log.ldf"), "L", DBNull.Value, 0.0, 2199023255552.0, orig})
             W.Result(rs) : Done(rs.Rows.Count, True)
             Return
         End If
@@ -603,6 +605,10 @@ Public Class Engine
         End Using
         Changed()
     End Sub
+
+    Private Shared Function MdfName(db As String, ext As String) As String
+        Return Program.DataDir & "\" & db.ToLowerInvariant() & ext
+    End Function
 
     Private Function GetCursor(c As CursorId) As Cursor
         Dim n = If(c.Name.Identifier IsNot Nothing, c.Name.Identifier.Value, c.Name.Value)
@@ -687,7 +693,7 @@ Public Class Engine
             If v.IsDefaultValues Then Return New KeyValuePair(Of String, Gen)("INSERT INTO " & Gen.Q(tn) & " DEFAULT VALUES", g)
             src = "VALUES " & String.Join(", ", v.RowValues.Select(Function(r) "(" & String.Join(", ", r.ColumnValues.Select(Function(x, i) g.ValueFor(x, If(i < types.Count, types(i), Nothing)))) & ")"))
         ElseIf TypeOf spec.InsertSource Is SelectInsertSource Then
-            g.WrapDates = types.Select(Function(t) t.IsDate).ToList()
+            g.WrapTo = types
             src = g.Query(CType(spec.InsertSource, SelectInsertSource).Select, New List(Of Col))
         Else
             Throw New SqlError(40000, "INSERT ... EXEC is not supported by the stand-in.")
@@ -759,6 +765,7 @@ Public Class Engine
     Private Function DefaultSql(e As ScalarExpression, t As SqlT) As String
         While TypeOf e Is ParenthesisExpression : e = CType(e, ParenthesisExpression).Expression : End While
         If t.IsDate AndAlso TypeOf e Is StringLiteral Then Return Gen.Str(CStr(Conv.ToDateText(CType(e, StringLiteral).Value)))
+        If t.IsFixed AndAlso TypeOf e Is StringLiteral Then Return Gen.Str(CStr(Conv.ToType(CType(e, StringLiteral).Value, t)))
         Dim s = New Gen(Me).Expr(e, Nothing)
         Return s.Replace("tnow()", "strftime('%Y-%m-%d %H:%M:%f','now','localtime')")
     End Function
@@ -886,9 +893,16 @@ Public Class Engine
     Private Sub Execute(spec As ExecuteSpecification)
         If TypeOf spec.ExecutableEntity Is ExecutableStringList Then
             Dim sb As New System.Text.StringBuilder()
+            Dim parts As New List(Of KeyValuePair(Of Object, SqlT))
             For Each x In CType(spec.ExecutableEntity, ExecutableStringList).Strings
                 Dim t As SqlT = Nothing
-                sb.Append(Conv.ToText(Scalar(x, t)))
+                parts.Add(New KeyValuePair(Of Object, SqlT)(Scalar(x, t), t))
+            Next
+            ' 'KILL ' + @p with @p a number: the strings are converted to the number's type (error 245), as in SQL Server.
+            Dim isNum = parts.Any(Function(kv) kv.Value IsNot Nothing AndAlso Not kv.Value.IsChar)
+            For Each kv In parts
+                If isNum AndAlso (kv.Value Is Nothing OrElse kv.Value.IsChar) Then Conv.ToLong(kv.Key)
+                sb.Append(Conv.ToText(kv.Key))
             Next
             Dim saved = Vars
             Vars = New Dictionary(Of String, Var)(StringComparer.OrdinalIgnoreCase)
@@ -921,9 +935,9 @@ Public Class Engine
                 rs.Names.AddRange({"name", "fileid", "filename", "filegroup", "size", "maxsize", "growth", "usage"})
                 rs.Types.AddRange({New SqlT("nvarchar", 128), New SqlT("smallint"), New SqlT("nchar", 260), New SqlT("nvarchar", 128), New SqlT("nvarchar", 18), New SqlT("nvarchar", 18), New SqlT("nvarchar", 18), New SqlT("varchar", 9)})
                 Dim only = If(args.Count > 0, Conv.ToText(ArgText(args(0))), Nothing)
-                Dim f = DbFile(Db)
-                If only Is Nothing OrElse String.Equals(only, Db, StringComparison.OrdinalIgnoreCase) Then rs.Rows.Add({Db, 1L, f, "PRIMARY", "1024 KB", "Unlimited", "10%", "data only"})
-                If only Is Nothing OrElse String.Equals(only, Db & "_log", StringComparison.OrdinalIgnoreCase) Then rs.Rows.Add({Db & "_log", 2L, Path.ChangeExtension(f, ".ldf"), DBNull.Value, "1024 KB", "Unlimited", "10%", "log only"})
+                ' Reported as SQL Server names them, under the data folder: DIR\db.mdf (the code cuts "\jboxv2.mdf" off to find the folder).
+                If only Is Nothing OrElse String.Equals(only, Db, StringComparison.OrdinalIgnoreCase) Then rs.Rows.Add({Db, 1L, MdfName(Db, ".mdf"), "PRIMARY", "1024 KB", "Unlimited", "10%", "data only"})
+                If only Is Nothing OrElse String.Equals(only, Db & "_log", StringComparison.OrdinalIgnoreCase) Then rs.Rows.Add({Db & "_log", 2L, MdfName(Db, "_log.ldf"), DBNull.Value, "1024 KB", "Unlimited", "10%", "log only"})
                 W.Result(rs) : Done(rs.Rows.Count, True)
                 Return
         End Select

@@ -16,8 +16,8 @@ Public Class Gen
     Private ReadOnly Eng As Engine
     Private ReadOnly Scopes As New List(Of List(Of Source))
     Public ReadOnly Used As New HashSet(Of String)(StringComparer.OrdinalIgnoreCase)
-    ''' <summary>Select-list positions to be converted to datetime (INSERT ... SELECT into datetime columns).</summary>
-    Public WrapDates As List(Of Boolean)
+    ''' <summary>Column types an INSERT ... SELECT stores into: its select list is converted to them.</summary>
+    Public WrapTo As List(Of SqlT)
 
     Public Sub New(engine As Engine)
         Eng = engine
@@ -70,7 +70,7 @@ Public Class Gen
         Try
             Dim from = If(qs.FromClause IsNot Nothing, " FROM " & FromRefs(qs.FromClause.TableReferences), "")
             Dim items As New List(Of String)
-            Dim wrap = WrapDates : WrapDates = Nothing
+            Dim wrap = WrapTo : WrapTo = Nothing
             For Each el In qs.SelectElements
                 If TypeOf el Is SelectStarExpression Then
                     Dim qual = CType(el, SelectStarExpression).Qualifier
@@ -86,7 +86,7 @@ Public Class Gen
                     Dim t As SqlT = Nothing
                     Dim x = Expr(ss.Expression, t)
                     Dim name = If(ss.ColumnName IsNot Nothing, ss.ColumnName.Value, If(TypeOf ss.Expression Is ColumnReferenceExpression, CType(ss.Expression, ColumnReferenceExpression).MultiPartIdentifier.Identifiers.Last().Value, ""))
-                    If wrap IsNot Nothing AndAlso cols.Count < wrap.Count AndAlso wrap(cols.Count) AndAlso (t Is Nothing OrElse Not t.IsDate) Then x = "tdt(" & x & ")"
+                    If wrap IsNot Nothing AndAlso cols.Count < wrap.Count Then x = Stored(x, t, wrap(cols.Count))
                     items.Add(x & If(name <> "", " AS " & Q(name), "")) : cols.Add(New Col(name, t))
                 ElseIf TypeOf el Is SelectSetVariable Then
                     Dim sv = CType(el, SelectSetVariable)
@@ -208,7 +208,10 @@ Public Class Gen
     ''' <summary>An expression converted for storing into a column or variable of type target.</summary>
     Public Function ValueFor(e As ScalarExpression, target As SqlT) As String
         Dim t As SqlT = Nothing
-        Dim x = Expr(e, t)
+        Return Stored(Expr(e, t), t, target)
+    End Function
+    Private Function Stored(x As String, t As SqlT, target As SqlT) As String
+        If target IsNot Nothing AndAlso target.IsFixed Then Return "tconv(" & x & ", " & Str(target.ToString()) & ", -1, " & If(t IsNot Nothing AndAlso t.IsDate, 1, 0) & ")"
         If target IsNot Nothing AndAlso target.IsDate AndAlso (t Is Nothing OrElse Not t.IsDate) Then Return "tdt(" & x & ")"
         If target IsNot Nothing AndAlso t IsNot Nothing AndAlso Numeric(target) AndAlso t.IsChar Then Return "tconv(" & x & ", " & Str(target.ToString()) & ", -1, 0)"
         Return x
@@ -337,6 +340,9 @@ Public Class Gen
                 If ta Is Nothing OrElse tb Is Nothing Then t = If(ta, tb) : Return "tadd(" & a & ", " & c & ")"
                 t = Higher(ta, tb)
                 If t.IsChar Then t = If(ta.IsChar, tb, ta)
+                ' a string added to a number is converted to the number's type
+                If Numeric(t) AndAlso ta.IsChar Then a = "tconv(" & a & ", " & Str(t.ToString()) & ", -1, 0)"
+                If Numeric(t) AndAlso tb.IsChar Then c = "tconv(" & c & ", " & Str(t.ToString()) & ", -1, 0)"
                 Return "(" & a & " + " & c & ")"
             Case BinaryExpressionType.Subtract
                 If ta IsNot Nothing AndAlso ta.IsDate AndAlso tb IsNot Nothing AndAlso Not tb.IsDate Then t = ta : Return "tdateadd('d', -(" & c & "), " & a & ")"
@@ -449,6 +455,7 @@ Public Class Gen
                 Dim ta As SqlT = Nothing, tb As SqlT = Nothing
                 Dim x = Expr(c.FirstExpression, ta), y = Expr(c.SecondExpression, tb)
                 Coerce(x, ta, y, tb)
+                If ta IsNot Nothing AndAlso tb IsNot Nothing AndAlso ta.IsChar AndAlso tb.IsChar Then x &= " COLLATE TCI"   ' as the default collation: case and trailing spaces ignored
                 Dim op As String
                 Select Case c.ComparisonType
                     Case BooleanComparisonType.Equals : op = "="

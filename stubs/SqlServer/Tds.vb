@@ -31,6 +31,12 @@ Public Class SqlT
             Return Name.EndsWith("char") OrElse Name.EndsWith("text")
         End Get
     End Property
+    ''' <summary>char(n)/nchar(n): values are stored padded with spaces to n.</summary>
+    Public ReadOnly Property IsFixed As Boolean
+        Get
+            Return Name = "char" OrElse Name = "nchar"
+        End Get
+    End Property
     Public ReadOnly Property IsInt As Boolean
         Get
             Return Name = "int" OrElse Name = "smallint" OrElse Name = "tinyint" OrElse Name = "bigint" OrElse Name = "bit"
@@ -142,11 +148,14 @@ Public Class TdsWriter
             Case "money", "smallmoney" : B(&H6E) : B(8)
             Case "decimal" : B(&H6A) : B(17) : B(t.Prec) : B(t.Scale)
             Case "datetime", "smalldatetime", "date", "datetime2" : B(&H6F) : B(8)
-            Case "binary", "varbinary", "image", "timestamp"
-                B(&HA5) : U16(If(t.Len < 0 OrElse t.Len > 8000, &HFFFF, Math.Max(t.Len, 1)))
-            Case Else
-                Dim n = If(t.Len < 0 OrElse t.Len > 4000, &HFFFF, Math.Max(t.Len, 1) * 2)
-                B(If(t.Name = "char" OrElse t.Name = "nchar", &HEF, &HE7)) : U16(n) : Collation()
+            Case "image" : B(&H22) : I32(&H7FFFFFFF) : B(1) : UsVarChar("t")
+            Case "binary", "varbinary", "timestamp"
+                B(If(t.Name = "varbinary", &HA5, &HAD)) : U16(If(t.Len < 0 OrElse t.Len > 8000, &HFFFF, Math.Max(t.Len, 1)))
+            Case "text", "ntext" : B(If(t.Name = "text", &H23, &H63)) : I32(&H7FFFFFFF) : Collation() : B(1) : UsVarChar("t")
+            Case Else   ' char BIGCHAR, varchar BIGVARCHAR (code page of the collation), nchar NCHAR, nvarchar NVARCHAR
+                Dim uni = t.Name.StartsWith("n"), fixLen = Not t.Name.Contains("var")
+                Dim n = If(t.Len < 0 OrElse t.Len > If(uni, 4000, 8000), &HFFFF, Math.Max(t.Len, 1) * If(uni, 2, 1))
+                B(If(uni, If(fixLen, &HEF, &HE7), If(fixLen, &HAF, &HA7))) : U16(n) : Collation()
         End Select
     End Sub
 
@@ -189,13 +198,26 @@ Public Class TdsWriter
                 B(8) : I32(days) : W.Write(ticks)
             Case "binary", "varbinary", "image", "timestamp"
                 Dim bytes = If(isNull, Nothing, If(TypeOf v Is Byte(), CType(v, Byte()), Encoding.UTF8.GetBytes(CStr(v))))
-                If t.Len < 0 OrElse t.Len > 8000 Then Plp(bytes) Else If isNull Then U16(&HFFFF) Else U16(bytes.Length) : Raw(bytes)
+                VarLen(bytes, t.Len < 0 OrElse t.Len > 8000, t.Name = "image")
             Case Else
-                Dim s = If(isNull, Nothing, Conv.ToText(v))
-                If s IsNot Nothing AndAlso (t.Name = "char" OrElse t.Name = "nchar") AndAlso t.Len > 0 AndAlso s.Length < t.Len Then s = s.PadRight(t.Len)
-                Dim bytes = If(s Is Nothing, Nothing, Encoding.Unicode.GetBytes(s))
-                If t.Len < 0 OrElse t.Len > 4000 Then Plp(bytes) Else If isNull Then U16(&HFFFF) Else U16(bytes.Length) : Raw(bytes)
+                Dim uni = t.Name.StartsWith("n")
+                Dim bytes = If(isNull, Nothing, If(uni, Encoding.Unicode, Conv.CodePage(&H411)).GetBytes(Conv.ToText(v)))
+                Dim pad = If(t.Name.EndsWith("char") AndAlso Not t.Name.Contains("var") AndAlso t.Len > 0, t.Len * If(uni, 2, 1), 0)
+                If bytes IsNot Nothing AndAlso bytes.Length < pad Then bytes = bytes.Concat(If(uni, Encoding.Unicode, Encoding.ASCII).GetBytes(New String(" "c, (pad - bytes.Length) \ If(uni, 2, 1)))).ToArray()
+                VarLen(bytes, t.Len < 0 OrElse t.Len > If(uni, 4000, 8000), t.Name.EndsWith("text"))
         End Select
+    End Sub
+    ''' <summary>A variable-length value: text pointer form (text/ntext/image), PLP (max types) or USHORT length.</summary>
+    Private Sub VarLen(bytes As Byte(), plpForm As Boolean, textForm As Boolean)
+        If textForm Then
+            If bytes Is Nothing Then B(0) Else B(16) : Raw(New Byte(23) {}) : I32(bytes.Length) : Raw(bytes)
+        ElseIf plpForm Then
+            Plp(bytes)
+        ElseIf bytes Is Nothing Then
+            U16(&HFFFF)
+        Else
+            U16(bytes.Length) : Raw(bytes)
+        End If
     End Sub
     Private Sub Plp(bytes As Byte())
         If bytes Is Nothing Then I64(-1) : Return
