@@ -704,7 +704,7 @@ Public Module JboxV5R2_ConfigIO
     ''' Process.Start throws, the program does not stop.
     ''' </summary>
     Public Sub JboxV5R2_Restart(ByVal arg As String)
-        System.Diagnostics.Process.Start(Application.StartupPath & "\" & "JboxV5Restart", arg)
+        System.Diagnostics.Process.Start(Application.StartupPath & "\" & "JboxV5Restart.exe", arg)
         JboxV5R2_Stop()
     End Sub
 

@@ -76,6 +76,8 @@ Partial Public Module JboxV5R2_Init
         SkipFrm.dbg_label.Text = "mod_00212_m41_menu"
         Call mod_00213_m41_menu(con)
         SkipFrm.dbg_label.Text = "mod_00213_m41_menu"
+        Call mod_00214_m41_menu(con)
+        SkipFrm.dbg_label.Text = "mod_00214_m41_menu"
 
         Call mod_00290_m41_menu_to_B43(con)
         SkipFrm.dbg_label.Text = "mod_00299_m41_menu_to_B43"

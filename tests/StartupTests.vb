@@ -1,0 +1,51 @@
+Imports System.Data.SqlClient
+Imports System.IO
+Imports Xunit
+
+' First start of the main program (M1-M4) through the program's own classes, without the exe.
+Public Class StartupTests
+
+    ' The shipped blank database (Data/jboxV5R2_R2.29_NullDB.jzp): BootErr's rebuild makes the tables
+    ' and restores it; the per-login upgrade runs to the end on it; operator 1 logs in with "1".
+    <Fact> Public Sub NullDbRebuildsTheDatabase()
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not File.Exists(Path.Combine(root, "Data", "jboxV5R2_R2.29_NullDB.jzp"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            DB_Sql_Cons = DbConnectionStringServer("127.0.0.1," & srv.Port, "", False, 5)
+            JboxV5R2_ConfigIO.ConfigVarInit()
+            JboxV5R2_MakeTableDB(DB_Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
+            Assert.True(DbRestoreData(Path.Combine(root, "Data", "jboxV5R2_R2.29_NullDB.jzp"), New Label, New Label))
+
+            JboxV5R2_Init.JboxV5R2_InitSub(New Panel, New Label)
+            Using c As New SqlConnection(DB_Sql_Cons)
+                c.Open()
+                Assert.Equal(7, CInt(New SqlCommand("SELECT COUNT(*) FROM m40_menudiv", c).ExecuteScalar()))
+                Assert.Equal("システム情報", New SqlCommand("SELECT m41_name FROM m41_menu WHERE m41_m40_code=7 AND m41_code=17", c).ExecuteScalar())
+                ' The library row waits for its code and password (first use of InputIDPW/SelectDB).
+                Assert.Equal("", New SqlCommand("SELECT m13_code FROM m13_library", c).ExecuteScalar())
+            End Using
+            Dim code As Integer, goNext As Boolean
+            Assert.Equal(Auth.AuthRes.AUTH_OK, Auth.AuthCheckLogin("1", code, goNext))
+            Assert.Equal(1, code) : Assert.Equal("管理者", LoginUserFlag.Name) : Assert.Equal(1, LoginUserFlag.Menu(7))
+        End Using
+    End Sub
+
+    ' JBOXLogin.conf beside the program: written by SaveConfig2, read back by LoadConfig.
+    <Fact> Public Sub SettingsFileRoundTrip()
+        Dim fn As String = Path.Combine(Application.StartupPath, "JBOXLogin.conf")
+        Try
+            JboxV5R2_ConfigIO.ConfigVarInit()
+            ConfigVar.dbServer = "127.0.0.1,1433" : ConfigVar.defaultUser = "99"
+            SaveConfig2()
+            ConfigVar.dbServer = "" : ConfigVar.defaultUser = ""
+            Assert.True(LoadConfig())
+            Assert.Equal("127.0.0.1,1433", ConfigVar.dbServer) : Assert.Equal("99", ConfigVar.defaultUser)
+        Finally
+            File.Delete(fn)
+        End Try
+    End Sub
+
+End Class
