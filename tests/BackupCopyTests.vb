@@ -11,6 +11,35 @@ Public Class BackupCopyTests
         Return "JboxV5R2_" & d.ToString("yyyyMMdd") & "120000.jzp"
     End Function
 
+    ' The ProjectReferences put the programs beside the tests (their assemblies are shadow-copied):
+    ' copies the named files (name prefixes) and the System.* dlls into bin.
+    Friend Shared Sub CopyPrograms(ByVal bin As String, ByVal ParamArray names() As String)
+        For Each f As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
+            Dim n As String = Path.GetFileName(f)
+            If names.Any(Function(x) n.StartsWith(x)) OrElse (n.StartsWith("System.") AndAlso n.EndsWith(".dll")) Then File.Copy(f, Path.Combine(bin, n), True)
+        Next
+    End Sub
+
+    ' Starts bin\exe as its users do (mono, from its folder); httpProxy as the system proxy.
+    Friend Shared Function StartProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "", Optional ByVal httpProxy As String = "") As Process
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(bin, exe) & """ " & args)
+        psi.UseShellExecute = False
+        psi.WorkingDirectory = bin
+        psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' A program started by another one as "bin\x.exe" gets the folder above as its base under Mono.
+        psi.EnvironmentVariables("MONO_PATH") = bin
+        If httpProxy <> "" Then psi.EnvironmentVariables("http_proxy") = httpProxy
+        Return Process.Start(psi)
+    End Function
+
+    ' Runs bin\exe as StartProgram does and waits for it to end with code 0.
+    Friend Shared Sub RunProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "", Optional ByVal httpProxy As String = "")
+        Using p As Process = StartProgram(bin, exe, args, httpProxy)
+            Assert.True(p.WaitForExit(60000))
+            Assert.Equal(0, p.ExitCode)
+        End Using
+    End Sub
+
     <Fact> Public Sub ThinsOldBackupsAndCopiesNewest()
         Dim root As String = Path.Combine(Path.GetTempPath(), "bc" & Guid.NewGuid().ToString("N"))
         Dim bin As String = Path.Combine(root, "bin")
@@ -18,11 +47,7 @@ Public Class BackupCopyTests
         Dim dst As String = Path.Combine(root, "copy")
         Directory.CreateDirectory(bin) : Directory.CreateDirectory(src) : Directory.CreateDirectory(dst)
         Try
-            ' The ProjectReference puts the exe beside the tests (its assembly is shadow-copied).
-            For Each f As String In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory)
-                Dim n As String = Path.GetFileName(f)
-                If n.StartsWith("JboxV5backupCopy.exe") OrElse (n.StartsWith("System.") AndAlso n.EndsWith(".dll")) Then File.Copy(f, Path.Combine(bin, n))
-            Next
+            CopyPrograms(bin, "JboxV5backupCopy.exe")
             File.WriteAllText(Path.Combine(bin, "JBOXLunch.conf"), "AutoBackup_DbMove_Path" & vbTab & dst & vbCrLf)
 
             Dim t As Date = Today
@@ -35,14 +60,7 @@ Public Class BackupCopyTests
                 File.WriteAllText(Path.Combine(src, Name(d)), "")
             Next
 
-            Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(bin, "JboxV5backupCopy.exe") & """")
-            psi.UseShellExecute = False
-            psi.WorkingDirectory = bin
-            psi.EnvironmentVariables("MONO_IOMAP") = "all"
-            Using p As Process = Process.Start(psi)
-                Assert.True(p.WaitForExit(60000))
-                Assert.Equal(0, p.ExitCode)
-            End Using
+            RunProgram(bin, "JboxV5backupCopy.exe")
 
             ' 13+ months: all kept; 2-12 months: newest of each month; last 14 days: all kept;
             ' older in the two newest months: newest of each ten-day block (01-09 here).

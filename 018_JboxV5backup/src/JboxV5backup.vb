@@ -57,9 +57,9 @@ Public Class JboxV5backup
 
         For Each sql In SoltatroV2R2_DbDef.TblSqlDef
             ' Only a name followed directly by "(" with no space matches; other definitions are
-            ' skipped.
+            ' skipped. del_ and w0 tables stay out, as in the restore's list (JboxV5R2_Backup).
             m = Regex.Match(sql, "(CREATE TABLE) ([^ ]+)\(")
-            If m.Success Then
+            If m.Success AndAlso Not Regex.IsMatch(m.Groups(2).Value, "del_|w0") Then
                 DbTableList.Add(m.Groups(2).Value)
             End If
         Next
@@ -81,7 +81,7 @@ Public Class JboxV5backup
 
             fs = New FileStream(fn, FileMode.Create)
             zs = New ZipOutputStream(fs)
-            zs.Password = "<zip-password>"
+            zs.Password = "<BACKUP_ZIP_PASSWORD>"
             zs.SetLevel(5)
 
             Dim zw As New ZipEntry("version " + db_version)

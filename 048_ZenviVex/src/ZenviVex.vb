@@ -374,9 +374,9 @@ Public Class ZenviVex
         SetDbConnectionString()
         GetNetParameter()
 
-        fn_step1 = Application.StartupPath & "\" & "SyncStatus\" & "DbSync4_test_step1.txt"
-        fn_step2 = Application.StartupPath & "\" & "SyncStatus\" & "DbSync4_test_step2.txt"
-        fn_fnsh1 = Application.StartupPath & "\" & "SyncStatus\" & "DbSync4_test_fnsh1.txt"
+        fn_step1 = Application.StartupPath & "\" & "DbSync4_test_step1.txt"
+        fn_step2 = Application.StartupPath & "\" & "DbSync4_test_step2.txt"
+        fn_fnsh1 = Application.StartupPath & "\" & "DbSync4_test_fnsh1.txt"
         fn_dummy = Application.StartupPath & "\" & "Dummy__512KB.txt"
 
         xx_Status_d01_non()

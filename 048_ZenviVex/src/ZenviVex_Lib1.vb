@@ -31,7 +31,7 @@ Module ZenviVex_Lib1
         If SyncMeOff = True Then
             SyncExec = False
         End If
-        Return SyncExec
+        Return Not SyncExec
     End Function
 
     Private Function SyncFileCheck(ByVal SyncMeFile As String) As Boolean

@@ -103,7 +103,7 @@ Module ZenviVex_Lib3_m30
                             m30_code_list_send_mode -= 1
                             ' resF_m30_Force is passed on before it is cleared, so a forced run is
                             ' reported only once.
-                            ResetNewDbSync_m05(resF_m30_Force)
+                            ResetNewDbSync_m30(resF_m30_Force)
                             resF_m30_Force = 0
 
                         Case 2

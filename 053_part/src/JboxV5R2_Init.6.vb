@@ -267,6 +267,10 @@ Partial Public Module JboxV5R2_Init
     End Sub
 
     Public Sub move_JboxStartupExe()
+        ' JboxStartup stages its own update as JboxStartup.eee; the launcher installs JboxStartup.es_.
+        If File.Exists(Application.StartupPath + "\JboxStartup.eee") Then
+            InstallMove(Application.StartupPath + "\JboxStartup.eee", Application.StartupPath + "\JboxStartup.es_")
+        End If
     End Sub
     Private Sub mkdir_Jbox(ByVal pn As String, ByVal dn As String)
 

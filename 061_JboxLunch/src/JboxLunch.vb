@@ -834,7 +834,7 @@ Public Class JboxLunch
             If TimeN = TimeBack Then
                 ' バックアップファイルの処理
                 Check_Backup()
-                If BackupTodayFlag Then
+                If BackupTodayFlag AndAlso JboxV5R2_ConfigIO.LunchVar.Mode_JboxV5R2_AutoBackup = 1 Then
                     If FileExists1(JboxV5R2_ConfigIO.LunchVar.JboxV5R2_ExecBackup) Then
                         ProcessStart1(JboxV5R2_ConfigIO.LunchVar.JboxV5R2_ExecBackup, "")
                     End If
