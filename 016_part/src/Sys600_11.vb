@@ -213,8 +213,8 @@ Public Class Sys600_11
 
         ' Index 3 is the fourth month in the list, the default start month for yearly counting.
         cb_CountSMonth.SelectedIndex = 3
-        dtp_SDate.Text = Today.ToString
-        dtp_EDate.Text = Today.ToString
+        dtp_SDate.Value = Today
+        dtp_EDate.Value = Today
 
         Remake_Popup()
     End Sub

@@ -279,6 +279,9 @@ Public Class MenuTop
             Case 411
                 Dim Sys400_11 As New Sys400_11
                 Me.Controls.Add(Sys400_11) : Sys400_11.BringToFront() : Sys400_11.Focus()
+            Case 412
+                Dim Sys400_12 As New Sys400_12
+                Me.Controls.Add(Sys400_12) : Sys400_12.BringToFront() : Sys400_12.Focus()
             Case 501
                 Dim Sys500_01 As New Sys500_01
                 Me.Controls.Add(Sys500_01) : Sys500_01.BringToFront() : Sys500_01.Focus()
@@ -399,6 +402,9 @@ Public Class MenuTop
             Case 716
                 Dim Sys700_16 As New Sys700_16
                 Me.Controls.Add(Sys700_16) : Sys700_16.BringToFront() : Sys700_16.Focus()
+            Case 717
+                Dim Sys700_17 As New Sys700_17
+                Me.Controls.Add(Sys700_17) : Sys700_17.BringToFront() : Sys700_17.Focus()
             ' Any code without a case, including 0 from an empty slot, ends here with error
             ' ES00001.
             Case Else
@@ -452,6 +458,8 @@ Public Class MenuTop
         ElseIf w_s = "Sys400_10" Then
             MenuMask.Dispose()
         ElseIf w_s = "Sys400_11" Then
+            MenuMask.Dispose()
+        ElseIf w_s = "Sys400_12" Then
             MenuMask.Dispose()
         ElseIf w_s = "Sys500_01" Then
             MenuMask.Dispose()
@@ -527,6 +535,8 @@ Public Class MenuTop
         ElseIf w_s = "Sys700_15" Then
             MenuMask.Dispose()
         ElseIf w_s = "Sys700_16" Then
+            MenuMask.Dispose()
+        ElseIf w_s = "Sys700_17" Then
             MenuMask.Dispose()
         End If
     End Sub

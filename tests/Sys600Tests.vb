@@ -1,0 +1,187 @@
+Imports System.Data.SqlClient
+Imports System.Reflection
+Imports Xunit
+
+' Sys600 collection masters [601]-[611] (016, 056 Sys600_10), driven as MenuTop opens them, on a fresh
+' database in the SQL stand-in.
+Public Class Sys600Tests
+
+    Private Shared Sub WithDb(ByVal job As Action(Of SqlConnection))
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jbox6")
+            JboxV5R2_MakeTableDB(srv.ConnectionString("jbox6"), SoltatroV2R2_DbDef.TblSqlDef)
+            JboxV5R2_ConfigIO.DB_Sql_Cons = srv.ConnectionString("jbox6")
+            Using cn As New SqlConnection(DB_Sql_Cons)
+                cn.Open()
+                Exec(cn, "INSERT INTO m13_library (m13_code,m13_name) VALUES ('L1',N'みなみ小学校')")
+                job(cn)
+            End Using
+        End Using
+    End Sub
+
+    Private Shared Sub Exec(ByVal cn As SqlConnection, ByVal sql As String)
+        Using c As New SqlCommand(sql, cn)
+            c.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Private Shared Function Value(ByVal cn As SqlConnection, ByVal sql As String) As String
+        Using c As New SqlCommand(sql, cn)
+            Return String.Join("|", c.ExecuteScalar())
+        End Using
+    End Function
+
+    Private Shared Function Find(ByVal c As Control, ByVal name As String) As Control
+        Return c.Controls.Find(name, True)(0)
+    End Function
+
+    Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) {x}.Concat(All(x)))
+    End Function
+
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ' Runs act; every modal dialog or message box it opens goes to answer.
+    Private Shared Sub Dialogs(ByVal act As Action, ByVal answer As Action(Of Form))
+        Dim seen As New HashSet(Of Form)
+        Dim tm As New Timer With {.Interval = 200}
+        AddHandler tm.Tick, Sub()
+                                For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    If d.Modal AndAlso Not seen.Contains(d) Then seen.Add(d) : d.BeginInvoke(Sub() answer(d))
+                                Next
+                            End Sub
+        tm.Start()
+        Try
+            act()
+        Finally
+            tm.Dispose()
+        End Try
+    End Sub
+
+    Private Shared Sub OnForm(ByVal c As Control, ByVal job As Action)
+        Using f As New Form With {.Size = New Size(1100, 800)}
+            f.Controls.Add(c) : f.Show() : Application.DoEvents()
+            job()
+        End Using
+    End Sub
+
+    <Fact> Public Sub FundingSources601()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_01
+                   OnForm(s, Sub()
+                                 Dim code5 As Label = All(s).OfType(Of Label).First(Function(l) l.Text = "5 ")
+                                 Dialogs(Sub() Click(code5), Sub(d)
+                                                                 Find(d, "i_m03_name").Text = "PTA"
+                                                                 CType(Find(d, "i_m03_presentflag"), ComboBox).SelectedIndex = 1
+                                                                 CType(Find(d, "Button2"), Button).PerformClick()
+                                                             End Sub)
+                             End Sub)
+                   ' The name is stored in full-width letters, marked as donated.
+                   Assert.Equal("ＰＴＡ|1", Value(cn, "SELECT m03_name+'|'+CAST(m03_presentflag AS varchar) FROM m03_resource WHERE m03_code=5"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub DonorInUseIsNotDeleted603()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m37_present (m37_code,m37_name) VALUES (1,N'ＰＴＡ')")
+                   Exec(cn, "INSERT INTO m37_present (m37_code,m37_name) VALUES (2,N'卒業生')")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m37_code) VALUES ('0001',1)")
+                   Dim s As New Sys600_03
+                   Dim canDelete1 As Boolean = True
+                   OnForm(s, Sub()
+                                 Dim row As Func(Of String, Label) = Function(code) All(s).OfType(Of Label).First(Function(l) l.Text = code & " ")
+                                 Dialogs(Sub() Click(row("1")), Sub(d)
+                                                                    canDelete1 = Find(d, "Button1").Visible
+                                                                    CType(Find(d, "Button3"), Button).PerformClick()
+                                                                End Sub)
+                                 Dialogs(Sub() Click(row("2")), Sub(d) CType(Find(d, "Button1"), Button).PerformClick())
+                             End Sub)
+                   Assert.False(canDelete1)
+                   Assert.Equal("1", Value(cn, "SELECT COUNT(*) FROM m37_present"))
+                   Assert.Equal("ＰＴＡ", Value(cn, "SELECT m37_name FROM m37_present WHERE m37_code=1"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub LocationSaveMarksItForSync604()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_04
+                   OnForm(s, Sub()
+                                 For Each name As String In {"図書室", "第2図書室"}
+                                     Dialogs(Sub() Click(All(s).OfType(Of Label).First(Function(l) l.Text = "3 ")), Sub(d)
+                                                                                                                       Find(d, "i_m05_name").Text = name
+                                                                                                                       CType(Find(d, "Button2"), Button).PerformClick()
+                                                                                                                   End Sub)
+                                 Next
+                             End Sub)
+                   ' Every save bumps the sync flag (1 when the row is made).
+                   Assert.Equal("第2図書室|3", Value(cn, "SELECT m05_name+'|'+CAST(m05_syncflg AS varchar) FROM m05_location WHERE m05_code=3"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub OpeningNdcClassesFillsTheTable607()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_ndc,m30_another) VALUES ('0001','913','E1')")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_ndc) VALUES ('0002','4a')")
+                   OnForm(New Sys600_07, Sub()
+                                         End Sub)
+                   ' The main classes are written on opening; the class of an item is its NDC in capitals, and
+                   ' an E-marked item goes under E (the E count box starts ticked).
+                   Assert.NotEqual("0", Value(cn, "SELECT COUNT(*) FROM m07_ndcbig"))
+                   Assert.Equal("E913", Value(cn, "SELECT m30_ndc1 FROM m30_collection WHERE m30_code='0001'"))
+                   Assert.Equal("4A", Value(cn, "SELECT m30_ndc1 FROM m30_collection WHERE m30_code='0002'"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub OnlyCallNumberPatternBecomesDefault609()
+        WithDb(Sub(cn)
+                   Exec(cn, "UPDATE m13_library SET m13_m39_code=0")
+                   Dim s As New Sys600_09
+                   OnForm(s, Sub()
+                                 CType(Find(s, "Cb_newcode"), CheckBox).Checked = False
+                                 Dialogs(Sub() CType(Find(s, "bt_shinki"), Button).PerformClick(), Sub(d) Click(Find(d, "Panel1").Controls.OfType(Of Label).First(Function(l) l.Text = "5")))
+                                 Click(Find(s, "Sys609Menu08"))
+                             End Sub)
+                   Assert.Equal("5", Value(cn, "SELECT m39_code FROM m39_askmarc"))
+                   Assert.Equal("5", Value(cn, "SELECT m13_m39_code FROM m13_library"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub ReadingAwardSetting611()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_11
+                   OnForm(s, Sub()
+                                 Find(s, "i_m19_lend").Text = "30"
+                                 Find(s, "i_Text1").Text = "よくよみました"
+                                 CType(Find(s, "Rb_Year"), RadioButton).Checked = True
+                                 CType(Find(s, "bt_shinki"), Button).PerformClick()
+                             End Sub)
+                   ' Yearly count from April (the screen's default month); the date range starts today.
+                   Assert.Equal("1|30|1|4", Value(cn, "SELECT CAST(m19_code AS varchar)+'|'+CAST(m19_lend AS varchar)+'|'+CAST(m19_commendflg AS varchar)+'|'+CAST(m19_Start_month AS varchar) FROM m19_commend"))
+                   Assert.Equal("よくよみました", Value(cn, "SELECT m19_name1 FROM m19_commend"))
+                   Assert.Equal(Today.ToString("yyyy/MM/dd"), CDate(Value(cn, "SELECT m19_Start_Date FROM m19_commend")).ToString("yyyy/MM/dd"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub NewLabelPatternTakesAFreeCode610()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m38_label (m38_code) VALUES (1)")
+                   Exec(cn, "INSERT INTO m38_label (m38_code) VALUES (2)")
+                   Dim s As New Sys600_10(New TextBox, False)
+                   Dim used As Boolean = True
+                   OnForm(s, Sub()
+                                 CType(Find(s, "Cb_newcode"), CheckBox).Checked = False
+                                 Dialogs(Sub() CType(Find(s, "bt_shinki"), Button).PerformClick(), Sub(d)
+                                                                                                        Dim tile As Func(Of String, Label) = Function(t) Find(d, "Panel1").Controls.OfType(Of Label).First(Function(l) l.Text = t)
+                                                                                                        used = tile("2").Tag Is Nothing
+                                                                                                        Click(tile("7"))
+                                                                                                    End Sub)
+                             End Sub)
+                   Assert.True(used)
+                   Assert.Equal("3", Value(cn, "SELECT COUNT(*) FROM m38_label"))
+                   Assert.Equal("1", Value(cn, "SELECT COUNT(*) FROM m38_label WHERE m38_code=7"))
+               End Sub)
+    End Sub
+
+End Class
