@@ -145,7 +145,7 @@ Public Class Sys600_08_PnlSel1
         '-------------------------
         'ＳＱＬ文作成（N:null)
         '-------------------------
-        Dim strw As String = "DELETE FROM m06_cause WHERE m06_code=@code AND 0=(SELECT COUNT(*) FROM m30_collection WHERE m30_valid=0 AND m06_code=@code )"
+        Dim strw As String = "DELETE FROM m06_cause WHERE m06_code=@code AND 0=(SELECT COUNT(*) FROM m30_collection WHERE m30_valid=0 AND m30_remove=@code )"
 
         '-----------------------
         'ＳＱＬコネクション
