@@ -170,7 +170,7 @@ Public Class Sys500_04
         ' between the two queries are ignored.
         ReDim m22_user_datas(m22_count_MAX + 1)
 
-        sqlstr = "SELECT m22_code,m22_m14_code,m22_m01_code,m22_m02_code,m22_number,m22_sex,m22_name,m22_namey,m22_validflg,m22_graduationflg,m22_info,m22_mastupdime" & sq_from & " ORDER BY m22_number,m22_code"
+        sqlstr = "SELECT m22_code,m22_m14_code,m22_m01_code,m22_m02_code,m22_number,m22_sex,m22_name,m22_namey,m22_validflg,m22_graduationflg,m22_info,m22_update" & sq_from & " ORDER BY m22_number,m22_code"
         SQL_Com = New SqlCommand(sqlstr, SQL_Con)
         SQL_Rdr = SQL_Com.ExecuteReader
         m22_count = 0
@@ -481,6 +481,9 @@ Public Class Sys500_04
             i_m22_name.Text = w_user.m22_name
             i_m22_namey.Text = w_user.m22_namey
             i_m22_info.Text = w_user.m22_info
+            Dim w_year As String = w_user.m22_mastupdime.Year.ToString & "年04月～"
+            If Not cb_EntranceDay.Items.Contains(w_year) Then cb_EntranceDay.Items.Add(w_year)
+            cb_EntranceDay.SelectedItem = w_year
             If w_user.m22_graduationflg = 0 Then
                 c_m22_graduationflg0.Checked = True
             Else

@@ -297,7 +297,7 @@ Partial Public Class Sys500_06
         Try
             ' Any failure leaves the previous background in place, because the exception is
             ' swallowed before the assignment.
-            rp = Image.FromFile(m13_default2)
+            rp = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(m13_default2)))
 
             'コールバックメソッドの作成
             Dim myCallBack As _
@@ -450,7 +450,7 @@ Partial Public Class Sys500_06
 
             ' With an empty or missing path, cards are printed without a background.
             If wrk.Length > 0 AndAlso System.IO.File.Exists(wrk) Then
-                frm = Image.FromFile(wrk)
+                frm = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(wrk)))
             End If
             XlsReportCtrlWrk.FileName = XlsCardFileName
             XlsReportCtrlWrk.Start.File()
