@@ -50,7 +50,7 @@ Public Class CvSelectImage
 		For Each mfn As String In System.IO.Directory.GetFiles(Pth)
 			' Files that cannot be read as images throw here and are left out of the list.
 			Try
-				inimg = Image.FromFile(mfn)
+				inimg = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(mfn)))
 			Catch ex As Exception
 				inimg = Nothing
 			End Try

@@ -46,7 +46,7 @@ Public Class CvSelectPat
             Dim img As Image
             ' Files that are not readable images are skipped without a message.
             Try
-                img = Image.FromFile(f)
+                img = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(f)))
             Catch ex As Exception
                 img = Nothing
             End Try

@@ -49,7 +49,7 @@ Public Class CvSelectWakutop
             Dim img As Image
             ' A file that cannot be read as an image is skipped without a message.
             Try
-                img = Image.FromFile(f)
+                img = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(f)))
             Catch ex As Exception
                 img = Nothing
             End Try
