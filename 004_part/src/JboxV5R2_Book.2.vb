@@ -1590,13 +1590,13 @@ Public Module JboxV5R2_Book
         SQL_cmd.Dispose()
 
         S = "SELECT d02_code,d02_j23_code FROM d02_return WHERE" & _
-            " d02_valid=0 AND" & _
+            " d02_valid=1 AND" & _
             " d02_code=" & d02_code.ToString
         SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)
         SQL_rd = SQL_cmd.ExecuteReader()
 
-        ' Zero goes back to the caller when no return row with d02_valid=0 is left after the first
-        ' update; the copy flag and the title summary are then left untouched.
+        ' Zero goes back to the caller when the first update cancelled no return row; the copy
+        ' flag and the title summary are then left untouched.
         d02_code = 0
         If SQL_rd.Read() Then
             w_int64 = SQL_rd.GetSqlInt64(0)
