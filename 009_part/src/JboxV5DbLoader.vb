@@ -78,7 +78,7 @@ Public Class JboxV5DbLoader
         System.Environment.ExitCode = ExecCode
 
         'リザルトファイルの作成
-        Dim sw As New StreamWriter(DbPath & "\" & RsFile, False)
+        Dim sw As New StreamWriter(Application.StartupPath & "\" & RsFile, False)
         sw.WriteLine(ExecCode.ToString)
         sw.Close()
         TopMost = False
@@ -271,7 +271,7 @@ Public Class JboxV5DbLoader
         _sqlServer.Connect("(local)", "sa", "SA_PASSWORD")
         rs.Action = SQLDMO.SQLDMO_RESTORE_TYPE.SQLDMORestore_Database
 
-        rs.Files = "[" + DbPath + "\" + DbFile + "]"
+        rs.Files = "[" + Application.StartupPath + "\" + DbFile + "]"
         rslt = rs.ReadFileList(_sqlServer)
 
         Dim row As Integer

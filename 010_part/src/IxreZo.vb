@@ -38,7 +38,7 @@ Public Class IxreZo
 
         ' Index 0 is the program path, so a length of 2 means one real argument.
         If CommandLineStrings.Length = 2 Then
-            If CommandLineStrings(1) = "SoltatroV5DbMake" Then
+            If CommandLineStrings(1) = "JboxV5DbMake" Then
                 ExecCode = 0
                 ExecMode = 0
             Else
@@ -47,7 +47,7 @@ Public Class IxreZo
             End If
 
         ElseIf CommandLineStrings.Length = 3 Then
-            If CommandLineStrings(1) = "SoltatroV5DbMake" Then
+            If CommandLineStrings(1) = "JboxV5DbMake" Then
                 Try
                     ' A non-numeric value gives -2; any nonzero value skips creation and is only
                     ' reported back as the result.
@@ -84,7 +84,7 @@ Public Class IxreZo
 
     End Sub
 
-    Private RsFile As String = "SoltatroV1DbMk.res"
+    Private RsFile As String = "JboxV1DbMk.res"
     Private Function GetSoltatroV5R2_DbPath() As String
 
         Dim lConnectionS As SqlClient.SqlConnection
@@ -137,9 +137,9 @@ Public Class IxreZo
 
             ' Single quotes are doubled so the path can sit inside a T-SQL string literal.
             Dim safePath As String = Replace(DbPath, "'", "''")
-            sql = "create database soltatro on " & _
-                  "(name = soltatro    ,filename = '" & safePath & "\soltatro.mdf')" & _
-                  "log  on (name = soltatro_log,filename = '" & safePath & "\soltatro_log.ldf')"
+            sql = "create database jbox on " & _
+                  "(name = jbox    ,filename = '" & safePath & "\jbox.mdf')" & _
+                  "log  on (name = jbox_log,filename = '" & safePath & "\jbox_log.ldf')"
             cmd = New SqlCommand(sql, lConnectionS)
 
             cmd.ExecuteNonQuery()
@@ -168,7 +168,7 @@ Public Class IxreZo
             lConnectionS.Open()
 
             ' The fifth argument sets the login's SID to a fixed value instead of a generated one.
-            sql = "sp_addlogin 'soltatro','YOUR_LOGIN_PASSWORD','soltatro',null,0xF8AE3D4546579F4080B008884511C587"
+            sql = "sp_addlogin 'jbox','YOUR_LOGIN_PASSWORD','jbox',null,0xF8AE3D4546579F4080B008884511C587"
 
             cmd = New SqlCommand(sql, lConnectionS)
             cmd.ExecuteNonQuery()
@@ -226,9 +226,8 @@ Public Class IxreZo
         End If
 
         Environment.ExitCode = ExecCode
-        ' The file is overwritten each run; with an empty DbPath it lands at the root of the
-        ' current drive.
-        Dim sw As New StreamWriter(DbPath & "\" & RsFile, False)
+        ' The file is overwritten each run, in the program's folder, where the [713] screen reads it.
+        Dim sw As New StreamWriter(Application.StartupPath & "\" & RsFile, False)
         sw.WriteLine(ExecCode.ToString)
         sw.Close()
 

@@ -87,10 +87,8 @@ Public Class JboxV5DbConvR1
 
     ''' <summary>
     ''' This asks SQL Server where the data file with the logical name jboxv2 lives, then strips
-    ''' "\jboxv2.mdf" to get its folder; the result file is written there. If there is no such file
-    ''' or the connection fails, the path stays empty. WriteResFile then writes "\JboxV1Conv.res" at
-    ''' the root of the current drive. Replace compares case-sensitively, so a file name in
-    ''' different case is left whole.
+    ''' "\jboxv2.mdf" to get its folder. If there is no such file or the connection fails, the path
+    ''' stays empty. Replace compares case-sensitively, so a file name in different case is left whole.
     ''' </summary>
     Private Function GetJboxV5R2_DbPath() As String
         Dim reader As SqlDataReader
@@ -3769,7 +3767,7 @@ Public Class JboxV5DbConvR1
 
     Private Sub WriteResFile()
         ' Append is False, so each write replaces the file with a single line holding the code.
-        Dim sw As New StreamWriter(DbPath & "\" & RsFileCv, False)
+        Dim sw As New StreamWriter(Application.StartupPath & "\" & RsFileCv, False)
         sw.WriteLine(ExecCode.ToString)
         sw.Close()
     End Sub

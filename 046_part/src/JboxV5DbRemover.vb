@@ -351,9 +351,8 @@ Public Class JboxV5DbRemover
 		End If
 		' 終了コードの設定
 		System.Environment.ExitCode = ExecCode
-		' Overwrites the result file beside the data files so the calling installer can read the
-		' code.
-		Dim sw As New System.IO.StreamWriter(DbPath & "\" & RsFile, False)
+		' Overwrites the result file in the program's folder, where the [713] screen reads the code.
+		Dim sw As New System.IO.StreamWriter(Application.StartupPath & "\" & RsFile, False)
 		sw.WriteLine(ExecCode.ToString)
 		sw.Close()
 
