@@ -1,5 +1,8 @@
 Imports System.Data.SqlClient
+Imports System.IO
+Imports System.Reflection
 Imports Xunit
+Imports JboxV5R2_Sys300
 
 ' Sys300 book editor EditBook_main (041): the input checks it refuses bad text with, and its jobs
 ' (title/copy save, authors, keywords, contents, ISBN) on a fresh database in the SQL stand-in.
@@ -132,5 +135,377 @@ Public Class Sys300Tests
                        Press(ed, "F1 更新")
                        Assert.Equal("4834000826", Value(cn, "SELECT j23_isbn10 FROM j23_book1 WHERE j23_code=5"))
                    End Sub)
+    End Sub
+
+    ' ---------- menu screens [301]-[311] ----------
+
+    ' A fresh database jboxt (library L1, 7-digit copy codes) whose MARC service is the web stand-in
+    ' (through the proxy setting), with the stand-in's sample catalogue.
+    Private Shared Sub WithScreenDb(ByVal job As Action(Of SqlConnection, String))
+        Using srv As New SqlStandIn(), web As New WebStandIn()
+            Using m As New SqlConnection(srv.ConnectionString("master"))
+                m.Open() : Exec(m, "CREATE DATABASE jboxt")
+            End Using
+            JboxV5R2_MakeTableDB(srv.ConnectionString("jboxt"), SoltatroV2R2_DbDef.TblSqlDef)
+            JboxV5R2_ConfigIO.DB_Sql_Cons = srv.ConnectionString("jboxt")
+            Using cn As New SqlConnection(srv.ConnectionString("jboxt"))
+                cn.Open()
+                Exec(cn, "INSERT INTO m13_library (m13_code,m13_equipflg01) VALUES ('L1',7)")
+                Exec(cn, "INSERT INTO m57_uri (m57_marc_uri,m57_proxy_addr,m57_proxy_port) VALUES ('http://marc.example/marc.php','127.0.0.1','" & web.Port & "')")
+                job(cn, web.Root)
+            End Using
+        End Using
+    End Sub
+
+    ' Types text into a box and presses Enter there.
+    Private Shared Sub Enter(ByVal c As Control, ByVal text As String)
+        c.Text = text
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {New KeyPressEventArgs(ChrW(13))})
+    End Sub
+
+    ' Opens the modal dialog of type T that job starts and runs answer on it once it is up.
+    Private Shared Sub Answer(Of T As Form)(ByVal job As Action, ByVal answer As Action(Of T), Optional ByVal typeName As String = Nothing)
+        Dim tm As New Timer With {.Interval = 300}
+        AddHandler tm.Tick, Sub()
+                                Dim d As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) typeName Is Nothing OrElse x.GetType().Name = typeName)
+                                If d Is Nothing Then Exit Sub
+                                tm.Stop() : answer(d)
+                                If d.Visible Then d.Close()
+                            End Sub
+        tm.Start() : job() : tm.Dispose()
+    End Sub
+
+    ' [301] input rules: GS1 price barcodes (191 carries the 5% tax, 192 not) and copy codes (length
+    ' and check digit per the library master; "*" takes a free code as typed).
+    <Fact> Public Sub RegistrationInputRules()
+        Assert.Equal("1000|1500|800", Sys300_01_lib1.input_kakaku("1910000010500") & "|" & Sys300_01_lib1.input_kakaku("1920000015000") & "|" & Sys300_01_lib1.input_kakaku("￥800"))
+        SystemVarStruct.m13_equipflg01 = 7 : SystemVarStruct.m13_equipflg12 = 1 : SystemVarStruct.m13_equipflg13 = 0
+        Dim prn As String = "", dsp As String = "", db As String = ""
+        JboxV5R2_Lib.MakeBookCheckDigit("1234567", prn, dsp, 1, 7, 1, 0)
+        Assert.True(JboxV5R2_Lib.cal_Zousyono(prn, db, False)) : Assert.Equal("1234567", db)
+        Dim bad As String = prn.Substring(0, 7) & ((CInt(prn.Substring(7)) + 1) Mod 10).ToString
+        Assert.False(JboxV5R2_Lib.cal_Zousyono(bad, db, False))
+        Assert.False(JboxV5R2_Lib.cal_Zousyono("123456", db, False))
+        Assert.True(JboxV5R2_Lib.cal_Zousyono("*ABC-1", db, False)) : Assert.Equal("ABC-1", db)
+    End Sub
+
+    ' [301] A title from the MARC service gets two copies (one priced by a GS1 price barcode), a title
+    ' known only locally a third; an unknown ISBN, a bad copy code and a copy of another title are refused.
+    <Fact> Public Sub RegisterCopiesByIsbn()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO j23_book1 (j23_code,j23_ksno_code,j23_isbn13,j23_bname,j23_rname) VALUES (5,'ZZ0000000005','9784834000825','ぐりとぐら','ぐりとぐら')")
+                         For Each t As String In {"j23_book2", "j23_book3", "j23_book4", "j23_book5", "j23_book6"}
+                             Exec(cn, "INSERT INTO " & t & " (j23_code) VALUES (5)")
+                         Next
+                         Using f As New Form
+                             Dim s As New Sys300_01 : f.Controls.Add(s) : f.Show()
+                             Dim isbn As Control = Find(s, "i_isbn"), price As Control = Find(s, "i_kakaku"), copy As Control = Find(s, "i_zousyono")
+                             Enter(isbn, "4915512576")
+                             Assert.Equal("図書館のしごと", Find(s, "i_j23_rname").Text)
+                             Enter(price, "1500")
+                             Enter(copy, "A0000001A")
+                             Enter(isbn, "9784915512575") : Enter(price, "1920000015000") : Enter(copy, "0000002")
+                             Assert.Equal("2|1500", Value(cn, "SELECT COUNT(*) FROM m30_collection c JOIN j23_book1 b ON b.j23_code=c.m30_j23_code WHERE j23_ksno_code='KS00000001'") & "|" & Value(cn, "SELECT m30_price2 FROM m30_collection WHERE m30_code='0000002'"))
+                             Assert.Equal("1|学校図書館|ヤマダ ハナコ", Value(cn, "SELECT COUNT(*) FROM j23_book1 WHERE j23_code<>5") & "|" & Value(cn, "SELECT m20_name FROM m20_keyword") & "|" & Value(cn, "SELECT m24_m25_namey FROM m24_bookwriter"))
+                             Enter(isbn, "9784834000825")
+                             Assert.Equal("ぐりとぐら", Find(s, "i_j23_rname").Text)
+                             Enter(price, "800") : Enter(copy, "0000003")
+                             Assert.Equal("5", Value(cn, "SELECT m30_j23_code FROM m30_collection WHERE m30_code='0000003'"))
+                             Enter(isbn, "9784101010014")
+                             Assert.Equal("", Find(s, "i_j23_rname").Text)
+                             Enter(isbn, "4915512576") : Enter(price, "1500") : Enter(copy, "12")
+                             Assert.Equal("バーコードの形式が違います。", Find(s, "MsgBxT").Text)
+                             Answer(Of Sys300_01_Realloc)(Sub() Enter(copy, "0000003"), Sub(d) CType(Find(d, "bt_cancel"), Button).PerformClick())
+                             Assert.Equal("5|3", Value(cn, "SELECT m30_j23_code FROM m30_collection WHERE m30_code='0000003'") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection"))
+                             ' F9: the MARC title search picks a title for the screen.
+                             Answer(Of MARC_Search)(Sub() s.GetType().GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(s, {Keys.F9}),
+                                                    Sub(d)
+                                                        d.i_bname.Text = "ホシ" : CType(Find(d, "Bt_Search"), Button).PerformClick()
+                                                        Click(Find(d, "Pnl_Lst").Controls.OfType(Of Label)().First(Function(l) Equals(l.Tag, 1) AndAlso l.Text <> ""))
+                                                    End Sub)
+                             Assert.Equal("ほしのはなし|KS00000002", Find(s, "i_j23_rname").Text & "|" & Find(s, "l_j23_ksno_code").Text)
+                             ' Settings: manual numbering and tax-included prices are saved to the library master.
+                             CType(Find(s, "i_m30_code_manual"), CheckBox).Checked = True
+                             CType(Find(s, "ck_zeikomi"), CheckBox).Checked = Not CType(Find(s, "ck_zeikomi"), CheckBox).Checked
+                             CType(Find(s, "bt_tax_remind"), Button).PerformClick()
+                             Assert.Equal("1|" & If(CType(Find(s, "ck_zeikomi"), CheckBox).Checked, "1", "0"), Value(cn, "SELECT m13_equipflg23 FROM m13_library") & "|" & Value(cn, "SELECT m13_tax2 FROM m13_library"))
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' Answers each message box job shows (Yes where it offers one and yes is set, else closes it) and
+    ' returns their texts, "|"-joined.
+    Private Shared Function MsgOf(ByVal job As Action, Optional ByVal yes As Boolean = False) As String
+        Dim texts As New List(Of String), tm As New Timer With {.Interval = 300}
+        AddHandler tm.Tick, Sub()
+                                For Each d As Form In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.GetType().Name = "MessageBoxForm" AndAlso x.Visible).ToList()
+                                    texts.Add(CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)))
+                                    Dim y As Button = d.Controls.OfType(Of Button)().FirstOrDefault(Function(b) yes AndAlso (b.DialogResult = DialogResult.Yes OrElse b.Text.Contains("Yes") OrElse b.Text.Contains("はい")))
+                                    If y IsNot Nothing Then y.PerformClick() Else d.Close()
+                                Next
+                            End Sub
+        tm.Start() : job() : tm.Dispose()
+        Return String.Join("|", texts)
+    End Function
+
+    ' Title 7 (KSNO NN00000007) with copy 0000001, lent once.
+    Private Shared Sub SeedTitle7(ByVal cn As SqlConnection)
+        For Each t As String In {"j23_book1", "j23_book2", "j23_book3", "j23_book4", "j23_book5", "j23_book6"}
+            Exec(cn, "INSERT INTO " & t & " (j23_code) VALUES (7)")
+        Next
+        Exec(cn, "UPDATE j23_book1 SET j23_ksno_code='NN00000007',j23_bname='そらのいろ',j23_rname='そらのいろ' WHERE j23_code=7")
+        Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code,m30_j23_ksno_code) VALUES ('0000001',7,'NN00000007')")
+        Exec(cn, "INSERT INTO d01_lend (d01_code,d01_m30_code,d01_m01_code) VALUES (1,'0000001',1)")
+    End Sub
+
+    ' [309] A copy number moves to a free number with its loan rows; a number in use is refused.
+    <Fact> Public Sub RenumberCopy()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code) VALUES ('0000002',7)")
+                         Using f As New Form
+                             Dim s As New Sys300_07 : f.Controls.Add(s) : f.Show()
+                             Find(s, "i_m30_code_old").Text = "0000001" : Find(s, "i_m30_code_new").Text = "0000002"
+                             Assert.Equal("新蔵書番号は既に使われています。", MsgOf(Sub() CType(Find(s, "Bt_Trans"), Button).PerformClick()))
+                             Find(s, "i_m30_code_new").Text = "0000009"
+                             Assert.Equal("引継処理を完了しました。", MsgOf(Sub() CType(Find(s, "Bt_Trans"), Button).PerformClick()))
+                         End Using
+                         Assert.Equal("7|0000009", Value(cn, "SELECT m30_j23_code FROM m30_collection WHERE m30_code='0000009'") & "|" & Value(cn, "SELECT d01_m30_code FROM d01_lend"))
+                     End Sub)
+    End Sub
+
+    ' [310] A queued NN title gets the keywords the MARC service has for it on the screen's timer.
+    <Fact> Public Sub KeywordRedownload()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         File.WriteAllText(Path.Combine(web, "marc", "nn.xml"), "<c><m23_book><m23_code>NN00000007</m23_code><m23_bname>そらのいろ</m23_bname></m23_book>" _
+                             & "<m20_keyword><ksno>NN00000007</ksno><m20_name>空</m20_name><m20_namey>ソラ</m20_namey></m20_keyword></c>")
+                         Using f As New Form
+                             Dim s As New Sys300_08 : f.Controls.Add(s) : f.Show()
+                             CType(Find(s, "bt_KeywordDownload"), Button).PerformClick()
+                             Dim t As DateTime = Now.AddSeconds(15)
+                             While Now < t AndAlso Value(cn, "SELECT j23_keywordrealloc FROM j23_book1 WHERE j23_code=7") <> "0"
+                                 Application.DoEvents() : Threading.Thread.Sleep(50)
+                             End While
+                         End Using
+                         Assert.Equal("空|ソラ", Value(cn, "SELECT m20_name FROM m20_keyword WHERE m20_j23_code=7") & "|" & Value(cn, "SELECT m20_namey FROM m20_keyword WHERE m20_j23_code=7"))
+                         Assert.Equal("1", Value(cn, "SELECT COUNT(*) FROM j23_book1 WHERE j23_keywordreallocd > '2000/01/01'"))
+                     End Sub)
+    End Sub
+
+    ' Picks file fn in the open-file dialog job shows.
+    Private Shared Sub ChooseFile(ByVal job As Action, ByVal fn As String)
+        Answer(Of Form)(job, Sub(d)
+                                 d.Controls.OfType(Of ComboBox)().Where(Function(c) c.GetType() Is GetType(ComboBox)).OrderBy(Function(c) c.Top).First().Text = fn
+                                 d.Controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                             End Sub, "DialogForm")
+    End Sub
+
+    ' [311] Offline MARC switched on (saved in the settings file) and a KSNO*.mdb copied into the data folder.
+    <Fact> Public Sub OfflineMarcSettingsAndImport()
+        WithScreenDb(Sub(cn, web)
+                         SystemVarStruct.AccessDbPath = Path.Combine(web, "mdb")
+                         Directory.CreateDirectory(SystemVarStruct.AccessDbPath)
+                         File.WriteAllText(Path.Combine(web, "KSNO2024.mdb"), "jet")
+                         JboxV5R2_ConfigIO.ConfigVarInit()
+                         Using f As New Form
+                             Dim s As New Sys300_09 : f.Controls.Add(s) : f.Show()
+                             CType(Find(s, "rb_access_use"), RadioButton).Checked = True
+                             ChooseFile(Sub() CType(Find(s, "bt_read_accessDB"), Button).PerformClick(), Path.Combine(web, "KSNO2024.mdb"))
+                         End Using
+                         Assert.True(JboxV5R2_ConfigIO.ConfigVar.use_accessDB)
+                         Assert.Contains("<use_accessDB>On</use_accessDB>", File.ReadAllText(Path.Combine(Application.StartupPath, "JBOXLogin.conf")))
+                         Assert.Equal("jet", File.ReadAllText(Path.Combine(SystemVarStruct.AccessDbPath, "KSNO2024.mdb")))
+                     End Sub)
+    End Sub
+
+    ' Clicks a control that is no button (a label used as one).
+    Private Shared Sub Click(ByVal c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    ' One line of a bulk-import file: a title with its copy (35 columns; date, class, copy code, title,
+    ' reading, ..., NDC (9), ISBN (12), author and reading (13, 14), publisher (15, 16), location (17),
+    ' date, price, size, pages (20-23)).
+    Private Shared Function TsvTitle(ByVal day As String, ByVal code As String, ByVal title As String) As String
+        Dim f(34) As String
+        f(0) = day : f(1) = "1" : f(2) = code : f(3) = title : f(4) = "ウミノハナシ" : f(9) = "452" : f(12) = "9784834000825"
+        f(13) = "海野 太郎" : f(14) = "ウミノ タロウ" : f(15) = "見本社" : f(16) = "ミホンシャ" : f(17) = "図書室" : f(21) = "1200"
+        Return String.Join(vbTab, f.Select(Function(x) If(x, "")))
+    End Function
+
+    ' [304] A file with a bad date is refused at the test read and split into _NG/_OK files; once
+    ' mended it imports the title, its copy, a keyword line and a lending-history line.
+    <Fact> Public Sub BulkImport()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO m05_location (m05_code,m05_name) VALUES (1,'図書室')")
+                         Exec(cn, "INSERT INTO m31_bookshelf (m31_m05_code,m31_code,m31_name) VALUES (1,1,'絵本棚')")
+                         Exec(cn, "INSERT INTO m15_media (m15_code,m15_name) VALUES (1,'図書')")
+                         Exec(cn, "INSERT INTO m04_receive (m04_code,m04_name) VALUES (1,'購入')")
+                         Exec(cn, "INSERT INTO m03_resource (m03_code,m03_name) VALUES (1,'公費')")
+                         Exec(cn, "INSERT INTO m22_user (m22_code,m22_name) VALUES ('U1','山田')")
+                         Exec(cn, "INSERT INTO m01_grade (m01_code,m01_name) VALUES (0,'一般')")
+                         JboxV5R2_ConfigIO.ConfigVarInit()
+                         Dim fn As String = Path.Combine(web, "books.txt")
+                         Dim good As String = ";デフォルト場所" & vbTab & "図書室" & vbTab & "絵本棚" & vbCrLf & ";デフォルト受入先" & vbTab & "購入" & vbCrLf & TsvTitle("2024/04/01", "0000101", "うみのはなし") & vbCrLf & vbTab & "m20_keyword" & vbTab & "うみ" & vbTab & "ウミ" & vbCrLf _
+                             & vbTab & "1" & vbTab & "0000101" & vbTab & "U1" & vbTab & "2024/05/01" & vbTab & "2024/05/10" & vbTab & "2024/05/15" & vbCrLf
+                         File.WriteAllText(fn, good & TsvTitle("2024/13/45", "0000102", "やまのはなし") & vbCrLf)
+                         Using f As New Form
+                             Dim s As New Sys300_02 : f.Controls.Add(s) : f.Show()
+                             Answer(Of Sys300_02_OptOther)(Sub() CType(Find(s, "bt_OptOther"), Button).PerformClick(),
+                                                           Sub(d)
+                                                               CType(Find(d, "rb_RdUTF8"), RadioButton).Checked = True
+                                                               CType(Find(d, "rb_FileOut_both"), RadioButton).Checked = True
+                                                               CType(Find(d, "rb_lend_2"), RadioButton).Checked = True
+                                                           End Sub)
+                             ChooseFile(Sub() Click(Find(s, "SelDir")), fn)
+                             CType(Find(s, "bt_ReadTest"), Button).PerformClick()
+                             Assert.Equal("エラー件数：1", Find(s, "l_res_err").Text)
+                             CType(Find(s, "bt_WriteGo"), Button).PerformClick()
+                             Assert.StartsWith(TsvTitle("2024/13/45", "0000102", "やまのはなし"), File.ReadAllText(Path.Combine(web, "books_NG.txt")))
+                             Assert.Equal(good.Replace(vbCrLf, Environment.NewLine), File.ReadAllText(Path.Combine(web, "books_OK.txt")))
+                             File.WriteAllText(fn, good)
+                             CType(Find(s, "bt_ReadTest"), Button).PerformClick()
+                             Assert.Equal("読み込みが完了しました。", MsgOf(Sub() CType(Find(s, "bt_ReadGo"), Button).PerformClick()))
+                             Assert.Equal("うみのはなし|1|1|2|ウミ|U1|1", Value(cn, "SELECT j23_bname FROM j23_book1 b JOIN m30_collection c ON c.m30_j23_code=b.j23_code WHERE m30_code='0000101'") _
+                                          & "|" & Value(cn, "SELECT m30_m31_code FROM m30_collection") & "|" & Value(cn, "SELECT m30_m04_code FROM m30_collection") & "|" & Value(cn, "SELECT m30_m03_code FROM m30_collection") _
+                                          & "|" & Value(cn, "SELECT m20_namey FROM m20_keyword") & "|" & Value(cn, "SELECT d01_m22_code FROM d01_lend WHERE d01_m30_code='0000101'") & "|" & Value(cn, "SELECT COUNT(*) FROM d02_return"))
+                             ' The options dialog's catalogue wipe empties titles, copies and loans.
+                             Dim wipe As String = ""
+                             Answer(Of Sys300_02_OptOther)(Sub() CType(Find(s, "bt_OptOther"), Button).PerformClick(),
+                                                           Sub(d)
+                                                               CType(Find(d, "cb_DelCmd"), CheckBox).Checked = True
+                                                               CType(Find(d, "cb_DelCmd1"), CheckBox).Checked = True
+                                                               wipe = MsgOf(Sub() CType(Find(d, "bt_DelCmd1"), Button).PerformClick(), True)
+                                                           End Sub)
+                             Assert.Equal("本当に削除しますか？|削除しました。", wipe)
+                             Assert.Equal("000", Value(cn, "SELECT COUNT(*) FROM j23_book1") & Value(cn, "SELECT COUNT(*) FROM d01_lend") & Value(cn, "SELECT COUNT(*) FROM m30_collection"))
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' Points a print screen's report at the shipped templates (Data/Xls of the repository) and its
+    ' preview (the control's field _report) at file xls.
+    Private Shared Sub PrintTo(ByVal screen As Control, ByVal report As String, ByVal xls As String)
+        Dim root As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(root, "Data", "Xls"))
+            root = Path.GetDirectoryName(root.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        Dim fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim tp As FieldInfo = screen.GetType().GetField("XlsPathTemplate", fl)
+        If tp IsNot Nothing Then tp.SetValue(screen, Path.Combine(root, "Data", "Xls") & Path.DirectorySeparatorChar)
+        CType(screen.GetType().GetField("_" & report, fl).GetValue(screen), VBReport.XlsReportCtrl.XlsReportCtrl).Option.SaveName = xls
+    End Sub
+
+    ' Text of every cell of the first sheet of an .xls book.
+    Private Shared Function XlsText(ByVal xls As String) As String
+        Using st As FileStream = File.OpenRead(xls)
+            Dim sh = New NPOI.HSSF.UserModel.HSSFWorkbook(st).GetSheetAt(0)
+            Return String.Join("|", Enumerable.Range(0, sh.LastRowNum + 1).Select(Function(r) sh.GetRow(r)).Where(Function(r) r IsNot Nothing) _
+                .SelectMany(Function(r) r.Cells.Select(Function(c) c.ToString())).Where(Function(t) t <> ""))
+        End Using
+    End Function
+
+    ' [305] Copy-barcode labels for a run of three numbers come out as a book with their numbers, and
+    ' the run is logged.
+    <Fact> Public Sub CopyBarcodeLabels()
+        WithScreenDb(Sub(cn, web)
+                         Dim xls As String = Path.Combine(web, "labels.xls")
+                         Using f As New Form
+                             Dim s As New Sys300_03 : f.Controls.Add(s) : f.Show()
+                             PrintTo(s, "XlsReportCtrlWrk", xls)
+                             Find(s, "i_m30_code_start_b").Text = "0000005" : Find(s, "i_m30_code_count").Text = "3"
+                             CType(Find(s, "bt_tuika_b"), Button).PerformClick()
+                             CType(Find(s, "bt_print_go"), Button).PerformClick()
+                         End Using
+                         Assert.Contains("0000005|0000006|0000007", XlsText(xls))
+                         Assert.Contains("0000005", Value(cn, "SELECT d98_data FROM d98_msglog WHERE d98_id='Sys303'"))
+                     End Sub)
+    End Sub
+
+    ' [306] A copy chosen by its number gets a book card and a spine label (three-line pattern 1).
+    <Fact> Public Sub SpineLabelsAndCards()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Exec(cn, "UPDATE m30_collection SET m30_ndc='913',m30_writermarc='ソ',m30_volmarc='1',m30_receiveday='2024/04/01'")
+                         Exec(cn, "INSERT INTO m38_label (m38_code,m38_step,m38_1factorleft,m38_2factorleft,m38_3factorleft) VALUES (1,3,1,2,3)")
+                         Using f As New Form
+                             Dim s As New Sys300_04 : f.Controls.Add(s) : f.Show()
+                             Enter(Find(s, "i_1_m30_code"), "0000001")
+                             CType(Find(s, "TabControl1"), TabControl).SelectedIndex = 1
+                             PrintTo(s, "XlsReportCtrlWrk", Path.Combine(web, "card.xls"))
+                             CType(Find(s, "Bt_print_Card"), Button).PerformClick()
+                             CType(Find(s, "TabControl1"), TabControl).SelectedIndex = 0
+                             PrintTo(s, "XlsReportCtrlWrk", Path.Combine(web, "spine.xls"))
+                             CType(Find(s, "Bt1_print_Selabel"), Button).PerformClick()
+                         End Using
+                         Assert.Contains("そらのいろ", XlsText(Path.Combine(web, "card.xls")))
+                         Assert.Equal("0000001", XlsText(Path.Combine(web, "spine.xls")))
+                     End Sub)
+    End Sub
+
+    ' [308] (Sys300_06, built into the main program) Two copies chosen by number get a
+    ' new-book date (SP1, 30 days after receipt) and a remark in one bulk change; then the invalid one is
+    ' deleted (its loans go, as do the valid one's).
+    <Fact> Public Sub BulkChangeCopies()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code,m30_valid) VALUES ('0000002',7,1)")
+                         Exec(cn, "UPDATE m30_collection SET m30_receiveday='2024/04/01',m30_ndc='913'")
+                         Exec(cn, "INSERT INTO d01_lend (d01_code,d01_m30_code,d01_m01_code) VALUES (2,'0000002',1)")
+                         Using f As New Form
+                             Dim s As New Sys300_06 : f.Controls.Add(s) : f.Show()
+                             Enter(Find(s, "i_1_m30_code"), "0000001") : Enter(Find(s, "i_1_m30_code"), "0000002")
+                             For Each sp As String In {"bt_SP1", "bt_SP2", "bt_SP3", "bt_SP4", "bt_SP5"}
+                                 CType(Find(s, sp), Button).PerformClick()
+                             Next
+                             Dim msgs As New List(Of String)
+                             Answer(Of Form)(Sub() CType(Find(s, "bt_ModExec"), Button).PerformClick(),
+                                             Sub(d)
+                                                 d.Controls.Find("GroupBox1", True)(0).Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "備考").Checked = True
+                                                 Find(d, "i_srch_tx00").Text = "修理済"
+                                                 msgs.Add(MsgOf(Sub() CType(Find(d, "bt_ModGo"), Button).PerformClick()))
+                                                 Find(d, "pnl_Valid").Visible = True   ' its panel is hidden in the designer and nothing shows it
+                                                 CType(Find(d, "cb_Valid"), CheckBox).Checked = True
+                                                 msgs.Add(MsgOf(Sub() CType(Find(d, "bt_Valid"), Button).PerformClick(), True))
+                                             End Sub, "Sys300_06_ModExec")
+                             Assert.Equal("変更を完了しました。", msgs(0))
+                             Assert.StartsWith("該当する「貸出履歴", msgs(1))
+                         End Using
+                         Assert.Equal("修理済|1|0|1", Value(cn, "SELECT m30_info FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection") _
+                                      & "|" & Value(cn, "SELECT COUNT(*) FROM d01_lend") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection WHERE m30_newbookday='2024/05/01'"))
+                     End Sub)
+    End Sub
+End Class
+
+' Starts the web stand-in (stubs/WebServer) on a free port with a temporary root holding its sample
+' MARC catalogue.
+Public Class WebStandIn
+    Implements IDisposable
+    Public ReadOnly Port As Integer, Root As String
+    Private ReadOnly Proc As Process
+
+    Public Sub New()
+        Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l.Start() : Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+        Root = Path.Combine(Path.GetTempPath(), "web" & Guid.NewGuid().ToString("N"))
+        Dim stub As String = AppDomain.CurrentDomain.BaseDirectory
+        While Not Directory.Exists(Path.Combine(stub, "stubs", "WebServer"))
+            stub = Path.GetDirectoryName(stub.TrimEnd(Path.DirectorySeparatorChar))
+        End While
+        stub = Path.Combine(stub, "stubs", "WebServer")
+        Directory.CreateDirectory(Path.Combine(Root, "marc"))
+        File.Copy(Path.Combine(stub, "root", "marc", "catalogue.xml"), Path.Combine(Root, "marc", "catalogue.xml"))
+        Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(stub, "bin", "WebServer.dll") & """ --port " & Port & " --root """ & Root & """")
+        psi.UseShellExecute = False
+        psi.RedirectStandardOutput = True
+        Proc = Process.Start(psi)
+        Proc.StandardOutput.ReadLine()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Not Proc.HasExited Then Proc.Kill()
+        Proc.WaitForExit()
+        Directory.Delete(Root, True)
     End Sub
 End Class

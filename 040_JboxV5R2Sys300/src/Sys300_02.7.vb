@@ -294,7 +294,7 @@ Partial Public Class Sys300_02
 
         '<<<<------------
 
-        If Lend_Check_Error_Data.Length > 0 Then
+        If Lend_Check_Error_Data.Contains(vbTab) Then
             Lend_Check_Error_File = ReadFileName.Text & "_d01_Error.txt"
             MsgBox("履歴登録データにエラーがありました。" & vbCrLf & "ファイル：" & Lend_Check_Error_File & vbCrLf & " を参照して下さい。")
             With New System.IO.StreamWriter(Lend_Check_Error_File, False, Encoding.GetEncoding(932))
@@ -381,8 +381,8 @@ Partial Public Class Sys300_02
         w_d01_code = 0
         w_d02_code = 0
 
-        ' The header is added on the first history row, so the error file further down is written
-        ' whenever any history row was processed, even one without errors.
+        ' The header is added on the first history row; the error file further down is written only
+        ' when an error line (tab-separated) follows it.
         If Lend_Check_Error_Data.Length = 0 Then
             Lend_Check_Error_Data = "#  履歴登録エラーリスト  #" & vbCrLf
         End If
