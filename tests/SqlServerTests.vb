@@ -14,8 +14,8 @@ Public Class SqlStandIn
     Public ReadOnly Port As Integer, DataDir As String
     Private ReadOnly Proc As Process
 
-    Public Sub New()
-        Dim l As New TcpListener(IPAddress.Loopback, 0)
+    Public Sub New(Optional ByVal onPort As Integer = 0)
+        Dim l As New TcpListener(IPAddress.Loopback, onPort)
         l.Start() : Port = CType(l.LocalEndpoint, IPEndPoint).Port : l.Stop()
         DataDir = Path.Combine(Path.GetTempPath(), "sqd" & Guid.NewGuid().ToString("N"))
         Dim root As String = AppDomain.CurrentDomain.BaseDirectory
@@ -105,14 +105,14 @@ Public Class SqlServerTests
         End Using
     End Sub
 
-    ' JboxV5DbLoader (009) restores jbox from DbPath\JboxV1Temp.dat through SQLDMO, after its
+    ' JboxV5DbLoader (009) restores jbox from StartupPath\JboxV1Temp.dat through SQLDMO, after its
     ' KILL batch ends the sessions still on jbox. Its connection strings name (local); the test
     ' points them (and SQLDMO's "(local)") at the stand-in's port.
     <Fact> Public Sub DbLoaderRestoresV5R1Backup()
         Using srv As New SqlStandIn()
             srv.Exec("master", "CREATE DATABASE jboxv2", "CREATE DATABASE jbox")
             srv.Exec("jbox", "CREATE TABLE m22_user (m22_code VARCHAR(10))", "INSERT INTO m22_user VALUES ('U1')",
-                     "BACKUP DATABASE jbox TO DISK = '" & Path.Combine(srv.DataDir, "JboxV1Temp.dat") & "'", "DELETE FROM m22_user")
+                     "BACKUP DATABASE jbox TO DISK = '" & Path.Combine(Application.StartupPath, "JboxV1Temp.dat") & "'", "DELETE FROM m22_user")
             Dim job As Object = NewJob(GetType(JboxV5DbLoader), "Sql_Cons_sa1", srv.ConnectionString("jboxv2"), "Sql_Cons_sa2", srv.ConnectionString("jbox"),
                                        "DbName", "jbox", "DbFile", "JboxV1Temp.dat", "UsName", "jbox", "UsPass", "pw")
             job.GetType().GetField("DbPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, Calls(job, "GetJboxV5R2_DbPath"))
@@ -125,6 +125,38 @@ Public Class SqlServerTests
             Using c As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
                 c.Open()
                 Assert.Equal("U1", New SqlCommand("SELECT m22_code FROM m22_user", c).ExecuteScalar())
+            End Using
+            File.Delete(Path.Combine(Application.StartupPath, "JboxV1Temp.dat"))
+        End Using
+    End Sub
+
+    ' The per-login upgrade (053 JboxV5R2_Init) probes each m18_authoperate column of the table
+    ' definition with a SELECT and adds the column when the probe fails (error 207).
+    <Fact> Public Sub InitAddsMissingOperatorColumns()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            srv.Exec("jboxv2", "CREATE TABLE m18_authoperate (m18_code INTEGER NOT NULL DEFAULT 0, m18_name NVARCHAR(20) NOT NULL DEFAULT '')", "INSERT INTO m18_authoperate (m18_code,m18_name) VALUES (1,N'管理者')")
+            Using c As New SqlConnection(srv.ConnectionString("jboxv2"))
+                c.Open()
+                GetType(JboxV5R2_Init).GetMethod("mod_00001_m18_authoperate", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {c, New Label(), ""})
+                Assert.Equal("10 1", New SqlCommand("SELECT STR(m18_counter12,2) + ' ' + STR(m18_syncflg,1) FROM m18_authoperate", c).ExecuteScalar())
+            End Using
+        End Using
+    End Sub
+
+    ' Sys400_05's copy history reads ISNULL(d02_returnday,'') as a date: SQL Server makes '' the
+    ' date 1900-01-01, which the list takes as "not returned yet".
+    <Fact> Public Sub OpenLoanHasNoReturnDay()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            DB_Sql_Cons = srv.ConnectionString("jboxv2")
+            JboxV5R2_MakeTableDB(DB_Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
+            srv.Exec("jboxv2", "INSERT INTO d01_lend (d01_m13_code,d01_code,d01_m22_code,d01_m30_code,d01_m23_code,d01_lendday,d01_d02_code) VALUES ('L1',1,'U1','000001','U1','2026/12/10',0)")
+            Using c As New SqlConnection(DB_Sql_Cons), f As New Sys400_05
+                c.Open()
+                GetType(Sys400_05).GetField("wh3_m30_code", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(f, "000001")
+                Calls(f, "ReadDispData3", c)
+                Assert.Equal("1900/01/01", CType(GetType(Sys400_05).GetField("d3_ReturnDate", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), String())(1))
             End Using
         End Using
     End Sub

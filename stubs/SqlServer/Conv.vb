@@ -32,6 +32,7 @@ Public Module Conv
         If TypeOf v Is DateTime Then d = CDate(v) : Return True
         If TypeOf v Is Long OrElse TypeOf v Is Double Then d = Base1900.AddDays(CDbl(v)) : Return True
         Dim s = CStr(v).Trim()
+        If s = "" Then d = Base1900 : Return True   ' '' is 1900-01-01 00:00:00 to SQL Server
         If DateTime.TryParseExact(s, {"yyyy-MM-dd HH:mm:ss.fff", "yyyyMMdd", "yyyyMMdd HH:mm:ss", "yyyy/M/d H:m:s", "yyyy/M/d H:m", "yyyy/M/d", "yyyy-M-d H:m:s.FFFFFFF", "yyyy-M-dTH:m:s.FFFFFFF", "yyyy-M-d", "MMM d yyyy h:mmtt", "MMM d yyyy"}, Inv, DateTimeStyles.AllowWhiteSpaces, d) Then Return True
         Return DateTime.TryParse(s, Inv, DateTimeStyles.AllowWhiteSpaces, d)
     End Function

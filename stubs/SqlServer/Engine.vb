@@ -62,6 +62,8 @@ Public Class Engine
         If Dbs.TryGetValue(name, c) Then Return c
         c = New SqliteConnection("Data Source=" & DbFile(name) & ";Pooling=False")
         c.Open()
+        ' no double-quoted-string fallback (SQLITE_DBCONFIG_DQS_DML/DDL): an unknown name is error 207, never text
+        SQLitePCL.raw.sqlite3_db_config(c.Handle, 1013, 0, Nothing) : SQLitePCL.raw.sqlite3_db_config(c.Handle, 1014, 0, Nothing)
         Conv.Register(c)
         Using cmd = c.CreateCommand()
             cmd.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=5000; CREATE TABLE IF NOT EXISTS __procs(name TEXT COLLATE TCI PRIMARY KEY, body TEXT)"
@@ -298,7 +300,7 @@ Public Class Engine
         Dim m = ex.Message
         Dim x = Regex.Match(m, "no such table: (?:main\.)?([^\s']+)")
         If x.Success Then Return New SqlError(208, "Invalid object name '" & x.Groups(1).Value & "'.")
-        x = Regex.Match(m, "no such column: ([^\s']+)")
+        x = Regex.Match(m, "no such column: ""?([^\s'""]+)")
         If x.Success Then Return New SqlError(207, "Invalid column name '" & x.Groups(1).Value.Split("."c).Last() & "'.")
         x = Regex.Match(m, "UNIQUE constraint failed: (\S+?)\.")
         If x.Success Then Return New SqlError(2627, "Violation of PRIMARY KEY constraint. Cannot insert duplicate key in object 'dbo." & x.Groups(1).Value & "'.")
