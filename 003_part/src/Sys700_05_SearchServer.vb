@@ -21,7 +21,7 @@ Public Class Sys700_05_SearchServer
         ' Lets the panel and message paint before the blocking connection attempts start.
         System.Windows.Forms.Application.DoEvents()
         Try
-            myConnection = New SqlClient.SqlConnection(JboxV5R2_Lib.DbConnectionStringServer("(local", "", JboxV5R2_ConfigIO.TryModeFlag, 3))
+            myConnection = New SqlClient.SqlConnection(JboxV5R2_Lib.DbConnectionStringServer("(local)", "", JboxV5R2_ConfigIO.TryModeFlag, 3))
             myConnection.Open()
             myCommand = New SqlClient.SqlCommand("SELECT * FROM s00_version", myConnection)
             myReader = myCommand.ExecuteReader()

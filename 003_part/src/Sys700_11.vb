@@ -44,7 +44,22 @@ Public Class Sys700_11
 
         ' Exact string match, so leading or trailing spaces fail.
         If i_CheckNum.Text = v_deletelog_authnum Then
-            'OK
+            'OK 期間内の貸出(返却済)・返却・予約の記録を削除する
+            Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
+            SQL_Con.Open()
+            For Each SQL As String In New String() { _
+                    "DELETE FROM d01_lend    WHERE d01_lendday    BETWEEN @s AND @e AND d01_d02_code<>0", _
+                    "DELETE FROM d02_return  WHERE d02_returnday  BETWEEN @s AND @e", _
+                    "DELETE FROM d03_reserve WHERE d03_reserveday BETWEEN @s AND @e"}
+                Dim SQL_Cmd As New SqlCommand(SQL, SQL_Con)
+                SQL_Cmd.Parameters.AddWithValue("@s", i_s_del_startday.GetDateMin)
+                SQL_Cmd.Parameters.AddWithValue("@e", i_s_del_endday.GetDateMax)
+                SQL_Cmd.ExecuteNonQuery()
+                SQL_Cmd.Dispose()
+            Next
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+            MsgBox("削除しました。", MsgBoxStyle.OkOnly, "完了確認")
         Else
             MsgBox("確認番号が違います。正しい確認番号を入力して下さい。", MsgBoxStyle.OkOnly, "削除確認")
             i_CheckNum.Focus()

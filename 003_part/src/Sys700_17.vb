@@ -28,6 +28,8 @@ Public Class Sys700_17
         lt2.Location = New Point(2, lt1.Location.Y + lt1.Height + 2)
         lv2.Location = New Point(lt2.Location.X + lt2.Width + 2, lt2.Location.Y)
 
+        Me.UserOS = Environment.OSVersion.ToString
+        Me.UserFW = Environment.Version.ToString
         lv1.Text = Me.UserOS
         lv2.Text = Me.UserFW
     End Sub
