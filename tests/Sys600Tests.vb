@@ -184,4 +184,159 @@ Public Class Sys600Tests
                End Sub)
     End Sub
 
+    Private Shared Function Code(ByVal c As Control, ByVal cd As String) As Label
+        Return All(c).OfType(Of Label).First(Function(l) l.Text = cd & " ")
+    End Function
+
+    Private Shared Function Field(ByVal o As Object, ByVal name As String) As Object
+        Return o.GetType().GetField(name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(o)
+    End Function
+
+    ' Opens code cd of a 200-code master, types the name and presses the given dialog button.
+    Private Shared Sub Edit(ByVal s As Control, ByVal cd As String, ByVal nameBox As String, ByVal name As String, ByVal button As String)
+        Dialogs(Sub() Click(Code(s, cd)), Sub(d)
+                                               If name IsNot Nothing Then Find(d, nameBox).Text = name
+                                               Click(Find(d, button))
+                                           End Sub)
+    End Sub
+
+    <Fact> Public Sub AcquisitionSourcesRegisterRenameDelete602()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_02
+                   OnForm(s, Sub()
+                                 Edit(s, "3", "i_m04_name", "書店", "Button2")
+                                 Edit(s, "4", "i_m04_name", "寄贈", "Button2")
+                                 Edit(s, "3", "i_m04_name", "みなみ書店", "Button2")
+                                 Edit(s, "4", "i_m04_name", Nothing, "Button1")
+                             End Sub)
+                   Assert.Equal("みなみ書店", Value(cn, "SELECT m04_name FROM m04_receive WHERE m04_code=3"))
+                   Assert.Equal("0", Value(cn, "SELECT COUNT(*) FROM m04_receive WHERE m04_code=4"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub ShelvesAddRenameAndInUseDeleteRefused605()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m05_location (m05_code,m05_name) VALUES (1,N'図書室')")
+                   Dim s As New Sys600_05
+                   Dim tv As TreeView = CType(Find(s, "TreeView1"), TreeView)
+                   Dim nodeOf As Func(Of String, TreeNode) = Function(t) All(s).OfType(Of TreeView).First().Nodes.Cast(Of TreeNode).SelectMany(Function(n) {n}.Concat(n.Nodes.Cast(Of TreeNode))).First(Function(n) n.Text = t OrElse n.Text = t & "(未割当)")
+                   OnForm(s, Sub()
+                                 For Each name As String In {"絵本の棚", "図鑑の棚"}
+                                     tv.SelectedNode = nodeOf("図書室")
+                                     Find(s, "m31_name_Input").Text = name
+                                     Click(Find(s, "BtnAdd"))
+                                 Next
+                                 tv.SelectedNode = nodeOf("図鑑の棚")
+                                 Find(s, "m31_name_Input").Text = "ずかん"
+                                 Click(Find(s, "BtnMod"))
+                                 Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m05_code,m30_m31_code) VALUES ('0001',1,1)")
+                                 tv.SelectedNode = nodeOf("絵本の棚")
+                                 Dialogs(Sub() Click(Find(s, "BtnDel")), Sub(d) d.Close())
+                                 tv.SelectedNode = nodeOf("ずかん")
+                                 Click(Find(s, "BtnDel"))
+                             End Sub)
+                   ' Shelf 1 holds a copy and stays; shelf 2 (renamed in full-width) is gone.
+                   Assert.Equal("1|絵本の棚", Value(cn, "SELECT CAST(COUNT(*) AS varchar)+'|'+MIN(m31_name) FROM m31_bookshelf"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub MediaCountsTitlesHoldingsAndWithdrawn606()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m15_media (m15_code,m15_name) VALUES (2,N'ＣＤ')")
+                   For Each j As String In {"1", "2"}
+                       Exec(cn, "INSERT INTO j23_book2 (j23_code,j23_m15_code) VALUES (" & j & ",2)")
+                   Next
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m15_code) VALUES ('0001',2)")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m15_code,m30_remove) VALUES ('0002',2,1)")
+                   Dim s As New Sys600_06
+                   Dim counts As String = ""
+                   OnForm(s, Sub()
+                                 Dim pnl As Object = CType(Field(s, "TabPageN_Pnl"), Array).GetValue(1)
+                                 counts = String.Join("|", {"LabelSn", "LabelZn", "LabelJn"}.Select(Function(f) CType(Field(pnl, f), Label())(1).Text))
+                             End Sub)
+                   Assert.Equal("2|1|1", counts)
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub WithdrawalReasonInUseIsNotDeleted608()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m06_cause (m06_code,m06_name) VALUES (1,N'汚損')")
+                   Exec(cn, "INSERT INTO m06_cause (m06_code,m06_name) VALUES (2,N'紛失')")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_remove) VALUES ('0001',1)")
+                   Dim s As New Sys600_08
+                   OnForm(s, Sub()
+                                 ' The dialog hides the delete button for a reason in use; its DELETE refuses it too.
+                                 Edit(s, "1", "i_m06_name", Nothing, "Button1")
+                                 Edit(s, "2", "i_m06_name", Nothing, "Button1")
+                             End Sub)
+                   Assert.Equal("汚損", Value(cn, "SELECT m06_name FROM m06_cause"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub NewLabelPatternKeepsItsFrameOptions610()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_10(New TextBox, False)
+                   OnForm(s, Sub()
+                                 CType(Find(s, "cb_WakuNDC1"), CheckBox).Checked = True
+                                 CType(Find(s, "cb_WakuBookstore"), CheckBox).Checked = True
+                                 CType(Find(s, "bt_shinki"), Button).PerformClick()
+                             End Sub)
+                   Assert.Equal("1|1", Value(cn, "SELECT CAST(m38_NDC_marc1 AS varchar)+'|'+CAST(m38_Type AS varchar) FROM m38_label"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub ReadingAwardTestPopup611()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_11
+                   Dim shown As Boolean = False
+                   OnForm(s, Sub()
+                                 Find(s, "i_m19_lend").Text = "30"
+                                 Find(s, "i_Text1").Text = "よくよみました"
+                                 Dialogs(Sub() Click(Find(s, "Bt_PopupTest")), Sub(d)
+                                                                                   shown = All(d).Any(Function(c) c.Text.Contains("よくよみました"))
+                                                                                   d.Close()
+                                                                               End Sub)
+                             End Sub)
+                   Assert.True(shown)
+               End Sub)
+    End Sub
+
+    ' [612] the library calendar: the month is made on opening (Sundays and Saturdays closed), a clicked
+    ' day is closed, a new special period (named by its kind) is stretched over three days, the Saturday rule is redone; the
+    ' lending desk reads the closed day and picks the period for its lending limits.
+    <Fact> Public Sub CalendarMonthClosedDaySpecialPeriod612()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m11_special (m11_code,m11_name) VALUES (1,N'長期休業')")
+                   Dim y As Integer = Today.Year, m As Integer = Today.Month
+                   Dim wed As Integer = Enumerable.Range(1, 7).First(Function(d) New Date(y, m, d).DayOfWeek = DayOfWeek.Wednesday)
+                   ' Opening makes every month of the 24 selectable years that has no 1st-day row: mark the
+                   ' other months as made, so only this month is built here.
+                   Exec(cn, "INSERT INTO m10_calendar (m10_code) VALUES " & String.Join(",", Enumerable.Range(0, 288).Select(Function(i) New Date(y - 9, 1, 1).AddMonths(i)).Where(Function(d) d.Year <> y OrElse d.Month <> m).Select(Function(d) "('" & d.ToString("yyyy/MM/dd") & "')")))
+                   Dim s As New Sys700_01_Calendar
+                   OnForm(s, Sub()
+                                 Dim body As Control = Find(s, "CalendarBaseBody")
+                                 Dim day As Func(Of Integer, Label) = Function(d) body.Controls.OfType(Of Label).First(Function(l) l.Text = d.ToString AndAlso l.Height > 20)
+                                 Click(day(wed))
+                                 Dim pnl As Control = Find(s, "PnlSP")
+                                 Dialogs(Sub() Click(pnl.Controls.OfType(Of Button).First(Function(b) b.Text = "新規")), Sub(d) Click(Find(d, "Bt_mod")))
+                                 Click(pnl.Controls.OfType(Of Label).First(Function(l) l.Text = "10"))
+                                 Click(day(wed + 1))
+                                 Click(day(wed + 3))
+                                 CType(Find(s, "i_m13_satflg"), CheckBox).Checked = False
+                                 Click(Find(s, "Bt_RemakeMonth1"))
+                             End Sub)
+                   Dim ym As String = y.ToString & "/" & m.ToString("00") & "/"
+                   Assert.Equal(Date.DaysInMonth(y, m).ToString, Value(cn, "SELECT COUNT(*) FROM m10_calendar WHERE m10_weekday>=0"))
+                   Assert.Equal("0", Value(cn, "SELECT COUNT(*) FROM m10_calendar WHERE m10_weekday=0 AND m10_closeflag=0"))
+                   Assert.Equal("0", Value(cn, "SELECT COUNT(*) FROM m10_calendar WHERE m10_weekday=6 AND m10_closeflag=1"))
+                   Assert.Equal("3", Value(cn, "SELECT COUNT(*) FROM m10_calendar WHERE m10_m11b_code=10"))
+                   Dim lendFlg As Integer = 0, openFlg As Integer = 0
+                   Sys200_Lib.GetLendableFlag(cn, ym & wed.ToString("00"), lendFlg, openFlg)
+                   Assert.Equal(1, openFlg) : Assert.Equal(0, lendFlg)
+                   JboxV5R2_Lib9_m11.GetLendLimit(cn, New Date(y, m, wed + 2), 0)
+                   Assert.Equal(10, JboxV5R2_lib9_var.ret_m11b_code)
+                   Assert.Equal("長期休業", JboxV5R2_lib9_var.ret_m11b_name)
+               End Sub)
+    End Sub
+
 End Class

@@ -379,7 +379,7 @@ Public Class Sys600_05
         Dim iimm As Image
         If IO.File.Exists(LbImageName.Text) Then
             Try
-                iimm = Image.FromFile(LbImageName.Text)
+                iimm = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(LbImageName.Text)))
                 MapDt.BackgroundImage = iimm.GetThumbnailImage(MapDt.Width, MapDt.Height, New Image.GetThumbnailImageAbort(AddressOf GetThumbnailImageAbort), System.IntPtr.Zero)
                 MapDtNone.Visible = False
             Catch ex As Exception

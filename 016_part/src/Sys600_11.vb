@@ -595,7 +595,7 @@ Public Class Sys600_11
         If IO.File.Exists(LbImageName.Text) Then
             Dim pic As Image
             Try
-                pic = Image.FromFile(LbImageName.Text)
+                pic = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(LbImageName.Text)))
                 ' The thumbnail is stretched to exactly the panel size; the aspect ratio is not
                 ' kept.
                 PatDt.BackgroundImage = pic.GetThumbnailImage(PatDt.Width, PatDt.Height, AddressOf GetThumbnailImageAbort, IntPtr.Zero)

@@ -10,7 +10,7 @@ Public Class Sys200_Popup1
         If System.IO.File.Exists(imgF) Then
             Try
                 Dim img As System.Drawing.Image
-                img = System.Drawing.Image.FromFile(imgF)
+                img = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(imgF)))
 
                 ' Scales the picture to the form's outer size, border included, so it fills the
                 ' window.

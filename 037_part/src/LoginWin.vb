@@ -562,6 +562,7 @@ Public Class LoginWin
     Public Sub MenuTologout()
         KeyHook = False
         Me.Controls.Remove(MenuTopUc)
+        Me.Focus()
 
     End Sub
 

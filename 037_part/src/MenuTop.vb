@@ -153,6 +153,7 @@ Public Class MenuTop
             TMenuInit()
             If MessageBox.Show("本当にログアウトしますか？", "終了確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 Me.Visible = False
+                CType(ParentForm, LoginWin).MenuTologout()
                 TMenuInit()
                 FMenuNum = 0
                 TMenuGet(0)
@@ -175,6 +176,7 @@ Public Class MenuTop
 
         ' This is the same as a confirmed logout from tab 8, but without the prompt.
         Me.Visible = False
+        CType(ParentForm, LoginWin).MenuTologout()
         TMenuInit()
         FMenuNum = 0
         TMenuGet(0)
@@ -996,6 +998,7 @@ Public Class MenuTop
             ' not recurse.
             AutoLogoutFlag.Text = ""
             Me.Visible = False
+            CType(ParentForm, LoginWin).MenuTologout()
             TMenuInit()
             ' Unlike manual logout, this reloads tab 3's sub-menus rather than code 0, and leaves
             ' the tab highlight unchanged.

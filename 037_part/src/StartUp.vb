@@ -216,6 +216,24 @@ Public Class StartUp
 
 #End Region
 
+    ''' <summary>
+    ''' サーバーは応答するがデータベースにテーブルがない（SqlSetup01 直後）ときは、起動時データベース
+    ''' エラーの初期化（テーブル作成と空データの復元）を開いて True を返す。起動はそこで終える。
+    ''' </summary>
+    Private Function NewDbBootErr() As Boolean
+        DB_Sql_Cons = DbConnectionString()
+        Using SqlCon As New SqlClient.SqlConnection(DB_Sql_Cons)
+            Try
+                SqlCon.Open()
+                If CInt(New SqlClient.SqlCommand("SELECT COUNT(*) FROM sysobjects WHERE xtype='U'", SqlCon).ExecuteScalar()) > 0 Then Return False
+            Catch ex As Exception
+                Return False
+            End Try
+        End Using
+        Call New JboxV5R2_BootErr_DB(DB_Sql_Cons).ShowDialog()
+        Return True
+    End Function
+
     ''' <summary>サーバーの存在チェック </summary>
     Private Function CheckDB_SV(ByRef MainIdPwInput As Boolean, ByRef msg As Label) As Boolean
         Dim idx As Integer = 0
@@ -234,6 +252,7 @@ Public Class StartUp
         ' An empty server string skips the retries and is treated as CanntConnect.
         If DbServer_key.Length > 0 Then
             'DBサーバーアドレスが入力されている場合はDB接続チェック 
+            If NewDbBootErr() Then Return False
             DbCnTstRes = MSDE_DBIO.DbConnectionTest()
             ' Only a CanntConnect result from the first test opens the cancel dialog and
             ' retries. Any other result skips the loop.
@@ -293,6 +312,7 @@ Public Class StartUp
                     DbCnTstRes = SystemVarStruct.DbCnTstRes.CanntConnect
                     Exit Do
                 End If
+                If NewDbBootErr() Then Return False
                 '設定フォルダにデータがある状態でDB接続チェック
                 DbCnTstRes = MSDE_DBIO.DbConnectionTest()
 

@@ -761,11 +761,11 @@ Handles i_m38_step.SelectedIndexChanged
           "INSERT INTO m38_label" & _
           " (m38_code,m38_1factorleft,m38_1stop,m38_1factorright," & _
           "m38_2factorleft,m38_2stop,m38_2factorright," & _
-          "m38_3factorleft,m38_3stop,m38_3factorright,m38_step,m38_NDC_marc" & _
+          "m38_3factorleft,m38_3stop,m38_3factorright,m38_step,m38_NDC_marc,m38_NDC_marc1,m38_Type" & _
          ")" & "VALUES(" & CodeNew.ToString & "," & _
           PackStr & _
           selabel_step_code_str(i_m38_step.SelectedIndex).ToString & "," & _
-          i_m38_NDCMrk.SelectedIndex.ToString & ")"
+          i_m38_NDCMrk.SelectedIndex.ToString & "," & IIf(cb_WakuNDC1.Checked, 1, 0).ToString & "," & IIf(cb_WakuBookstore.Checked, 1, 0).ToString & ")"
         cm = New SqlCommand(SqlStr, cn)
         cm.ExecuteNonQuery()
         cn.Close()

@@ -492,12 +492,12 @@ Public Class Sys400_08
 
         ' Without a selected name or an existing file, no frame image is drawn.
         If Waku_name1 <> "" AndAlso System.IO.File.Exists(Waku_path + Waku_name1) Then
-            PdH = Image.FromFile(Waku_path + Waku_name1)
+            PdH = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Waku_path + Waku_name1)))
         Else
             PdH = Nothing
         End If
         If Waku_name2 <> "" AndAlso System.IO.File.Exists(Waku_path + Waku_name2) Then
-            PdF = Image.FromFile(Waku_path + Waku_name2)
+            PdF = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Waku_path + Waku_name2)))
         Else
             PdF = Nothing
         End If
@@ -790,7 +790,7 @@ Public Class Sys400_08
         If System.IO.File.Exists(FileName) Then
             Try
                 Dim Img As Image
-                Img = Image.FromFile(FileName)
+                Img = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(FileName)))
                 LblImg.BackgroundImage = Img.GetThumbnailImage(LblImg.Width, LblImg.Height, New Image.GetThumbnailImageAbort(AddressOf GetThumbnailImageAbort), IntPtr.Zero)
                 PatDtNone.Visible = False
             Catch ex As Exception

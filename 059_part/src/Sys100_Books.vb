@@ -671,7 +671,7 @@ Public Class Sys100_Books
                     lb_LocationMsg1.Visible = False
                     lb_LocationMsg2.Visible = False
                     lb_LocationMsg3.Visible = False
-                    imagefile = System.Drawing.Image.FromFile(IMG)
+                    imagefile = System.Drawing.Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(IMG)))
 
                     ' The thumbnail is stretched to the panel size, so the image's aspect ratio is
                     ' not kept.
