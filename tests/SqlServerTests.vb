@@ -161,4 +161,21 @@ Public Class SqlServerTests
         End Using
     End Sub
 
+    ' The library calendar (005 CalendarEdit, opened by 012 Sys700_01_Calendar) makes each missing
+    ' month of its 24 years when it opens; a second open finds every month's day 1 and writes nothing.
+    <Fact> Public Sub CalendarSecondOpenWritesNothing()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            DB_Sql_Cons = srv.ConnectionString("jboxv2")
+            JboxV5R2_MakeTableDB(DB_Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
+            Call New CalendarEdit().Dispose()
+            srv.Exec("jboxv2", "UPDATE m10_calendar SET m10_syncflg = 0")
+            Call New CalendarEdit().Dispose()
+            Using c As New SqlConnection(DB_Sql_Cons)
+                c.Open()
+                Assert.Equal("8766 0", New SqlCommand("SELECT STR(COUNT(*),4) + ' ' + STR(SUM(m10_syncflg),1) FROM m10_calendar", c).ExecuteScalar())
+            End Using
+        End Using
+    End Sub
+
 End Class

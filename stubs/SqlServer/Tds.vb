@@ -252,6 +252,7 @@ Public Class Session
 
     Public Sub New(c As TcpClient, id As Integer)
         Client = c : Spid = id : St = c.GetStream()
+        c.NoDelay = True   ' a packet goes out as two writes (header, data); with Nagle on, the client's delayed ACK held each reply ~40 ms
     End Sub
 
     Public Sub Kill()
