@@ -46,6 +46,7 @@ Public Class SqlStandIn
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        SqlConnection.ClearAllPools()   ' no pooled connection meets a later stand-in on this port
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
         If Directory.Exists(DataDir) Then Directory.Delete(DataDir, True)
@@ -127,6 +128,7 @@ Public Class SqlServerTests
                 Assert.Equal("U1", New SqlCommand("SELECT m22_code FROM m22_user", c).ExecuteScalar())
             End Using
             File.Delete(Path.Combine(Application.StartupPath, "JboxV1Temp.dat"))
+            Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", Nothing)   ' later programs' (local) is port 1433 again
         End Using
     End Sub
 
