@@ -185,6 +185,43 @@ Public Class HelperProgramsTests
         End Try
     End Sub
 
+    ' JboxV5VerupJboxV5 (050), as JboxLunch starts it: sends the machine's facts (WMI memory, disk)
+    ' with the library ID to the update server through the proxy in m57_uri, then downloads the
+    ' newest main-program cab it names into JboxV51, where the launcher looks for it.
+    <Fact> Public Sub VersionUpDownloadsNewestMainCab()
+        Dim bin As String = Nothing, root As String = NewRoot(bin)
+        Try
+            Directory.CreateDirectory(Path.Combine(root, "web", "update")) : Directory.CreateDirectory(Path.Combine(bin, "JboxV51"))
+            File.WriteAllText(Path.Combine(root, "web", "update", "JboxV102.cab"), New String("o"c, 200))
+            File.WriteAllText(Path.Combine(root, "web", "update", "JboxV103.cab"), New String("n"c, 300))
+            Using srv As New SqlStandIn(), web As New WebStandIn(Path.Combine(root, "web"))
+                MakeDb(srv, "INSERT INTO m57_uri (m57_marc_uri,m57_sync3_uri,m57_proxy_addr,m57_proxy_port) VALUES ('','','127.0.0.1','" & web.Port & "')",
+                       "INSERT INTO m13_library (m13_code) VALUES ('1234567890')")
+                BackupCopyTests.CopyPrograms(bin, "JboxV5VerupJboxV5.exe", "JboxV5R2Lib.dll", "CvIME.dll", "OutsideControls.dll", "JboxV5R2.exe")
+                File.WriteAllText(Path.Combine(bin, "JBOXLogin.conf"), "<DBServer>127.0.0.1," & srv.Port & "</DBServer>" & vbCrLf)
+                ' Its Load disposes the form, which Mono's Application.Run then reports (exit code 1).
+                Using p As Process = BackupCopyTests.StartProgram(bin, "JboxV5VerupJboxV5.exe")
+                    Assert.True(p.WaitForExit(60000))
+                End Using
+            End Using
+            Assert.Equal({"JboxV103.cab"}, Directory.GetFiles(Path.Combine(bin, "JboxV51")).Select(Function(f) Path.GetFileName(f)).ToArray())
+            Assert.Equal(300, New FileInfo(Path.Combine(bin, "JboxV51", "JboxV103.cab")).Length)
+        Finally
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
+    ' JboxV5FreeMem (026): its window shows the machine's memory sizes (WMI, in MB) and rates them.
+    <Fact> Public Sub FreeMemShowsMemorySizes()
+        Using f As New JboxV5FreeMem.JboxV5FreeMem
+            f.Show() : Application.DoEvents()
+            Dim t = Function(n As String) f.Controls.Find(n, True)(0).Text
+            Assert.Matches("^[1-9][0-9]*MB$", t("lbv_MemPhsT"))
+            Assert.True(CLng(t("lbv_MemPhsF").Replace("MB", "")) <= CLng(t("lbv_MemPhsT").Replace("MB", "")))
+            Assert.Equal("良好", t("lbs_MemPhsT"))
+        End Using
+    End Sub
+
     ' ZenviVex (048), as JboxLunch starts it: sends the rows flagged as changed to the sync server
     ' (through the proxy in m57_uri) and clears their flags. With "test" (the sync test of [710]) it
     ' fetches the 512 KB test data, posts it back and writes the result beside the programs, where

@@ -71,8 +71,6 @@ Partial Public Class JboxV5FreeMem
     End Sub
 
     Private Sub GetMemorySize()
-        ' Where WMI is not to be had (Mono), the sizes stay 0 as when no instance comes back.
-        Try
         Dim wmi As New ManagementClass("Win32_OperatingSystem")
         Dim i As ManagementObject
 
@@ -91,8 +89,6 @@ Partial Public Class JboxV5FreeMem
             ' MBに直します。
             Free_Virtual_MemorySize = CLng(i("FreeVirtualMemory").ToString) / 1024
         Next i
-        Catch ex As Exception
-        End Try
     End Sub
 
     Private Sub DispMemorySize()
