@@ -118,17 +118,20 @@ Public Class SqlServerTests
                                        "DbName", "jbox", "DbFile", "JboxV1Temp.dat", "UsName", "jbox", "UsPass", "pw")
             job.GetType().GetField("DbPath", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, Calls(job, "GetJboxV5R2_DbPath"))
             Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", "127.0.0.1," & srv.Port)
-            Using held As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
-                held.Open()   ' the old program still on jbox
-                Assert.Equal(0, Calls(job, "RestoreV5R1"))
-                Assert.ThrowsAny(Of Exception)(Sub() Call New SqlCommand("SELECT 1", held).ExecuteScalar())
-            End Using
-            Using c As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
-                c.Open()
-                Assert.Equal("U1", New SqlCommand("SELECT m22_code FROM m22_user", c).ExecuteScalar())
-            End Using
-            File.Delete(Path.Combine(Application.StartupPath, "JboxV1Temp.dat"))
-            Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", Nothing)   ' later programs' (local) is port 1433 again
+            Try
+                Using held As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
+                    held.Open()   ' the old program still on jbox
+                    Assert.Equal(0, Calls(job, "RestoreV5R1"))
+                    Assert.ThrowsAny(Of Exception)(Sub() Call New SqlCommand("SELECT 1", held).ExecuteScalar())
+                End Using
+                Using c As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
+                    c.Open()
+                    Assert.Equal("U1", New SqlCommand("SELECT m22_code FROM m22_user", c).ExecuteScalar())
+                End Using
+                File.Delete(Path.Combine(Application.StartupPath, "JboxV1Temp.dat"))
+            Finally
+                Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", Nothing)   ' later programs' (local) is port 1433 again
+            End Try
         End Using
     End Sub
 

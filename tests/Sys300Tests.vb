@@ -287,6 +287,7 @@ Public Class Sys300Tests
                              While Now < t AndAlso Value(cn, "SELECT j23_keywordrealloc FROM j23_book1 WHERE j23_code=7") <> "0"
                                  Application.DoEvents() : Threading.Thread.Sleep(50)
                              End While
+                             Click(Find(s, "Sys308Menu08"))   ' the screen is left by its menu key, which stops the timer
                          End Using
                          Assert.Equal("空|ソラ", Value(cn, "SELECT m20_name FROM m20_keyword WHERE m20_j23_code=7") & "|" & Value(cn, "SELECT m20_namey FROM m20_keyword WHERE m20_j23_code=7"))
                          Assert.Equal("1", Value(cn, "SELECT COUNT(*) FROM j23_book1 WHERE j23_keywordreallocd > '2000/01/01'"))
