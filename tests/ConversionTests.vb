@@ -15,13 +15,13 @@ Public Class ConversionTests
 
     ' [713]'s helpers connect to server (local), port 1433: job runs on a thread in a network
     ' namespace of its own (CLONE_NEWNET, as root), where the SQL stand-in takes port 1433; the
-    ' programs the thread starts are in that namespace too.
+    ' programs the thread starts are in that namespace too. Where no namespace may be made, the
+    ' stand-in takes port 1433 of this machine.
     Private Shared Sub OnLocalServer(ByVal job As Action(Of SqlStandIn))
         Dim err As Runtime.ExceptionServices.ExceptionDispatchInfo = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
-                                              Assert.Equal(0, unshare(&H40000000))
-                                              Process.Start("ip", "link set lo up").WaitForExit()
+                                              If unshare(&H40000000) = 0 Then Process.Start("ip", "link set lo up").WaitForExit()
                                               Using srv As New SqlStandIn(1433)
                                                   job(srv)
                                               End Using
