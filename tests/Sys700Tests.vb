@@ -420,9 +420,9 @@ Public Class Sys700Tests
                                        C(s, "i_ProxyAddress").Text = "127.0.0.1" : C(s, "i_ProxyPort").Text = port.ToString()
                                        Assert.Equal({"インターネット設定を更新しました。"}, Dialogs(Sub() Click(C(s, "bt_Setup"))))
                                        Assert.Equal("127.0.0.1|" & port, Value(cn, "SELECT m57_proxy_addr,m57_proxy_port FROM m57_uri"))
-                                       ' The portal page and the MARC server answer through the proxy.
+                                       ' The portal page, the MARC server and the library search page answer through the proxy.
                                        For Each t As String In {"cb_test1", "cb_test2", "cb_test3", "cb_test4", "cb_test5"}
-                                           CType(C(s, t), CheckBox).Checked = t < "cb_test3"
+                                           CType(C(s, t), CheckBox).Checked = t < "cb_test4"
                                        Next
                                        Dialogs(Sub() Click(C(s, "bt_TEST")))
                                        Assert.True(C(s, "l_TestResultOk").Visible, C(s, "l_TestResult").Text)

@@ -346,7 +346,7 @@ Public Class Sys700_10
                 TestResultOk2 = JboxV5R2_Net.JboxV5R2_Net.test_MARC_URI(l_TestResult)
             End If
             If TestResultOk2 AndAlso cb_test3.Checked Then
-                TestResultOk2 = JboxV5R2_Net.JboxV5R2_Net.test_Libsearch_URI(l_TestResult)
+                TestResultOk2 = JboxV5R2_Net.JboxV5R2_Net.test_Evratra_URI(l_TestResult)
             End If
             ' The version-up check needs both the checkbox and the auto version-up mode, and it
             ' runs as two steps in this order.
