@@ -223,7 +223,7 @@ Public Class HelperProgramsTests
     End Sub
 
     ' ZenviVex (048), as JboxLunch starts it: sends the rows flagged as changed to the sync server
-    ' (through the proxy in m57_uri) and clears their flags. With "test" (the sync test of [710]) it
+    ' (through the proxy in m57_uri), one group a run (locations, then copies), and clears their flags. With "test" (the sync test of [710]) it
     ' fetches the 512 KB test data, posts it back and writes the result beside the programs, where
     ' the launcher and [710] look for it.
     <Fact> Public Sub SyncSendsChangedRowsAndTestReportsOk()
@@ -232,7 +232,9 @@ Public Class HelperProgramsTests
             Using srv As New SqlStandIn(), web As New WebStandIn(Path.Combine(root, "web"))
                 MakeDb(srv, "INSERT INTO m57_uri (m57_marc_uri,m57_sync3_uri,m57_proxy_addr,m57_proxy_port) VALUES ('','http://d.sync-server.example/dbsync4/dbsync4.php','127.0.0.1','" & web.Port & "')",
                        "INSERT INTO m13_library (m13_code,m13_password) VALUES ('1234567890','pw')",
-                       "INSERT INTO m05_location (m05_code,m05_name) VALUES (3,N'第一書庫')")
+                       "INSERT INTO m05_location (m05_code,m05_name) VALUES (3,N'第一書庫')",
+                       "INSERT INTO m30_collection (m30_code,m30_lendingflg) VALUES ('0000001',1)",
+                       "INSERT INTO m30_collection (m30_code,m30_remove) VALUES ('0000002',2)")
                 BackupCopyTests.CopyPrograms(bin, "ZenviVex.exe")
                 File.WriteAllText(Path.Combine(bin, "JBOXLogin.conf"), "<DBServer>127.0.0.1," & srv.Port & "</DBServer>" & vbCrLf)
                 File.WriteAllText(Path.Combine(bin, "JBOXLunch.conf"), "Sync_m30" & vbTab & "On" & vbLf)
@@ -241,6 +243,11 @@ Public Class HelperProgramsTests
                 Using c As New SqlConnection(srv.ConnectionString("jboxv2"))
                     c.Open() : Assert.Equal(0S, New SqlCommand("SELECT m05_syncflg FROM m05_location", c).ExecuteScalar())
                 End Using
+                BackupCopyTests.RunProgram(bin, "ZenviVex.exe")   ' the next run sends the changed copies
+                ' Each copy goes with its state after its note: 33 on loan, 42 withdrawn.
+                Dim m30() As String = File.ReadAllLines(Path.Combine(root, "web", "sync", "1234567890", "m30_collection.txt"))
+                Assert.Contains("'0000001',", m30(0)) : Assert.Contains(",'',33,", m30(0))
+                Assert.Contains("'0000002',", m30(1)) : Assert.Contains(",'',42,", m30(1))
                 BackupCopyTests.RunProgram(bin, "ZenviVex.exe", "test")
             End Using
             Assert.Equal("Sync Ok", File.ReadAllText(Path.Combine(bin, "DbSync4_test_fnsh1.txt")).Trim())

@@ -934,8 +934,8 @@ Module ZenviVex_Lib3_m30
             '###優先順位
             m30_data_block_RFCDL = 32
             ' The last test that matches wins. Example: lendingflg = 1 with lossflg = 1 gives 41,
-            ' and any m30_m39_code above -1 gives 42 whatever the other flags are. Column 40 is
-            ' m30_lendingflg, 28 is m30_unknownflg and 30 is m30_lossflg.
+            ' and a withdrawn copy (m30_remove above -1) gives 42 whatever the other flags are.
+            ' Column 40 is m30_lendingflg, 28 is m30_unknownflg, 30 is m30_lossflg and 33 is m30_remove.
             If reader.GetSqlInt16(40).Value = 1 Then
                 m30_data_block_RFCDL = 33
             End If
@@ -948,7 +948,7 @@ Module ZenviVex_Lib3_m30
             If reader.GetSqlInt16(30).Value > 0 Then
                 m30_data_block_RFCDL = 41
             End If
-            If reader.GetSqlInt16(24).Value > -1 Then
+            If reader.GetSqlInt16(33).Value > -1 Then
                 m30_data_block_RFCDL = 42
             End If
 
