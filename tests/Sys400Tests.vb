@@ -282,6 +282,25 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' The withdrawn-book ledger ordered by withdrawal day with a page break: each day starts a page.
+    <Fact> Public Sub WithdrawnLedgerBreaksByDay404()
+        WithDb(Sub(cn)
+                   For Each u As String In {"m30_remove=1,m30_removeday='" & Day(3) & "' WHERE m30_code='000002'", "m30_remove=2,m30_removeday='" & Day(1) & "' WHERE m30_code='000003'"}
+                       Using c As New SqlCommand("UPDATE m30_collection SET " & u, cn) : c.ExecuteNonQuery() : End Using
+                   Next
+                   Dim s As New Sys400_04
+                   OnScreen(s, Sub()
+                                   CType(C(s, "rb_list6"), RadioButton).Checked = True
+                                   CType(C(s, "rb_Odr6_5"), RadioButton).Checked = True
+                                   CType(C(s, "rb_type1"), RadioButton).Checked = True
+                                   Click(C(s, "Bt_EXEC"))
+                                   Dim fn As String = CStr(F(s, "SvFileBase"))
+                                   Dim b = Book(fn)
+                                   Assert.Equal(2, b.Values.Where(Function(v) v.EndsWith("葉中" & "2".PadLeft(7) & "枚）")).Count())
+                               End Sub, "OK")
+               End Sub)
+    End Sub
+
     <Fact> Public Sub LoanLists405()
         WithDb(Sub(cn)
                    Dim s As New Sys400_05

@@ -504,7 +504,7 @@ Partial Public Class Sys400_04
             No = No + 1
 
             ' Compares column 23, the same column Exec_5_1s breaks on.
-            If Page_m30_lossday = True Then
+            If Page_m30_removeday = True Then
                 If m30_lossday <> SQL_Dr.GetSqlDateTime(23).Value Then
                     m30_lossday = SQL_Dr.GetSqlDateTime(23).Value
                     PageOutFlg = True
