@@ -446,7 +446,8 @@ Public Class Sys300Tests
     End Sub
 
     ' [308] (Sys300_06, built into the main program) Two copies chosen by number get a
-    ' new-book date (SP1, 30 days after receipt) and a remark in one bulk change; then the invalid one is
+    ' new-book date (SP1, 30 days after receipt) and a remark in one bulk change, then a class (NDC) for
+    ' the copies and their title; then the invalid one is
     ' deleted (its loans go, as do the valid one's).
     <Fact> Public Sub BulkChangeCopies()
         WithScreenDb(Sub(cn, web)
@@ -466,12 +467,16 @@ Public Class Sys300Tests
                                                  d.Controls.Find("GroupBox1", True)(0).Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "備考").Checked = True
                                                  Find(d, "i_srch_tx00").Text = "修理済"
                                                  msgs.Add(MsgOf(Sub() CType(Find(d, "bt_ModGo"), Button).PerformClick()))
+                                                 d.Controls.Find("GroupBox1", True)(0).Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "NDC分類").Checked = True
+                                                 Find(d, "i_srch_tx00").Text = "914"
+                                                 msgs.Add(MsgOf(Sub() CType(Find(d, "bt_ModGo"), Button).PerformClick()))
                                                  Find(d, "pnl_Valid").Visible = True   ' its panel is hidden in the designer and nothing shows it
                                                  CType(Find(d, "cb_Valid"), CheckBox).Checked = True
                                                  msgs.Add(MsgOf(Sub() CType(Find(d, "bt_Valid"), Button).PerformClick(), True))
                                              End Sub, "Sys300_06_ModExec")
                              Assert.Equal("変更を完了しました。", msgs(0))
-                             Assert.StartsWith("該当する「貸出履歴", msgs(1))
+                             Assert.StartsWith("該当する「貸出履歴", msgs(2))
+                             Assert.Equal("914|914|", Value(cn, "SELECT m30_ndc FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT j23_ndc FROM j23_book2 WHERE j23_code=7") & "|" & Value(cn, "SELECT j23_version FROM j23_book2 WHERE j23_code=7"))
                          End Using
                          Assert.Equal("修理済|1|0|1", Value(cn, "SELECT m30_info FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection") _
                                       & "|" & Value(cn, "SELECT COUNT(*) FROM d01_lend") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection WHERE m30_newbookday='2024/05/01'"))

@@ -892,7 +892,7 @@ Public Class Sys300_06_ModExec
     Private Sub ModGo_j23_ndc(ByVal v1 As String)
         ModGoCheckStringHanUpper(v1, vw, 8, vw_erm)
         Call ModGo_j23_sql("UPDATE j23_book2 SET" & _
-                           " j23_version   ='" & SqlQ(CvIMEv1.StrToHankaku2L(vw, 10)) & "'")
+                           " j23_ndc   ='" & SqlQ(CvIMEv1.StrToHankaku2L(vw, 10)) & "'")
     End Sub
 
     Private Sub ModGo_j23_version(ByVal v1 As String)
