@@ -34,6 +34,7 @@ Public Class Sys300Tests
                 m.Open() : Exec(m, "CREATE DATABASE jboxt")
             End Using
             JboxV5R2_MakeTableDB(srv.ConnectionString("jboxt"), SoltatroV2R2_DbDef.TblSqlDef)
+            JboxV5R2_ConfigIO.ConfigVarInit()   ' the default settings (titles looked up online), whatever an earlier test loaded
             JboxV5R2_ConfigIO.DB_Sql_Cons = srv.ConnectionString("jboxt")
             Using cn As New SqlConnection(srv.ConnectionString("jboxt"))
                 cn.Open()
@@ -147,6 +148,7 @@ Public Class Sys300Tests
                 m.Open() : Exec(m, "CREATE DATABASE jboxt")
             End Using
             JboxV5R2_MakeTableDB(srv.ConnectionString("jboxt"), SoltatroV2R2_DbDef.TblSqlDef)
+            JboxV5R2_ConfigIO.ConfigVarInit()   ' the default settings (titles looked up online), whatever an earlier test loaded
             JboxV5R2_ConfigIO.DB_Sql_Cons = srv.ConnectionString("jboxt")
             Using cn As New SqlConnection(srv.ConnectionString("jboxt"))
                 cn.Open()
@@ -256,6 +258,20 @@ Public Class Sys300Tests
         Exec(cn, "UPDATE j23_book1 SET j23_ksno_code='NN00000007',j23_bname='そらのいろ',j23_rname='そらのいろ' WHERE j23_code=7")
         Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code,m30_j23_ksno_code) VALUES ('0000001',7,'NN00000007')")
         Exec(cn, "INSERT INTO d01_lend (d01_code,d01_m30_code,d01_m01_code) VALUES (1,'0000001',1)")
+    End Sub
+
+    ' [301] An ISBN the MARC service holds twice: the pick dialog shows the scanned ISBN-13 (and its ISBN-10) in their own boxes.
+    <Fact> Public Sub RegistrationPicksAmongTwoHits()
+        WithScreenDb(Sub(cn, web)
+                         File.WriteAllText(Path.Combine(web, "marc", "two.xml"), "<c><m23_book><m23_code>KS00000101</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ 上</m23_bname></m23_book>" _
+                             & "<m23_book><m23_code>KS00000102</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ 下</m23_bname></m23_book></c>")
+                         Using f As New Form
+                             Dim s As New Sys300_01 : f.Controls.Add(s) : f.Show()
+                             Dim shown As String = ""
+                             Answer(Of Form)(Sub() Enter(Find(s, "i_isbn"), "9784101010014"), Sub(d) shown = Find(d, "i_ISBN13").Text & "|" & Find(d, "i_ISBN10").Text, "MARC_SearchSel")
+                             Assert.Equal("9784101010014|4101010013", shown)
+                         End Using
+                     End Sub)
     End Sub
 
     ' [309] A copy number moves to a free number with its loan rows; a number in use is refused.

@@ -772,7 +772,7 @@ Public Module Sys300_01_lib1
         ElseIf CInt(Sys300_Work.MARC_Datatable.Rows(0).Item("hit_count").ToString()) > 1 Then
             ' With several hits, the user picks one in a dialog, and a second query by that
             ' catalogue number replaces MARC_Dataset.
-            Dim MARC_Sel As New MARC_SearchSel(Sys300_Work.MARC_Dataset, in_ISBN10, in_ISBN13)
+            Dim MARC_Sel As New MARC_SearchSel(Sys300_Work.MARC_Dataset, in_ISBN13, in_ISBN10)
             MARC_Sel.ShowDialog()
             wKSNO = MARC_Sel.SelectKSNO
             MARC_Sel.Dispose()
