@@ -140,6 +140,20 @@ Public Class LendingTests
                  End Sub)
     End Sub
 
+    ' OPAC: a copy code typed as the keyword finds its title.
+    <Fact> Public Sub OpacFindsTitleByCopyCode()
+        WithDesk(Sub(cn)
+                     Dim d As Sys200 = Desk(2)
+                     Dim o As New Sys100(1)
+                     d.Parent.Controls.Add(o) : o.BringToFront()
+                     Dim s01 As Control = CType(F(o, "Sys100_01_frm"), Control), res As Control = CType(F(o, "Sys100Res"), Control)
+                     Find(s01, "lblKeyword").Text = "000000001"
+                     Raise(Find(s01, "Stch1"), "OnClick", EventArgs.Empty)
+                     Assert.Equal("1件見つかりました。", Find(res, "l_finds").Text)
+                     o.Dispose()
+                 End Sub)
+    End Sub
+
     <Fact> Public Sub ReservedTitleIsKeptForTheReserverAndHandedOver()
         WithDesk(Sub(cn)
                      Dim d As Sys200 = Desk(2)

@@ -1062,9 +1062,9 @@ Public Class Sys100_Res
             sqlWhere += "INNER JOIN m20_keyword ON j23_book1.j23_code = m20_j23_code" + vbCrLf
         End If
 
-        ' m30_collection is joined only when new arrivals go first, because the sort prefix and
-        ' the selected m30_newbook column need it.
-        If cb_newbook_first.Checked Then
+        ' m30_collection is joined when new arrivals go first (the sort prefix and the selected
+        ' m30_newbook column need it) or when the condition names its m30_ columns (a copy code).
+        If cb_newbook_first.Checked OrElse InStr(whr, "m30_") > 0 Then
             sqlWhere += "LEFT JOIN m30_collection ON j23_book1.j23_code = m30_j23_code" + vbCrLf
         End If
 
