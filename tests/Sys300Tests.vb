@@ -122,11 +122,19 @@ Public Class Sys300Tests
                                                                         CType(Find(d, "bt_KeydowrdAdd"), Button).PerformClick()
                                                                     End Sub)
                        Assert.Equal("チョウチョ", Value(cn, "SELECT m20_namey FROM m20_keyword WHERE m20_j23_code=5"))
+                       ' Contents: the first story's author is picked from the author master by its 参照 button.
+                       Exec(cn, "INSERT INTO m25_writer (m25_name,m25_namey) VALUES (N'もり ひさし',N'モリ ヒサシ')")
                        WithDialog(Of EditBook_Item)(ed, "内容", Sub(d)
                                                                   Find(d, "i_m27_bname1").Text = "第一話"
+                                                                  Answer(Of EditBook_WriterSelect)(Sub() CType(Find(d, "bt_SelWriter1"), Button).PerformClick(),
+                                                                                                  Sub(w)
+                                                                                                      Find(w, "i_SearchWriter").Text = "もり"
+                                                                                                      CType(Find(w, "bt_SearchWriter"), Button).PerformClick()
+                                                                                                      Click(Find(w, "Pnl_DataList").Controls.OfType(Of Label)().First(Function(l) l.Text = "もり ひさし" AndAlso CInt(l.Tag) > 0))
+                                                                                                  End Sub)
                                                                   CType(Find(d, "bt_ItemMod"), Button).PerformClick()
                                                               End Sub)
-                       Assert.Equal("第一話", Value(cn, "SELECT m27_bname FROM m27_item WHERE m27_j23_code=5 AND m27_line=1"))
+                       Assert.Equal("第一話|もり　ひさし", Value(cn, "SELECT m27_bname FROM m27_item WHERE m27_j23_code=5 AND m27_line=1") & "|" & Value(cn, "SELECT m27_wname FROM m27_item WHERE m27_j23_code=5 AND m27_line=1"))
                        ' ISBN: a new ISBN-10 gives its ISBN-13, saved with the title.
                        WithDialog(Of EditBook_m23_ISBN)(ed, "ＩＳＢＮ", Sub(d)
                                                                         Find(d, "i_isbn10").Text = "4834000826"

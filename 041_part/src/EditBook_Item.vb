@@ -156,6 +156,22 @@ Public Class EditBook_Item
         i_m27_wnamey5.Text = uConvKataKana(i_m27_wname5.Text)
     End Sub
 
+    Private Sub bt_SelWriter1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter1.Click
+        Call New EditBook_WriterSelect(i_m27_wname1, i_m27_wnamey1).ShowDialog()
+    End Sub
+    Private Sub bt_SelWriter2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter2.Click
+        Call New EditBook_WriterSelect(i_m27_wname2, i_m27_wnamey2).ShowDialog()
+    End Sub
+    Private Sub bt_SelWriter3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter3.Click
+        Call New EditBook_WriterSelect(i_m27_wname3, i_m27_wnamey3).ShowDialog()
+    End Sub
+    Private Sub bt_SelWriter4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter4.Click
+        Call New EditBook_WriterSelect(i_m27_wname4, i_m27_wnamey4).ShowDialog()
+    End Sub
+    Private Sub bt_SelWriter5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter5.Click
+        Call New EditBook_WriterSelect(i_m27_wname5, i_m27_wnamey5).ShowDialog()
+    End Sub
+
     ''' <summary>
     ''' Closes without writing anything; only bt_ItemMod touches the database.
     ''' </summary>
