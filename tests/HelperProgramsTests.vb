@@ -223,9 +223,9 @@ Public Class HelperProgramsTests
     End Sub
 
     ' ZenviVex (048), as JboxLunch starts it: sends the rows flagged as changed to the sync server
-    ' (through the proxy in m57_uri), one group a run (locations, then copies), and clears their flags. With "test" (the sync test of [710]) it
-    ' fetches the 512 KB test data, posts it back and writes the result beside the programs, where
-    ' the launcher and [710] look for it.
+    ' (through the proxy in m57_uri), one group a run (locations, then copies), and clears their
+    ' flags. With "test" (the sync test of [710]) it fetches the 512 KB test data, posts it back and
+    ' writes the result beside the programs, where the launcher and [710] look for it.
     <Fact> Public Sub SyncSendsChangedRowsAndTestReportsOk()
         Dim bin As String = Nothing, root As String = NewRoot(bin)
         Try

@@ -140,15 +140,21 @@ Public Class LendingTests
                  End Sub)
     End Sub
 
+    ' Opens the OPAC (keyboard mode) on host and searches keyword as its search key does.
+    Private Shared Function OpacSearch(ByVal host As Control, ByVal keyword As String) As Sys100
+        Dim o As New Sys100(1)
+        host.Controls.Add(o) : o.BringToFront()
+        Dim s01 As Control = CType(F(o, "Sys100_01_frm"), Control)
+        Find(s01, "lblKeyword").Text = keyword
+        Raise(Find(s01, "Stch1"), "OnClick", EventArgs.Empty)
+        Return o
+    End Function
+
     ' OPAC: a copy code typed as the keyword finds its title.
     <Fact> Public Sub OpacFindsTitleByCopyCode()
         WithDesk(Sub(cn)
                      Dim d As Sys200 = Desk(2)
-                     Dim o As New Sys100(1)
-                     d.Parent.Controls.Add(o) : o.BringToFront()
-                     Dim s01 As Control = CType(F(o, "Sys100_01_frm"), Control), res As Control = CType(F(o, "Sys100Res"), Control)
-                     Find(s01, "lblKeyword").Text = "000000001"
-                     Raise(Find(s01, "Stch1"), "OnClick", EventArgs.Empty)
+                     Dim o As Sys100 = OpacSearch(d.Parent, "000000001"), res As Control = CType(F(o, "Sys100Res"), Control)
                      Assert.Equal("1件見つかりました。", Find(res, "l_finds").Text)
                      o.Dispose()
                  End Sub)
@@ -160,11 +166,7 @@ Public Class LendingTests
                      Scan(d.Sys200_03_frm, "i_m22_code", "0000001")
                      Scan(d.Sys200_03_frm, "i_m22_code", "000000001")
                      ' OPAC: find the title, open its detail (one copy, lent), reserve it for 0000002.
-                     Dim o As New Sys100(1)
-                     d.Parent.Controls.Add(o) : o.BringToFront()
-                     Dim s01 As Control = CType(F(o, "Sys100_01_frm"), Control), res As Control = CType(F(o, "Sys100Res"), Control)
-                     Find(s01, "lblKeyword").Text = "グラ"
-                     Raise(Find(s01, "Stch1"), "OnClick", EventArgs.Empty)
+                     Dim o As Sys100 = OpacSearch(d.Parent, "グラ"), res As Control = CType(F(o, "Sys100Res"), Control)
                      Assert.Equal("2件見つかりました。", Find(res, "l_finds").Text)
                      Dim lb As Label = CType(F(CType(F(res, "Res1_typ1_value"), Array).GetValue(1), "lb_cd"), Label)
                      res.GetType().GetMethod("lb_book_Click", BF).Invoke(res, {lb, EventArgs.Empty})
@@ -237,11 +239,7 @@ Public Class LendingTests
     <Fact> Public Sub OpacSortsAndPrintsTheResultList()
         WithDesk(Sub(cn)
                      Dim fm As New Form : fm.Show()
-                     Dim o As New Sys100(1)
-                     fm.Controls.Add(o)
-                     Dim s01 As Control = CType(F(o, "Sys100_01_frm"), Control), res As Object = F(o, "Sys100Res")
-                     Find(s01, "lblKeyword").Text = "グリ"
-                     Raise(Find(s01, "Stch1"), "OnClick", EventArgs.Empty)
+                     Dim o As Sys100 = OpacSearch(fm, "グリ"), res As Object = F(o, "Sys100Res")
                      res.GetType().GetMethod("lb_title_pu_Click", BF).Invoke(res, {Nothing, EventArgs.Empty})
                      Assert.Equal("ぐりとぐらのえんそく", CType(F(CType(F(res, "Res1_typ1_value"), Array).GetValue(1), "lb_b1"), Label).Text)
                      Raise(Find(CType(res, Control), "Bt_ResOut"), "OnClick", EventArgs.Empty)
