@@ -28,7 +28,11 @@ Public Class BackupCopyTests
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' A program started by another one as "bin\x.exe" gets the folder above as its base under Mono.
         psi.EnvironmentVariables("MONO_PATH") = bin
-        If httpProxy <> "" Then psi.EnvironmentVariables("http_proxy") = httpProxy
+        If httpProxy <> "" Then
+            ' Mono's default proxy: http_proxy before HTTP_PROXY; a machine's no_proxy would bypass it.
+            psi.EnvironmentVariables("http_proxy") = httpProxy : psi.EnvironmentVariables("HTTP_PROXY") = httpProxy
+            psi.EnvironmentVariables.Remove("no_proxy") : psi.EnvironmentVariables.Remove("NO_PROXY")
+        End If
         Return Process.Start(psi)
     End Function
 
