@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Reflection
 Imports Xunit
 
 ' First start of the main program (M1-M4) through the program's own classes, without the exe.
@@ -45,6 +46,24 @@ Public Class StartupTests
             Assert.Equal("127.0.0.1,1433", ConfigVar.dbServer) : Assert.Equal("99", ConfigVar.defaultUser)
         Finally
             File.Delete(fn)
+        End Try
+    End Sub
+
+    ' [M3] The login keypad: the pointer over tile 1 lights it (the hit test reads the tile picture's
+    ' pixel under the pointer) and a click on it enters "1", as the keyboard's 2 does.
+    <Fact> Public Sub KeypadTileTakesAClick()
+        Const bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")   ' its version label reads it
+        File.Copy(GetType(LoginWin).Assembly.Location, exe, True)
+        SystemVarStruct.SystemFirstStart = False   ' no auto-login on a later idle
+        Try
+            Using w As New LoginWin
+                GetType(LoginWin).GetMethod("bt_MouseMove", bf).Invoke(w, {1, 67, 77})
+                GetType(LoginWin).GetMethod("Label01_Click", bf).Invoke(w, {Nothing, EventArgs.Empty})
+                Assert.Equal("1", GetType(LoginWin).GetField("InPassword", bf).GetValue(w))
+            End Using
+        Finally
+            File.Delete(exe)
         End Try
     End Sub
 
