@@ -20,25 +20,20 @@ Public Class BackupCopyTests
         Next
     End Sub
 
-    ' Starts bin\exe as its users do (mono, from its folder); httpProxy as the system proxy.
-    Friend Shared Function StartProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "", Optional ByVal httpProxy As String = "") As Process
+    ' Starts bin\exe as its users do (mono, from its folder).
+    Friend Shared Function StartProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "") As Process
         Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(bin, exe) & """ " & args)
         psi.UseShellExecute = False
         psi.WorkingDirectory = bin
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         ' A program started by another one as "bin\x.exe" gets the folder above as its base under Mono.
         psi.EnvironmentVariables("MONO_PATH") = bin
-        If httpProxy <> "" Then
-            ' Mono's default proxy: http_proxy before HTTP_PROXY; a machine's no_proxy would bypass it.
-            psi.EnvironmentVariables("http_proxy") = httpProxy : psi.EnvironmentVariables("HTTP_PROXY") = httpProxy
-            psi.EnvironmentVariables.Remove("no_proxy") : psi.EnvironmentVariables.Remove("NO_PROXY")
-        End If
         Return Process.Start(psi)
     End Function
 
     ' Runs bin\exe as StartProgram does and waits for it to end with code 0.
-    Friend Shared Sub RunProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "", Optional ByVal httpProxy As String = "")
-        Using p As Process = StartProgram(bin, exe, args, httpProxy)
+    Friend Shared Sub RunProgram(ByVal bin As String, ByVal exe As String, Optional ByVal args As String = "")
+        Using p As Process = StartProgram(bin, exe, args)
             Assert.True(p.WaitForExit(60000))
             Assert.Equal(0, p.ExitCode)
         End Using

@@ -32,6 +32,7 @@ Public Class HelperProgramsTests
     Private Class WebStandIn
         Implements IDisposable
         Public ReadOnly Port As Integer
+        Public ReadOnly Log As New System.Text.StringBuilder   ' what it printed: a line a request answered
         Private ReadOnly Proc As Process
         Public Sub New(ByVal root As String)
             Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
@@ -45,8 +46,13 @@ Public Class HelperProgramsTests
             Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(proj, "bin", "WebServer.dll") & """ --port " & Port & " --root """ & root & """")
             psi.UseShellExecute = False
             psi.RedirectStandardOutput = True
-            Proc = Process.Start(psi)
-            Proc.StandardOutput.ReadLine()   ' "WebServer on ..." once it listens
+            Dim ready As New Threading.ManualResetEvent(False)
+            Proc = New Process With {.StartInfo = psi}
+            AddHandler Proc.OutputDataReceived, Sub(s, e)
+                                                    SyncLock Log : Log.AppendLine(e.Data) : End SyncLock
+                                                    ready.Set()   ' "WebServer on ..." once it listens
+                                                End Sub
+            Proc.Start() : Proc.BeginOutputReadLine() : ready.WaitOne(60000)
         End Sub
         Public Sub Dispose() Implements IDisposable.Dispose
             If Not Proc.HasExited Then Proc.Kill()
@@ -173,10 +179,15 @@ Public Class HelperProgramsTests
             File.WriteAllText(Path.Combine(root, "web", "update", "JboxL003.cab"), "new")
             BackupCopyTests.CopyPrograms(bin, "JboxV5VerupLunch.exe")
             Using web As New WebStandIn(Path.Combine(root, "web"))
+                ' The machine's proxy setting, in the program's own .config, points at the stand-in.
+                Dim conf As String = Path.Combine(bin, "JboxV5VerupLunch.exe.config")
+                File.WriteAllText(conf, File.ReadAllText(conf).Replace("</configuration>", "<system.net><defaultProxy><proxy usesystemdefault=""False"" proxyaddress=""http://127.0.0.1:" &
+                                  web.Port & """ bypassonlocal=""False"" /></defaultProxy></system.net></configuration>"))
                 ' Its Load disposes the form, which Mono's Application.Run then reports (exit code 1).
-                Using p As Process = BackupCopyTests.StartProgram(bin, "JboxV5VerupLunch.exe", "", "http://127.0.0.1:" & web.Port)
+                Using p As Process = BackupCopyTests.StartProgram(bin, "JboxV5VerupLunch.exe")
                     Assert.True(p.WaitForExit(60000))
                 End Using
+                Assert.True(File.Exists(Path.Combine(bin, "Lunch1", "JboxL003.cab")), "requests answered:" & vbLf & web.Log.ToString())
             End Using
             Assert.Equal({"JboxL003.cab"}, Directory.GetFiles(Path.Combine(bin, "Lunch1")).Select(Function(f) Path.GetFileName(f)).ToArray())
             Assert.Equal("new", File.ReadAllText(Path.Combine(bin, "Lunch1", "JboxL003.cab")))
