@@ -27,6 +27,8 @@ Public Class StartupTests
                 Assert.Equal("システム情報", New SqlCommand("SELECT m41_name FROM m41_menu WHERE m41_m40_code=7 AND m41_code=17", c).ExecuteScalar())
                 ' The library row waits for its code and password (first use of InputIDPW/SelectDB).
                 Assert.Equal("", New SqlCommand("SELECT m13_code FROM m13_library", c).ExecuteScalar())
+                ' The internet settings [710] and the conversions update the one row of m57_uri.
+                Assert.Equal(1, CInt(New SqlCommand("SELECT COUNT(*) FROM m57_uri", c).ExecuteScalar()))
             End Using
             Dim code As Integer, goNext As Boolean
             Assert.Equal(Auth.AuthRes.AUTH_OK, Auth.AuthCheckLogin("1", code, goNext))
