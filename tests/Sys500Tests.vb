@@ -162,6 +162,8 @@ Public Class Sys500Tests
                                    Find(s, "i_m22_name").Text = "やまだ たろう"
                                    Pick(Find(s, "cb_grade"), "1年生") : Pick(Find(s, "cb_class"), "1組")
                                    Dialogs(Sub() CType(Find(s, "bt_new"), Button).PerformClick(), ok)
+                                   ' Choosing a grade tab rebuilds its class tabs; adding the first one selects it.
+                                   Dim gr As TabControl = CType(Find(s, "Gr_TabControl"), TabControl) : gr.SelectedIndex = 1 : gr.SelectedIndex = 0
                                    ' Modify keeps the registration year the patron has (2020).
                                    row("0002")
                                    Find(s, "i_m22_name").Text = "いとう はな"

@@ -593,32 +593,34 @@ Public Class Sys500_04
 
             Cl_TabControl.TabPages.Clear()
             ' A class tab is made only for classes that have users in this grade.
+            ' Each page is named before it is added: adding the first page selects it, and the
+            ' selection handler reads the page's Name.
             For Each m02_name In JboxV5R2_Lib.Get_m02_name_list()
                 If JboxV5R2_Lib.Get_m22_UserCount2(m01_code, m02_name) > 0 Then
                     tp = New TabPage
                     tp.Location = New Point(0, 0)
-                    Cl_TabControl.Controls.Add(tp)
                     tp.Tag = Nothing
                     tp.Name = JboxV5R2_Lib.Get_m02_code(m02_name).ToString
                     tp.Text = m02_name
+                    Cl_TabControl.Controls.Add(tp)
                 End If
             Next
             If JboxV5R2_Lib.Get_m22_UserCount2(m01_code, "") > 0 Then
                 tp = New TabPage
                 tp.Location = New Point(0, 0)
-                Cl_TabControl.Controls.Add(tp)
                 tp.Tag = Nothing
                 tp.Name = "0"
                 tp.Text = "クラス指定無し"
+                Cl_TabControl.Controls.Add(tp)
             End If
             ' A placeholder named "-1" guarantees that TabPages(0) exists for the call below.
             If Cl_TabControl.TabCount = 0 Then
                 tp = New TabPage
                 tp.Location = New Point(0, 0)
-                Cl_TabControl.Controls.Add(tp)
                 tp.Tag = Nothing
                 tp.Name = "-1"
                 tp.Text = "在籍者のいるクラスありません"
+                Cl_TabControl.Controls.Add(tp)
             End If
             pnl_Cl.Controls.Add(Cl_TabControl)
             Cl_TabControl.Dock = DockStyle.Fill
