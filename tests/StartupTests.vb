@@ -29,6 +29,8 @@ Public Class StartupTests
                 Assert.Equal("", New SqlCommand("SELECT m13_code FROM m13_library", c).ExecuteScalar())
                 ' The internet settings [710] and the conversions update the one row of m57_uri.
                 Assert.Equal(1, CInt(New SqlCommand("SELECT COUNT(*) FROM m57_uri", c).ExecuteScalar()))
+                ' [503] makes a page per patron group and, in each, a tab per special period.
+                Assert.Equal("2|5", New SqlCommand("SELECT COUNT(*) FROM m14_authuser", c).ExecuteScalar().ToString() & "|" & New SqlCommand("SELECT COUNT(*) FROM m11_special", c).ExecuteScalar().ToString())
             End Using
             Dim code As Integer, goNext As Boolean
             Assert.Equal(Auth.AuthRes.AUTH_OK, Auth.AuthCheckLogin("1", code, goNext))
