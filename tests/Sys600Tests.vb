@@ -324,6 +324,9 @@ Public Class Sys600Tests
                                  Click(day(wed + 3))
                                  CType(Find(s, "i_m13_satflg"), CheckBox).Checked = False
                                  Click(Find(s, "Bt_RemakeMonth1"))
+                                 ' Redrawn from the table, whose dates are read back as yyyy/MM/dd text (the programs' culture).
+                                 Dim sun As Integer = Enumerable.Range(1, 7).First(Function(d) New Date(y, m, d).DayOfWeek = DayOfWeek.Sunday)
+                                 Assert.Contains(day(sun).BackColor, {Find(s, "l_Back10").BackColor, Find(s, "l_Back11").BackColor})
                              End Sub)
                    Dim ym As String = y.ToString & "/" & m.ToString("00") & "/"
                    Assert.Equal(Date.DaysInMonth(y, m).ToString, Value(cn, "SELECT COUNT(*) FROM m10_calendar WHERE m10_weekday>=0"))
