@@ -29,6 +29,9 @@ Public Class StartupTests
                 Assert.Equal("", New SqlCommand("SELECT m13_code FROM m13_library", c).ExecuteScalar())
                 ' The internet settings [710] and the conversions update the one row of m57_uri.
                 Assert.Equal(1, CInt(New SqlCommand("SELECT COUNT(*) FROM m57_uri", c).ExecuteScalar()))
+                ' Spine labels and cards [306] print with label pattern 1 and call-number pattern 1; authors
+                ' keep their roles (m36).
+                Assert.Equal("22|1|1", String.Join("|", {"m36_writerdiv", "m38_label", "m39_askmarc"}.Select(Function(t) New SqlCommand("SELECT COUNT(*) FROM " & t, c).ExecuteScalar().ToString())))
                 ' [503] makes a page per patron group and, in each, a tab per special period.
                 Assert.Equal("2|5", New SqlCommand("SELECT COUNT(*) FROM m14_authuser", c).ExecuteScalar().ToString() & "|" & New SqlCommand("SELECT COUNT(*) FROM m11_special", c).ExecuteScalar().ToString())
             End Using
