@@ -28,38 +28,6 @@ Public Class HelperProgramsTests
         End Using
     End Sub
 
-    ' The web stand-in (stubs/WebServer) on a free port, serving folder root; Dispose stops it.
-    Private Class WebStandIn
-        Implements IDisposable
-        Public ReadOnly Port As Integer
-        Public ReadOnly Log As New System.Text.StringBuilder   ' what it printed: a line a request answered
-        Private ReadOnly Proc As Process
-        Public Sub New(ByVal root As String)
-            Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            l.Start() : Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
-            Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
-            While Not Directory.Exists(Path.Combine(dir, "stubs", "WebServer"))
-                dir = Path.GetDirectoryName(dir.TrimEnd(Path.DirectorySeparatorChar))
-            End While
-            Dim proj As String = Path.Combine(dir, "stubs", "WebServer")
-            If Not File.Exists(Path.Combine(proj, "bin", "WebServer.dll")) Then Process.Start("dotnet", "build """ & proj & """").WaitForExit()
-            Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(proj, "bin", "WebServer.dll") & """ --port " & Port & " --root """ & root & """")
-            psi.UseShellExecute = False
-            psi.RedirectStandardOutput = True
-            Dim ready As New Threading.ManualResetEvent(False)
-            Proc = New Process With {.StartInfo = psi}
-            AddHandler Proc.OutputDataReceived, Sub(s, e)
-                                                    SyncLock Log : Log.AppendLine(e.Data) : End SyncLock
-                                                    ready.Set()   ' "WebServer on ..." once it listens
-                                                End Sub
-            Proc.Start() : Proc.BeginOutputReadLine() : ready.WaitOne(60000)
-        End Sub
-        Public Sub Dispose() Implements IDisposable.Dispose
-            If Not Proc.HasExited Then Proc.Kill()
-            Proc.WaitForExit()
-        End Sub
-    End Class
-
     ' Writes bin\JboxV5R2.exe: a script standing in for the main program (not built yet) that only
     ' notes in started.txt that it was started.
     Private Shared Sub FakeMainProgram(ByVal bin As String)

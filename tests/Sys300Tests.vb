@@ -508,34 +508,45 @@ Public Class Sys300Tests
     End Sub
 End Class
 
-' Starts the web stand-in (stubs/WebServer) on a free port with a temporary root holding its sample
-' MARC catalogue.
+' Starts the web stand-in (stubs/WebServer) on a free port, serving root; without one, a temporary
+' root holding its sample MARC catalogue, deleted on Dispose.
 Public Class WebStandIn
     Implements IDisposable
     Public ReadOnly Port As Integer, Root As String
-    Private ReadOnly Proc As Process
+    Public ReadOnly Log As New System.Text.StringBuilder   ' what it printed: a line a request answered
+    Private ReadOnly Proc As Process, OwnRoot As Boolean
 
-    Public Sub New()
+    Public Sub New(Optional ByVal root As String = Nothing)
         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         l.Start() : Port = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
-        Root = Path.Combine(Path.GetTempPath(), "web" & Guid.NewGuid().ToString("N"))
         Dim stub As String = AppDomain.CurrentDomain.BaseDirectory
         While Not Directory.Exists(Path.Combine(stub, "stubs", "WebServer"))
             stub = Path.GetDirectoryName(stub.TrimEnd(Path.DirectorySeparatorChar))
         End While
         stub = Path.Combine(stub, "stubs", "WebServer")
-        Directory.CreateDirectory(Path.Combine(Root, "marc"))
-        File.Copy(Path.Combine(stub, "root", "marc", "catalogue.xml"), Path.Combine(Root, "marc", "catalogue.xml"))
-        Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(stub, "bin", "WebServer.dll") & """ --port " & Port & " --root """ & Root & """")
+        OwnRoot = root Is Nothing
+        If OwnRoot Then
+            root = Path.Combine(Path.GetTempPath(), "web" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(Path.Combine(root, "marc"))
+            File.Copy(Path.Combine(stub, "root", "marc", "catalogue.xml"), Path.Combine(root, "marc", "catalogue.xml"))
+        End If
+        Me.Root = root
+        If Not File.Exists(Path.Combine(stub, "bin", "WebServer.dll")) Then Process.Start("dotnet", "build """ & stub & """").WaitForExit()
+        Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(stub, "bin", "WebServer.dll") & """ --port " & Port & " --root """ & root & """")
         psi.UseShellExecute = False
         psi.RedirectStandardOutput = True
-        Proc = Process.Start(psi)
-        Proc.StandardOutput.ReadLine()
+        Dim ready As New Threading.ManualResetEvent(False)
+        Proc = New Process With {.StartInfo = psi}
+        AddHandler Proc.OutputDataReceived, Sub(s, e)
+                                                SyncLock Log : Log.AppendLine(e.Data) : End SyncLock
+                                                ready.Set()   ' "WebServer on ..." once it listens
+                                            End Sub
+        Proc.Start() : Proc.BeginOutputReadLine() : ready.WaitOne(60000)
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Proc.HasExited Then Proc.Kill()
         Proc.WaitForExit()
-        Directory.Delete(Root, True)
+        If OwnRoot Then Directory.Delete(Root, True)
     End Sub
 End Class

@@ -402,33 +402,30 @@ Public Class Sys700Tests
         WithDb(Sub(srv, cn)
                    srv.Exec("jboxv2", "INSERT INTO m57_uri (m57_marc_uri,m57_sync3_uri,m57_sync3_flag,m57_proxy_addr,m57_proxy_port,m57_Protocol) VALUES ('http://marc.example/marcsearch.php','',1,'','-8080','1.1')")
                    ' The web stand-in on a free port (its own copy of the stand-in's pages), reached through the proxy setting.
-                   Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-                   l.Start() : Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
                    Dim web As String = Path.Combine(Path.GetTempPath(), "wr" & Guid.NewGuid().ToString("N"))
                    Dim repo As String = AppDomain.CurrentDomain.BaseDirectory
                    While Not Directory.Exists(Path.Combine(repo, "stubs")) : repo = Path.GetDirectoryName(repo.TrimEnd(Path.DirectorySeparatorChar)) : End While
                    My.Computer.FileSystem.CopyDirectory(Path.Combine(repo, "stubs", "WebServer", "root"), web)
-                   Dim psi As New ProcessStartInfo("dotnet", """" & Path.Combine(repo, "stubs", "WebServer", "bin", "WebServer.dll") & """ --port " & port & " --root """ & web & """") With {.UseShellExecute = False, .RedirectStandardOutput = True}
-                   Dim p As Process = Process.Start(psi)
                    JboxV5R2_Init.JboxV5R2_InitSub(New Panel, New Label)   ' the start-up step adds the proxy ID/PW columns
                    Try
-                       p.StandardOutput.ReadLine()
-                       Dim s As New Sys700_10
-                       OnScreen(s, Sub()
-                                       Assert.True(CType(C(s, "rb_ProxyUseOff"), RadioButton).Checked)
-                                       CType(C(s, "rb_ProxyUseOn"), RadioButton).Checked = True
-                                       C(s, "i_ProxyAddress").Text = "127.0.0.1" : C(s, "i_ProxyPort").Text = port.ToString()
-                                       Assert.Equal({"インターネット設定を更新しました。"}, Dialogs(Sub() Click(C(s, "bt_Setup"))))
-                                       Assert.Equal("127.0.0.1|" & port, Value(cn, "SELECT m57_proxy_addr,m57_proxy_port FROM m57_uri"))
-                                       ' The portal page, the MARC server and the library search page answer through the proxy.
-                                       For Each t As String In {"cb_test1", "cb_test2", "cb_test3", "cb_test4", "cb_test5"}
-                                           CType(C(s, t), CheckBox).Checked = t < "cb_test4"
-                                       Next
-                                       Dialogs(Sub() Click(C(s, "bt_TEST")))
-                                       Assert.True(C(s, "l_TestResultOk").Visible, C(s, "l_TestResult").Text)
-                                   End Sub)
+                       Using ws As New WebStandIn(web)
+                           Dim port As Integer = ws.Port
+                           Dim s As New Sys700_10
+                           OnScreen(s, Sub()
+                                           Assert.True(CType(C(s, "rb_ProxyUseOff"), RadioButton).Checked)
+                                           CType(C(s, "rb_ProxyUseOn"), RadioButton).Checked = True
+                                           C(s, "i_ProxyAddress").Text = "127.0.0.1" : C(s, "i_ProxyPort").Text = port.ToString()
+                                           Assert.Equal({"インターネット設定を更新しました。"}, Dialogs(Sub() Click(C(s, "bt_Setup"))))
+                                           Assert.Equal("127.0.0.1|" & port, Value(cn, "SELECT m57_proxy_addr,m57_proxy_port FROM m57_uri"))
+                                           ' The portal page, the MARC server and the library search page answer through the proxy.
+                                           For Each t As String In {"cb_test1", "cb_test2", "cb_test3", "cb_test4", "cb_test5"}
+                                               CType(C(s, t), CheckBox).Checked = t < "cb_test4"
+                                           Next
+                                           Dialogs(Sub() Click(C(s, "bt_TEST")))
+                                           Assert.True(C(s, "l_TestResultOk").Visible, C(s, "l_TestResult").Text)
+                                       End Sub)
+                       End Using
                    Finally
-                       p.Kill() : p.WaitForExit()
                        Directory.Delete(web, True)
                    End Try
                End Sub)
