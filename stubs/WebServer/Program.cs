@@ -44,7 +44,8 @@ static class Program
         }
     }
 
-    // ---------- minimal HTTP/1.1: one request per connection ----------
+    // ---------- minimal HTTP/1.1: requests on one connection until the client closes it or asks to ----------
+    // (Mono keeps a connection through a proxy open unless told so in Proxy-Connection, and sends its next request on it)
     static void Serve(TcpClient c)
     {
         using (c)
@@ -55,28 +56,34 @@ static class Program
             {
                 ns.ReadTimeout = 60000;
                 var rs = new BufferedStream(ns);
-                line = ReadLine(rs);
-                if (string.IsNullOrEmpty(line)) return;
-                var p = line.Split(' ');
-                var h = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
-                for (string l; !string.IsNullOrEmpty(l = ReadLine(rs));)
-                    if (l.IndexOf(':') > 0) h[l[..l.IndexOf(':')].Trim()] = l[(l.IndexOf(':') + 1)..].Trim();
-                if (h.TryGetValue("Expect", out var ex) && ex.Equals("100-continue", StringComparison.OrdinalIgnoreCase))
-                    ns.Write(Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue\r\n\r\n"));
-                var body = new MemoryStream();
-                if (h.TryGetValue("Content-Length", out var cl)) Copy(rs, body, long.Parse(cl));
-                else if (h.TryGetValue("Transfer-Encoding", out var te) && te.Contains("chunked"))
-                    for (long n; (n = Convert.ToInt64(ReadLine(rs).Split(';')[0].Trim(), 16)) > 0; ReadLine(rs)) Copy(rs, body, n);
-                var uri = p[1].StartsWith("http://", StringComparison.OrdinalIgnoreCase) ? new Uri(p[1])
-                        : new Uri("http://" + (h.TryGetValue("Host", out var host) ? host : "localhost") + p[1]);
-                var (status, type, data, note) = Handle(p[0].ToUpperInvariant(), uri, body.ToArray());
-                var head = $"HTTP/1.1 {status} {(status == 200 ? "OK" : status == 404 ? "Not Found" : "Error")}\r\n" +
-                           $"Content-Type: {type}\r\nContent-Length: {data.Length}\r\nConnection: close\r\n\r\n";
-                ns.Write(Encoding.ASCII.GetBytes(head));
-                if (p[0] != "HEAD") ns.Write(data);
-                Console.WriteLine($"{DateTime.Now:HH:mm:ss} {p[0]} {uri} -> {status} {note}");
+                for (bool more = true; more;)
+                {
+                    line = ReadLine(rs);
+                    if (string.IsNullOrEmpty(line)) return;
+                    var p = line.Split(' ');
+                    var h = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase);
+                    for (string l; !string.IsNullOrEmpty(l = ReadLine(rs));)
+                        if (l.IndexOf(':') > 0) h[l[..l.IndexOf(':')].Trim()] = l[(l.IndexOf(':') + 1)..].Trim();
+                    if (h.TryGetValue("Expect", out var ex) && ex.Equals("100-continue", StringComparison.OrdinalIgnoreCase))
+                        ns.Write(Encoding.ASCII.GetBytes("HTTP/1.1 100 Continue\r\n\r\n"));
+                    var body = new MemoryStream();
+                    if (h.TryGetValue("Content-Length", out var cl)) Copy(rs, body, long.Parse(cl));
+                    else if (h.TryGetValue("Transfer-Encoding", out var te) && te.Contains("chunked"))
+                        for (long n; (n = Convert.ToInt64(ReadLine(rs).Split(';')[0].Trim(), 16)) > 0; ReadLine(rs)) Copy(rs, body, n);
+                    var uri = p[1].StartsWith("http://", StringComparison.OrdinalIgnoreCase) ? new Uri(p[1])
+                            : new Uri("http://" + (h.TryGetValue("Host", out var host) ? host : "localhost") + p[1]);
+                    var (status, type, data, note) = Handle(p[0].ToUpperInvariant(), uri, body.ToArray());
+                    more = p.Length > 2 && p[2] == "HTTP/1.1" && !(h.TryGetValue("Connection", out var cn) && cn.Equals("close", StringComparison.OrdinalIgnoreCase))
+                           && !(h.TryGetValue("Proxy-Connection", out var pc) && pc.Equals("close", StringComparison.OrdinalIgnoreCase));
+                    var head = $"HTTP/1.1 {status} {(status == 200 ? "OK" : status == 404 ? "Not Found" : "Error")}\r\n" +
+                               $"Content-Type: {type}\r\nContent-Length: {data.Length}\r\nConnection: {(more ? "keep-alive" : "close")}\r\n\r\n";
+                    ns.Write(Encoding.ASCII.GetBytes(head));
+                    if (p[0] != "HEAD") ns.Write(data);
+                    Console.WriteLine($"{DateTime.Now:HH:mm:ss} {p[0]} {uri} -> {status} {note}");
+                    line = "";
+                }
             }
-            catch (Exception e) { Console.WriteLine($"{DateTime.Now:HH:mm:ss} {line} !! {e.Message}"); }
+            catch (Exception e) { if (line != "") Console.WriteLine($"{DateTime.Now:HH:mm:ss} {line} !! {e.Message}"); }
         }
     }
 
