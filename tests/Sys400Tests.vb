@@ -200,6 +200,17 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' The list dialog closed by its own 戻る button gives the screen back to the user.
+    <Fact> Public Sub ListDialogReturns401()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_01
+                   OnScreen(s, Sub()
+                                   Click(C(s, "bt_ListAll"))
+                                   Assert.True(s.FindForm().Enabled)
+                               End Sub, "戻る")
+               End Sub)
+    End Sub
+
     <Fact> Public Sub CheckFromFile401()
         WithDb(Sub(cn)
                    Dim s As New Sys400_01

@@ -34,6 +34,7 @@ Partial Public Module JboxV5R2_Init
             If DBVER > SoltatroV2R2_DbDef.TblSqlDefVerPGv Then
                 PG_ver.SetVer(DBVER)
                 PG_ver.ShowDialog()
+                PG_ver.Dispose()
             End If
             ' The comparison uses TblSqlDefVerPGv, but the value stored is TblSqlDefVerDBv. When
             ' DBVER equals TblSqlDefVerPGv nothing is written.

@@ -18,7 +18,7 @@ Public Class JboxV5R2_NeedVerup
         aTimer.Start()
     End Sub
     ''' <summary>
-    ''' On zero the timer is stopped before Dispose, so no later tick runs on the disposed form.
+    ''' On zero the timer is stopped before Close, so no later tick runs on the closed form.
     ''' </summary>
     Public Sub MyClock(ByVal sender As Object, ByVal e As System.EventArgs)
         tmn -= 1
@@ -26,7 +26,7 @@ Public Class JboxV5R2_NeedVerup
             If TypeOf sender Is System.Windows.Forms.Timer Then
                 CType(sender, System.Windows.Forms.Timer).Stop()
             End If
-            Me.Dispose()
+            Me.Close()
             Exit Sub
         End If
         tm.Text = "(" & tmn.ToString & ")"

@@ -470,7 +470,7 @@ Public Class Sys400_01_CheckFromFile
 
     Private Sub bt_return_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_return.Click
         pFrm.Enabled = True
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub MyBase_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

@@ -642,11 +642,11 @@ Public Class Sys400_01_ListAll
 #End Region
 
     ''' <summary>
-    ''' Dispose does not raise Closing, so the parent is re-enabled here as well.
+    ''' Closing re-enables the parent as well.
     ''' </summary>
     Private Sub bt_return_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_return.Click
         pFrm.Enabled = True
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub MyBase_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing

@@ -737,6 +737,7 @@ Partial Class Sys400_03
         ' is ignored meanwhile.
         A_Sys400_03_Detail = New Sys400_03_Detail(d_m23_code(p), 0, d_statusStr(p))
         A_Sys400_03_Detail.ShowDialog()
+        A_Sys400_03_Detail.Dispose()
         Me.Focus()
         bt_job_executing = False
     End Sub

@@ -52,6 +52,6 @@ Public Class Sys400_03_Detail
     End Sub
 
     Private Sub bt_close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_close.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

@@ -410,8 +410,7 @@ Public Class Sys400_11_rireki
     End Sub
 
     Private Sub bt_can_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_can.Click
-        ' Disposing the form also closes it.
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub cb_j23_book_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_j23_book.CheckedChanged
@@ -460,6 +459,6 @@ Public Class Sys400_11_rireki
     Private Sub bt_jyoseki_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_jyoseki.Click
         m30_code_jyoseki(m30_code)
         MsgBox("除籍しました。", 0, "除籍処理")
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class
