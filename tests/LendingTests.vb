@@ -137,6 +137,14 @@ Public Class LendingTests
                      ' Cancelling the return reopens the loan and marks the copy lent again.
                      Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
                      Assert.Equal("1|-1|1", Row(cn, "SELECT d02_valid,d01_d02_code,m30_lendingflg FROM d02_return JOIN d01_lend ON d02_d01_code=d01_code JOIN m30_collection ON d01_m30_code=m30_code"))
+                     Assert.DoesNotContain("他者に貸出されたため取消できません。(コード２)", Seen)
+                     ' Returned again, then lent to 0000002 at a second desk: cancelling that return is refused.
+                     Scan(d.Sys200_02_frm, "i_m30_code", "000000001")
+                     Dim d2 As Sys200 = Desk(2)
+                     Scan(d2.Sys200_03_frm, "i_m22_code", "0000002")
+                     Scan(d2.Sys200_03_frm, "i_m22_code", "000000001")
+                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     Assert.Contains("他者に貸出されたため取消できません。(コード２)", Seen)
                  End Sub)
     End Sub
 

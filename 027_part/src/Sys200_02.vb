@@ -478,7 +478,7 @@ Public Class Sys200_02
                     Else
                         ' 貸出取消
                         ret = d02_Cancel_Lend_d02(con, d02_code, d02_returnday)
-                        If ret > 0 Then
+                        If ret = 0 Then
                             Call DispReturn_Bt_Cancel2()
                         End If
                     End If
