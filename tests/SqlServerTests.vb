@@ -166,6 +166,21 @@ Public Class SqlServerTests
         End Using
     End Sub
 
+    ' The default collation ignores width and kana type besides case (the desk's patron search compares its full-width
+    ' key by LIKE); an explicit COLLATE Japanese_CS_AS_KS_WS tells them apart.
+    <Fact> Public Sub DefaultCollationIgnoresWidthAndKanaType()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            srv.Exec("jboxv2", "CREATE TABLE m22_user (m22_code VARCHAR(10), m22_name NVARCHAR(40))", "INSERT INTO m22_user VALUES ('1',N'Suzuki Hana')", "INSERT INTO m22_user VALUES ('2',N'ｽｽﾞｷ')")
+            Using c As New SqlConnection(srv.ConnectionString("jboxv2"))
+                c.Open()
+                Dim codes = Function(w As String) New SqlCommand("SELECT ISNULL(MAX(m22_code),'-') FROM m22_user WHERE " & w, c).ExecuteScalar()
+                Assert.Equal("12--", codes("m22_name LIKE N'%ＳＵＺＵＫＩ%'") & codes("m22_name = N'すずき'") &
+                             codes("m22_name LIKE N'%ＳＵＺＵＫＩ%' COLLATE Japanese_CS_AS_KS_WS") & codes("m22_name = N'すずき' COLLATE Japanese_CS_AS_KS_WS"))
+            End Using
+        End Using
+    End Sub
+
     ' The library calendar (005 CalendarEdit, opened by 012 Sys700_01_Calendar) makes each missing
     ' month of its 24 years when it opens; a second open finds every month's day 1 and writes nothing.
     <Fact> Public Sub CalendarSecondOpenWritesNothing()

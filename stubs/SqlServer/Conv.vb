@@ -123,21 +123,33 @@ Public Module Conv
         Return "N'" & CStr(v).Replace("'", "''") & "'"
     End Function
 
+    ''' <summary>The default collation's fold: width (NFKC), kana type (katakana to hiragana) and case; cs keeps the text as is.</summary>
+    Public Function Fold(s As String, Optional cs As Boolean = False) As String
+        If cs Then Return s
+        Dim t = s.Normalize(NormalizationForm.FormKC).ToUpperInvariant().ToCharArray()
+        For i = 0 To t.Length - 1
+            If t(i) >= "ァ"c AndAlso t(i) <= "ヶ"c Then t(i) = ChrW(AscW(t(i)) - &H60)
+        Next
+        Return New String(t)
+    End Function
+
     Private ReadOnly LikeCache As New Dictionary(Of String, Regex)
-    ''' <summary>T-SQL LIKE: % _ [abc] [a-z] [^...], case-insensitive.</summary>
+    ''' <summary>T-SQL LIKE: % _ [abc] [a-z] [^...], on folded text unless cs.</summary>
     Public Function LikeMatch(v As Object, pat As Object, esc As Object, Optional cs As Boolean = False) As Object
         If IsNull(v) OrElse IsNull(pat) Then Return DBNull.Value
         Dim p = ToText(pat), e = If(IsNull(esc), "", ToText(esc))
         Dim key = p & ChrW(0) & e & ChrW(0) & cs
         Dim re As Regex = Nothing
         If Not LikeCache.TryGetValue(key, re) Then
-            Dim sb As New StringBuilder("^")
+            Dim sb As New StringBuilder("^"), lit As New StringBuilder
             Dim i = 0
             While i < p.Length
                 Dim c = p(i)
                 If e <> "" AndAlso c = e(0) AndAlso i + 1 < p.Length Then
-                    sb.Append(Regex.Escape(p(i + 1))) : i += 2 : Continue While
+                    lit.Append(p(i + 1)) : i += 2 : Continue While
                 End If
+                If "%_[".IndexOf(c) < 0 Then lit.Append(c) : i += 1 : Continue While
+                sb.Append(Regex.Escape(Fold(lit.ToString(), cs))) : lit.Clear()   ' a run of literal text is folded as a whole
                 Select Case c
                     Case "%"c : sb.Append(".*")
                     Case "_"c : sb.Append(".")
@@ -145,16 +157,15 @@ Public Module Conv
                         Dim j = p.IndexOf("]"c, i + 1)
                         If j < 0 Then sb.Append("\[") : Exit Select
                         Dim cls = p.Substring(i + 1, j - i - 1)
-                        sb.Append("[" & If(cls.StartsWith("^"), "^" & cls.Substring(1).Replace("\", "\\").Replace("[", "\["), cls.Replace("\", "\\").Replace("[", "\[")) & "]")
+                        sb.Append("[" & If(cls.StartsWith("^"), "^" & Fold(cls.Substring(1), cs).Replace("\", "\\").Replace("[", "\["), Fold(cls, cs).Replace("\", "\\").Replace("[", "\[")) & "]")
                         i = j
-                    Case Else : sb.Append(Regex.Escape(c))
                 End Select
                 i += 1
             End While
-            re = New Regex(sb.Append("$").ToString(), If(cs, RegexOptions.None, RegexOptions.IgnoreCase) Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
+            re = New Regex(sb.Append(Regex.Escape(Fold(lit.ToString(), cs))).Append("$").ToString(), If(cs, RegexOptions.None, RegexOptions.IgnoreCase) Or RegexOptions.Singleline Or RegexOptions.CultureInvariant)
             LikeCache(key) = re
         End If
-        Return If(re.IsMatch(ToText(v).TrimEnd(" "c)) OrElse re.IsMatch(ToText(v)), 1L, 0L)
+        Return If(re.IsMatch(Fold(ToText(v).TrimEnd(" "c), cs)) OrElse re.IsMatch(Fold(ToText(v), cs)), 1L, 0L)
     End Function
 
     Private Function Part(p As Object) As String
@@ -222,9 +233,11 @@ Public Module Conv
         End Select
     End Function
 
-    ''' <summary>Registers the T-SQL functions and the TCI collation (ignore case and trailing spaces).</summary>
+    ''' <summary>Registers the T-SQL functions, the default collation TCI (ignore width, kana type, case and trailing spaces) and
+    ''' TCS (trailing spaces only, for an explicit _CS/_KS/_WS collation).</summary>
     Public Sub Register(c As SqliteConnection)
-        c.CreateCollation("TCI", Function(a As String, b As String) String.Compare(a.TrimEnd(" "c), b.TrimEnd(" "c), StringComparison.OrdinalIgnoreCase))
+        c.CreateCollation("TCI", Function(a As String, b As String) String.CompareOrdinal(Fold(a.TrimEnd(" "c)), Fold(b.TrimEnd(" "c))))
+        c.CreateCollation("TCS", Function(a As String, b As String) String.CompareOrdinal(a.TrimEnd(" "c), b.TrimEnd(" "c)))
         Dim f = Sub(name As String, fn As Func(Of Object(), Object), det As Boolean) c.CreateFunction(name, fn, det)
         f("tlike", Function(a) LikeMatch(a(0), a(1), If(a.Length > 2, a(2), Nothing)), True)
         f("tlikecs", Function(a) LikeMatch(a(0), a(1), If(a.Length > 2, a(2), Nothing), True), True)

@@ -1,5 +1,6 @@
 ' Stands in for Microsoft SQL Server: turns the T-SQL syntax tree (ScriptDom) into SQLite SQL with
 ' SQL Server's meaning, and works out the T-SQL type of each expression so results carry it.
+Imports System.Text.RegularExpressions
 Imports Microsoft.SqlServer.TransactSql.ScriptDom
 
 Public Class Col
@@ -448,6 +449,11 @@ Public Class Gen
     End Function
 
     ' ---------------- predicates ----------------
+    ' An explicit _CS, _KS or _WS collation on either side compares the text as it is (TCS, tlikecs); else the default
+    ' collation's fold applies (TCI, tlike: width, kana type, case and trailing spaces ignored).
+    Private Shared Function Strict(ParamArray es() As ScalarExpression) As Boolean
+        Return es.OfType(Of PrimaryExpression)().Any(Function(x) x.Collation IsNot Nothing AndAlso Regex.IsMatch(x.Collation.Value, "_[CKW]S", RegexOptions.IgnoreCase))
+    End Function
     Public Function Pred(b As BooleanExpression) As String
         Select Case True
             Case TypeOf b Is BooleanComparisonExpression
@@ -455,7 +461,7 @@ Public Class Gen
                 Dim ta As SqlT = Nothing, tb As SqlT = Nothing
                 Dim x = Expr(c.FirstExpression, ta), y = Expr(c.SecondExpression, tb)
                 Coerce(x, ta, y, tb)
-                If ta IsNot Nothing AndAlso tb IsNot Nothing AndAlso ta.IsChar AndAlso tb.IsChar Then x &= " COLLATE TCI"   ' as the default collation: case and trailing spaces ignored
+                If ta IsNot Nothing AndAlso tb IsNot Nothing AndAlso ta.IsChar AndAlso tb.IsChar Then x &= If(Strict(c.FirstExpression, c.SecondExpression), " COLLATE TCS", " COLLATE TCI")
                 Dim op As String
                 Select Case c.ComparisonType
                     Case BooleanComparisonType.Equals : op = "="
@@ -487,7 +493,7 @@ Public Class Gen
                 Return "(" & x & If(c.NotDefined, " NOT IN (", " IN (") & lst & "))"
             Case TypeOf b Is LikePredicate
                 Dim c = CType(b, LikePredicate)
-                Dim cs = {c.FirstExpression, c.SecondExpression}.OfType(Of PrimaryExpression)().Any(Function(x) x.Collation IsNot Nothing AndAlso x.Collation.Value.ToUpperInvariant().Contains("_CS"))
+                Dim cs = Strict(c.FirstExpression, c.SecondExpression)
                 Return "(" & If(c.NotDefined, "NOT ", "") & If(cs, "tlikecs(", "tlike(") & Expr(c.FirstExpression, Nothing) & ", " & Expr(c.SecondExpression, Nothing) & If(c.EscapeExpression IsNot Nothing, ", " & Expr(c.EscapeExpression, Nothing), "") & "))"
             Case TypeOf b Is ExistsPredicate
                 Return "EXISTS (" & Query(CType(b, ExistsPredicate).Subquery.QueryExpression, New List(Of Col)) & ")"
