@@ -68,6 +68,7 @@ Public Class StartupTests
                 GetType(LoginWin).GetMethod("bt_MouseMove", bf).Invoke(w, {1, 67, 77})
                 GetType(LoginWin).GetMethod("Label01_Click", bf).Invoke(w, {Nothing, EventArgs.Empty})
                 Assert.Equal("1", GetType(LoginWin).GetField("InPassword", bf).GetValue(w))
+                Assert.Equal("情報BOX V5R2.3.1", w.Controls.Find("jbox_version", True)(0).Text)   ' the program's version, 5.2.3.1
             End Using
         Finally
             File.Delete(exe)

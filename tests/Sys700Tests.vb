@@ -365,6 +365,8 @@ Public Class Sys700Tests
 
     <Fact> Public Sub PracticeMode716()
         WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO m57_uri (m57_marc_uri) VALUES ('http://marc.example/marcsearch.php')")
+                   JboxV5R2_Init.JboxV5R2_InitSub(New Panel, New Label)   ' the start-up step adds the proxy ID/PW columns the practice tables lack
                    Dim repo As String = AppDomain.CurrentDomain.BaseDirectory
                    While Not Directory.Exists(Path.Combine(repo, "stubs")) : repo = Path.GetDirectoryName(repo.TrimEnd(Path.DirectorySeparatorChar)) : End While
                    Leaves(Sub()
@@ -380,6 +382,8 @@ Public Class Sys700Tests
                                                   Assert.Equal("L1|0", Value(t, "SELECT m13_code,(SELECT COUNT(*) FROM m22_user) FROM m13_library"))
                                                   Dialogs(Sub() Click(C(s, "bt_TryDB_make2")), Nothing, "Yes")
                                                   Assert.Equal("U1;U2", Value(t, "SELECT m22_code FROM m22_user ORDER BY m22_code"))
+                                                  ' m57_uri (without the proxy ID/PW the practice tables lack) and the tables after it come too.
+                                                  Assert.Equal("http://marc.example/marcsearch.php|" & Value(cn, "SELECT COUNT(*) FROM s00_version"), Value(t, "SELECT m57_marc_uri,(SELECT COUNT(*) FROM s00_version) FROM m57_uri"))
                                               End Using
                                               ' Answering No to the switch keeps live mode.
                                               Dialogs(Sub() Click(C(s, "bt_TryMode")), Nothing, "No")

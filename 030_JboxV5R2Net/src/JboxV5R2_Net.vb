@@ -617,6 +617,7 @@ Partial Public Module JboxV5R2_Net
                     test_SyncMiss1()
                     DbSyncMiss = True
                 End If
+                .Visible = False
             End With
         End If
 

@@ -227,7 +227,9 @@ Public Module CreateNewDB
                        SqlReader.GetName(intx) = "j23_bk_n_repair" Or
                        SqlReader.GetName(intx) = "j23_bk_n_exhibition" Or
                        SqlReader.GetName(intx) = "j23_bk_status2" Or
-                       SqlReader.GetName(intx) = "j23_bk_n_all2" Then
+                       SqlReader.GetName(intx) = "j23_bk_n_all2" Or
+                       SqlReader.GetName(intx) = "m57_proxy_id" Or
+                       SqlReader.GetName(intx) = "m57_proxy_pw" Then
                         Fld_Move(intx) = 0
                     Else
                         Fld_Move(intx) = 1
