@@ -59,15 +59,18 @@ Public Class HelperProgramsTests
         Dim bin As String = Nothing, root As String = NewRoot(bin)
         Try
             BackupCopyTests.CopyPrograms(bin, "JboxStartup.exe", "expand", "cmd", "JboxV5R2Lib.dll", "JboxLunch.exe.config")
-            Directory.CreateDirectory(Path.Combine(root, "Data", "Xls")) : Directory.CreateDirectory(Path.Combine(root, "Data", "Image001"))
+            ' The Data folders of the run layout the build makes.
+            Dim run As String = AppDomain.CurrentDomain.BaseDirectory
+            While Not Directory.Exists(Path.Combine(run, "run", "Data")) : run = Path.GetDirectoryName(run.TrimEnd(Path.DirectorySeparatorChar)) : End While
+            For Each d As String In Directory.GetDirectories(Path.Combine(run, "run", "Data")) : Directory.CreateDirectory(Path.Combine(root, "Data", Path.GetFileName(d))) : Next
             File.WriteAllText(Path.Combine(bin, "JboxV5_Ver.txt"), "1")
             File.WriteAllText(Path.Combine(bin, "JBOXLunch.conf"), "AutoRun_JboxV5" & vbTab & "Off")
-            ' The cab: the launcher, JboxStartup itself, a template, an image and the new version number.
+            ' The cab: the launcher, JboxStartup itself, a template, images and the new version number.
             Dim src As String = Path.Combine(root, "cab") : Directory.CreateDirectory(src)
             File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "JboxLunch.exe"), Path.Combine(src, "JboxLunch.ex_"))
             File.Copy(Path.Combine(bin, "JboxStartup.exe"), Path.Combine(src, "JboxStartup.ex_"))
             File.WriteAllText(Path.Combine(src, "list901.xl_"), "x")
-            File.WriteAllText(Path.Combine(src, "j33new.gi_"), "g")
+            File.WriteAllText(Path.Combine(src, "j33new.gi_"), "g") : File.WriteAllText(Path.Combine(src, "syo1.gi_"), "g") : File.WriteAllText(Path.Combine(src, "selG3.gi_"), "g")
             File.WriteAllText(Path.Combine(src, "JboxV5_Ver.txt"), "2")
             Directory.CreateDirectory(Path.Combine(bin, "JboxV51"))
             Dim psi As New ProcessStartInfo("gcab", "-c -n """ & Path.Combine(bin, "JboxV51", "JboxV002.cab") & """ " & String.Join(" ", Directory.GetFiles(src).Select(Function(f) """" & f & """")))
@@ -79,6 +82,7 @@ Public Class HelperProgramsTests
             Assert.Equal("2", File.ReadAllText(Path.Combine(bin, "JboxV5_Ver.txt")).Trim())
             Assert.True(File.Exists(Path.Combine(root, "Data", "Xls", "list901.xls")))
             Assert.True(File.Exists(Path.Combine(root, "Data", "Image001", "j33new.gif")))
+            Assert.True(File.Exists(Path.Combine(root, "Data", "Image002", "syo1.gif"))) : Assert.True(File.Exists(Path.Combine(root, "Data", "Image006", "selG3.gif")))
             Assert.True(File.Exists(Path.Combine(bin, "JboxStartup.eee")))   ' it cannot replace itself while it runs
             ' The installed launcher starts: it makes its work folder.
             Assert.True(WaitFile(Path.Combine(bin, "temp")))
