@@ -261,6 +261,8 @@ Public Class HelperProgramsTests
             File.WriteAllText(Path.Combine(bin, "list101.xls"), "t")
             BackupCopyTests.RunProgram(bin, "JboxV5xlsCopy.exe")
             Assert.False(File.Exists(Path.Combine(bin, "list101.xls")))
+            ' Listed: a lookup from the test host finds ..\data\Xls\list101.xls under this name too.
+            Assert.Equal({"list101.xls"}, Directory.GetFiles(Path.Combine(root, "Data", "Xls")).Select(Function(f) Path.GetFileName(f)).ToArray())
             Assert.Equal("t", File.ReadAllText(Path.Combine(root, "Data", "Xls", "list101.xls")))
         Finally
             Directory.Delete(root, True)

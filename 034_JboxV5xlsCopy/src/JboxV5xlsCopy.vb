@@ -64,8 +64,8 @@ Public Class JboxV5xlsCopy
         '-------------------------------------
         'JboxV5Rx_Path
         JboxV5Rx_Path = Application.StartupPath
-        ' This resolves to a sibling "data\Xls" folder next to the program folder.
-        JboxV5Rx_Path_xls = JboxV5Rx_Path & "\..\data\Xls"
+        ' This resolves to a sibling "Data\Xls" folder next to the program folder.
+        JboxV5Rx_Path_xls = JboxV5Rx_Path & "\..\Data\Xls"
         'フォルダが存在しない時の対応
         If Not (Directory.Exists(JboxV5Rx_Path_xls)) Then
             Directory.CreateDirectory(JboxV5Rx_Path_xls)
