@@ -141,6 +141,16 @@ Public Class HelperProgramsTests
         End Try
     End Sub
 
+    ' JboxLunch (061): its check that the main program is not running, made before it starts it and
+    ' before 完全に終了する, still says so after it has run once in the launcher's process. (The form
+    ' is not constructed: its constructor reads the launcher's files beside the test host.)
+    <Fact> Public Sub LauncherCheckFreesMainProgramName()
+        Dim f As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(JboxLunch.JboxLunch))
+        Dim check = GetType(JboxLunch.JboxLunch).GetMethod("Check_JboxV5R2_NotExec", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.True(check.Invoke(f, Nothing))
+        Assert.True(check.Invoke(f, Nothing))
+    End Sub
+
     ' JboxV5VerupLunch (052): asks the update server (system proxy) for the launcher's newest number
     ' and downloads JboxLnnn.cab into Lunch1.
     <Fact> Public Sub LauncherUpdaterDownloadsNewestCab()

@@ -45,13 +45,14 @@ Public Class JboxLunch
     Private Function Check_JboxV5R2_NotExec() As Boolean
         Dim createdNew As Boolean
         Static muCheck As System.Threading.Mutex
-        ' createdNew is True only if no handle to this name is open anywhere. The handle is closed
-        ' at once, so this check never keeps the name alive itself.
+        ' createdNew is True only if no handle to this name is open anywhere. The lock is released
+        ' and the handle closed at once, so this check never keeps the name alive itself.
         muCheck = New System.Threading.Mutex(True, "Jbox_XXXX", createdNew)
         Check_JboxV5R2_NotExec = createdNew
 
-        muCheck.Close()
         'ミューテックスのロックを解放
+        If createdNew Then muCheck.ReleaseMutex()
+        muCheck.Close()
     End Function 'Check_JboxV5R2_NotExec
 
     Private Sub Setup_Form()
