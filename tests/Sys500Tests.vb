@@ -157,6 +157,10 @@ Public Class Sys500Tests
                    Dim ok As Func(Of Form, Boolean) = Function(d) Answer(d, "OK")
                    Dim row As Action(Of String) = Sub(code) Click(All(s).OfType(Of Label).First(Function(l) l.Text = code))
                    OnScreen(s, Sub()
+                                   ' On first open the class panel lies over the grade page, below its tabs, and the list fills the class page.
+                                   Dim scrl As Control = Find(s, "pnl_Scrl"), grade As TabControl = CType(Find(s, "Gr_TabControl"), TabControl)
+                                   Assert.Equal(grade.Top + grade.SelectedTab.Top, scrl.Parent.Parent.Parent.Parent.Top)
+                                   Assert.Equal(scrl.Parent.Width, scrl.Right)
                                    ' New: the reading comes from the name.
                                    Find(s, "i_m22_code").Text = "0101"
                                    Find(s, "i_m22_name").Text = "やまだ たろう"

@@ -130,7 +130,7 @@ Partial Class Sys200_02
         Me.d_MediaLend.Font = New System.Drawing.Font("MS UI Gothic", 24.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Pixel, CType(128, Byte))
         Me.d_MediaLend.Location = New System.Drawing.Point(64, 40)
         Me.d_MediaLend.Name = "d_MediaLend"
-        Me.d_MediaLend.Size = New System.Drawing.Size(72, 24)
+        Me.d_MediaLend.Size = New System.Drawing.Size(72, 26)
         Me.d_MediaLend.TabIndex = 3
         Me.d_MediaLend.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         '

@@ -406,7 +406,7 @@ Partial Class Sys200_03
         Me.d_MediaLend.Font = New System.Drawing.Font("MS UI Gothic", 24.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.d_MediaLend.Location = New System.Drawing.Point(124, 40)
         Me.d_MediaLend.Name = "d_MediaLend"
-        Me.d_MediaLend.Size = New System.Drawing.Size(72, 24)
+        Me.d_MediaLend.Size = New System.Drawing.Size(72, 34)
         Me.d_MediaLend.TabIndex = 3
         Me.d_MediaLend.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
         Me.d_MediaLend.Visible = False

@@ -64,8 +64,7 @@ Partial Class Sys200_Popup1
         '
         'Sys200_Popup1
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(13, 29)
-        Me.ClientSize = New System.Drawing.Size(594, 401)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.ControlBox = False
         Me.Controls.Add(Me.BtOk)
         Me.Controls.Add(Me.LbMsg3)
@@ -80,6 +79,7 @@ Partial Class Sys200_Popup1
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "貸出表彰"
+        Me.ClientSize = New System.Drawing.Size(594, 401)
         Me.ResumeLayout(False)
 
     End Sub

@@ -584,7 +584,10 @@ Public Class Sys500_04
             ' pnl_Cl is a child of this control, laid over the grade tab's page area. Its position
             ' is the grade tab control's location plus the offset of the page holding pnl_Cl_w.
             ' pnl_Cl_w must already sit in a grade page; New_CreateTabPageGrade puts it there
-            ' before calling this.
+            ' before calling this. Mono lays out a tab control's pages (and what is docked in
+            ' them) only once the tab control has its window, which .NET makes when the page
+            ' area is first needed; this first runs from the constructor, so it is made here.
+            Dim w_handle As IntPtr = Gr_TabControl.Handle
             pnl_Cl.Location = New Point(Gr_TabControl.Location.X + pnl_Cl_w.Parent.Location.X, Gr_TabControl.Location.Y + pnl_Cl_w.Parent.Location.Y)
             pnl_Cl.Size = pnl_Cl_w.Size
             ' Needed because pnl_Cl was added to Me last, which places it behind the grade tab
@@ -624,6 +627,8 @@ Public Class Sys500_04
             End If
             pnl_Cl.Controls.Add(Cl_TabControl)
             Cl_TabControl.Dock = DockStyle.Fill
+            ' Likewise, so that the class page, and pnl_Ud in it, has its size when the list is built.
+            w_handle = Cl_TabControl.Handle
             DispClassMember(m01_code, CInt(Cl_TabControl.TabPages(0).Name))
         End If
     End Sub

@@ -271,7 +271,7 @@ Partial Public Class Sys500_06
         Me.BtSaveCard.BackColor = System.Drawing.SystemColors.Control
         Me.BtSaveCard.Location = New System.Drawing.Point(264, 112)
         Me.BtSaveCard.Name = "BtSaveCard"
-        Me.BtSaveCard.Size = New System.Drawing.Size(112, 23)
+        Me.BtSaveCard.Size = New System.Drawing.Size(112, 25)
         Me.BtSaveCard.TabIndex = 31
         Me.BtSaveCard.Text = "カード枠を記録"
         Me.BtSaveCard.Visible = False
@@ -361,7 +361,7 @@ Partial Public Class Sys500_06
         Me.BtCardBase.BackColor = System.Drawing.SystemColors.Control
         Me.BtCardBase.Location = New System.Drawing.Point(136, 112)
         Me.BtCardBase.Name = "BtCardBase"
-        Me.BtCardBase.Size = New System.Drawing.Size(112, 23)
+        Me.BtCardBase.Size = New System.Drawing.Size(112, 25)
         Me.BtCardBase.TabIndex = 12
         Me.BtCardBase.Text = "選択／変更"
         Me.BtCardBase.Visible = False
@@ -376,14 +376,14 @@ Partial Public Class Sys500_06
         Me.BtPrnt2.BackColor = System.Drawing.SystemColors.Control
         Me.BtPrnt2.Location = New System.Drawing.Point(264, 144)
         Me.BtPrnt2.Name = "BtPrnt2"
-        Me.BtPrnt2.Size = New System.Drawing.Size(112, 23)
+        Me.BtPrnt2.Size = New System.Drawing.Size(112, 25)
         Me.BtPrnt2.TabIndex = 16
         Me.BtPrnt2.Text = "組毎に改ページ"
         'BtPrnt1
         Me.BtPrnt1.BackColor = System.Drawing.SystemColors.Control
         Me.BtPrnt1.Location = New System.Drawing.Point(136, 144)
         Me.BtPrnt1.Name = "BtPrnt1"
-        Me.BtPrnt1.Size = New System.Drawing.Size(112, 23)
+        Me.BtPrnt1.Size = New System.Drawing.Size(112, 25)
         Me.BtPrnt1.TabIndex = 15
         Me.BtPrnt1.Text = "つめて印刷"
         'Label17

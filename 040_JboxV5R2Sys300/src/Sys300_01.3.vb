@@ -500,7 +500,7 @@ Partial Public Class Sys300_01
         Me.bt_SetupConvLibmarc.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.bt_SetupConvLibmarc.Location = New System.Drawing.Point(424, 160)
         Me.bt_SetupConvLibmarc.Name = "bt_SetupConvLibmarc"
-        Me.bt_SetupConvLibmarc.Size = New System.Drawing.Size(112, 20)
+        Me.bt_SetupConvLibmarc.Size = New System.Drawing.Size(112, 22)
         Me.bt_SetupConvLibmarc.TabIndex = 110
         Me.bt_SetupConvLibmarc.Text = "図書記号設定"
         '
@@ -510,7 +510,7 @@ Partial Public Class Sys300_01
         Me.bt_SetupConvWritermarc.Font = New System.Drawing.Font("MS UI Gothic", 9.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.bt_SetupConvWritermarc.Location = New System.Drawing.Point(280, 160)
         Me.bt_SetupConvWritermarc.Name = "bt_SetupConvWritermarc"
-        Me.bt_SetupConvWritermarc.Size = New System.Drawing.Size(112, 20)
+        Me.bt_SetupConvWritermarc.Size = New System.Drawing.Size(112, 22)
         Me.bt_SetupConvWritermarc.TabIndex = 109
         Me.bt_SetupConvWritermarc.Text = "著者記号設定"
         '
@@ -1345,7 +1345,7 @@ Partial Public Class Sys300_01
         Me.bt_tax_remind.Font = New System.Drawing.Font("MS UI Gothic", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.bt_tax_remind.Location = New System.Drawing.Point(128, 40)
         Me.bt_tax_remind.Name = "bt_tax_remind"
-        Me.bt_tax_remind.Size = New System.Drawing.Size(176, 20)
+        Me.bt_tax_remind.Size = New System.Drawing.Size(176, 23)
         Me.bt_tax_remind.TabIndex = 8
         Me.bt_tax_remind.Text = "購入価格条件を記憶する"
         Me.bt_tax_remind.Visible = False

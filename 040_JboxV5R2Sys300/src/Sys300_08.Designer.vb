@@ -96,7 +96,7 @@ Partial Class Sys300_08
         '
         'Label2
         '
-        Me.Label2.Font = New System.Drawing.Font("MS UI Gothic", 21.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.Label2.Font = New System.Drawing.Font("MS UI Gothic", 21.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Label2.Location = New System.Drawing.Point(8, 8)
         Me.Label2.Name = "Label2"
         Me.Label2.Size = New System.Drawing.Size(368, 40)
@@ -106,7 +106,7 @@ Partial Class Sys300_08
         'lb_guide
         '
         Me.lb_guide.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.lb_guide.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.lb_guide.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.lb_guide.Location = New System.Drawing.Point(16, 0)
         Me.lb_guide.Name = "lb_guide"
         Me.lb_guide.Size = New System.Drawing.Size(944, 80)
@@ -129,7 +129,7 @@ Partial Class Sys300_08
         Me.GroupBox1.Controls.Add(Me.Panel2)
         Me.GroupBox1.Controls.Add(Me.Panel1)
         Me.GroupBox1.Controls.Add(Me.pnl_execKSNO)
-        Me.GroupBox1.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.GroupBox1.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.GroupBox1.Location = New System.Drawing.Point(32, 176)
         Me.GroupBox1.Name = "GroupBox1"
         Me.GroupBox1.Size = New System.Drawing.Size(864, 296)
@@ -160,7 +160,7 @@ Partial Class Sys300_08
         '
         Me.Panel2.Controls.Add(Me.cb_forceDownload)
         Me.Panel2.Controls.Add(Me.bt_KeywordDownload)
-        Me.Panel2.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.Panel2.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Panel2.Location = New System.Drawing.Point(416, 24)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Size = New System.Drawing.Size(392, 56)
@@ -196,7 +196,7 @@ Partial Class Sys300_08
         Me.Panel1.Controls.Add(Me.Label4)
         Me.Panel1.Controls.Add(Me.Label3)
         Me.Panel1.Controls.Add(Me.Label1)
-        Me.Panel1.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.Panel1.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Panel1.Location = New System.Drawing.Point(96, 32)
         Me.Panel1.Name = "Panel1"
         Me.Panel1.Size = New System.Drawing.Size(306, 122)
@@ -303,7 +303,7 @@ Partial Class Sys300_08
         Me.pnl_execKSNO.Controls.Add(Me.Label9)
         Me.pnl_execKSNO.Controls.Add(Me.lb_try)
         Me.pnl_execKSNO.Controls.Add(Me.Label6)
-        Me.pnl_execKSNO.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Millimeter, CType(128, Byte))
+        Me.pnl_execKSNO.Font = New System.Drawing.Font("MS UI Gothic", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.pnl_execKSNO.Location = New System.Drawing.Point(416, 88)
         Me.pnl_execKSNO.Name = "pnl_execKSNO"
         Me.pnl_execKSNO.Size = New System.Drawing.Size(392, 64)

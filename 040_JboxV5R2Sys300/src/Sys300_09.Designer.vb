@@ -123,7 +123,7 @@ Partial Class Sys300_09
         Me.bt_read_accessDB.BackColor = System.Drawing.SystemColors.Control
         Me.bt_read_accessDB.Location = New System.Drawing.Point(560, 0)
         Me.bt_read_accessDB.Name = "bt_read_accessDB"
-        Me.bt_read_accessDB.Size = New System.Drawing.Size(128, 22)
+        Me.bt_read_accessDB.Size = New System.Drawing.Size(128, 25)
         Me.bt_read_accessDB.TabIndex = 7
         Me.bt_read_accessDB.Text = "データ取込"
         '
