@@ -81,8 +81,8 @@ Public Module CvIMEv1
     Public Function StrToHankaku2(ByVal in_str As String) As String
         If in_str Is Nothing OrElse in_str.Length = 0 Then Return ""
         Dim str As String = CvStrConv(in_str, VbStrConv.Narrow)
-        str = Replace(str, ChrHsq, ChrZsq)
-        str = Replace(str, ChrHdq, ChrZdq)
+        str = str.Replace(ChrHsq, ChrZsq)
+        str = str.Replace(ChrHdq, ChrZdq)
         Return str
     End Function
 
@@ -141,7 +141,7 @@ Public Module CvIMEv1
 
     ''' <summary>百分率の文字列を数値にする。"8.5%" は 8.5。</summary>
     Public Function Cnv_Number_percent(ByVal in_str As String) As Double
-        Dim s As String = Replace(Replace(StrToHankaku(in_str), ",", ""), "%", "")
+        Dim s As String = StrToHankaku(in_str).Replace(",", "").Replace("%", "")
         Return Val(s.Trim)
     End Function
 

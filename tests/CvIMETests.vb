@@ -44,6 +44,13 @@ Public Class CvIMETests
         Assert.Equal(8.5, CvIMEv1.Cnv_Number_percent("８.５%"))
     End Sub
 
+    ' [301] settings: a cleared tax or rate box reads as 0 (Replace on "" gave Nothing and ended the program);
+    ' text that trims to nothing stays "".
+    <Fact> Public Sub EmptyTextAfterReplace()
+        Assert.Equal(0.0, CvIMEv1.Cnv_Number_percent(""))
+        Assert.Equal("", CvIMEv1.StrToHankaku2("　"))
+    End Sub
+
     <Fact> Public Sub MarksAndWareki()
         Assert.Equal("ナ", CvIMEv1.ConvMarcChar("なつめ", 1, 0, 1))
         Assert.Equal("か", CvIMEv1.ConvMarcChar("ガクシュウ", 1, 0, 0))

@@ -282,6 +282,25 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [301] A 著者記号 typed over the computed one after a MARC hit is the one stored; after a local hit the
+    ' computed 巻冊記号 (the title's volume) is shown and stored.
+    <Fact> Public Sub RegistrationStoresTypedMarks()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Exec(cn, "UPDATE j23_book1 SET j23_isbn13='9784834000825' WHERE j23_code=7")
+                         Exec(cn, "UPDATE j23_book2 SET j23_volume='2' WHERE j23_code=7")
+                         Using f As New Form
+                             Dim s As New Sys300_01 : f.Controls.Add(s) : f.Show()
+                             Enter(Find(s, "i_isbn"), "4915512576")
+                             Find(s, "i_m30_writermarc").Text = "XY"
+                             Enter(Find(s, "i_kakaku"), "1500") : Enter(Find(s, "i_zousyono"), "0000002")
+                             Enter(Find(s, "i_isbn"), "9784834000825")
+                             Enter(Find(s, "i_kakaku"), "800") : Enter(Find(s, "i_zousyono"), "0000003")
+                         End Using
+                         Assert.Equal("XY|2", Value(cn, "SELECT m30_writermarc FROM m30_collection WHERE m30_code='0000002'") & "|" & Value(cn, "SELECT m30_volmarc FROM m30_collection WHERE m30_code='0000003'"))
+                     End Sub)
+    End Sub
+
     ' [309] A copy number moves to a free number with its loan rows; a number in use is refused.
     <Fact> Public Sub RenumberCopy()
         WithScreenDb(Sub(cn, web)

@@ -212,6 +212,11 @@ Public Module Sys300_DB_Lib
             db_m30_another = Cnv_another(in_m30_another)
         End If
         '-----------------------------
+        db_m30_ndc = Cnv_NDC(in_m30_ndc)
+        db_m30_writermarc = Cnv_marc(in_m30_writermarc)
+        db_m30_libmarc = Cnv_marc(in_m30_libmarc)
+        db_m30_volmarc = Cnv_marc(in_m30_volmarc)
+        '-----------------------------
         db_m30_version = db_j23_version '版次
         '-----------------------------
         db_m30_info = "" '注意事項

@@ -151,6 +151,9 @@ Partial Public Class Sys300_01
 
         SearchIMarcData_ConvWritermarc(db_m30_writermarc, db_Writer1Yomi)
         SearchIMarcData_ConvLibmarc(db_m30_libmarc, db_Writer1Yomi, db_j23_bnamey)
+        i_m30_writermarc.Text = db_m30_writermarc
+        i_m30_libmarc.Text = db_m30_libmarc
+        i_m30_volmarc.Text = db_m30_volmarc
 
         ReadKeywordData(SQL_Con, db_j23_code)
         Make_m30_collection_default_for_Sys300_01_Only1(i_kintai.Checked, ck_zeikomi.Checked, ck_m30_another.Checked, i_m30_m05_code.Text, i_m30_m31_code.Text, i_m30_inputday.Text, i_m30_receiveday.Text, i_m30_m03_code.Text, i_m30_m04_code.Text, i_m30_m37_code.Text, i_m30_furnishingsflg_code.Text, ck_m30_newbook.Checked, i_m30_another.Text, i_m30_ndc.Text, i_m30_writermarc.Text, i_m30_libmarc.Text, i_m30_volmarc.Text)
