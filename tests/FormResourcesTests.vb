@@ -47,6 +47,12 @@ Public Class FormResourcesTests
                         g.Emit(OpCodes.Ldarg_0) : g.Emit(OpCodes.Call, init) : g.Emit(OpCodes.Ret)
                         dm.Invoke(Nothing, {o})
                         CType(o, IDisposable).Dispose()
+                        ' The test host is not the program: a single-instance mutex its type initializer took here
+                        ' (StartUp's Jbox_XXXX) is let go, or every later check in this process would find it running.
+                        For Each fm In t.GetFields(BindingFlags.Static Or BindingFlags.Public Or BindingFlags.NonPublic)
+                            Dim m = TryCast(If(fm.FieldType Is GetType(Threading.Mutex), fm.GetValue(Nothing), Nothing), Threading.Mutex)
+                            If m IsNot Nothing Then m.ReleaseMutex() : m.Close()
+                        Next
                     Catch ex As Exception
                         Dim ie = If(TypeOf ex Is TargetInvocationException, ex.InnerException, ex)
                         If TypeOf ie Is MissingManifestResourceException OrElse TypeOf ie Is InvalidCastException OrElse
