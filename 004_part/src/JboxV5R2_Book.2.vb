@@ -1580,23 +1580,14 @@ Public Module JboxV5R2_Book
         SQL_cmd.ExecuteNonQuery()
         SQL_cmd.Dispose()
 
-        ' Setting d01_d02_code to -1 keeps the lend inside every "d01_d02_code<=0"
-        ' outstanding-lend filter in this module, and d01_d02_code_old keeps the return code it
-        ' pointed at.
-        S = "UPDATE d01_lend SET d01_syncflg=d01_syncflg+1,d01_d02_code_old=d01_d02_code,d01_d02_code=-1 WHERE" & _
-            " d01_d02_code=" & d02_code.ToString
-        SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)
-        SQL_cmd.ExecuteNonQuery()
-        SQL_cmd.Dispose()
-
         S = "SELECT d02_code,d02_j23_code FROM d02_return WHERE" & _
             " d02_valid=1 AND" & _
             " d02_code=" & d02_code.ToString
         SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)
         SQL_rd = SQL_cmd.ExecuteReader()
 
-        ' Zero goes back to the caller when the first update cancelled no return row; the copy
-        ' flag and the title summary are then left untouched.
+        ' Zero goes back to the caller when the first update cancelled no return row; the lends,
+        ' the copy flag and the title summary are then left untouched.
         d02_code = 0
         If SQL_rd.Read() Then
             w_int64 = SQL_rd.GetSqlInt64(0)
@@ -1608,6 +1599,14 @@ Public Module JboxV5R2_Book
         SQL_cmd.Dispose()
 
         If d02_code > 0 Then
+            ' Setting d01_d02_code to -1 keeps the lend inside every "d01_d02_code<=0"
+            ' outstanding-lend filter in this module, and d01_d02_code_old keeps the return code it
+            ' pointed at.
+            S = "UPDATE d01_lend SET d01_syncflg=d01_syncflg+1,d01_d02_code_old=d01_d02_code,d01_d02_code=-1 WHERE" & _
+                " d01_d02_code=" & d02_code.ToString
+            SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)
+            SQL_cmd.ExecuteNonQuery()
+            SQL_cmd.Dispose()
             Set_m30_collection_lendingflg(SQL_Con, m30_code, 1)
             Remake_j23_book5_by_j23_code(SQL_Con, j23_code)
         End If
