@@ -458,4 +458,21 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' The 403 detail, 411 history and 401 file-check dialogs keep their designed size (Mono scaled
+    ' AutoScaleBaseSize forms by its own font metrics, past a 1280 px wide screen).
+    <Fact> Public Sub DialogsKeepDesignSize()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_01
+                   OnScreen(s, Sub()
+                                   Dim d() As Form = {New Sys400_03_Detail("", 0, ""), New Sys400_11_rireki("000001", New CheckBox), New Sys400_01_CheckFromFile(s)}
+                                   Dim designed() As Size = {New Size(992, 663), New Size(978, 645), New Size(986, 682)}
+                                   For i As Integer = 0 To 2
+                                       d(i).Show() : Application.DoEvents()
+                                       Assert.Equal(designed(i), d(i).ClientSize)
+                                       d(i).Close()
+                                   Next
+                               End Sub)
+               End Sub)
+    End Sub
+
 End Class

@@ -575,7 +575,7 @@ Partial Class Sys400_01
         Me.bt_CheckFromFile.BackColor = System.Drawing.SystemColors.Control
         Me.bt_CheckFromFile.Location = New System.Drawing.Point(24, 32)
         Me.bt_CheckFromFile.Name = "bt_CheckFromFile"
-        Me.bt_CheckFromFile.Size = New System.Drawing.Size(128, 22)
+        Me.bt_CheckFromFile.Size = New System.Drawing.Size(128, 24)
         Me.bt_CheckFromFile.TabIndex = 16
         Me.bt_CheckFromFile.Text = "ファイルから読込"
         '

@@ -423,7 +423,7 @@ Partial Class Sys400_01_CheckFromFile
         '
         'Sys400_01_CheckFromFile
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(986, 682)
         Me.Controls.Add(Me.GroupBox3)

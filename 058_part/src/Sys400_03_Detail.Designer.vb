@@ -35,7 +35,7 @@ Partial Class Sys400_03_Detail
         '
         'Sys400_03_Detail
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(223, Byte), CType(217, Byte), CType(203, Byte))
         Me.ClientSize = New System.Drawing.Size(992, 663)
         Me.Controls.Add(Me.bt_close)

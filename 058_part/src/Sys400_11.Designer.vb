@@ -103,7 +103,7 @@ Partial Public Class Sys400_11
         Me.bt_tuika_1.BackColor = System.Drawing.SystemColors.Control
         Me.bt_tuika_1.Location = New System.Drawing.Point(344, 16)
         Me.bt_tuika_1.Name = "bt_tuika_1"
-        Me.bt_tuika_1.Size = New System.Drawing.Size(136, 22)
+        Me.bt_tuika_1.Size = New System.Drawing.Size(136, 24)
         Me.bt_tuika_1.TabIndex = 221
         Me.bt_tuika_1.Text = "変更リストに追加"
         '

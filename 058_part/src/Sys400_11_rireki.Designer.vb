@@ -469,7 +469,7 @@ Partial Class Sys400_11_rireki
         '
         'Sys400_11_rireki
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(978, 645)
         Me.Controls.Add(Me.cb3_m30_remove)
