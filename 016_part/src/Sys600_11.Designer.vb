@@ -317,7 +317,7 @@ Partial Class Sys600_11
         Me.Cb_newcode.CheckState = System.Windows.Forms.CheckState.Checked
         Me.Cb_newcode.Location = New System.Drawing.Point(920, 152)
         Me.Cb_newcode.Name = "Cb_newcode"
-        Me.Cb_newcode.Size = New System.Drawing.Size(88, 40)
+        Me.Cb_newcode.Size = New System.Drawing.Size(104, 40)
         Me.Cb_newcode.TabIndex = 266
         Me.Cb_newcode.Text = "コード　　　自動割付"
         Me.Cb_newcode.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

@@ -59,7 +59,7 @@ Partial Class JboxV5R2_Help01
         '
         'JboxV5R2_Help01
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(842, 407)
         Me.Controls.Add(Me.MsgBx)
