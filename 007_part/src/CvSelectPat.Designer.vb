@@ -95,7 +95,7 @@ Partial Class CvSelectPat
         '
         'CvSelectPat
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(5, 12)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.DarkGray
         Me.ClientSize = New System.Drawing.Size(802, 607)
         Me.Controls.Add(Me.Button1)
