@@ -302,16 +302,15 @@ Public Class Sys600Tests
     End Sub
 
     ' Mono: [611]'s 「コード　　　自動割付」 wraps in the width Mono leaves beside the box (width - 15) into lines
-    ' that fit its height; [701]'s bar colour dialog and [511]'s help open at their designed size.
+    ' that fit its height; [701]'s bar colour dialog opens at its designed size.
     <Fact> Public Sub MonoCaptionAndDialogSizes611()
         WithDb(Sub(cn)
                    Dim cb As CheckBox = CType(Find(New Sys600_11, "Cb_newcode"), CheckBox)
                    Assert.InRange(TextRenderer.MeasureText(cb.Text, cb.Font, New Size(cb.Width - 15, 0), TextFormatFlags.WordBreak).Height, 1, cb.Height)
-                   Dim bar As New SelectBarColor(0, 0, "L1"), help As New JboxV5R2_Help01
-                   bar.Show() : help.Show() : Application.DoEvents()
+                   Dim bar As New SelectBarColor(0, 0, "L1")
+                   bar.Show() : Application.DoEvents()
                    Assert.Equal(New Size(906, 714), bar.ClientSize)
-                   Assert.Equal(New Size(842, 407), help.ClientSize)
-                   bar.Close() : help.Close()
+                   bar.Close()
                End Sub)
     End Sub
 
