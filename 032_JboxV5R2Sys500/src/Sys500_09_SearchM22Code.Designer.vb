@@ -86,7 +86,7 @@ Partial Class Sys500_09_SearchM22Code
         Me.bt_SrchStr.BackColor = System.Drawing.SystemColors.Control
         Me.bt_SrchStr.Location = New System.Drawing.Point(224, 0)
         Me.bt_SrchStr.Name = "bt_SrchStr"
-        Me.bt_SrchStr.Size = New System.Drawing.Size(56, 22)
+        Me.bt_SrchStr.Size = New System.Drawing.Size(56, 24)
         Me.bt_SrchStr.TabIndex = 2
         Me.bt_SrchStr.Text = "検索"
         '
@@ -123,7 +123,7 @@ Partial Class Sys500_09_SearchM22Code
         Me.bt_can.BackColor = System.Drawing.SystemColors.Control
         Me.bt_can.Location = New System.Drawing.Point(664, 312)
         Me.bt_can.Name = "bt_can"
-        Me.bt_can.Size = New System.Drawing.Size(56, 22)
+        Me.bt_can.Size = New System.Drawing.Size(56, 24)
         Me.bt_can.TabIndex = 3
         Me.bt_can.Text = "戻る"
         '
