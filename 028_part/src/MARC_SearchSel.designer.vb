@@ -263,7 +263,7 @@ Partial Public Class MARC_SearchSel
         '
         'MARC_SearchSel
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(6, 13)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(888, 487)
         Me.Controls.Add(Me.bt_Close)

@@ -294,7 +294,7 @@ Partial Public Class Sys300_06_Search_1_elem
         '
         'Sys300_06_Search_1_elem
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 16)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(223, Byte), CType(217, Byte), CType(203, Byte))
         Me.ClientSize = New System.Drawing.Size(962, 482)
         Me.Controls.Add(Me.Panel20)

@@ -294,7 +294,7 @@ Partial Class Sys300_06_ModExec
         '
         'Sys300_06_ModExec
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 16)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(962, 618)
         Me.Controls.Add(Me.Panel04)

@@ -895,7 +895,7 @@ Partial Class EditBook_Item
         '
         'EditBook_Item
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 15)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(898, 698)
         Me.Controls.Add(Me.bt_ItemMod)

@@ -314,7 +314,7 @@ Partial Class JboxV5R2_Select_1_srch
         '
         'JboxV5R2_Select_1_srch
         '
-        Me.AutoScaleBaseSize = New System.Drawing.Size(7, 16)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(223, Byte), Integer), CType(CType(217, Byte), Integer), CType(CType(203, Byte), Integer))
         Me.ClientSize = New System.Drawing.Size(962, 482)
         Me.Controls.Add(Me.Panel1)
