@@ -104,4 +104,15 @@ Public Class FormResourcesTests
         Next
         Return keys
     End Function
+
+    ' Shows each dialog as the program does and gives back its client size once Mono has laid it out
+    ' (a form whose designer sets AutoScaleBaseSize is scaled by Mono's own font metrics); each is closed after.
+    Friend Shared Function ShownSizes(ByVal ParamArray dialogs() As Form) As Size()
+        Return dialogs.Select(Function(d)
+                                  d.Show() : Application.DoEvents()
+                                  Dim z As Size = d.ClientSize
+                                  d.Close()
+                                  Return z
+                              End Function).ToArray()
+    End Function
 End Class

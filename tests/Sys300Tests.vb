@@ -529,12 +529,8 @@ Public Class Sys300Tests
     ' [308]'s search-item and change dialogs, the contents dialog, [301]'s MARC pick and [411]'s search-item
     ' dialog keep their designed width when shown (scaled by Mono's font metrics they ran past a 1280-wide screen).
     <Fact> Public Sub WideDialogsKeepDesignedWidth()
-        Dim widths As New List(Of Integer)
-        For Each f As Form In New Form() {New Sys300_06_Search_1_elem(), New Sys300_06_ModExec(), New EditBook_Item(True), New MARC_SearchSel(), New JboxV5R2_Select_1_srch()}
-            f.Show() : Application.DoEvents()
-            widths.Add(f.ClientSize.Width) : f.Close()
-        Next
-        Assert.Equal({962, 962, 898, 888, 962}, widths)
+        Dim shown = FormResourcesTests.ShownSizes(New Sys300_06_Search_1_elem(), New Sys300_06_ModExec(), New EditBook_Item(True), New MARC_SearchSel(), New JboxV5R2_Select_1_srch())
+        Assert.Equal({962, 962, 898, 888, 962}, shown.Select(Function(z) z.Width).ToArray())
     End Sub
 End Class
 

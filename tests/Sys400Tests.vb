@@ -464,13 +464,8 @@ Public Class Sys400Tests
         WithDb(Sub(cn)
                    Dim s As New Sys400_01
                    OnScreen(s, Sub()
-                                   Dim d() As Form = {New Sys400_03_Detail("", 0, ""), New Sys400_11_rireki("000001", New CheckBox), New Sys400_01_CheckFromFile(s)}
-                                   Dim designed() As Size = {New Size(992, 663), New Size(978, 645), New Size(986, 682)}
-                                   For i As Integer = 0 To 2
-                                       d(i).Show() : Application.DoEvents()
-                                       Assert.Equal(designed(i), d(i).ClientSize)
-                                       d(i).Close()
-                                   Next
+                                   Assert.Equal({New Size(992, 663), New Size(978, 645), New Size(986, 682)},
+                                                FormResourcesTests.ShownSizes(New Sys400_03_Detail("", 0, ""), New Sys400_11_rireki("000001", New CheckBox), New Sys400_01_CheckFromFile(s)))
                                End Sub)
                End Sub)
     End Sub

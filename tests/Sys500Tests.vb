@@ -480,14 +480,8 @@ Public Class Sys500Tests
     ' [511]'s help dialog and the frame pickers of [611] and [408] open at their designed width (Mono scaled them
     ' by its own font metrics to 1024-1030 px, past a 1280 px screen from the cascade's later positions).
     <Fact> Public Sub WideDialogsKeepDesignedWidth()
-        Dim dialogs As Form() = {New JboxV5R2_Help01, New CvSelectPat("ポップアップ枠選択", Color.White, "", ""), New CvSelectWakutop("読書履歴枠選択", Color.White, "", "")}
-        Dim widths As New List(Of Integer)
-        For Each d As Form In dialogs
-            d.Show() : Application.DoEvents()
-            widths.Add(d.ClientSize.Width)
-            d.Dispose()
-        Next
-        Assert.Equal({842, 802, 800}, widths)
+        Dim shown = FormResourcesTests.ShownSizes(New JboxV5R2_Help01, New CvSelectPat("ポップアップ枠選択", Color.White, "", ""), New CvSelectWakutop("読書履歴枠選択", Color.White, "", ""))
+        Assert.Equal({842, 802, 800}, shown.Select(Function(z) z.Width).ToArray())
     End Sub
 
 End Class

@@ -307,10 +307,7 @@ Public Class Sys600Tests
         WithDb(Sub(cn)
                    Dim cb As CheckBox = CType(Find(New Sys600_11, "Cb_newcode"), CheckBox)
                    Assert.InRange(TextRenderer.MeasureText(cb.Text, cb.Font, New Size(cb.Width - 15, 0), TextFormatFlags.WordBreak).Height, 1, cb.Height)
-                   Dim bar As New SelectBarColor(0, 0, "L1")
-                   bar.Show() : Application.DoEvents()
-                   Assert.Equal(New Size(906, 714), bar.ClientSize)
-                   bar.Close()
+                   Assert.Equal({New Size(906, 714)}, FormResourcesTests.ShownSizes(New SelectBarColor(0, 0, "L1")))
                End Sub)
     End Sub
 
