@@ -147,6 +147,15 @@ Public Class LendingTests
                      Assert.Contains("他者に貸出されたため取消できません。(コード２)", Seen)
                      ' The refusal changes nothing: 0000001's loan stays closed by its still valid return, only 0000002's is open.
                      Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, "SELECT d01_m22_code,CASE WHEN d01_d02_code>0 THEN 'closed' ELSE 'open' END,d02_valid FROM d01_lend LEFT JOIN d02_return ON d01_d02_code=d02_code ORDER BY d01_code"))
+                     ' 0000002 returns it and that return is cancelled: the re-opened loan (-1) counts as lent, so 0000001's
+                     ' older return shows 貸出中 and its cancel is refused again, with no row changed.
+                     Scan(d.Sys200_02_frm, "i_m30_code", "000000001")
+                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     Assert.Same(CType(F(d.Sys200_02_frm, "Btn_torikeshiN"), Label).Image, CType(F(d.Sys200_02_frm, "BtD01"), Label())(1).Image)
+                     Seen.Clear()
+                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     Assert.Contains("他者に貸出されたため取消できません。(コード２)", Seen)
+                     Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, "SELECT d01_m22_code,CASE WHEN d01_d02_code>0 THEN 'closed' ELSE 'open' END,d02_valid FROM d01_lend LEFT JOIN d02_return ON d01_d02_code=d02_code ORDER BY d01_code"))
                  End Sub)
     End Sub
 

@@ -1564,15 +1564,15 @@ Public Module JboxV5R2_Book
         Dim w_int32 As SqlTypes.SqlInt32
         Dim w_int64 As SqlTypes.SqlInt64
 
-        ' The return row is invalidated only when the copy has no lend that is both valid and has
-        ' d01_d02_code exactly 0; the NOT IN list is empty otherwise.
+        ' The return row is invalidated only when the copy has no lend that is both valid and still
+        ' open (d01_d02_code 0, or -1 for a lend re-opened by a cancel); the NOT IN list is empty otherwise.
         S = "UPDATE d02_return SET d02_syncflg=d02_syncflg+1,d02_valid=1 WHERE" & _
             " d02_valid=0 AND" & _
             " d02_code=" & d02_code.ToString & " AND" & _
             " d02_m30_code NOT IN" & _
             " (SELECT d01_m30_code FROM d01_lend WHERE" & _
             " d01_valid=0 AND" & _
-            " d01_d02_code=0 AND" & _
+            " d01_d02_code<=0 AND" & _
             " d01_m30_code=@m30_code)"
 
         SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)

@@ -585,11 +585,11 @@ Public Class Sys200_02
 
             ' 貸出中一覧（貸出中・返却ボタン記号化用）
             For i = 0 To Me.ListLogN - 1
-                ' Counts open lends (no return code yet) of the same item code. A non-zero count
+                ' Counts open lends (return code 0, or -1 once re-opened by a cancel) of the same item code. A non-zero count
                 ' means the item is out again, and its row then shows Btn_torikeshiN's image.
                 sql = "SELECT COUNT(d01_code) FROM d01_lend" & _
                           " WHERE d01_valid=0" & _
-                            " AND d01_d02_code=0" & _
+                            " AND d01_d02_code<=0" & _
                             " AND d01_m30_code=@m30_code"
                 cmd = SqlLog.SQL_Con_NewSqlCommand(sql, SQL_Con)
                 cmd.Parameters.AddWithValue("@m30_code", LlD02(i))
