@@ -490,6 +490,7 @@ Public Class Sys700_05
         Dim Fm As New Sys700_05_SearchServer(NowServer, cb_ServerName)
 
         Fm.ShowDialog()
+        Fm.Dispose()
         Application.DoEvents()
 
 
@@ -707,6 +708,7 @@ Public Class Sys700_05
         Dim Fm As New Sys700_05_Sound23
 
         Fm.ShowDialog()
+        Fm.Dispose()
 
     End Sub
 

@@ -304,6 +304,7 @@ Public Class Sys600_01_Pnl
             f1.FormBorderStyle = FormBorderStyle.FixedToolWindow
             ' ShowDialog blocks until the detail dialog is closed.
             f1.ShowDialog()
+            f1.Dispose()
 
         End If
 

@@ -244,6 +244,7 @@ Public Class Sys600_02_Pnl
             pnewLB.StartPosition = FormStartPosition.CenterParent
             pnewLB.FormBorderStyle = FormBorderStyle.FixedToolWindow
             pnewLB.ShowDialog()
+            pnewLB.Dispose()
         End If
     End Sub
 

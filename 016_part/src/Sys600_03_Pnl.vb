@@ -267,6 +267,7 @@ Public Class Sys600_03_Pnl
             wwww.FormBorderStyle = FormBorderStyle.FixedToolWindow
 
             wwww.ShowDialog()
+            wwww.Dispose()
         End If
     End Sub
 

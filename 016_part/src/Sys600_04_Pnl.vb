@@ -262,6 +262,7 @@ Public Class Sys600_04_Pnl
         ChkOutForm.StartPosition = FormStartPosition.CenterParent
         ChkOutForm.FormBorderStyle = FormBorderStyle.FixedToolWindow
         ChkOutForm.ShowDialog()
+        ChkOutForm.Dispose()
 
     End Sub
     Private Sub LblCd_MouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)

@@ -384,6 +384,7 @@ Public Class Sys600_06_Pnl
             SelForm.StartPosition = FormStartPosition.CenterParent
             SelForm.FormBorderStyle = FormBorderStyle.FixedToolWindow
             SelForm.ShowDialog()
+            SelForm.Dispose()
         ElseIf tmpIndex = 0 Then
             MsgBox("「１：図書」は変更できません。", MsgBoxStyle.OkOnly, "メディアコード設定")
             Return

@@ -264,6 +264,7 @@ Public Class Sys600_08_Pnl
 
     'モーダルダイアログとして画面表示する 
     myDialog.ShowDialog()
+    myDialog.Dispose()
 
   End Sub
 
