@@ -363,6 +363,7 @@ Public Class Sys200_01
         Dim Sse As New JboxV5R2_SelectUser(yoyaku_user)
 
         Sse.ShowDialog()
+        Sse.Dispose()
 
 
     End Sub

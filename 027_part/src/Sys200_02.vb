@@ -1224,6 +1224,7 @@ Public Class Sys200_02
             Case 2
                 pup = New Sys200_02_TypC_NotBook(False)
                 pup.ShowDialog()
+                pup.Dispose()
             Case Else
                 ' A sound name shorter than 3 characters gets a MessageBox, and any other gets the
                 ' popup with True. Title_type 2 always gets the popup with False.
@@ -1233,6 +1234,7 @@ Public Class Sys200_02
                     PlaySound(Sound_ph & snd, 0, CType((SND_ASYNC Or &H1), Int32))
                     pup = New Sys200_02_TypC_NotBook(True)
                     pup.ShowDialog()
+                    pup.Dispose()
                 End If
         End Select
     End Sub
@@ -1243,12 +1245,14 @@ Public Class Sys200_02
             Case 2
                 pup = New Sys200_02_TypC_NotLending(False)
                 pup.ShowDialog()
+                pup.Dispose()
             Case Else
                 If snd.Length < 3 Then
                     MessageBox.Show("この資料は貸出されていません。", "返却", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
                     pup = New Sys200_02_TypC_NotLending(True)
                     pup.ShowDialog()
+                    pup.Dispose()
                 End If
         End Select
     End Sub
@@ -1259,6 +1263,7 @@ Public Class Sys200_02
             Case 2
                 pup = New Sys200_02_TypC_FounfReserveBook()
                 pup.ShowDialog()
+                pup.Dispose()
             Case Else
                 ' Layouts other than 2 list the held items through DispReserveBookKeep with
                 ' ret_d03_code_list_n.

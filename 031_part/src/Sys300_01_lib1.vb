@@ -558,7 +558,9 @@ Public Module Sys300_01_lib1
                 frm.lb_Hitcount.Text = ISBN_MultiN.ToString & "件あります"
 
                 frm.ShowDialog()
-                Return frm.SelectN
+                i = frm.SelectN
+                frm.Dispose()
+                Return i
 
 
             End If

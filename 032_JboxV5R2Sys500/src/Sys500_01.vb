@@ -531,6 +531,7 @@ Public Class Sys500_01
                 If frm_Sys500_01_PnlSel1.DataMod Then
                     Update_m01_grade(d_cod(w_mod_sub), frm_Sys500_01_PnlSel1.w_name, frm_Sys500_01_PnlSel1.w_imp, frm_Sys500_01_PnlSel1.w_note, frm_Sys500_01_PnlSel1.w_kubun)
                 End If
+                frm_Sys500_01_PnlSel1.Dispose()
 
             End If
         End If

@@ -262,6 +262,7 @@ Partial Public Class Sys500_02_Pnl
             pnl.StartPosition = FormStartPosition.CenterParent
             pnl.FormBorderStyle = FormBorderStyle.FixedToolWindow
             pnl.ShowDialog()
+            pnl.Dispose()
         End If
     End Sub
 

@@ -1623,6 +1623,7 @@ Public Class Sys500_05
 
         Me.Enabled = False
         wForm.ShowDialog()
+        wForm.Dispose()
         Me.Enabled = True
     End Sub
 #End Region

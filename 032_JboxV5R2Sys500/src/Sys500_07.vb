@@ -735,6 +735,7 @@ Partial Public Class Sys500_07
         ' The whole code array is passed, so only the first UserCount entries are current.
         Dim md As New Sys500_07_Mod(UsrCod, UserCount, i_m22_info.Text)
         md.ShowDialog()
+        md.Dispose()
     End Sub
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean

@@ -40,6 +40,7 @@ Public Class Sys500_08
         If FORM_Sys500_08_Srch.UserCode.Length > 0 Then
             UsrCodeOld.Text = FORM_Sys500_08_Srch.UserCode
         End If
+        FORM_Sys500_08_Srch.Dispose()
 
     End Sub
 

@@ -356,6 +356,7 @@ Public Class Sys500_12_Pnl
             frm.StartPosition = FormStartPosition.CenterParent
             frm.FormBorderStyle = Windows.Forms.FormBorderStyle.FixedToolWindow
             frm.ShowDialog()
+            frm.Dispose()
         End If
 
     End Sub
