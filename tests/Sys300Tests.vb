@@ -526,6 +526,21 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [308] The change dialog that 変更実行 opens is disposed once closed (left to the finalizer, Mono's
+    ' Form.Dispose laid out its long-closed owner there and a GDI+ error ended the program).
+    <Fact> Public Sub BulkChangeDialogDisposed()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Using f As New Form
+                             Dim s As New Sys300_06 : f.Controls.Add(s) : f.Show()
+                             Enter(Find(s, "i_1_m30_code"), "0000001")
+                             Dim dlg As Form = Nothing
+                             Answer(Of Form)(Sub() CType(Find(s, "bt_ModExec"), Button).PerformClick(), Sub(d) dlg = d, "Sys300_06_ModExec")
+                             Assert.True(dlg.IsDisposed)
+                         End Using
+                     End Sub)
+    End Sub
+
     ' [308]'s search-item and change dialogs, the contents dialog, [301]'s MARC pick and [411]'s search-item
     ' dialog keep their designed width when shown (scaled by Mono's font metrics they ran past a 1280-wide screen).
     <Fact> Public Sub WideDialogsKeepDesignedWidth()

@@ -642,6 +642,7 @@ Partial Public Class Sys300_06
 
             Me.Cursor = Cursors.Default
             Me.Enabled = True
+            win_mod.Dispose()
         Else
             MsgBox("変更対象の蔵書がありません。", 0, "蔵書一括変更")
 

@@ -196,6 +196,7 @@ Public Class StartUp
                 If err_v2toR2 Then
                     JboxV5R2_BootErr_DB = New JboxV5R2_BootErr_DB(DB_Sql_Cons)
                     JboxV5R2_BootErr_DB.ShowDialog()
+                    JboxV5R2_BootErr_DB.Dispose()
                     MainWinGo = False
                     Application.Exit()
                 End If
@@ -230,7 +231,7 @@ Public Class StartUp
                 Return False
             End Try
         End Using
-        Call New JboxV5R2_BootErr_DB(DB_Sql_Cons).ShowDialog()
+        Using w As New JboxV5R2_BootErr_DB(DB_Sql_Cons) : w.ShowDialog() : End Using
         Return True
     End Function
 

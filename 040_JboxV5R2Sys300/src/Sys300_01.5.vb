@@ -471,7 +471,8 @@ Partial Public Class Sys300_01
     Private Function zousyo_reallocc_Confirmation(ByVal dbw_j23_code As Integer) As Boolean
         Dim F As New Sys300_01_Realloc(dbw_j23_code)
         F.ShowDialog()
-        Return F.realloc_flag
+        zousyo_reallocc_Confirmation = F.realloc_flag
+        F.Dispose()
     End Function
 
     Private Sub Standby_ISBN_Data()

@@ -418,6 +418,7 @@ Partial Public Class Sys300_01
             m13_equipflg08 = wf.NDC_E
             m13_equipflg18 = wf.NDC_another
         End If
+        wf.Dispose()
 
     End Sub
     Private Sub bt_SetupConvWritermarc_Click(sender As System.Object, e As System.EventArgs) Handles bt_SetupConvWritermarc.Click
@@ -453,6 +454,7 @@ Partial Public Class Sys300_01
             m13_equipflg04 = wf.MrcSize
             m13_equipflg15 = wf.MrcDaku
         End If
+        wf.Dispose()
 
     End Sub
     Private Sub bt_SetupConvLibmarc_Click(sender As System.Object, e As System.EventArgs) Handles bt_SetupConvLibmarc.Click
@@ -490,6 +492,7 @@ Partial Public Class Sys300_01
             m13_equipflg17 = wf.MrcOrig
 
         End If
+        wf.Dispose()
 
     End Sub
 
@@ -569,6 +572,7 @@ Partial Public Class Sys300_01
             l_IsData.BackColor = Color.LightYellow
             l_IsData.Visible = True
         End If
+        wf.Dispose()
         ' Runs whether or not a record was chosen, leaving the cursor ready for the next entry.
         i_zousyono.Text = ""
         i_zousyono.Focus()
@@ -605,6 +609,7 @@ Partial Public Class Sys300_01
             l_IsData.BackColor = Color.LightYellow
             l_IsData.Visible = True
         End If
+        wf.Dispose()
         ' Runs whether or not a record was chosen, as after a MARC search.
         i_zousyono.Text = ""
         i_zousyono.Focus()
@@ -638,6 +643,7 @@ Partial Public Class Sys300_01
 
         Bt_Guide.Visible = True
         Bt_Guide.Enabled = True
+        wk.Dispose()
     End Sub
 
 End Class

@@ -96,6 +96,7 @@ Partial Public Class Sys300_02
                                          Reserve1_res, OptPlandayDays, OPtDelayDays)
 
         Me.Enabled = True
+        dlg.Dispose()
     End Sub
 
     Private Sub bt_WriteGo_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_WriteGo.Click

@@ -157,19 +157,19 @@ Public Class EditBook_Item
     End Sub
 
     Private Sub bt_SelWriter1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter1.Click
-        Call New EditBook_WriterSelect(i_m27_wname1, i_m27_wnamey1).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m27_wname1, i_m27_wnamey1) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter2.Click
-        Call New EditBook_WriterSelect(i_m27_wname2, i_m27_wnamey2).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m27_wname2, i_m27_wnamey2) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter3.Click
-        Call New EditBook_WriterSelect(i_m27_wname3, i_m27_wnamey3).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m27_wname3, i_m27_wnamey3) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter4.Click
-        Call New EditBook_WriterSelect(i_m27_wname4, i_m27_wnamey4).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m27_wname4, i_m27_wnamey4) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter5.Click
-        Call New EditBook_WriterSelect(i_m27_wname5, i_m27_wnamey5).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m27_wname5, i_m27_wnamey5) : w.ShowDialog() : End Using
     End Sub
 
     ''' <summary>

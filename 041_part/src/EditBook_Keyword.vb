@@ -284,6 +284,7 @@ Public Class EditBook_Keyword
         f_SearchKeyword_org = False
         bt_KeywordMod.Visible = False
         w_Search.ShowDialog()
+        w_Search.Dispose()
     End Sub
 
     Private Sub bt_KeydowrdAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_KeydowrdAdd.Click

@@ -88,19 +88,19 @@ Public Class EditBook_Writer
     End Sub
 
     Private Sub bt_SelWriter1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter1.Click
-        Call New EditBook_WriterSelect(i_m25_name1, i_m25_namey1).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m25_name1, i_m25_namey1) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter2.Click
-        Call New EditBook_WriterSelect(i_m25_name2, i_m25_namey2).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m25_name2, i_m25_namey2) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter3.Click
-        Call New EditBook_WriterSelect(i_m25_name3, i_m25_namey3).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m25_name3, i_m25_namey3) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter4.Click
-        Call New EditBook_WriterSelect(i_m25_name4, i_m25_namey4).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m25_name4, i_m25_namey4) : w.ShowDialog() : End Using
     End Sub
     Private Sub bt_SelWriter5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelWriter5.Click
-        Call New EditBook_WriterSelect(i_m25_name5, i_m25_namey5).ShowDialog()
+        Using w As New EditBook_WriterSelect(i_m25_name5, i_m25_namey5) : w.ShowDialog() : End Using
     End Sub
 
 
