@@ -114,6 +114,7 @@ Public Class JboxV5R2_SelectBook
         'もしOKボタンなら検索形式１の対応する要素を更新
         If srch.mode_flg = 1 Then Call SetParentLabel(n, srch)
         If srch.mode_flg = 3 Then Call SetParentLabel(n, srch)
+        srch.Dispose()
 
         Me.Enabled = True
     End Sub

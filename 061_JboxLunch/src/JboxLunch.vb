@@ -982,6 +982,7 @@ Public Class JboxLunch
         Dim ViewVersions_w As New VersionList
         ViewVersions_w.TopMost = True
         ViewVersions_w.ShowDialog()
+        ViewVersions_w.Dispose()
     End Sub
 
     Private Sub JboxLuncher_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxLuncher.DoubleClick
