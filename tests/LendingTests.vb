@@ -135,7 +135,10 @@ Public Class LendingTests
                      Scan(d.Sys200_02_frm, "i_m30_code", "000000001")
                      Assert.Equal("0000001|1|0", Row(cn, "SELECT d02_m22_code,d02_returnflg,m30_lendingflg FROM d02_return JOIN m30_collection ON d02_m30_code=m30_code"))
                      ' Cancelling the return reopens the loan and marks the copy lent again.
-                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     ' Each user's loan of the copy: open or closed by a return, and that return's d02_valid.
+                     Dim loans As String = "SELECT d01_m22_code,CASE WHEN d01_d02_code>0 THEN 'closed' ELSE 'open' END,d02_valid FROM d01_lend LEFT JOIN d02_return ON d01_d02_code=d02_code ORDER BY d01_code"
+                     Dim firstRow As Label = CType(F(d.Sys200_02_frm, "BtD01"), Label())(1)
+                     Raise(firstRow, "OnClick", EventArgs.Empty)
                      Assert.Equal("1|-1|1", Row(cn, "SELECT d02_valid,d01_d02_code,m30_lendingflg FROM d02_return JOIN d01_lend ON d02_d01_code=d01_code JOIN m30_collection ON d01_m30_code=m30_code"))
                      Assert.DoesNotContain("他者に貸出されたため取消できません。(コード２)", Seen)
                      ' Returned again, then lent to 0000002 at a second desk: cancelling that return is refused.
@@ -143,19 +146,19 @@ Public Class LendingTests
                      Dim d2 As Sys200 = Desk(2)
                      Scan(d2.Sys200_03_frm, "i_m22_code", "0000002")
                      Scan(d2.Sys200_03_frm, "i_m22_code", "000000001")
-                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     Raise(firstRow, "OnClick", EventArgs.Empty)
                      Assert.Contains("他者に貸出されたため取消できません。(コード２)", Seen)
                      ' The refusal changes nothing: 0000001's loan stays closed by its still valid return, only 0000002's is open.
-                     Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, "SELECT d01_m22_code,CASE WHEN d01_d02_code>0 THEN 'closed' ELSE 'open' END,d02_valid FROM d01_lend LEFT JOIN d02_return ON d01_d02_code=d02_code ORDER BY d01_code"))
+                     Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, loans))
                      ' 0000002 returns it and that return is cancelled: the re-opened loan (-1) counts as lent, so 0000001's
                      ' older return shows 貸出中 and its cancel is refused again, with no row changed.
                      Scan(d.Sys200_02_frm, "i_m30_code", "000000001")
-                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
-                     Assert.Same(CType(F(d.Sys200_02_frm, "Btn_torikeshiN"), Label).Image, CType(F(d.Sys200_02_frm, "BtD01"), Label())(1).Image)
+                     Raise(firstRow, "OnClick", EventArgs.Empty)
+                     Assert.Same(CType(F(d.Sys200_02_frm, "Btn_torikeshiN"), Label).Image, firstRow.Image)
                      Seen.Clear()
-                     Raise(CType(F(d.Sys200_02_frm, "BtD01"), Label())(1), "OnClick", EventArgs.Empty)
+                     Raise(firstRow, "OnClick", EventArgs.Empty)
                      Assert.Contains("他者に貸出されたため取消できません。(コード２)", Seen)
-                     Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, "SELECT d01_m22_code,CASE WHEN d01_d02_code>0 THEN 'closed' ELSE 'open' END,d02_valid FROM d01_lend LEFT JOIN d02_return ON d01_d02_code=d02_code ORDER BY d01_code"))
+                     Assert.Equal("0000001|closed|0;0000002|open|", Row(cn, loans))
                  End Sub)
     End Sub
 
