@@ -547,6 +547,23 @@ Public Class Sys300Tests
         Dim shown = FormResourcesTests.ShownSizes(New Sys300_06_Search_1_elem(), New Sys300_06_ModExec(), New EditBook_Item(True), New MARC_SearchSel(), New JboxV5R2_Select_1_srch())
         Assert.Equal({962, 962, 898, 888, 962}, shown.Select(Function(z) z.Width).ToArray())
     End Sub
+
+    ' [308]'s and [411]'s search-item dialogs: 書名, then 著者 with 含む検索 still ticked, 森本, 設定 gives
+    ' 著者 a contains search (Stype 2; a fresh item's 0 was shown bare and left out of the search).
+    <Fact> Public Sub SearchItemSwitchKeepsContains()
+        Dim pick = Sub(d As Form)
+                       d.Show()
+                       Dim items = Find(d, "GroupBox1").Controls.OfType(Of RadioButton)()
+                       items.First(Function(r) r.Text = "書名").Checked = True
+                       items.First(Function(r) r.Text = "著者").Checked = True
+                       Find(d, "i_srch_tx3").Text = "森本"
+                       CType(Find(d, "bt_set"), Button).PerformClick()
+                   End Sub
+        Dim s As New Sys300_06_Search_1_elem, j As New JboxV5R2_Select_1_srch
+        pick(s) : pick(j)
+        Dim a = s.ElemList(s.RbSelectN), b = j.ElemList(j.RbSelectN)
+        Assert.Equal("著者 2 森本|著者 2 森本", a.DName & " " & a.Stype & " " & a.Prm3 & "|" & b.DName & " " & b.Stype & " " & b.Prm3)
+    End Sub
 End Class
 
 ' Starts the web stand-in (stubs/WebServer) on a free port, serving root; without one, a temporary

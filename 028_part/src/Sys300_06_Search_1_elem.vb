@@ -237,11 +237,13 @@ Partial Public Class Sys300_06_Search_1_elem
                 Panel00.Visible = True
                 Panel10.Visible = False
                 Panel20.Visible = False
-                ' Stype 0, the default for a fresh field, takes the contains branch.
+                ' Stype 0, the default for a fresh field, takes the contains branch. Stype is set here
+                ' too: an already checked radio raises no CheckedChanged.
                 If ElemList(RbSelectN).Stype = 1 Then
                     Rb_srch00_1.Checked = True
                 Else
                     Rb_srch00_2.Checked = True
+                    ElemList(RbSelectN).Stype = 2
                 End If
                 Select Case ElemList(RbSelectN).Ftype
                     Case 1 'IＳＢＮ

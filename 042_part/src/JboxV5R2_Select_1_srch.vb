@@ -304,11 +304,13 @@ Public Class JboxV5R2_Select_1_srch
                 Panel00.Visible = True
                 Panel10.Visible = False
                 Panel20.Visible = False
-                ' Any Stype other than 1, including the initial 0, opens as contains search.
+                ' Any Stype other than 1, including the initial 0, opens as contains search. Stype is
+                ' set here too: an already checked radio raises no CheckedChanged.
                 If ElemList(RbSelectN).Stype = 1 Then
                     Rb_srch00_1.Checked = True
                 Else
                     Rb_srch00_2.Checked = True
+                    ElemList(RbSelectN).Stype = 2
                 End If
                 Select Case ElemList(RbSelectN).Ftype
                     Case 1
