@@ -564,6 +564,21 @@ Public Class Sys300Tests
         Dim a = s.ElemList(s.RbSelectN), b = j.ElemList(j.RbSelectN)
         Assert.Equal("著者 2 森本|著者 2 森本", a.DName & " " & a.Stype & " " & a.Prm3 & "|" & b.DName & " " & b.Stype & " " & b.Prm3)
     End Sub
+
+    ' The book editor's author and keyword pick dialogs: the twelve list rows their own code lays out are as
+    ' tall as a line of the dialog's font (at 15 px Mono drew no text in them), and the list and its scroll bar
+    ' stay inside the dialog.
+    <Fact> Public Sub PickListRowsFitALine()
+        WithScreenDb(Sub(cn, web)
+                         For Each d As Form In {New EditBook_WriterSelect(New TextBox, New TextBox), New EditBook_KeywordSelect(New TextBox, New TextBox)}
+                             d.Show() : Application.DoEvents()
+                             Dim list As Control = Find(d, "Pnl_DataList"), line As Integer = TextRenderer.MeasureText("著者名", d.Font).Height
+                             Assert.Equal(24, list.Controls.OfType(Of Label)().Count(Function(l) l.Visible AndAlso l.Height >= line))
+                             Assert.InRange(Math.Max(list.Bottom, Find(d, "VScrlBar_DataList").Bottom), 0, d.ClientSize.Height)
+                             d.Close()
+                         Next
+                     End Sub)
+    End Sub
 End Class
 
 ' Starts the web stand-in (stubs/WebServer) on a free port, serving root; without one, a temporary

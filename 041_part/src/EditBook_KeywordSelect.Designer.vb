@@ -101,7 +101,7 @@ Partial Class EditBook_KeywordSelect
 		Me.l_namey.BackColor = System.Drawing.Color.WhiteSmoke
 		Me.l_namey.Location = New System.Drawing.Point(224, 8)
 		Me.l_namey.Name = "l_namey"
-		Me.l_namey.Size = New System.Drawing.Size(216, 15)
+		Me.l_namey.Size = New System.Drawing.Size(216, 16)
 		Me.l_namey.TabIndex = 3
 		Me.l_namey.Text = "キーワードヨミ"
 		Me.l_namey.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -112,7 +112,7 @@ Partial Class EditBook_KeywordSelect
 		Me.l_name.BackColor = System.Drawing.Color.WhiteSmoke
 		Me.l_name.Location = New System.Drawing.Point(8, 16)
 		Me.l_name.Name = "l_name"
-		Me.l_name.Size = New System.Drawing.Size(216, 15)
+		Me.l_name.Size = New System.Drawing.Size(216, 16)
 		Me.l_name.TabIndex = 2
 		Me.l_name.Text = "キーワード"
 		Me.l_name.TextAlign = System.Drawing.ContentAlignment.MiddleCenter

@@ -184,8 +184,8 @@ Public Class EditBook_KeywordSelect
 		Do While iii <= DataListMax
 			'' 名称１
 			Lx = 2
-			' Rows are stacked 1 pixel apart from Y = 2. With a 15 pixel label, row 2 is at 18 and
-			' row 12 at 178, so the panel height below is 193.
+			' Rows are stacked 1 pixel apart from Y = 2. With a 16 pixel label, row 2 is at 19 and
+			' row 12 at 189, so the panel height below is 207.
 			Ly = 1 + ((l_name.Height + 1) * (iii - 1)) + 1
 
 			w_box = New System.Windows.Forms.Label

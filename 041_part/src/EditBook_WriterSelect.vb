@@ -220,8 +220,8 @@ Public Class EditBook_WriterSelect
 
         ' 一覧エリア左上設定
         With Me
-            ' Rows are stacked with a 1-pixel gap: Y = 2 + (15 + 1) * (n - 1) with the designer
-            ' label height of 15. Row 1 sits at 2 and row 12 at 178.
+            ' Rows are stacked with a 1-pixel gap: Y = 2 + (16 + 1) * (n - 1) with the designer
+            ' label height of 16. Row 1 sits at 2 and row 12 at 189.
             For wn0 = 1 To DataListMax
 
                 ' X 設定
@@ -271,7 +271,7 @@ Public Class EditBook_WriterSelect
                 lst_Name(DataListMax).Location.Y +
                 lst_Name(DataListMax).Height + 1 + 1
             ' The panel is sized to fit the rows plus a 2-pixel margin. With 216-wide labels the
-            ' reading column starts at 219, the width becomes 437 and the height 195.
+            ' reading column starts at 219, the width becomes 437 and the height 207.
             Pnl_DataList.Width =
                 lst_Namey(DataListMax).Location.X +
                 lst_Namey(DataListMax).Width + 1 + 1
