@@ -562,6 +562,7 @@ Public Class Sys300Tests
         Dim s As New Sys300_06_Search_1_elem, j As New JboxV5R2_Select_1_srch
         pick(s) : pick(j)
         Dim a = s.ElemList(s.RbSelectN), b = j.ElemList(j.RbSelectN)
+        s.Close() : j.Close()
         Assert.Equal("著者 2 森本|著者 2 森本", a.DName & " " & a.Stype & " " & a.Prm3 & "|" & b.DName & " " & b.Stype & " " & b.Prm3)
     End Sub
 
