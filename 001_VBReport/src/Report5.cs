@@ -881,13 +881,17 @@ namespace VBReport
 				m_nSheetNo = m_XlsCrtR.get_SheetNo2(strSheetName);
 
 				// A missing template sheet closes the book unsaved. The SheetData already added
-				// remains in the list.
+				// is taken back out of the list.
 				if (m_nSheetNo < 0)
 				{
 					// シート未発見
 					SetError(xlErrorNo.errNotSheet);
 
 					m_XlsCrtR.CloseBook(false);
+					m_bOpen = false;
+					m_FileData.alSheetData.RemoveAt(--m_nSheetCount);
+					m_FileData.nPageCount -= nPage;
+					m_nMaxPage -= nPage;
 
 					return;
 				}
