@@ -398,9 +398,10 @@ namespace JalvoRia.PDF {
         sb.Append (obj.Object.Number + " 0 R");
       }
       internal static void BuildByArray (System.Text.StringBuilder sb, ArrayObject obj) {
+        sb.Append ("[");
         bool first = true;
         foreach (object val in obj.Values) {
-          sb.Append (first ? "[" : " ");
+          sb.Append (first ? "" : " ");
           first = false;
           BuildByObject (sb, val);
         }
@@ -573,8 +574,13 @@ namespace JalvoRia.PDF {
 
         byte [] by = (byte [])m_Value;
         for (int i = 0; i < by.Length; i++) {
-          // Parentheses and backslashes are escaped so the binary palette stays a valid literal
-          // string.
+          // Parentheses and backslashes are escaped, and a carriage return is written as \r (a bare one
+          // would be read as a line feed), so the binary palette stays a valid literal string.
+          if (by[i] == '\r') {
+            strm.WriteByte (0x5C); // '\'
+            strm.WriteByte ((byte)'r');
+            continue;
+          }
           if (by[i] == '(' || by[i] == ')' || by[i] == '\\') {
             strm.WriteByte (0x5C); // '\'
           }
