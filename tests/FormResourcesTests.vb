@@ -7,7 +7,7 @@ Imports System.Resources
 Imports Xunit
 Imports Xunit.Abstractions
 
-' Issue 10: every form and control of the main program and the separate programs (each assembly beside the tests)
+' Every form and control of the main program and the separate programs (each assembly beside the tests)
 ' whose InitializeComponent reads resources runs it without a resource exception, and its embedded .resx holds
 ' each key it asks for, of the type the designer casts it to.
 Public Class FormResourcesTests
