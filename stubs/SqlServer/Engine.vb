@@ -63,7 +63,7 @@ Public Class Engine
         c = New SqliteConnection("Data Source=" & DbFile(name) & ";Pooling=False")
         c.Open()
         ' no double-quoted-string fallback (SQLITE_DBCONFIG_DQS_DML/DDL): an unknown name is error 207, never text
-        SQLitePCL.raw.sqlite3_db_config(c.Handle, 1013, 0, Nothing) : SQLitePCL.raw.sqlite3_db_config(c.Handle, 1014, 0, Nothing)
+        SQLitePCL.raw.sqlite3_db_config(c.Handle, SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DML, 0, Nothing) : SQLitePCL.raw.sqlite3_db_config(c.Handle, SQLitePCL.raw.SQLITE_DBCONFIG_DQS_DDL, 0, Nothing)
         Conv.Register(c)
         Using cmd = c.CreateCommand()
             cmd.CommandText = "PRAGMA journal_mode=WAL; PRAGMA busy_timeout=5000; CREATE TABLE IF NOT EXISTS __procs(name TEXT COLLATE TCI PRIMARY KEY, body TEXT)"
