@@ -928,7 +928,7 @@ Public Class Engine
                 rs.Names.AddRange({"DATABASE_NAME", "DATABASE_SIZE", "REMARKS"})
                 rs.Types.AddRange({New SqlT("nvarchar", 128), New SqlT("int"), New SqlT("varchar", 254)})
                 For Each d In AllDbs()
-                    rs.Rows.Add({d, CLng(Math.Max(1, New FileInfo(DbFile(d)).Length \ 1024)), DBNull.Value})
+                    rs.Rows.Add({d, Math.Max(1, New FileInfo(DbFile(d)).Length \ 1024), DBNull.Value})
                 Next
                 W.Result(rs) : Done(rs.Rows.Count, True)
                 Return
