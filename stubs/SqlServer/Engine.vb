@@ -258,11 +258,10 @@ Public Class Engine
         Dim failed = False
         If Program.LogSql Then Console.WriteLine(Sess.Spid & "> " & sql)
         Try
-            Dim text = sql
-            If AdminOnly(text) Then
+            If AdminOnly(sql) Then
                 Done(0, False)
             Else
-                Run(text)
+                Run(sql)
             End If
         Catch ex As SqlError
             W.ErrorToken(ex.Number, 16, ex.Message) : failed = True
