@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Reflection
 Imports Xunit
 
-' First start of the main program (M1-M4) through the program's own classes, without the exe.
+' First start of the main program through the program's own classes, without the exe.
 Public Class StartupTests
 
     ' The shipped blank database (Data/jboxV5R2_R2.29_NullDB.jzp): BootErr's rebuild makes the tables
@@ -56,7 +56,7 @@ Public Class StartupTests
         End Try
     End Sub
 
-    ' [M3] The login keypad: the pointer over tile 1 lights it (the hit test reads the tile picture's
+    ' The login keypad: the pointer over tile 1 lights it (the hit test reads the tile picture's
     ' pixel under the pointer) and a click on it enters "1", as the keyboard's 2 does.
     <Fact> Public Sub KeypadTileTakesAClick()
         Const bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
