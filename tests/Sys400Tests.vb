@@ -67,11 +67,11 @@ Public Class Sys400Tests
                          "11 U3 000004 3 26 25", "12 U1 000001 1 14 10"}
             For Each l As String In loans
                 Dim p() As String = l.Split(" "c), u As Integer = CInt(p(1).Substring(1)), d02 As String = If(p(5) = "-1", "0", p(0))
-                Dim ymd As String = ",'" & {"", "1", "1", "2"}(u) & "','" & {"", "1", "2", "1"}(u) & "','" & {"", "2", "1", "1"}(u) & "'"
+                Dim gradeClassSex As String = ",'" & {"", "1", "1", "2"}(u) & "','" & {"", "1", "2", "1"}(u) & "','" & {"", "2", "1", "1"}(u) & "'"
                 s.Add("INSERT INTO d01_lend (d01_m13_code,d01_code,d01_m22_code,d01_m30_code,d01_m23_code,d01_j23_code,d01_m15_code,d01_m05_code,d01_lendday,d01_lenddaytime,d01_planday,d01_d02_code,d01_m14_code,d01_m01_code,d01_m02_code,d01_sex) VALUES ('L1'," &
-                      p(0) & ",'" & p(1) & "','" & p(2) & "','" & p(1) & "'," & p(3) & ",1,1,'" & Day(CInt(p(4))) & "','" & Day(CInt(p(4))) & "','" & Day(CInt(p(4)) - 14) & "'," & d02 & ",1" & ymd & ")")
+                      p(0) & ",'" & p(1) & "','" & p(2) & "','" & p(1) & "'," & p(3) & ",1,1,'" & Day(CInt(p(4))) & "','" & Day(CInt(p(4))) & "','" & Day(CInt(p(4)) - 14) & "'," & d02 & ",1" & gradeClassSex & ")")
                 If d02 <> "0" Then s.Add("INSERT INTO d02_return (d02_m13_code,d02_code,d02_m22_code,d02_m30_code,d02_m23_code,d02_j23_code,d02_m15_code,d02_returnday,d02_d01_code,d02_d01_lendday,d02_returnflg,d02_m01_code,d02_m02_code,d02_sex) VALUES ('L1'," &
-                                         d02 & ",'" & p(1) & "','" & p(2) & "','" & p(1) & "'," & p(3) & ",1,'" & Day(CInt(p(5))) & "'," & p(0) & ",'" & Day(CInt(p(4))) & "',1" & ymd & ")")
+                                         d02 & ",'" & p(1) & "','" & p(2) & "','" & p(1) & "'," & p(3) & ",1,'" & Day(CInt(p(5))) & "'," & p(0) & ",'" & Day(CInt(p(4))) & "',1" & gradeClassSex & ")")
             Next
             s.Add("UPDATE m30_collection SET m30_lendingflg=1 WHERE m30_code IN ('000002','000003','000005')")
             s.Add("INSERT INTO d03_reserve (d03_m13_code,d03_code,d03_valid,d03_m22_code,d03_m23_code,d03_j23_code,d03_m15_code,d03_reserveday,d03_validday,d03_order) VALUES ('L1',1,0,'U3','U3',1,1,'" & Day(10) & "','" & Day(-30) & "',1)")
