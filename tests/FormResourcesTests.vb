@@ -92,12 +92,12 @@ Public Class FormResourcesTests
         If body Is Nothing Then Return keys
         Dim il = body.GetILAsByteArray()
         For i = 0 To il.Length - 10
-            If il(i) <> &H72 OrElse il(i + 5) <> &H6F Then Continue For
+            If il(i) <> OpCodes.Ldstr.Value OrElse il(i + 5) <> OpCodes.Callvirt.Value Then Continue For
             Try
                 Dim callee = t.Module.ResolveMethod(BitConverter.ToInt32(il, i + 6))
                 If callee.Name <> "GetObject" OrElse Not GetType(ResourceManager).IsAssignableFrom(callee.DeclaringType) Then Continue For
                 Dim cast As Type = Nothing
-                If i + 15 <= il.Length AndAlso il(i + 10) = &H74 Then cast = t.Module.ResolveType(BitConverter.ToInt32(il, i + 11))
+                If i + 15 <= il.Length AndAlso il(i + 10) = OpCodes.Castclass.Value Then cast = t.Module.ResolveType(BitConverter.ToInt32(il, i + 11))
                 keys.Add(New KeyValuePair(Of String, Type)(t.Module.ResolveString(BitConverter.ToInt32(il, i + 1)), cast))
             Catch ex As ArgumentException
             End Try
