@@ -45,6 +45,7 @@ Public Class JboxV5R2_SelectUser
         Dim WkSrchSql_multi As String = "_"
 
         Dim sqlconm As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         sqlconm.Open()
 
         WkSrchSql = "SELECT m22_code,m22_m01_code,m22_m02_code,m22_number,m22_sex,m22_name" _
@@ -120,8 +121,12 @@ Public Class JboxV5R2_SelectUser
             End If
         End While
 
+        Finally
+        If sqldr IsNot Nothing Then sqldr.Close()
+        If sqlcom IsNot Nothing Then sqlcom.Dispose()
         sqlconm.Close()
         sqlconm.Dispose()
+        End Try
 
         If ListLogN > ListDispMax Then
             ' With Maximum = ListLogN - 1 and LargeChange = ListDispMax, the highest Value a user
@@ -129,6 +134,7 @@ Public Class JboxV5R2_SelectUser
             ' For 30 rows: Maximum 29, top Value 18, showing rows 18 to 29.
             VScrollBarData.Maximum = ListLogN - 1
             VScrollBarData.LargeChange = ListDispMax
+            VScrollBarData.Value = 0
             VScrollBarData.Enabled = True
         Else
             VScrollBarData.Enabled = False
