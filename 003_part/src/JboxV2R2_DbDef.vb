@@ -255,7 +255,7 @@ Module JboxV2R2_DbDef
         "", _
         "CREATE TABLE m10_calendar(                                          -- カレンダーマスタ", _
         "    m10_code            DATETIME        NOT NULL DEFAULT '1799/01/01',  -- 日付", _
-        "    m10_weekday         SMALLINT        NOT NULL DEFAULT -1             -- 曜日フラグ", _
+        "    m10_weekday         SMALLINT        NOT NULL DEFAULT -1,            -- 曜日フラグ", _
         "    m10_closeflag       SMALLINT        NOT NULL DEFAULT 0,             -- 休館日フラグ 0:営業日,1:休館日", _
         "    m10_lendflag        SMALLINT        NOT NULL DEFAULT 0,             -- 貸出日フラグ 0:貸出可,1:貸出否", _
         "    m10_m11b_code       INTEGER         NOT NULL DEFAULT 0,             -- 適用特別期間コード 0:通常期間 0以外:特別期間コード(m11b)", _
@@ -641,7 +641,7 @@ Module JboxV2R2_DbDef
         "    j23_nnamey3         NVARCHAR(100)   NOT NULL DEFAULT '',            -- 下位の双書番号ヨミ", _
         "    j23_cnote           NVARCHAR(300)   NOT NULL DEFAULT '',            -- 内容注記", _
         "    j23_cnotey          NVARCHAR(300)   NOT NULL DEFAULT '',            -- 内容注記ヨミ", _
-        "    j23_keywordrealloc  SMALLINT        NOT NULL DEFAULT 0',            -- ＫＳＮＯによるキーワード再ダウンロード 0:不要  1:必要 (実行はメニュー内のみ)", _
+        "    j23_keywordrealloc  SMALLINT        NOT NULL DEFAULT 0,             -- ＫＳＮＯによるキーワード再ダウンロード 0:不要  1:必要 (実行はメニュー内のみ)", _
         "    j23_keywordreallocd DATETIME        NOT NULL DEFAULT '1799/1/1',    -- ＫＳＮＯによるキーワード再ダウンロード時刻     ２週間以内は実行しない", _
         "    j23_centupdtime     DATETIME        NOT NULL DEFAULT '1799/1/1',    -- センター更新日付", _
         "    j23_instime         DATETIME        NOT NULL DEFAULT getDate(),     -- 登録日付     ", _
