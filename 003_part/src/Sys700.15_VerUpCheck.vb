@@ -136,6 +136,9 @@ Public Class Sys700_15
     Private Sub VerupCopyGo()
 
         err = False
+        mvn = 0
+        mvp = ""
+        mvf = ""
 
         Call GetVerupFileName(MediaPath, mvn, mvp, mvf, True)
         ' This scan shares mvn with the media root scan, so a subfolder archive wins only if its
