@@ -74,6 +74,7 @@ Public Class Sys700_01
         b_ChkFlgGrp = False
 
         m13_cn = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         m13_cn.Open()
 
         m13_strSQL = "SELECT * FROM m13_library"
@@ -157,6 +158,10 @@ Public Class Sys700_01
         m13_dr.Close()
         m13_cn.Close()
         m13_cn.Dispose()
+        Finally
+            If m13_dr IsNot Nothing Then m13_dr.Close()
+            m13_cn.Dispose()
+        End Try
 
         GetBarColorRGB_m09_code(i_m13_equipflg11b_w, m13_equipflg11_BackName, m13_equipflg11_BackColor)
         GetBarColorRGB_m09_code(i_m13_equipflg11m_w, m13_equipflg11_MojiName, m13_equipflg11_MojiColor)
@@ -274,6 +279,7 @@ Public Class Sys700_01
                                   ",m13_userflg03=" & i_m13_userflg03.SelectedIndex.ToString
 
         m13_cn = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         m13_cn.Open()
 
         m13_cmd = New SqlClient.SqlCommand(m13_strSQL, m13_cn)
@@ -302,6 +308,13 @@ Public Class Sys700_01
         m13_cn.Dispose()
 
         Update_m13_library = True
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "図書館マスタ更新")
+            Update_m13_library = False
+        Finally
+            If m13_cmd IsNot Nothing Then m13_cmd.Dispose()
+            m13_cn.Dispose()
+        End Try
 
     End Function
 
@@ -1165,7 +1178,7 @@ Public Class Sys700_01
             Return True
         End If
 
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 End Class
