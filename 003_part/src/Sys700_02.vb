@@ -604,6 +604,7 @@ Partial Public Class Sys700_02
     Private Sub UsrDataSelectRead(ByVal cd As Integer)
         Dim SQL_Con As SqlConnection = Nothing
         SQL_Con = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con.Open()
         ' Tag 9999 is the "新規" row. No m18_authoperate row has that code, so the reads below fall
         ' back to their defaults, and the code is then chosen from the free-code drop-down.
@@ -622,8 +623,10 @@ Partial Public Class Sys700_02
             i_Code.Visible = True
             i_Code_ComboBox.Visible = False
         End If
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
         ' This call settles the button state. The TextChanged events raised while the reads above
         ' fill the fields see a half-loaded role.
         CheckModValue()
@@ -695,7 +698,7 @@ Partial Public Class Sys700_02
         Dim rf As RectangleF
 
         '選択されているか調べ、色を決定する
-        If e.State = DrawItemState.Selected Then
+        If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
             ' The designer sets OwnerDrawFixed, so every tab title is drawn only by this handler.
             fore = Brushes.Black
             back = Brushes.LightGray
@@ -1170,7 +1173,7 @@ Partial Public Class Sys700_02
             Me.Dispose()
             Return True
         End If
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
     Private Sub Sys700_02_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         Me.Controls.Add(DebugVerDisp())
