@@ -62,6 +62,7 @@ Public Class Sys700_05
         Dim svCn As String = _
             DbConnectionStringServer(svnm, dbnm, TryModeFlag, 5)
 
+        Try
         SqlCon = New SqlConnection(svCn)
 
         SqlCon.Open()
@@ -80,14 +81,22 @@ Public Class Sys700_05
             End If
         End While
 
-        SqlCon.Close()
-        SqlCon.Dispose()
+        Catch ex As Exception
+        Finally
+            If Not SqlDtr Is Nothing Then
+                SqlDtr.Close()
+            End If
+            If Not SqlCon Is Nothing Then
+                SqlCon.Close()
+                SqlCon.Dispose()
+            End If
+        End Try
 
     End Sub
 
     Private Sub Set_LoginUser_code(ByVal cd As Integer)
         Dim i As Integer
-        Dim iSel As Integer = 0
+        Dim iSel As Integer = -1
 
         For i = 0 To w_m18_count - 1
             If w_m18_code(i) = cd Then
@@ -95,7 +104,11 @@ Public Class Sys700_05
             End If
         Next
 
-        cb_LoginUser.Text = w_m18_name(iSel)
+        If iSel >= 0 Then
+            cb_LoginUser.Text = w_m18_name(iSel)
+        Else
+            cb_LoginUser.Text = ""
+        End If
 
     End Sub
 
@@ -287,7 +300,9 @@ Public Class Sys700_05
                     MsgBox("このサーバーのデータベースは「情報ＢＯＸ V5R2」のものでないか、" & vbCrLf & _
                            "「情報ＢＯＸ V5R2」より前のものです。")
                 Finally
-                    SqlCon.Close()
+                    If Not SqlCon Is Nothing Then
+                        SqlCon.Close()
+                    End If
                 End Try
             Else
                 MsgBox("サーバー名に「;」は使えません。サーバー名の変更をお願いします。")
@@ -562,6 +577,7 @@ Public Class Sys700_05
         Dim Cn_jbox_dest As String = _
            JboxV5R2_Lib.DbConnectionStringServer(NowServer, "", True, 5)
 
+        Try
         If CheckTryDb(NowServer, "") Then
             If MsgBox("既に「練習モードＤＢ」が存在します。初期化しますか？", _
                       MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "練習モードＤＢ初期化") = MsgBoxResult.Yes Then
@@ -606,9 +622,14 @@ Public Class Sys700_05
             JboxV5R2_ConfigIO.CnDB.Close()
 
         End If
-        System.Windows.Forms.Cursor.Current = myCursor
+        Catch ex As Exception
+            MsgBox("練習モードＤＢの初期化に失敗しました。", MsgBoxStyle.OkOnly, "練習モードＤＢ初期化")
+        Finally
+            JboxV5R2_ConfigIO.CnDB.Close()
+            System.Windows.Forms.Cursor.Current = myCursor
 
-        Me.Enabled = True
+            Me.Enabled = True
+        End Try
     End Sub
 
 
