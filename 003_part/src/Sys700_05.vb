@@ -80,30 +80,37 @@ Public Class Sys700_05
         w_m18_count = 0
 
         If ServerConnected Then
-            Dim w_cn_str As String = DbConnectionStringServer(svnm, dbnm, TryModeFlag, 10)
-            w_cnct_sv = New SqlClient.SqlConnection(w_cn_str)
-            w_cnct_sv.Open()
+            Try
+                Dim w_cn_str As String = DbConnectionStringServer(svnm, dbnm, TryModeFlag, 10)
+                w_cnct_sv = New SqlClient.SqlConnection(w_cn_str)
+                w_cnct_sv.Open()
 
-            Dim w_sql_str As String = "SELECT m18_code,m18_name,m18_password FROM m18_authoperate WHERE m18_code>0 ORDER BY m18_code"
-            w_cmd_sv = New SqlCommand(w_sql_str, w_cnct_sv)
-            w_reader_sv = w_cmd_sv.ExecuteReader()
+                Dim w_sql_str As String = "SELECT m18_code,m18_name,m18_password FROM m18_authoperate WHERE m18_code>0 ORDER BY m18_code"
+                w_cmd_sv = New SqlCommand(w_sql_str, w_cnct_sv)
+                w_reader_sv = w_cmd_sv.ExecuteReader()
 
-            Do While w_reader_sv.Read()
-                If w_m18_count < w_m18_max Then
-                    w_m18_code(w_m18_count) = w_reader_sv.GetSqlInt32(0).Value
-                    w_m18_name(w_m18_count) = w_reader_sv.GetSqlString(1).Value
-                    w_m18_password(w_m18_count) = w_reader_sv.GetSqlString(2).Value
-                    w_m18_count += 1
+                Do While w_reader_sv.Read()
+                    If w_m18_count < w_m18_max Then
+                        w_m18_code(w_m18_count) = w_reader_sv.GetSqlInt32(0).Value
+                        w_m18_name(w_m18_count) = w_reader_sv.GetSqlString(1).Value
+                        w_m18_password(w_m18_count) = w_reader_sv.GetSqlString(2).Value
+                        w_m18_count += 1
+                    End If
+                Loop
+                w_cnct_sv.Close()
+            Catch ex As Exception
+                MsgBox("オペレーターの読み込みに失敗しました。")
+            Finally
+                If w_cnct_sv IsNot Nothing Then
+                    w_cnct_sv.Dispose()
                 End If
-            Loop
-            w_cnct_sv.Close()
-            w_cnct_sv.Dispose()
+            End Try
         End If
     End Sub
 
     Private Sub Set_LoginUser_code(ByVal cd As Integer)
         Dim w_index As Integer
-        Dim w_user_index As Integer = 0
+        Dim w_user_index As Integer = -1
 
         For w_index = 0 To w_m18_count - 1
             If w_m18_code(w_index) = cd Then
@@ -111,7 +118,11 @@ Public Class Sys700_05
             End If
         Next
 
-        cb_LoginUser.Text = w_m18_name(w_user_index)
+        If w_user_index >= 0 Then
+            cb_LoginUser.Text = w_m18_name(w_user_index)
+        Else
+            cb_LoginUser.Text = ""
+        End If
     End Sub
 
     Private Sub Setup_Select_LoginUser()
