@@ -134,10 +134,10 @@ Public Class Sys700_05_Sound23
     ''' <summary>
     ''' Yields a file name only when the first word/name pair has exactly "On" as its word, compared
     ''' case-sensitively. For example, "On pui.wav" gives "pui.wav", while "Off pui.wav", "on
-    ''' pui.wav" and "Off " give "". The name must be word characters, a dot, then word characters.
+    ''' pui.wav" and "Off " give "". The name is the rest of the line and must end with a dot, then word characters.
     ''' </summary>
     Private Function ReadSound1(ByVal fn As String) As String
-        Dim m As Match = Regex.Match(fn, "(\w+) (\w+\.\w+)", RegexOptions.IgnoreCase)
+        Dim m As Match = Regex.Match(fn, "^(\w+) (.+\.\w+)$", RegexOptions.IgnoreCase)
         If m.Success = True Then
             If m.Groups(1).Value = "On" Then
                 Return m.Groups(2).Value
