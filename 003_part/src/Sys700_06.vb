@@ -28,22 +28,26 @@ Public Class Sys700_06
 
     Private Sub Read_m57_sync3_config()
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
-        Dim SQL_txt As String ' SELECT文の内容保存領域
-        SQL_txt = "SELECT m57_sync3_uri,m57_sync3_flag FROM m57_uri"
-        Dim m57_sync3_cmd As New SqlCommand(SQL_txt, SQL_Con)
-        Dim m57_sync3_dr As SqlDataReader
-        m57_sync3_dr = m57_sync3_cmd.ExecuteReader()
-        ' Only the first row of m57_uri is read; with no row the flag keeps its default of 1, so
-        ' synchronisation stays unavailable.
-        If m57_sync3_dr.Read() Then
-            m57_sync3_uri = m57_sync3_dr.GetSqlString(0).Value
-            m57_sync3_flag = m57_sync3_dr.GetSqlInt16(1).Value
-        End If
-        m57_sync3_dr.Close()
-        m57_sync3_cmd.Dispose()
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Dim m57_sync3_cmd As SqlCommand = Nothing
+        Dim m57_sync3_dr As SqlDataReader = Nothing
+        Try
+            SQL_Con.Open()
+            Dim SQL_txt As String ' SELECT文の内容保存領域
+            SQL_txt = "SELECT m57_sync3_uri,m57_sync3_flag FROM m57_uri"
+            m57_sync3_cmd = New SqlCommand(SQL_txt, SQL_Con)
+            m57_sync3_dr = m57_sync3_cmd.ExecuteReader()
+            ' Only the first row of m57_uri is read; with no row the flag keeps its default of 1, so
+            ' synchronisation stays unavailable.
+            If m57_sync3_dr.Read() Then
+                m57_sync3_uri = m57_sync3_dr.GetSqlString(0).Value
+                m57_sync3_flag = m57_sync3_dr.GetSqlInt16(1).Value
+            End If
+        Finally
+            If m57_sync3_dr IsNot Nothing Then m57_sync3_dr.Close()
+            If m57_sync3_cmd IsNot Nothing Then m57_sync3_cmd.Dispose()
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub init2()
@@ -166,18 +170,20 @@ Public Class Sys700_06
         Dim m30_SyncWait As Int32 = 0
 
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        ' ISNULL makes an empty table report 0. GetSqlInt64 expects a bigint result.
-        StatusRefreshMax(SQL_Con, "SELECT ISNULL(MAX( d01_code ),0) FROM d01_lend", d01_code_max)
-        StatusRefreshCount(SQL_Con, "SELECT COUNT( d01_code ) FROM d01_lend WHERE d01_valid=0", d01_all)
-        StatusRefreshCount(SQL_Con, "SELECT COUNT( d01_code ) FROM d01_lend WHERE d01_valid=0 AND d01_syncflg=0", d01_syncflg_0)
+            ' ISNULL makes an empty table report 0. GetSqlInt64 expects a bigint result.
+            StatusRefreshMax(SQL_Con, "SELECT ISNULL(MAX( d01_code ),0) FROM d01_lend", d01_code_max)
+            StatusRefreshCount(SQL_Con, "SELECT COUNT( d01_code ) FROM d01_lend WHERE d01_valid=0", d01_all)
+            StatusRefreshCount(SQL_Con, "SELECT COUNT( d01_code ) FROM d01_lend WHERE d01_valid=0 AND d01_syncflg=0", d01_syncflg_0)
 
-        StatusRefreshCount(SQL_Con, "SELECT COUNT( m30_code ) FROM m30_collection WHERE m30_valid=0", m30_all)
-        StatusRefreshCount(SQL_Con, "SELECT COUNT( m30_code ) FROM m30_collection WHERE m30_valid=0 AND m30_syncflg=0", m30_syncflg_0)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            StatusRefreshCount(SQL_Con, "SELECT COUNT( m30_code ) FROM m30_collection WHERE m30_valid=0", m30_all)
+            StatusRefreshCount(SQL_Con, "SELECT COUNT( m30_code ) FROM m30_collection WHERE m30_valid=0 AND m30_syncflg=0", m30_syncflg_0)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
         '=========================
         '貸出（ｄ01）用演算
