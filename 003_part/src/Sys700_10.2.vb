@@ -58,7 +58,8 @@ Public Class Sys700_10
             If i_ProxyPort.Text.Length > 0 Then
                 ' The allowed range is 1 to 65000. For example, "0" and "65001" are errors, and
                 ' "8080" passes.
-                If (CInt(i_ProxyPort.Text) <= 0 Or 65000 < CInt(i_ProxyPort.Text)) Then
+                Dim port As Integer
+                If (Not Integer.TryParse(i_ProxyPort.Text, port)) OrElse (port <= 0 Or 65000 < port) Then
                     l_Port_Error.Visible = True
                 End If
             Else
@@ -166,9 +167,9 @@ Public Class Sys700_10
             MsgBox("設定エラーがあります。入力を修正してください。", MsgBoxStyle.OkOnly, "インターネット設定")
         Else
             '設定値をレジストリに書き込む
-            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_syncUri = Regex.Replace(i_DBSync_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\/\:\.]", "")
+            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_syncUri = Regex.Replace(i_DBSync_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
             NET_proxyPort = Regex.Replace(i_ProxyPort.Text, "[^0-9]", "")
             ' The "-" prefix marks the proxy as off but keeps the entered port for the next time
             ' SetupDisp runs.
@@ -235,8 +236,8 @@ Public Class Sys700_10
             System.Windows.Forms.Application.DoEvents()
             ' The tests read these globals, so they are set before any test runs. They are not
             ' written to storage here.
-            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\/\:\.]", "")
+            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
             NET_proxyPort = Regex.Replace(i_ProxyPort.Text, "[^0-9]", "")
             If rb_ProxyUseOff.Checked = True Then
                 NET_proxyPort = "-" + NET_proxyPort
@@ -362,7 +363,7 @@ Public Class Sys700_10
             Me.Dispose()
             Return True
         End If
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     Private Sub cb_UseLibsearch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_UseLibsearch.CheckedChanged
