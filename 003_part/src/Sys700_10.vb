@@ -55,7 +55,8 @@ Public Class Sys700_10
             If Me.i_ProxyPort.Text.Length > 0 Then
                 ' The port must be 1 to 65000. Non-digits were stripped just above, so "80a80"
                 ' becomes 8080 and passes, while "0" and "70000" show the error.
-                If (CInt(i_ProxyPort.Text) <= 0) Or (65000 < CInt(i_ProxyPort.Text)) Then Me.l_Port_Error.Visible = True
+                Dim port As Integer
+                If Not Integer.TryParse(i_ProxyPort.Text, port) OrElse (port <= 0) Or (65000 < port) Then Me.l_Port_Error.Visible = True
             Else
                 ' An empty port is an error only while the proxy is on. With the proxy off, both
                 ' proxy error labels stay hidden.
@@ -284,11 +285,11 @@ Public Class Sys700_10
         If Me.l_URI_Error.Visible Or Me.l_URI_Error2.Visible Or Me.l_PRXY_Error.Visible Or Me.l_Port_Error.Visible Then
             MsgBox("設定エラーがあります。入力を修正してください。", MsgBoxStyle.OkOnly, "インターネット設定")
         Else
-            ' The saved URIs and proxy address drop "-" and "_" even though the input filters
-            ' allow them. For example, "my-host.example" is stored as "myhost.example".
-            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_syncUri = Regex.Replace(i_DBSync_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\/\:\.]", "")
+            ' The saved URIs and proxy address keep "-" and "_", as the input filters
+            ' allow them. For example, "my-host.example" is stored as entered.
+            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_syncUri = Regex.Replace(i_DBSync_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
             NET_proxyPort = Regex.Replace(i_ProxyPort.Text, "[^0-9]", "")
             NET_proxyId = Regex.Replace(i_ProxyId.Text, "[^0-9a-zA-Z\.]", "")
             NET_proxyPw = Regex.Replace(i_ProxyPw.Text, "[^0-9a-zA-Z\.]", "")
@@ -331,8 +332,8 @@ Public Class Sys700_10
             Application.DoEvents()
             ' Test is enabled only when nothing changed since the last save, so these values equal
             ' the saved ones.
-            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\/\:\.]", "")
-            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\/\:\.]", "")
+            NET_marcUri = Regex.Replace(i_MARC_URI.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
+            NET_proxyAddr = Regex.Replace(i_ProxyAddress.Text, "[^0-9a-zA-Z\-_\/\:\.]", "")
             NET_proxyPort = Regex.Replace(i_ProxyPort.Text, "[^0-9]", "")
             NET_proxyId = Regex.Replace(i_ProxyId.Text, "[^0-9a-zA-Z\.]", "")
             NET_proxyPw = Regex.Replace(i_ProxyPw.Text, "[^0-9a-zA-Z\.]", "")
