@@ -95,10 +95,25 @@ Public Class Sys700_16
             If Not SqlConnection1 Is Nothing Then
                 SqlConnection1.Close()
             End If
+            Cursor.Current = defCursor '// カーソルをもとにもどす
+            Me.Enabled = True
+            Throw
         End Try
         Cursor.Current = defCursor '// カーソルをもとにもどす
         Me.Enabled = True
         Return rtn
+    End Function
+    ''' <summary>
+    ''' CheckTryDb for the buttons: an error of the check is shown, and Nothing returned, so the
+    ''' caller stops instead of taking the practice database as missing.
+    ''' </summary>
+    Private Function CheckTryDbMsg(ByVal title As String) As Boolean?
+        Try
+            Return CheckTryDb(NowServer, "")
+        Catch ex As Exception
+            MsgBox("練習モードＤＢを確認できませんでした。" & ControlChars.CrLf & ex.Message, MsgBoxStyle.OkOnly, title)
+            Return Nothing
+        End Try
     End Function
     Private Sub DbRestoreTryNewData(ByVal Sql_Cons_in As String)
         Dim ErrLabel1 As New Label
@@ -137,7 +152,9 @@ Public Class Sys700_16
         ' copy reads from.
         Sql_Cons2 = DbConnectionStringServer(NowServer, "", True, 10)   ''Master
 
-        If CheckTryDb(NowServer, "") Then  ''存在する場合
+        Dim TryDbExists As Boolean? = CheckTryDbMsg("練習モードＤＢ初期化")
+        If Not TryDbExists.HasValue Then Exit Sub
+        If TryDbExists.Value Then  ''存在する場合
             ' DefaultButton2 makes No the default, so a stray Enter keeps the existing practice
             ' data.
             If MsgBox("既に「練習モードＤＢ」が存在します。実行すると以前の練習データが削除されます、実行しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "練習モードＤＢ初期化") <> MsgBoxResult.Yes Then
@@ -179,7 +196,9 @@ Public Class Sys700_16
         Sql_Cons1 = DbConnectionStringServer(NowServer, "", False, 10)   ''Master
         Sql_Cons2 = DbConnectionStringServer(NowServer, "", True, 10)   ''Master
 
-        If CheckTryDb(NowServer, "") Then  ''存在する場合
+        Dim TryDbExists As Boolean? = CheckTryDbMsg("練習モードＤＢ初期化")
+        If Not TryDbExists.HasValue Then Exit Sub
+        If TryDbExists.Value Then  ''存在する場合
             If MsgBox("既に「練習モードＤＢ」が存在します。実行すると以前の練習データが削除されます、実行しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "練習モードＤＢ初期化") <> MsgBoxResult.Yes Then
                 Exit Sub
             End If
@@ -217,7 +236,9 @@ Public Class Sys700_16
     Private Sub bt_TryMode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_TryMode.Click
 
         ' Checked before the confirmation, so no restart happens without a practice database.
-        If CheckTryDb(NowServer, "") = False Then
+        Dim TryDbExists As Boolean? = CheckTryDbMsg("練習モード指定")
+        If Not TryDbExists.HasValue Then Exit Sub
+        If TryDbExists.Value = False Then
             MsgBox("練習モードのＤＢが見つかりません。先に練習モードＤＢを作成して下さい。", MsgBoxStyle.OkOnly, "練習モード指定")
             Exit Sub
         End If
