@@ -140,7 +140,7 @@ Public Class Sys700_07
             Return True
         End If
 
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
 
     End Function
 
