@@ -316,10 +316,10 @@ Public Module JboxV5R2_Book
         '｜所蔵鍵の数を求めます----------------------------------
         sSQL = "SELECT COUNT(DISTINCT d03_m30_code) " +
                 "FROM d03_reserve " +
-                "WHERE d03_d02_code<>0 AND d03_d01_code=0 AND " +
+                "WHERE d03_d02_code<>0 AND d03_d01_code=0 AND d03_valid=0 AND d03_code<>" & i_d03_code.ToString & " AND " +
                 " d03_j23_code=" & i_j23_code.ToString
         ' Here d03_keep is the number of distinct items already set aside (d03_d02_code not 0) for
-        ' the title and not yet lent.
+        ' the title's other valid reservations and not yet lent.
         cmd = New SqlCommand(sSQL, SQL_Con)
         rd = cmd.ExecuteReader
 
@@ -1739,7 +1739,7 @@ Public Module JboxV5R2_Book
         '　出渡すべき予約番号を求めます。
         Dim cmd As SqlCommand
         ' Sets the item aside for a waiting reservation of its title, then refreshes d03_keep. The
-        ' candidate is the valid row with d03_d02_code exactly 0 and the highest d03_order.
+        ' candidate is the valid row with d03_d02_code exactly 0 and the lowest d03_order.
         ' Returns that reservation code, or 0 when none waits; d03_keep is refreshed in both
         ' cases.
         Dim sSQL As String
@@ -1750,7 +1750,7 @@ Public Module JboxV5R2_Book
 
         sSQL = "SELECT d03_code FROM d03_reserve " & _
                "WHERE d03_valid=0 AND d03_j23_code=" & m30_j23_code.ToString & _
-               " AND d03_d02_code=0 ORDER BY d03_order DESC"
+               " AND d03_d02_code=0 ORDER BY d03_order"
 
         cmd = New SqlCommand(sSQL, SQL_Con)
         rd = cmd.ExecuteReader
@@ -1912,9 +1912,12 @@ Public Module JboxV5R2_Book
         Dim w_d01_code As Long
         Dim w_j23_code As Integer
 
-        ' Each pass closes one open lend of the item; the loop stops when no open lend is found.
+        ' Each pass closes one open lend of the item; the loop stops when no open lend is found,
+        ' or returns False when a return row cannot be written.
         While get_d01_code_j23_code_from_m30_code(SQL_Con, w_m30_code, w_d01_code, w_j23_code) > 0
-            Call d01_npr(SQL_Con, w_d01_code)
+            If Not d01_npr(SQL_Con, w_d01_code) Then
+                Return False
+            End If
         End While
 
         Return True
