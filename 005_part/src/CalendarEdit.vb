@@ -575,6 +575,11 @@ Public Class CalendarEdit
         sqlstr &= " ORDER BY m11b_priority DESC ,m11b_code"
         SQL_Com = New SqlClient.SqlCommand(sqlstr, SQL_Con)
         SQL_Dr = SQL_Com.ExecuteReader
+        ' Every slot is cleared first: codes of periods the query no longer returns must not stay
+        ' behind the rows read.
+        For i = 1 To SpecialListMax
+            SP_code_list(i) = 0
+        Next
         i = 1
         Do While SQL_Dr.Read
             ' At most SpecialListMax−1 rows are kept, so the 0 written after each row stays inside
@@ -778,7 +783,7 @@ Public Class CalendarEdit
             For i = 1 To DayS
                 DS = YYS.ToString & "/" & MMS.ToString & "/" & i.ToString
                 'SpecialCodeGet
-                sqlstr = "SELECT m11b_code,m11b_m11_code,m11b_priority FROM m11b_special WHERE m11b_startday <= '" & DS & "' AND '" & DS & "' <= m11b_endday ORDER BY m11b_priority DESC"
+                sqlstr = "SELECT m11b_code,m11b_m11_code,m11b_priority FROM m11b_special WHERE m11b_startday <= '" & DS & "' AND '" & DS & "' <= m11b_endday ORDER BY m11b_priority DESC,m11b_code"
                 ' The highest-priority period covering the day is taken, or 0 when there is none.
                 SQL_Com = New SqlClient.SqlCommand(sqlstr, SQL_Con)
                 SQL_Dr = SQL_Com.ExecuteReader
@@ -1001,10 +1006,12 @@ Public Class CalendarEdit
 
     Private Sub Bt_RemakeMonth_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_RemakeMonth.Click
         ' An end of 2999/12 reaches every stored later month.
+        If DateM < 1 Then Exit Sub
         RemakeMonth(DateY, DateM, 2999, 12)
         SetCalendar(DateY, DateM)
     End Sub
     Private Sub Bt_RemakeMonth1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_RemakeMonth1.Click
+        If DateM < 1 Then Exit Sub
         RemakeMonth(DateY, DateM, DateY, DateM)
         SetCalendar(DateY, DateM)
     End Sub
