@@ -26,6 +26,7 @@ Public Class CalendarEditMod
     Private Sub Init2()
         Dim SQL_Con As SqlConnection = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         Read_m11_special(SQL_Con)
         Setup_cb_m11b_m11_code()
@@ -65,8 +66,10 @@ Public Class CalendarEditMod
 
         Call Disp_m11b_special()
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
     Private Sub Read_m11_special(ByRef SQL_Con As SqlConnection)
         Dim IDX As Integer
@@ -268,6 +271,7 @@ Public Class CalendarEditMod
     Private Sub SpecialDataWrite()
         Dim SQL_Con As SqlConnection = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
+        Try
         ' A new entry first gets a row holding only its code, because SpecialDataWrite2 only
         ' updates.
         If (in_m11b_code < 1) Then
@@ -282,8 +286,10 @@ Public Class CalendarEditMod
             SP_name = CvIMEv1.StrToZenkakuL(i_m11b_name.Text, 18)
         End If
         Call SpecialDataWrite2(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
     Private Sub SpecialDataWrite2(ByRef SQL_Con As SqlConnection)
         Dim cmdTxt As String
@@ -311,6 +317,7 @@ Public Class CalendarEditMod
         SQL_Cmd = New SqlCommand("BEGIN TRANSACTION", SQL_Con)
         SQL_Cmd.ExecuteNonQuery()
         SQL_Cmd.Dispose()
+        Try
 
 
         '空き番号の検出を実施
@@ -335,6 +342,15 @@ Public Class CalendarEditMod
         SQL_Cmd = New SqlCommand("COMMIT TRANSACTION", SQL_Con)
         SQL_Cmd.ExecuteNonQuery()
         SQL_Cmd.Dispose()
+        Catch
+            If (SQL_DR IsNot Nothing) AndAlso (Not SQL_DR.IsClosed) Then
+                SQL_DR.Close()
+            End If
+            SQL_Cmd = New SqlCommand("IF @@TRANCOUNT > 0 ROLLBACK TRANSACTION", SQL_Con)
+            SQL_Cmd.ExecuteNonQuery()
+            SQL_Cmd.Dispose()
+            Throw
+        End Try
 
         Return rtn_m11b_code
     End Function
