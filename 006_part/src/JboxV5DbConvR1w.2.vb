@@ -18,6 +18,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlComW = Nothing
 
         SqlConW = New SqlClient.SqlConnection(Sql_Cons_jboxv2)
+        Try
         SqlConW.Open()
 
         '個人用データ
@@ -248,7 +249,9 @@ Partial Public Class JboxV5DbConvR1w
         SqlComW.ExecuteNonQuery()
         SqlComW.Dispose()
 
+        Finally
         SqlConW.Close()
+        End Try
 
         ' This is reached only if every DELETE succeeded.
         ConvGo_InitDB = True
@@ -295,6 +298,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             ' GetSqlInt16 requires the source column to be smallint; any other type throws
@@ -335,8 +339,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -376,6 +382,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m02_code = SqlDrR.GetSqlInt16(0).Value
@@ -400,8 +407,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -443,6 +452,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m03_code = SqlDrR.GetSqlInt16(0).Value
@@ -470,8 +480,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -512,6 +524,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m04_code = SqlDrR.GetSqlInt16(0).Value
@@ -536,8 +549,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -578,6 +593,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m05_code = SqlDrR.GetSqlInt16(0).Value
@@ -602,8 +618,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -644,6 +662,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m06_code = SqlDrR.GetSqlInt16(0).Value
@@ -668,8 +687,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -713,6 +734,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             ' The code here is text, not a number, so it is passed as a parameter rather than
@@ -743,8 +765,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -789,6 +813,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'NDC件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             ' A NULL code or key comes back as a single space, not an empty string. So Mid below
@@ -867,8 +892,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
@@ -923,6 +950,7 @@ Partial Public Class JboxV5DbConvR1w
         SqlDrR = SqlComR.ExecuteReader
 
         'レコード件数分繰り返し
+        Try
         Do Until SqlDrR.Read = False
 
             m09_code = SqlDrR.GetSqlInt16(0).Value
@@ -961,8 +989,10 @@ Partial Public Class JboxV5DbConvR1w
 
         Loop
 
+        Finally
         'リーダー閉じる
         SqlDrR.Close()
+        End Try
 
         SqlComR.Dispose()
 
