@@ -838,6 +838,7 @@ Partial Public Class JboxV5DbConvR1w
 
         ' v15.2 DBオープン
 
+        Try
         SqlCon1 = New SqlConnection(Sql_Cons_jboxv1)                                    'v15.2 SQLデータベースへの接続
         ' SqlCon1 carries the reads and SqlCon2 the writes and lookups, and both stay open across
         ' the steps.
@@ -864,6 +865,9 @@ Partial Public Class JboxV5DbConvR1w
         End If
 
 
+        Catch ex As Exception
+            Ret = False
+        Finally
         ' v15.2　DBクローズ
         If IsNothing(SqlCon2) = False Then
             SqlCon2.Close()
@@ -873,6 +877,7 @@ Partial Public Class JboxV5DbConvR1w
             SqlCon1.Close()
             SqlCon1.Dispose()
         End If
+        End Try
 
 
         Return Ret
