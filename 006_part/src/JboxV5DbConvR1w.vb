@@ -249,7 +249,7 @@ Partial Public Class JboxV5DbConvR1w
         str = Replace(str, ChrHsq, ChrZsq)
         str = Replace(str, ChrHdq, ChrZdq)
 
-        Return str
+        Return Mid(str, 1, l)
 
     End Function
 
@@ -305,7 +305,7 @@ Partial Public Class JboxV5DbConvR1w
         ReDim cnvtbl(117)
         cnvtbl(0) = "　" : cnvtbl(1) = ""
         cnvtbl(2) = "，" : cnvtbl(3) = ""
-        cnvtbl(4) = "＞" & " " : cnvtbl(5) = ""
+        cnvtbl(4) = "＞" : cnvtbl(5) = ""
         cnvtbl(6) = "＝" : cnvtbl(7) = ""
         cnvtbl(8) = "＜" : cnvtbl(9) = ""
         cnvtbl(10) = "＃" : cnvtbl(11) = ""
@@ -314,7 +314,7 @@ Partial Public Class JboxV5DbConvR1w
         cnvtbl(16) = "、" : cnvtbl(17) = ""
         cnvtbl(18) = "（" : cnvtbl(19) = ""
         cnvtbl(20) = "）" : cnvtbl(21) = ""
-        cnvtbl(22) = " " & "！" : cnvtbl(23) = ""
+        cnvtbl(22) = "！" : cnvtbl(23) = ""
         cnvtbl(24) = "？" : cnvtbl(25) = ""
         cnvtbl(26) = "／" : cnvtbl(27) = ""
         cnvtbl(28) = "＊" : cnvtbl(29) = ""
