@@ -56,9 +56,9 @@ Module JboxV5DbConvR1wLib0
         While i < BufSz
 
 
-            ' Every pass assigns the same value, so inputs of 40 or more characters get 100
-            ' spaces.
-            TmpStr2 = str & "                                                                                                    "              'TmpStr2に予備の空白をセット 8/5/21
+            ' Every pass appends another 100 spaces, so inputs of 40 or more characters get
+            ' padding at least as long as the input.
+            TmpStr2 = TmpStr2 & "                                                                                                    "              'TmpStr2に予備の空白をセット 8/5/21
 
             i += 100
         End While
