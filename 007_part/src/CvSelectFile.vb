@@ -90,6 +90,7 @@ Public Class CvSelectFile
 
 					ImgN += 1
 				End If
+				inimg.Dispose()
 			End If
 		Next mfn
 	End Sub
