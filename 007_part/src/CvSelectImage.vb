@@ -90,6 +90,7 @@ Public Class CvSelectImage
 
 					ImgN += 1
 				End If
+				inimg.Dispose()
 			End If
 		Next mfn
 	End Sub
