@@ -92,6 +92,7 @@ Public Class CvSelectPat
 
                     ImgN += 1
                 End If
+                img.Dispose()
             End If
         Next
     End Sub
