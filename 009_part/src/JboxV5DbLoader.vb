@@ -100,8 +100,9 @@ Public Class JboxV5DbLoader
 
     Private Function GetJboxV5R2_DbPath() As String
         Dim Path As String = ""
+        Dim cn1 As SqlConnection = Nothing
         Try
-            Dim cn1 As New SqlConnection(Sql_Cons_sa1)
+            cn1 = New SqlConnection(Sql_Cons_sa1)
             cn1.Open()
             Dim strSql As String = "sp_helpfile jboxv2"
             Dim cmd As New SqlCommand(strSql, cn1)
@@ -114,6 +115,8 @@ Public Class JboxV5DbLoader
             cn1.Close()
             cn1.Dispose()
         Catch ex As Exception
+        Finally
+            If Not cn1 Is Nothing Then cn1.Dispose()
         End Try
         Return Path
     End Function
@@ -267,6 +270,7 @@ Public Class JboxV5DbLoader
         Dim LogicalNameLDF As String = String.Empty
 
         _sqlServer = New SQLDMO.SQLServer
+        Try
         _sqlServer.LoginSecure = False
         _sqlServer.Connect("(local)", "sa", "SA_PASSWORD")
         rs.Action = SQLDMO.SQLDMO_RESTORE_TYPE.SQLDMORestore_Database
@@ -303,7 +307,7 @@ Public Class JboxV5DbLoader
             Dim sib As System.Runtime.InteropServices.UCOMIConnectionPointContainer
             sib = CType(rs, System.Runtime.InteropServices.UCOMIConnectionPointContainer)
             rs.RelocateFiles = MoveFile
-            ' Exceptions from SQL-DMO are not caught in this method.
+            ' Exceptions from SQL-DMO give the result 17.
             rs.SQLRestore(_sqlServer)
 
             AddLoginUser(UsName, UsPass)
@@ -312,8 +316,14 @@ Public Class JboxV5DbLoader
             ' follow AddLoginUser.
             ExecChangeUsersLogin(UsName)
         End If
+        Catch ex As Exception
+            Rc = 17
+        End Try
 
-        _sqlServer.DisConnect()
+        Try
+            _sqlServer.DisConnect()
+        Catch ex As Exception
+        End Try
 
         Return Rc
     End Function
