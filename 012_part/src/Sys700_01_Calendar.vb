@@ -33,7 +33,7 @@ Public Class Sys700_01_Calendar
                 ' True marks F12 as handled.
                 Return True
             Case Else
-                Return False
+                Return MyBase.ProcessDialogKey(keyData)
         End Select
     End Function
 #End Region
