@@ -386,12 +386,12 @@ Partial Public Class BookDbConverterForm
 
 
         Catch ex As Exception
-
+            Return False
         End Try
 
-        ' Every path returns True, including a cancel and a DELETE that throws. In that case the
-        ' Catch skips the remaining deletes and still reaches this line, so callers cannot tell a
-        ' full clear from a partial one by the result.
+        ' Every path that completes or is cancelled returns True. A DELETE that throws skips the
+        ' remaining deletes and returns False from the Catch, so callers cannot tell a full clear
+        ' from a cancelled one by the result.
         Return True
 
     End Function
@@ -738,6 +738,9 @@ Partial Public Class BookDbConverterForm
             SQL_ConA.Dispose()
 
         Catch ex As Exception
+            If AcRecs IsNot Nothing Then AcRecs.Close()
+            If AcCom IsNot Nothing Then AcCom.Dispose()
+            SQL_ConA.Dispose()
             result = False
         End Try
 
