@@ -86,6 +86,10 @@ Partial Public Class BookDbConverterForm
             ' Any failure ends the loop at that row, whether it comes from the open, a read or an
             ' INSERT that SQL Server rejects.
             ConvGo_m03 = False
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
 
     End Function
@@ -154,6 +158,10 @@ Partial Public Class BookDbConverterForm
 
         Catch ex As Exception
             ConvGo_m04 = False
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
 
     End Function
@@ -220,6 +228,10 @@ Partial Public Class BookDbConverterForm
 
         Catch ex As Exception
             ConvGo_m05 = False
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
 
     End Function
@@ -287,6 +299,10 @@ Partial Public Class BookDbConverterForm
 
         Catch ex As Exception
             ConvGo_m06 = False
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
 
     End Function
@@ -360,6 +376,10 @@ Partial Public Class BookDbConverterForm
 
         Catch ex As Exception
             ConvGo_m07 = False
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
     End Function
 
@@ -483,6 +503,11 @@ Partial Public Class BookDbConverterForm
 
         Catch ex As Exception
             ConvGo_m08 = False
+            If SqR IsNot Nothing AndAlso Not SqR.IsClosed Then SqR.Close()
+            If AcR IsNot Nothing Then AcR.Close()
+            If AcC IsNot Nothing Then AcC.Dispose()
+            AcCn.Close()
+            AcCn.Dispose()
         End Try
 
     End Function
