@@ -515,6 +515,9 @@ Partial Public Class BookDbConverterForm
             ' Any error, from SQL Server or from Access, is reported only as False. Rows inserted
             ' before the failure are not removed here.
             rtn = False
+        Finally
+            If SqlRd1 IsNot Nothing Then SqlRd1.Close()
+            AcConnectionW.Dispose()
         End Try
         Return rtn
     End Function
@@ -629,6 +632,9 @@ Partial Public Class BookDbConverterForm
             ' Any error is reported only as False. Rows inserted before the failure, including
             ' half of a 子供/職員 pair, are not removed here.
             rtn = False
+        Finally
+            If SqlRd1 IsNot Nothing Then SqlRd1.Close()
+            AcConnectionW.Dispose()
         End Try
         Return rtn
 
