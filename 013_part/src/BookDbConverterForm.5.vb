@@ -181,6 +181,10 @@ Partial Public Class BookDbConverterForm
 
         Catch e As Exception
 
+            If AcDmyR IsNot Nothing Then AcDmyR.Close()
+            If AcCmdR IsNot Nothing Then AcCmdR.Dispose()
+            AcConr.Close()
+            AcConr.Dispose()
             ConvGo_m22 = False
 
         End Try
