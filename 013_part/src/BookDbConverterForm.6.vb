@@ -191,6 +191,7 @@ Inherits System.Windows.Forms.Form
         SqlCom.Dispose()
 
         AcCon = New OleDb.OleDbConnection(Me.AcName2)
+        Try
         AcCon.Open()
 
         '著者
@@ -323,6 +324,10 @@ Inherits System.Windows.Forms.Form
 
         AcCon.Close()
         AcCon.Dispose()
+        Finally
+            If AcDr IsNot Nothing AndAlso Not AcDr.IsClosed Then AcDr.Close()
+            AcCon.Dispose()
+        End Try
 
         '変換データのあとしまつ（個別）
         ConvGo_m30_mod_m30_collection_KSNO(SqlConW)
@@ -442,6 +447,9 @@ Inherits System.Windows.Forms.Form
 
         Catch ex As System.Exception
             ret = False
+        Finally
+            If AcDr IsNot Nothing AndAlso Not AcDr.IsClosed Then AcDr.Close()
+            AcCon.Dispose()
         End Try
         Return ret
     End Function
@@ -645,6 +653,9 @@ Inherits System.Windows.Forms.Form
             AcCon.Dispose()
         Catch ex As System.Exception
             ret = False
+        Finally
+            If AcDr IsNot Nothing AndAlso Not AcDr.IsClosed Then AcDr.Close()
+            AcCon.Dispose()
         End Try
         Select Case rtype
             Case 1
