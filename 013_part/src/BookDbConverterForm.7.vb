@@ -131,6 +131,11 @@ Partial Public Class BookDbConverterForm
 
                 'レコード取得
                 Do While SqlComR.Read
+                    m25_name = ""
+                    m25_namekey = ""
+                    m36_name = ""
+                    m25_namey = ""
+                    m25_nameykey = ""
                     If Not SqlComR.IsDBNull(0) Then
                         m25_name = SqlComR.GetString(0)
                     End If
@@ -717,8 +722,7 @@ Partial Public Class BookDbConverterForm
         Dim SqlReader As SqlDataReader
 
         Dim strSql As String
-        ' d01_lenddaytime takes the date's default ToString text, which follows the current
-        ' culture. d01_lendday and d01_planday use the fixed "yyyy/MM/dd HH:mm:ss" pattern.
+        ' d01_lenddaytime, d01_lendday and d01_planday use the fixed "yyyy/MM/dd HH:mm:ss" pattern.
         ' Example: 2015/04/01 09:30:00.
         strSql = "INSERT INTO d01_lend " _
                          & "(d01_code,d01_m22_code,d01_m30_code,d01_m23_code,d01_lenddaytime,d01_lendday,d01_planday,d01_d02_code,d01_m01_code,d01_m02_code)" _
@@ -726,7 +730,7 @@ Partial Public Class BookDbConverterForm
                              & d01_code.ToString & "," _
                              & "@m22_code,@m30_code,@m23_code" _
                              & ",'" _
-                             & d01_lendday.ToString & "','" _
+                             & d01_lendday.ToString("yyyy/MM/dd HH:mm:ss") & "','" _
                              & d01_lendday.ToString("yyyy/MM/dd HH:mm:ss") & "','" _
                              & d01_planday.ToString("yyyy/MM/dd HH:mm:ss") & "'," _
                              & d01_d02_code.ToString & "," _
