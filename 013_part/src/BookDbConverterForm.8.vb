@@ -340,7 +340,7 @@ Partial Public Class BookDbConverterForm
                   "IF @d01_code_w > 0" & vbCrLf & _
                   " BEGIN" & vbCrLf & _
                   "  UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" & vbCrLf & _
-                  "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" & vbCrLf & _
+                  "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" & vbCrLf & _
                   " END" & vbCrLf & _
                   "IF @d01_code_w=0" & vbCrLf & _
                   " BEGIN" & vbCrLf & _
@@ -348,7 +348,7 @@ Partial Public Class BookDbConverterForm
                   "  IF @d01_code_w > 0" & vbCrLf & _
                   "   BEGIN" & vbCrLf & _
                   "    UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" & vbCrLf & _
-                  "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" & vbCrLf & _
+                  "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" & vbCrLf & _
                   "   END" & vbCrLf & _
                   " END" & vbCrLf & _
                   "IF @d01_code_w=0" & vbCrLf & _
@@ -469,7 +469,7 @@ Partial Public Class BookDbConverterForm
                   "@d01_m22_code," & _
                   "@d01_m30_code," & _
                   "@d01_m23_code" & ",'" & _
-                  d01_lenddaytime.ToString & "','" & _
+                  d01_lenddaytime.ToString("yyyy/MM/dd HH:mm:ss") & "','" & _
                   d01_lendday.ToString("yyyy/MM/dd HH:mm:ss") & "','" & _
                   d01_planday.ToString("yyyy/MM/dd HH:mm:ss") & "','" & _
                   d01_delayday.ToString("yyyy/MM/dd HH:mm:ss") & "'" & "," & _
@@ -663,6 +663,9 @@ Partial Public Class BookDbConverterForm
             AcCom.Dispose()
         Catch ex As Exception
             resBool = False
+        Finally
+            AcConR.Close()
+            AcConR.Dispose()
         End Try
 
         Return resBool
