@@ -323,8 +323,8 @@ Partial Public Class BookDbConverterForm
     Private Function GetJboxV5R2_DbPath() As String
         Dim SqlCmd As SqlCommand
         Dim DbDir As String = ""
-        Dim SqlRd As SqlDataReader
-        Dim SqlCn As SqlConnection
+        Dim SqlRd As SqlDataReader = Nothing
+        Dim SqlCn As SqlConnection = Nothing
         Try
             SqlCn = New SqlConnection(Sql_Cons_jboxv2)
             SqlCn.Open()
@@ -347,6 +347,8 @@ Partial Public Class BookDbConverterForm
         Catch ex As Exception
             ' On any failure the message is shown and an empty path is returned.
             MsgBox(ex.Message)
+            If Not SqlRd Is Nothing Then SqlRd.Close()
+            If Not SqlCn Is Nothing Then SqlCn.Dispose()
         End Try
         Return DbDir
     End Function
