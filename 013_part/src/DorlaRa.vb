@@ -94,6 +94,9 @@ Public Class DorlaRa
                 Catch ex As Exception
                     ExecCode = -2 '正規化異常
                 End Try
+                If ExecCode = 0 Then
+                    ExecCode = -1
+                End If
             Else
                 ExecCode = -1
                 MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OKOnly, "データベース変換")
@@ -169,7 +172,7 @@ Public Class DorlaRa
     ''' Empties every table the conversion refills, plus the s00_version rows whose k starts with
     ''' PT. m13_library is left alone; ConvGo_m38 and ConvGo_m39 only update it. Each DELETE commits
     ''' on its own, so a cancel leaves the tables cleared so far empty and the rest unchanged.
-    ''' Returns True in every path.
+    ''' Returns False when a DELETE fails, and True otherwise.
     ''' </summary>
     Private Function ConvGo_InitDB(ByRef SQL_ConW As SqlConnection) As Boolean
         Dim sql_com As SqlCommand = Nothing
@@ -536,6 +539,7 @@ Public Class DorlaRa
                 Return True
             End If
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -1479,6 +1483,8 @@ Public Class DorlaRa
             End While
             rdr1.Close()
             cmd1.Dispose()
+            SQL_Con1.Close()
+            SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
         End Try
@@ -3367,7 +3373,7 @@ Public Class DorlaRa
                    "IF @d01_code_w > 0" + vbCrLf + _
                    " BEGIN" + vbCrLf + _
                    "  UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" + vbCrLf + _
-                   "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" + vbCrLf + _
+                   "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" + vbCrLf + _
                    " END" + vbCrLf + _
                    "IF @d01_code_w=0" + vbCrLf + _
                    " BEGIN" + vbCrLf + _
@@ -3375,7 +3381,7 @@ Public Class DorlaRa
                    "  IF @d01_code_w > 0" + vbCrLf + _
                    "   BEGIN" + vbCrLf + _
                    "    UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" + vbCrLf + _
-                   "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" + vbCrLf + _
+                   "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" + vbCrLf + _
                    "   END" + vbCrLf + _
                    " END" + vbCrLf + _
                    "IF @d01_code_w=0" + vbCrLf + _
@@ -3560,6 +3566,14 @@ Public Class DorlaRa
         d03_code = 1000L
 
 
+        str1 = "SELECT COUNT(*) FROM 貸予m WHERE 貸予=2 AND jyouflg=0"
+        cmd1 = New OleDbCommand(str1, SQL_Con1)
+        rdr1 = cmd1.ExecuteReader
+        rdr1.Read()
+        RecordCnt = rdr1.GetInt32(0)
+        rdr1.Close()
+        cmd1.Dispose()
+
         str1 = "SELECT 日時,図書CD,会員CD,redate,優先順 FROM 貸予m WHERE 貸予=2 AND jyouflg=0 ORDER BY 日時"
         cmd1 = New OleDbCommand(str1, SQL_Con1)
         rdr1 = cmd1.ExecuteReader
@@ -3654,6 +3668,8 @@ Public Class DorlaRa
             End If
             rdr1.Close()
             cmd.Dispose()
+            SQL_Con2.Close()
+            SQL_Con2.Dispose()
         Catch ex As Exception
             okflg = False
         End Try
@@ -3674,6 +3690,7 @@ Public Class DorlaRa
         Dim okflg As Boolean = False
 
         SqlConW = New SqlConnection(Sql_Cons_jboxv2)
+        Try
         SqlConW.Open()
 
         okflg = True
@@ -3733,14 +3750,14 @@ Public Class DorlaRa
         End If
 
         If okflg Then
-            okflg = ConvGo_m07(SqlConW, "ＮＤＣ大分類カラー　　　7/36")
+            okflg = ConvGo_m08(SqlConW, "ＮＤＣ大分類マスタ      7/36")
             If ProgPnl_Break Then
                 okflg = False
             End If
         End If
 
         If okflg Then
-            okflg = ConvGo_m08(SqlConW, "ＮＤＣ大分類マスタ      8/36")
+            okflg = ConvGo_m07(SqlConW, "ＮＤＣ大分類カラー　　　8/36")
             If ProgPnl_Break Then
                 okflg = False
             End If
@@ -3850,10 +3867,12 @@ Public Class DorlaRa
                 okflg = False
             End If
         End If
+        Finally
         If Not IsNothing(SqlConW) Then
             SqlConW.Close()
             SqlConW.Dispose()
         End If
+        End Try
 
 
         Return okflg
@@ -3917,7 +3936,11 @@ Public Class DorlaRa
         Me.Show()
         Application.DoEvents()
         If ExecCode = 0 Then
-            ExecCode = ConvertV45()
+            Try
+                ExecCode = ConvertV45()
+            Catch ex As Exception
+                ExecCode = 5
+            End Try
         End If
         System.Environment.ExitCode = ExecCode
         WriteResFile()
