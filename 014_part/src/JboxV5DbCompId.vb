@@ -41,9 +41,9 @@ Public Class JboxV5DbCompId
 
     '記録ファイル作成
     Private Sub MakeResFile()
-        Dim cn As SqlConnection
-        Dim cm As SqlCommand
-        Dim rs As SqlDataReader
+        Dim cn As SqlConnection = Nothing
+        Dim cm As SqlCommand = Nothing
+        Dim rs As SqlDataReader = Nothing
         Dim Sql As String
         Dim v1UserId As String = ""
         Dim v1Password As String = ""
@@ -93,7 +93,10 @@ Public Class JboxV5DbCompId
             cn.Dispose()
 
         Catch e As System.Exception
-            '何もしない
+            '後始末のみ
+            If Not rs Is Nothing Then rs.Close()
+            If Not cm Is Nothing Then cm.Dispose()
+            If Not cn Is Nothing Then cn.Dispose()
         End Try
 
         'ファイルにユーザーID,パスワードを記録(ほかでも使うので)
