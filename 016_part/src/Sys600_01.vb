@@ -118,6 +118,7 @@ Public Class Sys600_01
             ZaigenLblSet(i, "", -1, 1)
         Next
         sqlconn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         'データベースへの接続を開く
         sqlconn.Open()
         'データリーダを作成し、SQL文を実行する
@@ -174,8 +175,11 @@ Public Class Sys600_01
         '
         'データベース接続を閉じる
         sqlconn.Close()
+        Finally
+        If sqldr IsNot Nothing Then sqldr.Close()
         ' 処理に使用した接続を破棄する
         sqlconn.Dispose()
+        End Try
     End Sub
 #End Region
 
@@ -187,19 +191,19 @@ Public Class Sys600_01
         Dim c As String
         c = ""
         ' a and b are the first and last code on tab n; n = 3 gives "100 - 149", n = 1 gives "  0
-        ' - 49".
+        ' -  49".
         a = (n - 1) * TabPageInNN
         b = (a + TabPageInNN - 1)
-        If a < TabPageNN Then
+        If a < 100 Then
             c = c & " "
-            If a < 100 Then
+            If a < 10 Then
                 c = c & " "
             End If
         End If
         c = c & a.ToString & " - "
-        If b < TabPageNN Then
+        If b < 100 Then
             c = c & " "
-            If b < 100 Then
+            If b < 10 Then
                 c = c & " "
             End If
         End If
@@ -283,8 +287,8 @@ Public Class Sys600_01
             MyBase.Dispose()
             Return True
         End If
-        ' Keys other than F12 return False without calling the base class.
-        Return False
+        ' Keys other than F12 are passed to the base class.
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 
