@@ -175,8 +175,8 @@ Public Class Sys600_01_Pnl
             Dim LabelBackColor As System.Drawing.Color
             ' Mod TblN2 restarts the alternation for the second column, so both columns start with
             ' the LabelCdData1 colour; for example, with TblN2 25, i 25 gives 0. A TblN2 of zero,
-            ' when TabPageInNN is 1, makes this Mod throw DivideByZeroException.
-            If i Mod TblN2 Mod 2 = 0 Then
+            ' when TabPageInNN is 1, skips the Mod TblN2 and alternates on i alone.
+            If If(TblN2 = 0, i, i Mod TblN2) Mod 2 = 0 Then
                 LabelBackColor = LabelCdData1.BackColor
             Else
                 LabelBackColor = LabelCdData2.BackColor
