@@ -92,6 +92,7 @@ Public Class Sys600_02
         Dim sql As String
         Dim reader As SqlClient.SqlDataReader
 
+        Try
         con.Open()
 
         sql = "SELECT m04_code,m04_name,m04_valid FROM m04_receive"
@@ -132,8 +133,10 @@ Public Class Sys600_02
         reader.Close()
         cmd.Dispose()
 
-        con.Close()
-        con.Dispose()
+        Finally
+            con.Close()
+            con.Dispose()
+        End Try
 
     End Sub
 
@@ -143,16 +146,16 @@ Public Class Sys600_02
         ' Tab n covers codes (n-1)*50 through (n-1)*50+49, e.g. n = 3 gives "100 - 149".
         s1 = (n - 1) * TabPageInNN
         s2 = s1 + TabPageInNN - 1
-        If s1 < TabPageNN Then
+        If s1 < 100 Then
             rt &= " "
-            If s1 < 100 Then
+            If s1 < 10 Then
                 rt &= " "
             End If
         End If
         rt &= s1.ToString & " - "
-        If s2 < TabPageNN Then
+        If s2 < 100 Then
             rt &= " "
-            If s2 < 100 Then
+            If s2 < 10 Then
                 rt &= " "
             End If
         End If
