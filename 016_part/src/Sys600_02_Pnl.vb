@@ -138,9 +138,9 @@ Public Class Sys600_02_Pnl
         GridY0 = GridY
         For i = 0 To Sys600_02_Pnl_MaxLb - 1
             ' Row parity restarts in each column, so both columns begin with the LabelCdData1
-            ' colour. With TblN2 = 25, i = 25 gives 25 Mod 25 = 0 and so is even. If TabPageInNN
-            ' is below 2, TblN2 is 0 and Mod raises DivideByZeroException.
-            If i Mod TblN2 Mod 2 = 0 Then
+            ' colour. With TblN2 = 25, i = 25 is row 0 of the right column and so is even. If
+            ' TabPageInNN is below 2, TblN2 is 0 and every row counts from i.
+            If (If(i < TblN2, i, i - TblN2)) Mod 2 = 0 Then
                 myColor = LabelCdData1.BackColor
             Else
                 myColor = LabelCdData2.BackColor
