@@ -114,6 +114,7 @@ Public Class Sys600_02_PnlSel1
         LbC1.Text = ""
         LbC2.Text = ""
         Dim cn As SqlConnection = New SqlConnection(DB_Sql_Cons)
+        Try
         cn.Open()
 
         Dim sql As String
@@ -135,13 +136,16 @@ Public Class Sys600_02_PnlSel1
         LbVd.Tag = -1
 
         cn.Close()
+        Finally
         cn.Dispose()
+        End Try
 
         Me.Close()
 
     End Sub
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim cn As SqlConnection = New SqlConnection(DB_Sql_Cons)
+        Try
         cn.Open()
         Dim cm As SqlCommand
         Dim dr As SqlDataReader
@@ -157,12 +161,12 @@ Public Class Sys600_02_PnlSel1
         If Str_m04_name.Length < 1 Then
             MsgBox("名称の空欄はなるべくお避け下さい。")
         End If
-        ' Only the text box is cut, and the UPDATE reads the text box; e.g. 45 characters keep the
-        ' first 40.
+        ' The converted name is cut, and the UPDATE reads the converted name; e.g. 45 characters keep
+        ' the first 40.
         If Str_m04_name.Length > 40 Then
             MsgBox("名称は最大４０文字までです。" & vbNewLine & _
                    "４０文字を超える部分はカットされます。")
-            i_m04_name.Text = Str_m04_name.Substring(0, 40)
+            Str_m04_name = Str_m04_name.Substring(0, 40)
         End If
         sql = "SELECT COUNT(*) FROM m04_receive WHERE m04_code = @code"
         cm = New SqlCommand(sql, cn)
@@ -204,7 +208,7 @@ Public Class Sys600_02_PnlSel1
 
         ' st_valid is only "0" or "1", taken from the radio buttons.
         cm = New SqlCommand(sql, cn)
-        cm.Parameters.AddWithValue("@name", i_m04_name.Text)
+        cm.Parameters.AddWithValue("@name", Str_m04_name)
         cm.Parameters.AddWithValue("@code", LbCd.Text)
         cm.ExecuteNonQuery()
         cm.Dispose()
@@ -223,7 +227,9 @@ Public Class Sys600_02_PnlSel1
             LbNm.BackColor = NonDataBackColor
         End If
         cn.Close()
+        Finally
         cn.Dispose()
+        End Try
 
         Me.Close()
     End Sub
