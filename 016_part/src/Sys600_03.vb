@@ -34,7 +34,7 @@ Partial Public Class Sys600_03
         Dim cls As Integer
         cls = i Mod TabPageInNN
 
-        If 0 < pageno And pageno <= TabPageNN Then
+        If cls >= 0 And 0 < pageno And pageno <= TabPageNN Then
             TabPageN_Pnl(pageno).LabelVd(cls).Text = valid.ToString()
             TabPageN_Pnl(pageno).LabelNm(cls).Tag = TabPageN_Pnl(pageno).LabelCD(cls).Tag
             TabPageN_Pnl(pageno).LabelC1(cls).Tag = TabPageN_Pnl(pageno).LabelCD(cls).Tag
@@ -94,9 +94,9 @@ Partial Public Class Sys600_03
 
 
     Private Sub ReadData_m37_present()
-        Dim CMD As SqlClient.SqlCommand
+        Dim CMD As SqlClient.SqlCommand = Nothing
         Dim sql As String
-        Dim Rd As SqlClient.SqlDataReader
+        Dim Rd As SqlClient.SqlDataReader = Nothing
         Dim SCN As SqlClient.SqlConnection
 
         ' m37_present 登録クリア
@@ -109,6 +109,7 @@ Partial Public Class Sys600_03
 
         ' コネクション作成・オープン
         SCN = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         SCN.Open()
 
         sql = "SELECT m37_code,m37_name,m37_valid FROM m37_present"
@@ -166,8 +167,12 @@ Partial Public Class Sys600_03
         CMD.Dispose()
 
 
-        SCN.Close()
-        SCN.Dispose()
+        Finally
+            If Rd IsNot Nothing Then Rd.Close()
+            If CMD IsNot Nothing Then CMD.Dispose()
+            SCN.Close()
+            SCN.Dispose()
+        End Try
 
     End Sub
     Private Function TabPageTextMk(ByVal n As Integer) As String
@@ -176,19 +181,19 @@ Partial Public Class Sys600_03
         Dim ns As Integer
         Dim ne As Integer
 
-        ' Page n covers codes (n-1)*50 to (n-1)*50+49. Page 3 gives "100 - 149" and page 1 gives "
-        ' 0 - 49". Only values under TabPageNN are padded.
+        ' Page n covers codes (n-1)*50 to (n-1)*50+49. Page 3 gives "100 - 149" and page 1 gives
+        ' "  0 -  49". Values under 100 are padded to three characters.
         ns = (n - 1) * TabPageInNN
         ne = ns + (TabPageInNN - 1)
-        If ns < TabPageNN Then
+        If ns < 100 Then
             TabPageTextMk = TabPageTextMk & " "
-            If ns < 100 Then TabPageTextMk = TabPageTextMk & " "
+            If ns < 10 Then TabPageTextMk = TabPageTextMk & " "
         End If
         TabPageTextMk = TabPageTextMk & ns.ToString()
         TabPageTextMk = TabPageTextMk & " - "
-        If ne < TabPageNN Then
+        If ne < 100 Then
             TabPageTextMk = TabPageTextMk & " "
-            If ne < 100 Then TabPageTextMk = TabPageTextMk & " "
+            If ne < 10 Then TabPageTextMk = TabPageTextMk & " "
         End If
         TabPageTextMk = TabPageTextMk & ne.ToString()
     End Function
