@@ -148,8 +148,8 @@ Public Class Sys600_03_Pnl
             Dim C As System.Drawing.Color
 
             '行 ラベルの色を交互に変える
-            If (i Mod TblN2) Mod 2 = 0 Then
-                ' Taking i Mod TblN2 first restarts the stripes in each column. With 25 rows, both
+            If (If(i >= TblN2, i - TblN2, i)) Mod 2 = 0 Then
+                ' Counting from the top of each column restarts the stripes in each column. With 25 rows, both
                 ' row 0 and row 25 get LabelCdData1's colour.
                 C = LabelCdData1.BackColor
             Else
