@@ -55,9 +55,13 @@ Public Class Sys600_03_PnlSel1
         l_help1.Text = "蔵書が存在するので削除できません。"
         pnl_help.Visible = True
 
-        ' With holdings the valid buttons are hidden and "valid" is preset, so saving from here
-        ' always writes m37_valid=0.
-        rb_valid0.Checked = True
+        ' With holdings the valid buttons are hidden, so the stored valid flag is kept as it is
+        ' and cannot be changed from here.
+        If LbVd.Text = "0" Then
+          rb_valid0.Checked = True
+        Else
+          rb_valid1.Checked = True
+        End If
         rb_valid0.Visible = False
         rb_valid1.Visible = False
 
