@@ -25,7 +25,8 @@ Partial Class Sys600_04_PnlSel1
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         LbNm.Text = "未登録" : LbNm.BackColor = NonDataBackColor : LbC1.Text = "" : LbC2.Text = "" '未登録
-        Dim SQLcon As New SqlClient.SqlConnection(DB_Sql_Cons) : SQLcon.Open()
+        Using SQLcon As New SqlClient.SqlConnection(DB_Sql_Cons)
+        SQLcon.Open()
 
         Dim strSQL As String
         ' 2:在庫取引あり
@@ -35,10 +36,12 @@ Partial Class Sys600_04_PnlSel1
         LbVd.Tag = -1
 
         SQLcon.Close() : SQLcon.Dispose() : Close() '画面を閉じる（ｻｲｽﾞ変更）
+        End Using
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim SQLcon As New SqlClient.SqlConnection(DB_Sql_Cons) : SQLcon.Open()
+        Using SQLcon As New SqlClient.SqlConnection(DB_Sql_Cons)
+        SQLcon.Open()
         Dim cmd As SqlClient.SqlCommand, DR As SqlClient.SqlDataReader, strSQL As String
         ' The full-width form goes to the caller's label, while the database receives the text as
         ' typed.
@@ -52,13 +55,18 @@ Partial Class Sys600_04_PnlSel1
             MsgBox("名称は最大４０文字までです。" & vbCrLf & "４０文字を超える部分はカットされます。")
             ' Keeps the first 40 characters, so a 45-character name loses its last 5.
             i_m05_name.Text = i_m05_name.Text.Substring(0, 40)
+            wSTR = CvIMEv1.StrToZenkaku(i_m05_name.Text)
         End If
         '((未登録の場合)) ｺｰﾄﾞ登録
         Dim wCNT As Integer
         strSQL = "SELECT COUNT(*) FROM m05_location WHERE m05_code = @code"
         cmd = New SqlClient.SqlCommand(strSQL, SQLcon) : cmd.Parameters.AddWithValue("@code", LbCd.Text)
-        DR = cmd.ExecuteReader() : DR.Read() : wCNT = DR.GetSqlInt32(0).Value
-        DR.Close() : cmd.Dispose()
+        DR = cmd.ExecuteReader()
+        Try
+            DR.Read() : wCNT = DR.GetSqlInt32(0).Value
+        Finally
+            DR.Close() : cmd.Dispose()
+        End Try
         ' Adds a row with an empty name first, so the UPDATE below always has a row to change.
         If wCNT < 1 Then
             strSQL = "INSERT INTO m05_location (m05_code,m05_name)" & _
@@ -84,6 +92,7 @@ Partial Class Sys600_04_PnlSel1
             LbNm.BackColor = NonDataBackColor : LbC1.BackColor = NonDataBackColor : LbC2.BackColor = NonDataBackColor
         End If
         SQLcon.Close() : SQLcon.Dispose() : Close() '画面を閉じる
+        End Using
     End Sub
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
