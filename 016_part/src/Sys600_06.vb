@@ -148,8 +148,8 @@ Public Class Sys600_06
 
     Private Sub ReadData_m15_media()
         Dim Sql As String
-        Dim cm As SqlCommand
-        Dim rd As SqlDataReader
+        Dim cm As SqlCommand = Nothing
+        Dim rd As SqlDataReader = Nothing
         Dim s As SqlConnection
         Dim strM15Code As SqlInt16
         Dim strM15Name As SqlString
@@ -166,6 +166,7 @@ Public Class Sys600_06
             Next
 
             s = New SqlConnection(DB_Sql_Cons)
+            Try
             s.Open()
             Sql = "SELECT m15_code,m15_name,m15_invalidflg FROM m15_media"
             cm = New SqlCommand(Sql, s)
@@ -219,8 +220,12 @@ Public Class Sys600_06
             rd.Close()
             cm.Dispose()
 
-            s.Close()
-            s.Dispose()
+            Finally
+                If rd IsNot Nothing Then rd.Close()
+                If cm IsNot Nothing Then cm.Dispose()
+                s.Close()
+                s.Dispose()
+            End Try
         End With
     End Sub
 
