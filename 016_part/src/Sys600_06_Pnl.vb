@@ -64,7 +64,7 @@ Public Class Sys600_06_Pnl
         hyoujiWidth1 = LabelCdTitle.Width
         hyoujiWidth2 = LabelSnTitle.Width
         hyoujiWidth3 = LabelZnTitle.Width
-        hyoujiWidth4 = LabelZnTitle.Width
+        hyoujiWidth4 = LabelJnTitle.Width
 
         Dim wkWidth As Integer = LabelKbTitle.Width
 
@@ -114,13 +114,13 @@ Public Class Sys600_06_Pnl
         LabelNmTitle.Size = New System.Drawing.Size(NmWidth, ySize)
 
         LabelSnTitle.Location = New System.Drawing.Point(SnPoint, h)
-        LabelKbTitle.Size = New System.Drawing.Size(hyoujiWidth2, ySize)
+        LabelSnTitle.Size = New System.Drawing.Size(hyoujiWidth2, ySize)
 
         LabelZnTitle.Location = New System.Drawing.Point(ZnPoint, h)
-        LabelKbTitle.Size = New System.Drawing.Size(hyoujiWidth3, ySize)
+        LabelZnTitle.Size = New System.Drawing.Size(hyoujiWidth3, ySize)
 
         LabelJnTitle.Location = New System.Drawing.Point(JnPoint, h)
-        LabelKbTitle.Size = New System.Drawing.Size(hyoujiWidth4, ySize)
+        LabelJnTitle.Size = New System.Drawing.Size(hyoujiWidth4, ySize)
 
         LabelKbTitle.Location = New System.Drawing.Point(KbPoint, h)
         LabelKbTitle.Size = New System.Drawing.Size(wkWidth, ySize)
