@@ -56,7 +56,7 @@ Public Class Sys600_06_PnlSel1
         Dim SQLStmt As String
         Dim honbanCon As System.Data.SqlClient.SqlConnection = Nothing
         Dim honbanCmd As System.Data.SqlClient.SqlCommand = Nothing
-        Dim honbanDR As System.Data.SqlClient.SqlDataReader
+        Dim honbanDR As System.Data.SqlClient.SqlDataReader = Nothing
         Dim flg_no_data As Boolean = False
         Dim flg_work As String = "0"
         '有効フラグ設定
@@ -77,38 +77,42 @@ Public Class Sys600_06_PnlSel1
         'm15_media データの存在チェック
 
         honbanCon = New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        honbanCon.Open()
+        Try
+            honbanCon.Open()
 
-        SQLStmt = "SELECT COUNT(m15_code) FROM m15_media WHERE m15_code = @code"
-        honbanCmd = New System.Data.SqlClient.SqlCommand(SQLStmt, honbanCon)
-        honbanCmd.Parameters.AddWithValue("@code", Me.LbCd.Text)
-        honbanDR = honbanCmd.ExecuteReader()
-        honbanDR.Read()
-        ' The flag becomes True when the code already exists, so the INSERT below runs only for a
-        ' new code.
-        If (honbanDR.GetSqlInt32(0).Value > 0) Then
-            flg_no_data = True
-        End If
-        honbanDR.Close()
-        honbanCmd.Dispose()
-        If (flg_no_data = False) Then
-            ' データなし
-            SQLStmt = "INSERT INTO m15_media (m15_code,m15_invalidflg)VALUES(@code,1)"
+            SQLStmt = "SELECT COUNT(m15_code) FROM m15_media WHERE m15_code = @code"
             honbanCmd = New System.Data.SqlClient.SqlCommand(SQLStmt, honbanCon)
+            honbanCmd.Parameters.AddWithValue("@code", Me.LbCd.Text)
+            honbanDR = honbanCmd.ExecuteReader()
+            honbanDR.Read()
+            ' The flag becomes True when the code already exists, so the INSERT below runs only for a
+            ' new code.
+            If (honbanDR.GetSqlInt32(0).Value > 0) Then
+                flg_no_data = True
+            End If
+            honbanDR.Close()
+            honbanCmd.Dispose()
+            If (flg_no_data = False) Then
+                ' データなし
+                SQLStmt = "INSERT INTO m15_media (m15_code,m15_invalidflg)VALUES(@code,1)"
+                honbanCmd = New System.Data.SqlClient.SqlCommand(SQLStmt, honbanCon)
+                honbanCmd.Parameters.AddWithValue("@code", Me.LbCd.Text)
+                honbanCmd.ExecuteNonQuery()
+                honbanCmd.Dispose()
+            End If
+            ' flg_work is only ever "0" or "1" here; the name and code go in as parameters.
+            SQLStmt = "UPDATE m15_media SET m15_invalidflg=" + flg_work + ",m15_name=@name WHERE m15_code = @code"
+            honbanCmd = New System.Data.SqlClient.SqlCommand(SQLStmt, honbanCon)
+            honbanCmd.Parameters.AddWithValue("@name", str_kori_hankaku)
             honbanCmd.Parameters.AddWithValue("@code", Me.LbCd.Text)
             honbanCmd.ExecuteNonQuery()
             honbanCmd.Dispose()
-        End If
-        ' flg_work is only ever "0" or "1" here; the name and code go in as parameters.
-        SQLStmt = "UPDATE m15_media SET m15_invalidflg=" + flg_work + ",m15_name=@name WHERE m15_code = @code"
-        honbanCmd = New System.Data.SqlClient.SqlCommand(SQLStmt, honbanCon)
-        honbanCmd.Parameters.AddWithValue("@name", str_kori_hankaku)
-        honbanCmd.Parameters.AddWithValue("@code", Me.LbCd.Text)
-        honbanCmd.ExecuteNonQuery()
-        honbanCmd.Dispose()
-
-        honbanCon.Close()
-        honbanCon.Dispose()
+        Finally
+            If honbanDR IsNot Nothing Then honbanDR.Close()
+            If honbanCmd IsNot Nothing Then honbanCmd.Dispose()
+            honbanCon.Close()
+            honbanCon.Dispose()
+        End Try
         Me.LbNm.Text = str_kori_hankaku
 
         If (c_m15_invalidflg0.Checked = True) Then
