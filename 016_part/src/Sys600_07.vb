@@ -208,15 +208,15 @@ Public Class Sys600_07
     ''' </summary>
     Private Sub InNdcCl_DrawItem(ByVal sender As Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles InNdcCl.DrawItem
 
-        Dim ForeBrush As New SolidBrush(Color.Black)
-        Dim BackBrush As New SolidBrush(Color.White)
-
         If e.Index < 0 Then
             Return
         End If
         If e.Index > ClrCount Then
             Return
         End If
+
+        Dim ForeBrush As New SolidBrush(Color.Black)
+        Dim BackBrush As New SolidBrush(Color.White)
 
         Dim cmb As ComboBox = CType(sender, ComboBox)
 
@@ -235,6 +235,8 @@ Public Class Sys600_07
 
         'フォーカスを示す四角を描画する
         e.DrawFocusRectangle()
+        ForeBrush.Dispose()
+        BackBrush.Dispose()
 
     End Sub
 
@@ -248,7 +250,7 @@ Public Class Sys600_07
 
         Dim defColor As System.Drawing.Color = Color.Gray
         Dim i As Integer
-        For i = 0 To ClrCount
+        For i = 0 To ClrCount - 1
             If ClrCd(i) = CCd Then
                 CNm = ClrNm(i)
                 CVl = ClrVl(i)
@@ -696,6 +698,7 @@ Public Class Sys600_07
                     LblCn(j).Visible = False
                     LblBk(j).Visible = False
                 Next
+                Exit For
             End If
             ' The stripe follows the record index, so a record keeps its colour while the list
             ' scrolls.
@@ -859,7 +862,8 @@ Public Class Sys600_07
             MsgBox("分類名称の空欄はなるべくお避け下さい。")
         ElseIf Nnm.Length > 30 Then
             MsgBox("分類名称は最大４０文字までです。" + vbCrLf + "３０文字を超える部分はカットされます。")
-            InNdcNm.Text = Nnm.Substring(0, 30)
+            Nnm = Nnm.Substring(0, 30)
+            InNdcNm.Text = Nnm
         End If
         If CInt(NdcIdx.Text) >= 0 And CInt(NdcIdx.Text) < NdcCount Then
             ' The blank combo item saves colour -1; otherwise the item index minus 1 picks the
@@ -916,7 +920,7 @@ Public Class Sys600_07
             Me.Dispose()
             Return True
         End If
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     Private Sub Sys600_07_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
