@@ -83,6 +83,9 @@ Public Class Sys600_08
 
         'SQLServerに接続する
         Dim objCon As New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
+        Dim objCmd As System.Data.SqlClient.SqlCommand = Nothing
+        Dim dr As System.Data.SqlClient.SqlDataReader = Nothing
+        Try
         objCon.Open()
 
         'SQL文を書く
@@ -91,10 +94,10 @@ Public Class Sys600_08
         SQL = "SELECT m06_code,m06_name,m06_valid FROM m06_cause WHERE m06_code>=0"
 
         'SqlCommandオブジェクトを作成する
-        Dim objCmd As New System.Data.SqlClient.SqlCommand(SQL, objCon)
+        objCmd = New System.Data.SqlClient.SqlCommand(SQL, objCon)
 
         'SELECT文の実行
-        Dim dr As System.Data.SqlClient.SqlDataReader = objCmd.ExecuteReader
+        dr = objCmd.ExecuteReader
         While dr.Read  'データフィールドの取得
             '対象テーブルのレコード数分ループする
             Dim lblCode As SqlTypes.SqlInt16
@@ -145,9 +148,13 @@ Public Class Sys600_08
         dr.Close()
         objCmd.Dispose()
 
+        Finally
+        If dr IsNot Nothing Then dr.Close()
+        If objCmd IsNot Nothing Then objCmd.Dispose()
         'コネクションのクローズ
         objCon.Close()
         objCon.Dispose()
+        End Try
     End Sub
 
     ''' <summary>
@@ -256,8 +263,8 @@ Public Class Sys600_08
             Me.Dispose()
             Return True
         Else
-            ' Other keys return False without calling the base handler.
-            Return False
+            ' Other keys are passed to the base handler.
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
