@@ -23,7 +23,7 @@ Public Class Sys600_08_Pnl
 
     Sys600_08_Pnl_MaxLb = TabPageInNN
 
-    ' TabPageInNN must be at least 2. A TblN2 of 0 makes the Mod in the row loop throw. With an
+    ' TabPageInNN must be at least 2. A TblN2 of 0 puts every row on the right side. With an
     ' odd count the right side gets the extra row, e.g. 7 rows gives 3 left and 4 right.
     TblN2 = Sys600_08_Pnl_MaxLb \ 2
     '''Sys600_00DataGridのｶﾗﾑ項目
@@ -160,7 +160,7 @@ Public Class Sys600_08_Pnl
     For Idx = 0 To Sys600_08_Pnl_MaxLb - 1
       ' The alternation restarts at each half, so both sides begin with the LabelCdData1 colour.
       ' With 25 rows per half, index 25 gives 0, the same colour as index 0.
-      If Idx Mod TblN2 Mod 2 = 0 Then
+      If (Idx - If(Idx < TblN2, 0, TblN2)) Mod 2 = 0 Then
         RowColor = LabelCdData1.BackColor
       Else
         RowColor = LabelCdData2.BackColor
