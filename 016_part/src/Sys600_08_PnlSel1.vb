@@ -34,9 +34,13 @@ Public Class Sys600_08_PnlSel1
                 i_m06_name.Text = LbNm.Text
                 l_help1.Text = "蔵書が存在するので削除できません。"
                 pnl_help.Visible = True
-                ' With books present the radio buttons are hidden and left on 有効, so saving here
-                ' always writes m06_valid=0.
-                rb_valid0.Checked = True
+                ' With books present the radio buttons are hidden but keep the stored state, so saving
+                ' here keeps the current valid flag.
+                If LbVd.Text = "0" Then
+                    rb_valid0.Checked = True
+                Else
+                    rb_valid1.Checked = True
+                End If
                 rb_valid0.Visible = False
                 rb_valid1.Visible = False
             Else
@@ -151,15 +155,18 @@ Public Class Sys600_08_PnlSel1
         'ＳＱＬコネクション
         '-----------------------
         Dim cn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        cn.Open()
         Dim cm As New SqlCommand(strw, cn)
-        cm.Parameters.AddWithValue("@code", LbCd.Text)
-        cm.ExecuteNonQuery()
-        cm.Dispose()
-        ' A Tag below 0 makes Init1 treat the code as unregistered the next time the dialog opens.
-        LbVd.Tag = -1
-        cn.Close()
-        cn.Dispose()
+        Try
+            cn.Open()
+            cm.Parameters.AddWithValue("@code", LbCd.Text)
+            cm.ExecuteNonQuery()
+            ' A Tag below 0 makes Init1 treat the code as unregistered the next time the dialog opens.
+            LbVd.Tag = -1
+        Finally
+            cm.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
 
         '-------------------------
         ' 画面を閉じる
@@ -188,6 +195,7 @@ Public Class Sys600_08_PnlSel1
 
         cn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         cn.Open()
+        Try
 
         '----------------------------
         'インプットエラーチェック
@@ -282,11 +290,13 @@ Public Class Sys600_08_PnlSel1
             LbC2.BackColor = NonDataBackColor
         End If
 
+        Finally
         '------------------------------------
         ' 後処理
         '------------------------------------
         cn.Close()
         cn.Dispose()
+        End Try
         '-------------------------
         ' 画面を閉じる
         '-------------------------
