@@ -700,7 +700,7 @@ Public Partial Class Sys600_09
                 Dispose()
                 Return True
         End Select
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 #End Region
 
