@@ -20,23 +20,26 @@ Public Class Sys600_11_SelCode
             CodeUse(code) = False
         Next
         Dim c As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        Dim dr As SqlDataReader
+        Dim dr As SqlDataReader = Nothing
         Dim str As String
 
-        c.Open()
-        str = "SELECT m19_code FROM m19_commend"
-        cmds = New SqlCommand(str, c)
-        dr = cmds.ExecuteReader
-        While dr.Read
-            code = dr.GetSqlInt16(0).Value
-            ' Codes outside 1 to 100 are skipped instead of indexing past the array.
-            If 0 < code And code <= CodeMax Then
-                CodeUse(code) = True
-            End If
-        End While
-        dr.Close()
-        c.Close()
-        c.Dispose()
+        Try
+            c.Open()
+            str = "SELECT m19_code FROM m19_commend"
+            cmds = New SqlCommand(str, c)
+            dr = cmds.ExecuteReader
+            While dr.Read
+                code = dr.GetSqlInt16(0).Value
+                ' Codes outside 1 to 100 are skipped instead of indexing past the array.
+                If 0 < code And code <= CodeMax Then
+                    CodeUse(code) = True
+                End If
+            End While
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            c.Close()
+            c.Dispose()
+        End Try
     End Sub
 
     Private Sub SetOldCode()
