@@ -106,8 +106,8 @@ Public Class JboxV5backup
             dm = True
 
         Finally
-            zs.Close()
-            fs.Close()
+            If zs IsNot Nothing Then zs.Close()
+            If fs IsNot Nothing Then fs.Close()
         End Try
 
         '失敗したので元ファイルを削除
@@ -151,6 +151,7 @@ Public Class JboxV5backup
         ' With an empty name the entry holds only the version line.
         If table.Length > 0 Then
             cn = New SqlConnection(DB_Sql_Cons)
+            Try
             cn.Open()
             cm2 = New SqlCommand("SELECT COUNT(*) FROM " + table, cn)
 
@@ -247,8 +248,11 @@ Public Class JboxV5backup
                 End If
 
             End While
-            dr.Close()
-            cn.Close()
+            Finally
+                If dr2 IsNot Nothing Then dr2.Close()
+                If dr IsNot Nothing Then dr.Close()
+                cn.Close()
+            End Try
             If rn < 1 Then
                 dbd(dbi) = dbd(dbi) & "Dummy"
                 If dbi < zbs_size Then
