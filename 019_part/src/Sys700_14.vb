@@ -101,7 +101,7 @@ Public Class Sys700_14
         End Try
         ' Result code 5 means an error and 9 means interrupted.
         Select Case result
-            Case 5
+            Case 5, -1
                 MsgBox("データ変換中にエラーが発生しました。", MsgBoxStyle.OkOnly, "情報ＢＯＸＶ４.５データ変換")
             Case 9
                 MsgBox("データ変換を中断しました。", MsgBoxStyle.OkOnly, "情報ＢＯＸＶ５Ｒ１データ変換")
