@@ -77,10 +77,18 @@ Public Module JboxV5R2_Recover
         If Not ErrFlg Then Remake_m15_1(SQL_Update_d03_2, SQL_ConSystem, ErrFlg)
 
         '2009/01/23 m09_color用データを追加する
-        Remake_m15_2_color20(SQL_ConSystem)
-        ' Both colour steps run even when ErrFlg is set. Their errors are swallowed and never
-        ' reach ErrFlg.
-        Remake_m15_2_color31(SQL_ConSystem)
+        Try
+            Remake_m15_2_color20(SQL_ConSystem)
+        Catch ex As Exception
+            ErrFlg = True
+        End Try
+        ' Both colour steps run even when ErrFlg is set. Their errors set
+        ' ErrFlg.
+        Try
+            Remake_m15_2_color31(SQL_ConSystem)
+        Catch ex As Exception
+            ErrFlg = True
+        End Try
 
         SQL_ConSystem.Close()                                           '接続を閉じる
 
@@ -146,6 +154,7 @@ Public Module JboxV5R2_Recover
             SQL_Cmd.ExecuteNonQuery()                                    'SQL文実行
 
         Catch ex As Exception
+            Throw
         Finally
             'Command オブジェクトの破棄
             SQL_Cmd.Dispose()
@@ -185,6 +194,7 @@ Public Module JboxV5R2_Recover
             SQL_Cmd.ExecuteNonQuery()                                    'SQL文実行
 
         Catch ex As Exception
+            Throw
         Finally
             'Command オブジェクトの破棄
             SQL_Cmd.Dispose()
