@@ -154,6 +154,9 @@ Public Class JboxV5R2_Mod_pdate
                 End If
                 '-- 画面で入力されたままの形で格納
                 j23_pdate_w = work_date
+            Else
+                j23_pdate_w = ""
+                j23_pymd_w = ""
             End If
         Else               '--任意形式が選択されていた場合
             j23_pdate_w = pdate_any.Text
