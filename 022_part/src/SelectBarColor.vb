@@ -77,6 +77,7 @@ Public Class SelectBarColor
         BackClrW_RGB_ns = BackColor   '色非選択時の枠色を背景色に合致
         Dim con As New SqlConnection(DB_Sql_Cons)
         con.Open() 'データベースをオープン
+        Try
 
 
         'コマンド文字列
@@ -163,8 +164,10 @@ Public Class SelectBarColor
             End Select
         End While
         reader.Close()
+        Finally
         con.Close() 'データベースをクローズ
         con.Dispose()  'データベースをクローズ
+        End Try
 
     End Sub
 
