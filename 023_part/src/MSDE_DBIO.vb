@@ -188,6 +188,9 @@ Partial Module MSDE_DBIO
 
       SqlConnection.Close()
 		Catch ex As Exception
+      MsgBox(ex.Message)
+    Finally
+      SqlConnection.Close()
     End Try
 
 	End Function
@@ -244,6 +247,8 @@ Partial Module MSDE_DBIO
       End Try
 
     Catch ex As Exception
+    Finally
+      SqlConnection.Close()
     End Try
 
   End Sub
