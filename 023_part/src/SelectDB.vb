@@ -175,7 +175,7 @@ Public Class SelectDB
         Else
             l_PwdErr.Visible = False
             l_GetIdPwOk.Visible = False
-            l_GetIdPwNg.Visible = False
+            l_GetIdPwNg.Visible = True
         End If
 
     End Sub
