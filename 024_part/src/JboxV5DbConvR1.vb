@@ -171,6 +171,7 @@ Public Class JboxV5DbConvR1
         Dim cmd As SqlCommand = Nothing
 
         cn = New SqlConnection(Sql_Cons_jboxv2)
+        Try
         cn.Open()
 
         'データを削除する
@@ -355,7 +356,10 @@ Public Class JboxV5DbConvR1
         cmd.ExecuteNonQuery()
         cmd.Dispose()
 
+        Finally
         cn.Close()
+        cn.Dispose()
+        End Try
         ConvGo_InitDB = True
     End Function
     ''' <summary>
@@ -3554,6 +3558,7 @@ Public Class JboxV5DbConvR1
         cmd2 = Nothing
         reader2 = Nothing
 
+        Try
         '初期化
         Stype = ConvGo_InitDB()
 
@@ -3712,6 +3717,7 @@ Public Class JboxV5DbConvR1
             If ProgPnl_Break Then Stype = False
         End If
 
+        Finally
         If Not IsNothing(SqlConW) Then
             SqlConW.Close()
             SqlConW.Dispose()
@@ -3721,6 +3727,7 @@ Public Class JboxV5DbConvR1
             SqlConR.Close()
             SqlConR.Dispose()
         End If
+        End Try
         Return Stype
     End Function
 
@@ -3735,6 +3742,7 @@ Public Class JboxV5DbConvR1
         ProgPnl_lb_ProgData.Text = "-"
         ProgPnl.Visible = True
         Application.DoEvents()
+        Try
         If ConvGo() = False Then
             ' The break flag decides between 9 and 3. A step that failed for its own reason after
             ' the button was pressed is therefore still reported as a cancel.
@@ -3744,6 +3752,9 @@ Public Class JboxV5DbConvR1
                 ConvertV5R1 = 3
             End If
         End If
+        Catch ex As Exception
+            ConvertV5R1 = 3
+        End Try
         Application.DoEvents()
         ProgPnl.Visible = False
     End Function
