@@ -88,7 +88,10 @@ Partial Public Class JboxV5FreeMem
             TotalVirtual_MemorySize = CLng(i("TotalVirtualMemorySize").ToString) / 1024
             ' MBに直します。
             Free_Virtual_MemorySize = CLng(i("FreeVirtualMemory").ToString) / 1024
+            i.Dispose()
         Next i
+        mc.Dispose()
+        wmi.Dispose()
     End Sub
 
     Private Sub DispMemorySize()
@@ -174,19 +177,21 @@ Partial Public Class JboxV5FreeMem
         End If
 
         'PerformanceCounterのインスタンスを作成する
+        Dim pc As System.Diagnostics.PerformanceCounter = Nothing
         Try
-            Dim pc As System.Diagnostics.PerformanceCounter = New PerformanceCounter(categoryName, counterName, instanceName, machineName)
-            ' The first NextValue on a new counter usually returns 0, so the result is the average
-            ' of two samples taken 500 ms apart. If the first is 0 and the second 80, the value is
-            ' 40 and is rated 1.
-            value = pc.NextValue() / 2
+            pc = New PerformanceCounter(categoryName, counterName, instanceName, machineName)
+            ' The first NextValue on a new counter usually returns 0, so it is discarded and the
+            ' result is the sample taken 500 ms later. If that sample is 80, the value is 80 and
+            ' is rated 2.
+            pc.NextValue()
             'スレッドを待機させる
             Threading.Thread.Sleep(500)
-            value += pc.NextValue() / 2
+            value = pc.NextValue()
             pc.Dispose()
         Catch ex As Exception
             ' Any failure here, including a missing _Total instance, is shown as "could not
             ' measure".
+            If pc IsNot Nothing Then pc.Dispose()
             Count3 = -1
             Exit Sub
         End Try

@@ -15,6 +15,10 @@ Namespace System.Management
                 Return v
             End Get
         End Property
+
+        ' Holds nothing to release.
+        Public Sub Dispose()
+        End Sub
     End Class
 
     Public Class ManagementObject
@@ -56,6 +60,9 @@ Namespace System.Management
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return Items.GetEnumerator()
         End Function
+
+        Public Sub Dispose()
+        End Sub
     End Class
 
     Public Class ManagementClass
@@ -68,6 +75,9 @@ Namespace System.Management
         Public Function GetInstances() As ManagementObjectCollection
             Return New ManagementObjectCollection(ClassName)
         End Function
+
+        Public Sub Dispose()
+        End Sub
     End Class
 
     Public Class ManagementObjectSearcher
