@@ -21,6 +21,7 @@ Public Class Sys200
         CurMd = md
 
         Dim con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         con.Open()
 
         Sys200_Lib.Sys200_0X_Read_m18_authoperate_vaules(con)
@@ -32,8 +33,10 @@ Public Class Sys200
         SystemVarStruct.m13_equipflg13 = JboxV5R2_Lib.Read_m13_library_SystemValue_int16(con, "m13_equipflg13")
 
         Sys200_Lib.GetLendableFlag(con, Today.ToString("yyyy/MM/dd"), ModeLendable, ModeLibOpen)
+        Finally
         con.Close()
         con.Dispose()
+        End Try
 
         ' The three screens receive ModeLendable and ModeLibOpen here, so they must be built only
         ' after GetLendableFlag has set them.
