@@ -105,9 +105,9 @@ Public Class Sys200
       CurMd = md
 
       '共通情報の取得
+      Dim sqlConn As System.Data.SqlClient.SqlConnection = Nothing
       Try
 
-         Dim sqlConn As System.Data.SqlClient.SqlConnection
          sqlConn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
          SqlLog.SQL_Con_Open(sqlConn)
 
@@ -135,6 +135,10 @@ Public Class Sys200
 
       Catch ex As System.Exception
 
+      Finally
+         If sqlConn IsNot Nothing Then
+            sqlConn.Dispose()
+         End If
       End Try
 
       ' Any database error above is swallowed, and the panels are still built with whatever flag
