@@ -133,6 +133,7 @@ Public Class Sys200_01
 
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         yoyaku_date.Text = Format(Today, "yyyy/MM/dd")
 
@@ -325,8 +326,10 @@ Public Class Sys200_01
 
         End If
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
 
     End Sub
 
