@@ -824,7 +824,6 @@ Public Class Sys200_02
                     If GetBookData(con, m30_code) Then
                         If GetBookLend(con, m30_code) Then
                             If JboxV5R2_Lib9_m22.GetUserData(con, ret_d01_m22_code) Then
-                                l_m22_code.Text = ret_m22_code
                                 If ret_m22_name.Length <= 8 Then
                                     l_m22_name.Font = New Font("ＭＳ ゴシック", 24, FontStyle.Bold, GraphicsUnit.Pixel, 128)
                                 Else
@@ -847,6 +846,7 @@ Public Class Sys200_02
                                 End If
                                 ' 予約本があるかを判定する
                                 Call Job_Return_CheckReserveBook(con, ret_d01_m22_code, ret_m22_name)
+                                l_m22_code.Text = ret_m22_code
                                 ' 資料の返却中に貸出制限の警告を表示する
                                 Call Job_Return_CheckLendOutofLimit1(con, ret_d01_m22_code, m30_code)
                                 JboxV5R2_Lib9_m22.CheckUserLend(con, ret_d01_m22_code)
@@ -876,6 +876,8 @@ Public Class Sys200_02
                             '
                             ' 返却
                             If Not d02_new_d01_code(con, ret2, tmNow, ret_d01_code, -1, 1) Then
+                                SqlLog.SQL_Con_Close(con)
+                                SqlLog.SQL_Con_Dispose(con)
                                 Exit Sub
                             End If
                             Call d01_SetRet(con, ret_d01_code, ret2)
@@ -1018,7 +1020,8 @@ Public Class Sys200_02
             sql = "SELECT d03_code FROM d03_reserve" & _
                       " WHERE d03_valid=0" & _
                         " AND d03_j23_code=" & m30_j23_code.ToString & _
-                        " AND d03_d02_code<=0"
+                        " AND d03_d02_code<=0" & _
+                      " ORDER BY d03_code"
             ' Only the first row the reader returns is used. It is linked to this return record
             ' and item code. A value of -1 means none was found and nothing is updated.
             cmd = SqlLog.SQL_Con_NewSqlCommand(sql, SQL_Con)
