@@ -842,7 +842,7 @@ Public Class Sys200_03
             ' mode and sets BookLoop, so the caller's loop reads the same text again as a patron
             ' scan.
             If GetUserData_WithBar(SQL_Con, m30_code) Then
-                If i_m22_code.Text <> m30_code Then DispUserChage()
+                If l_m22_code.Text <> ret_m22_code Then DispUserChage()
                 i_m22_code.Text = m30_code
                 ReadMode = 0
                 BookLoop = True
@@ -971,7 +971,7 @@ Public Class Sys200_03
                 End If
                 If LendOk Then
                     GetLendLimit(SQL_Con, Today, ret_m22_m14_code)
-                    CheckUserLend(SQL_Con, l_m22_name.Text)
+                    CheckUserLend(SQL_Con, ret_m22_code)
                 End If
                 If CheckReserveBookKeepFlg Then DispReserveBookKeep(ret_m22_name, ret_d03_code_list_n)
                 If CheckReserveBookKeepFlg = True Then
