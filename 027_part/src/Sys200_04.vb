@@ -505,6 +505,7 @@ Public Class Sys200_04
         sqlDr.Close()
         sql_com.Dispose()
 
+        VScrollBarData.Value = VScrollBarData.Minimum
         If ListLogN > ListDispMax Then
             ' Maximum is the last row index and LargeChange the page size, so the thumb can reach
             ' at most Maximum - LargeChange + 1 = ListLogN - 8. With 20 rows that is 12, the same
