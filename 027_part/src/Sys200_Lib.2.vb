@@ -1169,7 +1169,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "メディア別延長数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1193,7 +1193,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "貸出総数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1213,7 +1213,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "メディア別貸出総数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1232,7 +1232,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "新着総貸出数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1252,7 +1252,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "メディア別、新着貸出数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1272,7 +1272,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "禁帯出貸出数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
@@ -1292,7 +1292,7 @@ Public Module Sys200_Lib
 
         LendOKImg = Nothing ' 使わない
         PopMsg = "メディア別、禁帯出貸出数が制限を越えています。貸出できません。"
-        PopupBox = New Sys200_Popup2(3, LoginUserFlag.Counter(12), 1, PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
+        PopupBox = New Sys200_Popup2(3, 1, LoginUserFlag.Counter(12), PopSecList.Book01.Image, PopMsg, PopSecList.Hai.Image, Nothing, LendOKImg)
         PopReturn = PopupBox.Tag
         PopupBox.Dispose()
 
