@@ -711,7 +711,18 @@ Public Module Sys200_Lib
         CheckLendMediaLimit3 = 0
 
         '媒体別で最大になる日付を取得する
-        LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(i), 0, 0, 0))
+        LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(0), 0, 0, 0))
+        For i = 1 To ret_media_count
+            If ret_media_m15_code(i) = m15_code Then
+                If m30_stop > 0 Then
+                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_temporary_day(i), 0, 0, 0))
+                ElseIf m30_new > 0 Then
+                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normalnew_day(i), 0, 0, 0))
+                Else
+                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(i), 0, 0, 0))
+                End If
+            End If
+        Next
         '期限日の取得
         SQL_String = "SELECT m13_delayday FROM m13_library"
 
@@ -2285,7 +2296,7 @@ Public Module Sys200_Lib
         Dim SQL_String As String
         Dim MySqlComm As SqlCommand
 
-        SQL_String = "UPDATE d02_return SET d02_d03_assign=1" + _
+        SQL_String = "UPDATE d02_return SET d02_d03_assign=0" + _
             " WHERE d02_code IN (SELECT d03_d02_code FROM d03_reserve WHERE d03_d02_code=" + d02_code.ToString + " AND d03_valid=0)"
         MySqlComm = SqlLog.SQL_Con_NewSqlCommand(SQL_String, SQL_Con)
         MySqlComm.ExecuteNonQuery()
@@ -3109,7 +3120,7 @@ Public Module Sys200_Lib
                                               ByVal d01_lenddaytime As DateTime) As Long
 
         ' The loan is written first so that d01_code holds the new code before both links are set.
-        BookLend(SQL_Con, _
+        ReserveBookLend = BookLend(SQL_Con, _
                             d01_code, _
                             m22_code, _
                             m30_code, _
@@ -3133,6 +3144,7 @@ Public Module Sys200_Lib
                             d01_m05_code, _
                             d01_lenddaytime
                             )
+        If ReserveBookLend = 0 Then Exit Function
 
         Dim SQL_String As String
         Dim MySqlComm As SqlCommand
