@@ -86,6 +86,8 @@ Public Class Sys200_Popup2
                     Me.TopMost = True
                     Timer1.Start()
                     Me.ShowDialog()
+                    Timer1.Stop()
+                    Timer1.Dispose()
                 End If
 
             Case 3    'Yes ,NO
