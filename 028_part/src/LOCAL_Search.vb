@@ -168,8 +168,8 @@ Public Class LOCAL_Search
     End Sub
 
     Private Function SearchLocalData() As Boolean
-        Dim sCmd As SqlClient.SqlCommand
-        Dim sdr As SqlClient.SqlDataReader
+        Dim sCmd As SqlClient.SqlCommand = Nothing
+        Dim sdr As SqlClient.SqlDataReader = Nothing
 
         Dim sql As String
 
@@ -239,6 +239,7 @@ Public Class LOCAL_Search
             End If
             sql = sql & ")"
 
+            Try
             SQLConnect = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQLConnect.Open()
 
@@ -249,7 +250,7 @@ Public Class LOCAL_Search
             HitCount_w = 0
             DataDispD = 0
             Do While sdr.Read
-                If HitCount_w <= HitMaxLimit Then
+                If HitCount_w < HitMaxLimit Then
                     bf_ksno(HitCount_w) = sdr.GetSqlString(1).Value
                     bf_bname(HitCount_w) = sdr.GetSqlString(2).Value
                     If sdr.GetSqlString(3).Value.Length > 0 Then
@@ -265,10 +266,16 @@ Public Class LOCAL_Search
                 End If
                 HitCount = HitCount + 1
             Loop
-            sdr.Close()
-            sCmd.Dispose()
-            SQLConnect.Close()
-            SQLConnect.Dispose()
+            Catch ex As Exception
+                Return False
+            Finally
+                If sdr IsNot Nothing Then sdr.Close()
+                If sCmd IsNot Nothing Then sCmd.Dispose()
+                If SQLConnect IsNot Nothing Then
+                    SQLConnect.Close()
+                    SQLConnect.Dispose()
+                End If
+            End Try
         Else
         End If
 
@@ -402,8 +409,8 @@ Public Class LOCAL_Search
         i_keyword.Text = ""
     End Sub
     Private Function SearchLocalData_m30_code(ByVal in_m30_code As String) As Boolean
-        Dim sCmd As SqlClient.SqlCommand
-        Dim sdr As SqlClient.SqlDataReader
+        Dim sCmd As SqlClient.SqlCommand = Nothing
+        Dim sdr As SqlClient.SqlDataReader = Nothing
 
         Dim sql As String
 
@@ -424,6 +431,7 @@ Public Class LOCAL_Search
                 "LEFT JOIN j23_book6 ON j23_book6.j23_code=j23_book1.j23_code " & _
                 " WHERE j23_book1.j23_code IN ( SELECT m30_j23_code FROM m30_collection WHERE m30_code LIKE @m30_code + '%')"
 
+        Try
         SQLConnect = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQLConnect.Open()
 
@@ -451,10 +459,14 @@ Public Class LOCAL_Search
             End If
             HitCount = HitCount + 1
         Loop
-        sdr.Close()
-        sCmd.Dispose()
-        SQLConnect.Close()
-        SQLConnect.Dispose()
+        Finally
+            If sdr IsNot Nothing Then sdr.Close()
+            If sCmd IsNot Nothing Then sCmd.Dispose()
+            If SQLConnect IsNot Nothing Then
+                SQLConnect.Close()
+                SQLConnect.Dispose()
+            End If
+        End Try
 
     End Function
 
