@@ -232,6 +232,8 @@ Public Class MARC_Search
 
         InitializeComponent()
 
+        Pnl_MakeTitle()
+
     End Sub
 
 #Region " 検 索 処 理 用 "
@@ -342,7 +344,7 @@ Public Class MARC_Search
             reqStream.Close()
 
             ' レスポンスの取得
-            Dim resp As WebResponse = wr.GetResponse()
+            Using resp As WebResponse = wr.GetResponse()
             Dim respStream As Stream = resp.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(respStream, enc)
 
@@ -354,6 +356,7 @@ Public Class MARC_Search
 
             sr.Close()
             respStream.Close()
+            End Using
 
             MARC_Datatable = MARC_Dataset.Tables("marcsearch_block")
             ' A missing or empty result block returns False, so SearchI_Disp shows the connection
@@ -400,7 +403,7 @@ Public Class MARC_Search
 
             HitCount = 0
 
-            SearchMarc = True
+            HitCount_w = 0
 
         Finally
             Me.Enabled = True
@@ -443,6 +446,7 @@ Public Class MARC_Search
         Dim cr As System.Windows.Forms.Cursor = System.Windows.Forms.Cursor.Current
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Me.Enabled = False
+        Try
 
         Dim AcName1 As String
 
@@ -500,8 +504,10 @@ Public Class MARC_Search
 
         End If
 
+        Finally
         Me.Enabled = True
         System.Windows.Forms.Cursor.Current = cr
+        End Try
 
         SearchAccessDB = True
 
@@ -520,6 +526,7 @@ Public Class MARC_Search
         If HitCount_w < HitMaxLimit Then
             If System.IO.File.Exists(AcName1) = True Then
                 ACcon1 = New System.Data.OleDb.OleDbConnection(SystemVarStruct.AcName1a + AcName1 + SystemVarStruct.AcName1d)
+                Try
                 ACcon1.Open()
 
                 Sql = "SELECT tg001,tg251a,tg281a,tg251f,tg270b,tg270d,tg360c FROM bookm15 WHERE " & whr
@@ -573,8 +580,11 @@ Public Class MARC_Search
                     ' Counts every matching row read from this file, stored or not.
                     HitCount = HitCount + 1
                 Loop
-                ACcon1.Close()
-                ACcon1.Dispose()
+                Finally
+                    If Acrd1 IsNot Nothing Then Acrd1.Close()
+                    ACcon1.Close()
+                    ACcon1.Dispose()
+                End Try
             End If
         End If
 
@@ -732,6 +742,8 @@ Public Class MARC_Search
             Application.DoEvents()
         Else
             Me.l_HitCount.Text = "インターネットの接続中にエラーが発生しました。"
+            setup_ScrlBar1()
+            disp_Marc_list()
             Application.DoEvents()
         End If
     End Sub
