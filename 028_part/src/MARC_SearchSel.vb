@@ -184,13 +184,14 @@ Partial Public Class MARC_SearchSel
                         bf_price(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_price")
                     End If
                 Next HitCount_w
+                disp_Marc_list()
 
             Catch ex As Exception
-                ' Any failure while buffering zeroes the count, but the rows buffered so far are
-                ' still displayed.
+                ' Any failure while buffering zeroes the count, and no buffered rows are
+                ' displayed or selectable.
                 HitCount = 0
+                HitCount_w = 0
             End Try
-            disp_Marc_list()
 
         End If
 
@@ -223,6 +224,7 @@ Partial Public Class MARC_SearchSel
             di = (DataDispD + CInt(dd) - 1)
             If di <= HitMaxLimit Then
                 DatLb(dd, 1).Text = bf_bname(di)
+                DatLb(dd, 2).Text = bf_nname(di)
                 DatLb(dd, 3).Text = bf_writer(di)
                 DatLb(dd, 4).Text = bf_pname(di)
                 DatLb(dd, 5).Text = bf_pdate(di)
