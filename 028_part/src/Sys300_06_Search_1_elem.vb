@@ -415,7 +415,7 @@ Partial Public Class Sys300_06_Search_1_elem
 
         If SelectName.Length > 0 Then
             cb_sr1_1.Text = SelectName
-        Else
+        ElseIf cb_sr1_1.Items.Count > 0 Then
             cb_sr1_1.SelectedIndex = 0
         End If
         ElemList(RbSelectN).Prm3 = cb_sr1_1.Text
@@ -475,6 +475,7 @@ Partial Public Class Sys300_06_Search_1_elem
 
     Private Sub bt_set_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_set.Click
 
+        If RbSelectN < 0 Then Exit Sub
         mode_flg = 1
         ' Convert before copying, so Prm1 to Prm3 hold the normalized text.
         Call ConvInputText(i_srch_tx1)
