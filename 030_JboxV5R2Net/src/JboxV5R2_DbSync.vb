@@ -38,11 +38,11 @@ Public Module JboxV5R2_DbSync
             Return ret
         End If
         RecvStr = Matche.Groups(1).ToString
-        If (RecvStr.Length < (12)) Then
+        If (RecvStr.Length < (7)) Then
             Return ret
         End If
 
-        subStr = RecvStr.Substring(0, 12)
+        subStr = RecvStr.Substring(0, Math.Min(12, RecvStr.Length))
 
         If (subStr = "Auth Ok Recv") Then
             'w_code$ の取得
@@ -56,7 +56,7 @@ Public Module JboxV5R2_DbSync
             rs = 1
         ElseIf (subStr = "Auth Ok Wait") Then
             rs = 8
-        ElseIf (subStr = "Sync Ng") Then
+        ElseIf (RecvStr.StartsWith("Sync Ng", StringComparison.Ordinal)) Then
             rs = 9
         End If
         Return ret
@@ -147,18 +147,22 @@ Public Module JboxV5R2_DbSync
             ' The timeout is 60 seconds, in milliseconds.
             HttpReq.Timeout = 60000     'default=100000(=100sec)
 
-            Dim stream As System.IO.Stream = request.GetRequestStream
-            Dim postData As Byte() = NET_enc.GetBytes(PostStr)
-            stream.Write(postData, 0, postData.Length)
-            stream.Close()
+            Using stream As System.IO.Stream = request.GetRequestStream
+                Dim postData As Byte() = NET_enc.GetBytes(PostStr)
+                stream.Write(postData, 0, postData.Length)
+                stream.Close()
+            End Using
 
             'サブミットレスポンスデータの取り込み
-            Dim response As WebResponse = request.GetResponse
-            Dim resStream As Stream = response.GetResponseStream
-            Dim sr As New StreamReader(resStream, NET_enc)
-            ret = sr.ReadToEnd()
-            sr.Close()
-            resStream.Close()
+            Using response As WebResponse = request.GetResponse
+                Using resStream As Stream = response.GetResponseStream
+                    Using sr As New StreamReader(resStream, NET_enc)
+                        ret = sr.ReadToEnd()
+                        sr.Close()
+                    End Using
+                    resStream.Close()
+                End Using
+            End Using
         Catch ex As Exception
             ' Any failure, including a non-numeric proxy port or a timeout, gives this reply so
             ' the parsers treat it as "Sync Ng". InetErrFlag is cleared again only by TestPost_m30
@@ -243,13 +247,14 @@ Public Module JboxV5R2_DbSync
         Dim sync_uri = Replace(JboxV5R2_Lib.NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_m30_" & stp.ToString & ".php") _
             & "?ID=" & NET_m13_code & url_opt
 
-        Dim p = "PW=" & NET_m13_password _
-            & "&SV=" & ConfigVar.dbServer _
-            & "&DB=" & ConfigVar.dbIdName _
+        ' Cl_NAME is URL-encoded already (JboxV5R2_ConfigIO).
+        Dim p = "PW=" & System.Net.WebUtility.UrlEncode(NET_m13_password) _
+            & "&SV=" & System.Net.WebUtility.UrlEncode(ConfigVar.dbServer) _
+            & "&DB=" & System.Net.WebUtility.UrlEncode(ConfigVar.dbIdName) _
             & "&PC=" & ConfigVar.Cl_NAME _
-            & "&IP=" & ConfigVar.Cl_IP
+            & "&IP=" & System.Net.WebUtility.UrlEncode(ConfigVar.Cl_IP)
         If PostName.Length > 0 Then
-            ' The values are not URL-encoded. SqlStrConv1 turns "=", "&", ";", "<", ">" and the
+            ' The block is not URL-encoded. SqlStrConv1 turns "=", "&", ";", "<", ">" and the
             ' double quote into full-width forms, so a value cannot split the form fields.
             p += "&" & PostName & "=" & SqlStrConv1(PostStr)
         End If
