@@ -49,7 +49,7 @@ Partial Public Module JboxV5R2_Net
         Dim sread As SqlClient.SqlDataReader
 
         con.Open()
-
+        Try
 
         SQL = "SELECT m57_marc_uri,m57_sync3_uri,m57_sync3_flag,m57_proxy_addr,m57_proxy_port,m57_proxy_id,m57_proxy_pw,m57_Protocol FROM m57_uri"
         scom = New SqlClient.SqlCommand(SQL, con)
@@ -84,8 +84,12 @@ Partial Public Module JboxV5R2_Net
         sread.Close()
         scom.Dispose()
 
-        con.Close()
-        con.Dispose()
+        Finally
+            If sread IsNot Nothing Then sread.Close()
+            If scom IsNot Nothing Then scom.Dispose()
+            con.Close()
+            con.Dispose()
+        End Try
 
     End Sub
 
@@ -255,6 +259,8 @@ Partial Public Module JboxV5R2_Net
         ' The ISBN test query comes from SearchIMarcData_ISBN_PostData. It is sent as ASCII below,
         ' so any non-ASCII character in it goes out as '?'.
         PostData = JboxV5R2_Lib.SearchIMarcData_ISBN_PostData("4915512576", "4915512576")
+        Dim hRequest As System.Net.HttpWebRequest = Nothing
+        Dim response As System.Net.WebResponse = Nothing
         Try
 
             l_TestResult.Text += vbNewLine & "　" & "MARC URI「" & JboxV5R2_Lib.NET_marcUri & "」のアクセスを開始しました。"
@@ -264,7 +270,7 @@ Partial Public Module JboxV5R2_Net
             System.Windows.Forms.Application.DoEvents()
 
             Dim request As System.Net.WebRequest = System.Net.WebRequest.Create(JboxV5R2_Lib.NET_marcUri)
-            Dim hRequest As System.Net.HttpWebRequest = CType(request, HttpWebRequest)
+            hRequest = CType(request, HttpWebRequest)
             hRequest.KeepAlive = False
 
             l_TestResult.Text += vbNewLine & "　" & "プロトコルは HTTP " & JboxV5R2_Lib.NET_Protocol & " です。"
@@ -298,7 +304,7 @@ Partial Public Module JboxV5R2_Net
             Thread.Sleep(100)
             requestStream.Close()
             Thread.Sleep(100)
-            Dim response As System.Net.WebResponse = hRequest.GetResponse()
+            response = hRequest.GetResponse()
             Dim resStream As Stream = response.GetResponseStream
             Dim resReader As StreamReader = New StreamReader(resStream, enc_SJIS)
 
@@ -343,6 +349,8 @@ Partial Public Module JboxV5R2_Net
             ' Three text lines plus the trailing blank one, hence four height steps.
             l_TestResult.Height += l_TestResult_height1 * 4
             test_MARC_URI = False
+            If response IsNot Nothing Then response.Close()
+            If hRequest IsNot Nothing Then hRequest.Abort()
 
         End Try
 
@@ -655,6 +663,8 @@ Partial Public Module JboxV5R2_Net
         DeleteFile(fn_step1)
         DeleteFile(fn_fnsh1)
 
+        w_NetWaiting.Close()
+        w_NetWaiting.Dispose()
         test_DbSync1 = Not DbSyncMiss
         Exit Function
     End Function
@@ -716,21 +726,22 @@ Partial Public Module JboxV5R2_Net
                 Msg = "正常"
                 Return True
             Else
+                Dim sfull As String = sdata
                 sdata = Mid(sdata, 1, 8)
                 If sdata = "Error 10" Then
                     ResFlg = True
                     Cd = 10
-                    Msg = Mid(sdata, 9)
+                    Msg = Mid(sfull, 9)
                     Return True
                 ElseIf sdata = "Error 11" Then
                     ResFlg = True
                     Cd = 11
-                    Msg = Mid(sdata, 9)
+                    Msg = Mid(sfull, 9)
                     Return True
                 ElseIf sdata = "Error 12" Then
                     ResFlg = True
                     Cd = 12
-                    Msg = Mid(sdata, 9)
+                    Msg = Mid(sfull, 9)
                     Return True
                 Else
                     ResFlg = False
