@@ -124,6 +124,9 @@ Public Module JboxV5R2_VerUp
             vtotalmem = (Convert.ToInt64(mob("TotalVirtualMemorySize")) / 1024.0)
             vavailmem = (Convert.ToInt64(mob("FreeVirtualMemory")) / 1024.0)
         Next
+        moc.Dispose()
+        objMOC.Dispose()
+        Client.Dispose()
 
         drv = fso.GetDrive(System.IO.Path.GetPathRoot(Application.StartupPath))
         freespace = (CLng(drv.FreeSpace) / 1024.0 / 1024.0)
@@ -140,7 +143,7 @@ Public Module JboxV5R2_VerUp
         End Try
         UserNM = System.Web.HttpUtility.UrlEncode(Environment.UserName, uTF8)
         UserFW = Environment.Version.ToString
-        UserOS = System.Environment.OSVersion.ToString
+        UserOS = System.Web.HttpUtility.UrlEncode(System.Environment.OSVersion.ToString, uTF8)
         If Principal.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator) = True Then
             UserAD = "Admin"
         Else
@@ -148,8 +151,8 @@ Public Module JboxV5R2_VerUp
         End If
         UserPT = System.Web.HttpUtility.UrlEncode(Application.StartupPath, uTF8)
         UserPV = System.Diagnostics.FileVersionInfo.GetVersionInfo(Application.StartupPath & "\JboxV5R2.exe").FileVersion
-        UserSV = JboxV5R2_ConfigIO.ConfigVar.dbServer
-        UserDB = JboxV5R2_ConfigIO.ConfigVar.dbIdName
+        UserSV = System.Web.HttpUtility.UrlEncode(JboxV5R2_ConfigIO.ConfigVar.dbServer, uTF8)
+        UserDB = System.Web.HttpUtility.UrlEncode(JboxV5R2_ConfigIO.ConfigVar.dbIdName, uTF8)
 
 
         Try
@@ -259,7 +262,7 @@ Public Module JboxV5R2_VerUp
                     Client.DownloadFile(VersionURI_Download & "?DL=" & VersionCAB & "&ID=" & UserID & "&PC=" & UserPC & "&UN=" & UserNM & "&UA=" & UserAD, _
                         FilePath & "ww")
 
-                    If System.IO.File.Exists(FilePath) Then
+                    If GoDownload = True AndAlso System.IO.File.Exists(FilePath) Then
                         System.IO.File.Delete(FilePath)
                     End If
                     'ダウンロード後、すぐにインストールしない場合すぐに改名をやめる。
