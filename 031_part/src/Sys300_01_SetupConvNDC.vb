@@ -23,21 +23,21 @@ Public Class Sys300_01_SetupConvNDC
         If NDC_size < 1 Then
             NDC_size = 0
         End If
-        If cb_NDC_size.Items.Count >= NDC_size Then
+        If cb_NDC_size.Items.Count > NDC_size Then
             cb_NDC_size.SelectedIndex = NDC_size
         End If
 
         If NDC_E < 1 Then
             NDC_E = 0
         End If
-        If cb_NDC_E.Items.Count >= NDC_E Then
+        If cb_NDC_E.Items.Count > NDC_E Then
             cb_NDC_E.SelectedIndex = NDC_E
         End If
 
         If NDC_K < 1 Then
             NDC_K = 0
         End If
-        If cb_NDC_K.Items.Count >= NDC_K Then
+        If cb_NDC_K.Items.Count > NDC_K Then
             cb_NDC_K.SelectedIndex = NDC_K
         End If
 
