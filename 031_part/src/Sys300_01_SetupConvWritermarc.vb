@@ -24,10 +24,10 @@ Public Class Sys300_01_SetupConvWritermarc
     ''' </summary>
     Public Sub Setup()
         If MrcSize < 1 Then MrcSize = 0
-        If cb_MrcSize.Items.Count >= MrcSize Then cb_MrcSize.SelectedIndex = MrcSize
+        If cb_MrcSize.Items.Count > MrcSize Then cb_MrcSize.SelectedIndex = MrcSize
 
         If MrcMoji < 1 Then MrcMoji = 0
-        If cb_MrcMoji.Items.Count >= MrcMoji Then cb_MrcMoji.SelectedIndex = MrcMoji
+        If cb_MrcMoji.Items.Count > MrcMoji Then cb_MrcMoji.SelectedIndex = MrcMoji
 
         ' MrcDaku_w is set before Checked because changing Checked runs Check_mod, which compares
         ' against it. Any nonzero MrcDaku counts as checked.
