@@ -986,6 +986,9 @@ Public Module Sys300_01_lib1
         Get_new_j23_code = 0
         SQL_Com =
         "DECLARE @j23_code_w  INTEGER" & vbNewLine &
+        "SET XACT_ABORT ON" & vbNewLine &
+        "BEGIN TRANSACTION" & vbNewLine &
+        "SELECT TOP 1 @j23_code_w = j23_code FROM j23_book1 WITH (TABLOCKX, HOLDLOCK)" & vbNewLine &
         "DECLARE j23_code_cursor CURSOR FOR" & vbNewLine &
         "SELECT ISNULL(MAX(j23_code),0) FROM j23_book1" & vbNewLine &
         "OPEN j23_code_cursor " & vbNewLine &
@@ -1005,13 +1008,14 @@ Public Module Sys300_01_lib1
         "INSERT INTO j23_book3 (j23_code)VALUES(@j23_code_w)" & vbNewLine &
         "INSERT INTO j23_book4 (j23_code)VALUES(@j23_code_w)" & vbNewLine &
         "INSERT INTO j23_book5 (j23_code)VALUES(@j23_code_w)" & vbNewLine &
-        "SELECT MAX(j23_code) FROM j23_book1"
+        "COMMIT TRANSACTION" & vbNewLine &
+        "SELECT @j23_code_w"
 
         ' The batch takes MAX(j23_code) + 1, or 1 for an empty table. It deletes any rows with
         ' that code from j23_book1 to j23_book5 and inserts one blank row in each, so all five
         ' tables end with exactly one row for it. j23_book1 cannot hold that code yet, so the
-        ' deletes only matter for the other four. The final SELECT reads MAX back, which is the
-        ' new code.
+        ' deletes only matter for the other four. The whole batch runs in one transaction holding
+        ' an exclusive lock on j23_book1, and the final SELECT returns the new code.
         cmd_SQL = New SqlCommand(SQL_Com, SQL_Con)
         SQL_Result = cmd_SQL.ExecuteReader()
         If SQL_Result.Read Then
