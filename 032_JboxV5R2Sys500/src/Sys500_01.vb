@@ -197,7 +197,7 @@ Public Class Sys500_01
                     lst_Not(i).BackColor = BackColor_Disable
                 End If
             Else
-                DataList_Clear1(i, p)
+                DataList_Clear1(i, -1)
             End If
         Next
 
@@ -548,7 +548,7 @@ Public Class Sys500_01
                 Dispose()
                 Return (True)
             Case Else
-                Return (False)
+                Return MyBase.ProcessDialogKey(keyData)
         End Select
     End Function
 
