@@ -112,6 +112,7 @@ Public Class Sys500_01_PnlSel1
     Private Sub i_name_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles i_name.TextChanged
 
         Dim w As String
+        Dim pos As Integer = i_name.SelectionStart
         '全角変換を行う
         w = CvIMEv1.StrToZenkaku(i_name.Text)
         ' The limit is applied to the converted text, since conversion may change its length.
@@ -122,12 +123,14 @@ Public Class Sys500_01_PnlSel1
         Else
             i_name.Text = w
         End If
+        i_name.SelectionStart = Math.Min(pos, i_name.Text.Length)
 
         CheckChange()
     End Sub
 
     Private Sub i_note_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles i_note.TextChanged
         Dim w As String
+        Dim pos As Integer = i_note.SelectionStart
         '全角変換を行う
         w = CvIMEv1.StrToZenkaku(i_note.Text)
         If w.Length > 80 Then
@@ -136,6 +139,7 @@ Public Class Sys500_01_PnlSel1
         Else
             i_note.Text = w
         End If
+        i_note.SelectionStart = Math.Min(pos, i_note.Text.Length)
         CheckChange()
     End Sub
 
