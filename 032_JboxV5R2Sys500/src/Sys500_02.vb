@@ -19,7 +19,7 @@ Partial Public Class Sys500_02
         ' fall outside 1..TabPageNN and are ignored.
         b = i \ TabPageInNN + 1
         a = i Mod TabPageInNN
-        If (0 < b And b <= TabPageNN) Then
+        If (0 <= i And 0 < b And b <= TabPageNN) Then
             TabPageN_Pnl(b).LabelVd(a).Text = valid.ToString()
             ' Copies the code number that New_CreateTabPageWaku put on LabelCD, so the panels must
             ' be built before this runs.
@@ -72,8 +72,8 @@ Partial Public Class Sys500_02
     Private Sub ReadData_m02_class()
         Dim sqlstr As String
         Dim mcn As SqlClient.SqlConnection
-        Dim mcm As System.Data.SqlClient.SqlCommand
-        Dim mdr As SqlClient.SqlDataReader
+        Dim mcm As System.Data.SqlClient.SqlCommand = Nothing
+        Dim mdr As SqlClient.SqlDataReader = Nothing
         Dim i, rcnt As Integer
         Dim m02_code As System.Data.SqlTypes.SqlInt16
         Dim m02_valid As System.Data.SqlTypes.SqlInt16
@@ -91,6 +91,7 @@ Partial Public Class Sys500_02
 
         'SqlServerへ接続
         mcn = New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         mcn.Open()
 
         'データリーダー(mdr)を構成
@@ -153,7 +154,11 @@ Partial Public Class Sys500_02
         mcm.Dispose()
 
         mcn.Close()
-        mcn.Dispose()
+        Finally
+            If mdr IsNot Nothing Then mdr.Close()
+            If mcm IsNot Nothing Then mcm.Dispose()
+            mcn.Dispose()
+        End Try
     End Sub
 
     Private Function TabPageTextMk(ByVal n As Integer) As String
@@ -265,7 +270,7 @@ Partial Public Class Sys500_02
                 Me.Dispose()
                 Return True
             Case Else
-                Return False
+                Return MyBase.ProcessDialogKey(keyData)
         End Select
     End Function
 End Class
