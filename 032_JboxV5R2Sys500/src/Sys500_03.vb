@@ -136,15 +136,18 @@ Public Class Sys500_03
     ''' </summary>
     Private Sub ReadTables()
         Dim SQL_Con As New SqlClient.SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
-        '利用者グループ設定
-        ReadData_m14_authuser(SQL_Con)
-        '特別区分
-        ReadData_m11_special(SQL_Con)
-        'メディア
-        ReadData_m15_media_type(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            SQL_Con.Open()
+            '利用者グループ設定
+            ReadData_m14_authuser(SQL_Con)
+            '特別区分
+            ReadData_m11_special(SQL_Con)
+            'メディア
+            ReadData_m15_media_type(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
 #End Region
@@ -212,7 +215,9 @@ Public Class Sys500_03
         New_CreateTabPage()
         Set_TabName()
         '初期値
-        TabControl_UserGroup_Disp(1)
+        If tb_m14_code_N > 0 Then
+            TabControl_UserGroup_Disp(1)
+        End If
     End Sub
 
 #End Region
@@ -271,7 +276,7 @@ Public Class Sys500_03
             ' Returning True marks F12 as handled after the screen is closed.
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
