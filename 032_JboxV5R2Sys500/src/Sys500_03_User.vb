@@ -339,7 +339,7 @@ Public Class Sys500_03_User
 		Next
 
 		cn = New SqlConnection(DB_Sql_Cons)
-
+		Try
 		cn.Open()
 		sc1 = "SELECT m17_m14_code,m17_m15_code,m17_m11_code" & _
 			  ",m17_normal_day   " & _
@@ -389,11 +389,13 @@ Public Class Sys500_03_User
 			Next
 		End While
 
-		myReader.Close()
-		com1.Dispose()
+		Finally
+			If myReader IsNot Nothing Then myReader.Close()
+			If com1 IsNot Nothing Then com1.Dispose()
 
-		cn.Close()
-		cn.Dispose()
+			cn.Close()
+			cn.Dispose()
+		End Try
 
 	End Sub
 
@@ -540,15 +542,22 @@ Public Class Sys500_03_User
 
 	Private Sub TabControl1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TbCtrl_Lend.SelectedIndexChanged
 
-		' SelectedIndex + 1 is taken as the table number. This matches TabPageN only while no
-		' earlier m11 code was skipped in MakeCountTables.
-		TbCtrl_Lend_Disp(TbCtrl_Lend.SelectedIndex + 1)
+		' The page Tag, set in MakeCountTables, is taken as the table number.
+		TbCtrl_Lend_Disp(CInt(TbCtrl_Lend.SelectedTab.Tag))
 
 	End Sub
 
 #End Region
 
 #Region "明細の再計算"
+
+	Private Function ParseCount(ByVal s As String) As Integer
+		Dim v As Integer
+		Dim digits As String = System.Text.RegularExpressions.Regex.Replace(s, "[^0-9]", "")
+		If digits.Length = 0 Then Return 0
+		If Integer.TryParse(digits, v) Then Return v
+		Return Integer.MaxValue
+	End Function
 
 	Private Function CheckModLc() As Boolean
 		Dim lc_count_w As Integer
@@ -559,6 +568,8 @@ Public Class Sys500_03_User
 
 		If m14_groupflg = 0 And c_m14_groupflg1.Checked = True Then CheckModSum = True
 		If m14_sumflg = 0 And c_m14_sumflg1.Checked = True Then CheckModSum = True
+		If m14_groupflg <> 0 And c_m14_groupflg0.Checked = True Then CheckModSum = True
+		If m14_sumflg <> 0 And c_m14_sumflg0.Checked = True Then CheckModSum = True
 
 		For i = 1 To lc_m11_code_MAX
 			If TabPageN_Def(i) = False Then
@@ -568,15 +579,15 @@ Public Class Sys500_03_User
 
 			For j = 1 To lc_m15_code_MAX
 				For ii = 1 To 12
-					' A blank cell counts as 0. Otherwise "0" is appended, every non-digit is
-					' removed and the result is divided by 10, so text without digits still
-					' parses: "12a" becomes "120" and then 12, "x" becomes "0" and then 0, and
-					' "-5" becomes 5. A digit run too long for Integer makes CInt throw.
+					' A blank cell counts as 0. Otherwise every non-digit is removed and the
+					' remaining digits are read, so text without digits still parses: "12a"
+					' becomes 12, "x" becomes 0, and "-5" becomes 5. A digit run too long for
+					' Integer gives Integer.MaxValue.
 					If lb_count(i)(j, ii).Text.Length = 0 Then
 						lc_count_w = 0
 					Else
 						'1.0.1.H0
-						lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+						lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 						' Writing back a normalized text that differs raises TextChanged and
 						' re-enters CheckMod. Assigning the same text raises no TextChanged, so
 						' the nested pass stops there.
@@ -601,7 +612,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -616,7 +627,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -631,7 +642,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -646,7 +657,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -661,7 +672,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -676,7 +687,7 @@ Public Class Sys500_03_User
 			If lb_count(i)(j, ii).Text.Length = 0 Then
 				lc_count_w = 0
 			Else
-				lc_count_w = CInt(System.Text.RegularExpressions.Regex.Replace(lb_count(i)(j, ii).Text & "0", "[^0-9]", "")) \ 10
+				lc_count_w = ParseCount(lb_count(i)(j, ii).Text)
 				lb_count(i)(j, ii).Text = lc_count_w.ToString
 			End If
 			If lc_count(i)(j, ii) = lc_count_w Then
@@ -768,7 +779,7 @@ Public Class Sys500_03_User
 		Dim ModFlag As Boolean
 
 		cn = New SqlConnection(DB_Sql_Cons)
-
+		Try
 		cn.Open()
 
 		For i = 1 To lc_m11_code_MAX
@@ -916,8 +927,12 @@ Public Class Sys500_03_User
 
 		Next
 
-		cn.Close()
-		cn.Dispose()
+		Finally
+			If myReader IsNot Nothing Then myReader.Close()
+			If com IsNot Nothing Then com.Dispose()
+			cn.Close()
+			cn.Dispose()
+		End Try
 
 
 	End Sub
