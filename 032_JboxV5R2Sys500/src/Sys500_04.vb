@@ -261,6 +261,26 @@ Public Class Sys500_04
         Return m22_info.Replace("\", "\\").Replace(vbCr, "\N").Replace(vbLf, "")
     End Function
 
+    '保存用の備考を入力用に戻す
+    Private Function unconv_m22_info(ByVal m22_info As String) As String
+        Dim sb As New System.Text.StringBuilder
+        Dim i As Integer = 0
+        While i < m22_info.Length
+            If m22_info.Chars(i) = "\"c AndAlso i + 1 < m22_info.Length AndAlso (m22_info.Chars(i + 1) = "N"c OrElse m22_info.Chars(i + 1) = "\"c) Then
+                If m22_info.Chars(i + 1) = "N"c Then
+                    sb.Append(vbCrLf)
+                Else
+                    sb.Append(m22_info.Chars(i + 1))
+                End If
+                i += 2
+            Else
+                sb.Append(m22_info.Chars(i))
+                i += 1
+            End If
+        End While
+        Return sb.ToString
+    End Function
+
     '一覧のタイトルを１つ作成
     Private Sub MakeUserListTitle1(ByRef pnl As Panel, ByRef lb As Label, ByVal ttl As String, ByRef w As Integer, ByRef h As Integer, ByRef x As Integer, ByRef y As Integer, ByVal wall As Integer)
         ' Columns are laid out left to right with a 1-pixel gap, and the panel colour showing
@@ -448,8 +468,8 @@ Public Class Sys500_04
         cur_m02_code = m02_code
         DispClassMember_InitTable(m01_code, m02_code)
         ReadUserDatas_i_m01_code_i_m02_code(m01_code, m02_code)
-        DispUserListDatas()
         ScrollCheck()
+        DispUserListDatas()
     End Sub
 
     '詳細情報を入力エリアに表示
@@ -480,7 +500,7 @@ Public Class Sys500_04
             ' next line must come after this one so the stored reading is what stays on screen.
             i_m22_name.Text = w_user.m22_name
             i_m22_namey.Text = w_user.m22_namey
-            i_m22_info.Text = w_user.m22_info
+            i_m22_info.Text = unconv_m22_info(w_user.m22_info)
             Dim w_year As String = w_user.m22_mastupdime.Year.ToString & "年04月～"
             If Not cb_EntranceDay.Items.Contains(w_year) Then cb_EntranceDay.Items.Add(w_year)
             cb_EntranceDay.SelectedItem = w_year
@@ -524,7 +544,7 @@ Public Class Sys500_04
         ' The list shows 13 data rows. With Maximum = m22_count and LargeChange = 14, the highest
         ' value the user can reach is m22_count - 13. For 30 users that is 17, which shows slots
         ' 18 to 30. Value is set to 0 before Maximum changes so it stays within range.
-        If m22_count <= pnl_Lst_DispMax Then
+        If m22_count <= pnl_Lst_DispMax - 1 Then
             pnl_Scrl.Enabled = False
             pnl_Scrl.Value = 0
         Else
@@ -564,6 +584,7 @@ Public Class Sys500_04
         ' The list returns to the top when the grade changes, and the class selector is refilled
         ' for that grade.
         pnl_Scrl.Value = 0
+        DispUserListDatas()
         JboxV5R2_Lib.SetupSelect_m02_class_ALL(cb_grade, cb_class)
     End Sub
 
@@ -1185,20 +1206,20 @@ Public Class Sys500_04
 
         ' Deleting first detaches the user's history. In loans, returns and reservations the user
         ' code is copied into the *_old column and then blanked, so the records stay but no longer
-        ' point at a user. These three updates do not look at m22_validflg; only the DELETE below
-        ' requires m22_validflg=1. No Try surrounds these statements, so a database error
+        ' point at a user. These three updates, like the DELETE below, act only when
+        ' m22_validflg=1. No Try surrounds these statements, so a database error
         ' propagates to the caller.
-        sqlstr = "UPDATE d01_lend    SET d01_m22_code_old=d01_m22_code,d01_m22_code='' WHERE d01_m22_code =@m22_code"
+        sqlstr = "UPDATE d01_lend    SET d01_m22_code_old=d01_m22_code,d01_m22_code='' WHERE d01_m22_code =@m22_code AND EXISTS (SELECT m22_code FROM m22_user WHERE m22_validflg=1 AND m22_code =@m22_code)"
         SQL_Com = New SqlCommand(sqlstr, SQL_Con)
         SQL_Com.Parameters.AddWithValue("@m22_code", Me.i_m22_code.Text)
         SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
-        sqlstr = "UPDATE d02_return  SET d02_m22_code_old=d02_m22_code,d02_m22_code='' WHERE d02_m22_code =@m22_code"
+        sqlstr = "UPDATE d02_return  SET d02_m22_code_old=d02_m22_code,d02_m22_code='' WHERE d02_m22_code =@m22_code AND EXISTS (SELECT m22_code FROM m22_user WHERE m22_validflg=1 AND m22_code =@m22_code)"
         SQL_Com = New SqlCommand(sqlstr, SQL_Con)
         SQL_Com.Parameters.AddWithValue("@m22_code", Me.i_m22_code.Text)
         SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
-        sqlstr = "UPDATE d03_reserve SET d03_m22_code_old=d03_m22_code,d03_m22_code='' WHERE d03_m22_code =@m22_code"
+        sqlstr = "UPDATE d03_reserve SET d03_m22_code_old=d03_m22_code,d03_m22_code='' WHERE d03_m22_code =@m22_code AND EXISTS (SELECT m22_code FROM m22_user WHERE m22_validflg=1 AND m22_code =@m22_code)"
         SQL_Com = New SqlCommand(sqlstr, SQL_Con)
         SQL_Com.Parameters.AddWithValue("@m22_code", Me.i_m22_code.Text)
         SQL_Com.ExecuteNonQuery()
@@ -1412,12 +1433,12 @@ Public Class Sys500_04
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
         ' F12 closes the screen, the same as clicking the menu label; every other key is reported
-        ' as unhandled.
+        ' goes to the base dialog key processing.
         If keyData = Keys.F12 Then
             Me.Dispose()
             Return (True)
         Else
-            Return (False)
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
