@@ -65,7 +65,7 @@ Public Class Sys500_04_FileOutput
         Dim myw_x As String
         Dim myw_sql As String
         Dim myw_term As String
-        Dim mySR As System.IO.StreamWriter
+        Dim mySR As System.IO.StreamWriter = Nothing
 
 
         myw_str = "WHERE"
@@ -154,6 +154,10 @@ Public Class Sys500_04_FileOutput
             ' 終了メッセージ
             MsgBox("利用者ファイルを作成しました。", MsgBoxStyle.OKOnly, "利用者ファイル出力")
         Catch ex As Exception
+            If Not myDataReader Is Nothing Then myDataReader.Close()
+            If Not myCmd Is Nothing Then myCmd.Dispose()
+            If Not myDB Is Nothing Then myDB.Dispose()
+            If Not mySR Is Nothing Then mySR.Close()
             ' 終了メッセージ
             MsgBox("ファイル出力中にエラーが発生しました。もう一度やり直してください。", MsgBoxStyle.OKOnly, "利用者ファイル出力")
         End Try
