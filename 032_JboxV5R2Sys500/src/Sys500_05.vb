@@ -392,8 +392,11 @@ Public Class Sys500_05
         ''読込データ内での重複
         For i = 1 To ii - 1
             ' Compares with the cell text of every earlier row in column jj, whether deleted or
-            ' not. The first occurrence passes and each later copy gets 2.
-            If RdDat(jj, i) = istr Then Return 2
+            ' not, without its check digit when that option is on. The first occurrence passes
+            ' and each later copy gets 2.
+            Dim wPrev As String = RdDat(jj, i)
+            If cb_m22_code_With_Digit.Checked AndAlso wPrev.Length > 0 Then wPrev = Mid(wPrev, 1, wPrev.Length - 1)
+            If wPrev = istr Then Return 2
         Next
 
         ''登録済みデータとの重複
@@ -462,9 +465,9 @@ Public Class Sys500_05
                     If wStr.Length <> SystemVarStruct.m13_userflg01 Then rtn = 1
                 End If
                 ' Duplicates are looked up only for codes that are otherwise valid, and only when
-                ' overwriting is off. With overwriting on, AddUser1Go deletes the existing row
-                ' instead.
-                If Not cb_m22_code_overwrite.Checked AndAlso rtn = 0 Then rtn = CheckUserCodeDef(SQL_Con, wStr, ii, jj)
+                ' overwriting is not confirmed. With confirmed overwriting, AddUser1Go deletes the
+                ' existing row instead.
+                If Not (cb_m22_code_overwrite.Checked AndAlso b_m22_code_overwrite_ok) AndAlso rtn = 0 Then rtn = CheckUserCodeDef(SQL_Con, wStr, ii, jj)
                 fldnm = "m22_code"
                 fldtyp = 1
                 rstr = wStr
@@ -652,9 +655,9 @@ Public Class Sys500_05
                         Next
                     End If
                 Else
-                    ' An empty cell takes the group picked in cb_m14_name, but only when its index
-                    ' is above 0.
-                    If cb_m14_name.SelectedIndex > 0 Then
+                    ' An empty cell takes the group picked in cb_m14_name, but only when a group
+                    ' is selected.
+                    If cb_m14_name.SelectedIndex >= 0 Then
                         For i = 0 To lc_m14_NMAX
                             If lc_m14_name(i) = cb_m14_name.Text Then
                                 rtn = 0
@@ -1323,14 +1326,13 @@ Public Class Sys500_05
         Next
 
         ''重複項目の色分け
-        For i = 1 To DispDivCount
-            ' Only the first DispDivCount file columns are compared, and blank columns never count
-            ' as duplicates.
+        For i = 1 To ReadDivMax
+            ' All file columns are compared, and blank columns never count as duplicates.
             If CbDat(i) > 0 Then
-                For ii = i + 1 To DispDivCount
+                For ii = i + 1 To ReadDivMax
                     If CbDat(i) = CbDat(ii) Then
-                        CbDtt(i).BackColor = Color.Pink
-                        CbDtt(ii).BackColor = Color.Pink
+                        MarkDupCombo(i)
+                        MarkDupCombo(ii)
                         rtnFlg = False
                     End If
                 Next
@@ -1346,6 +1348,11 @@ Public Class Sys500_05
 
         Return rtnFlg
     End Function
+
+    Private Sub MarkDupCombo(ByVal col As Integer)
+        Dim s As Integer = col - HScrl.Value + 1
+        If 0 < s And s <= DispDivCount Then CbDtt(s).BackColor = Color.Pink
+    End Sub
 
     Private Sub bt_Recheck_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Recheck.Click
         RecheckReadData()
@@ -1434,7 +1441,7 @@ Public Class Sys500_05
                     SQL_Str2 = SQL_Str2 & "," & i.ToString
                 End If
                 '同一番号の事前削除
-                If cb_m22_code_overwrite.Checked Then
+                If cb_m22_code_overwrite.Checked AndAlso b_m22_code_overwrite_ok Then
                     SQL_Str = "DELETE FROM m22_user WHERE m22_code=@code"
                     SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_Str, SQL_Con)
                     SQL_Com.Parameters.AddWithValue("@code", frsql)
@@ -1529,12 +1536,13 @@ Public Class Sys500_05
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
 #Region "利用者登録番号の上書き処理"
     Private v_m22_code_overwrite As String = ""
+    Private b_m22_code_overwrite_ok As Boolean = False
 
     ''' <summary>
     ''' 利用者番号の確認番号を作成する
@@ -1545,6 +1553,7 @@ Public Class Sys500_05
     Private Sub cb_m22_code_overwrite_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_m22_code_overwrite.CheckedChanged
         If cb_m22_code_overwrite.Checked Then
             i_m22_code_overwrite.Text = ""
+            b_m22_code_overwrite_ok = False
             i_m22_code_overwrite.Visible = True
             l_m22_code_overwrite.Visible = True
             Randomize()
@@ -1560,6 +1569,7 @@ Public Class Sys500_05
         Else
             i_m22_code_overwrite.Visible = False
             i_m22_code_overwrite.Text = ""
+            b_m22_code_overwrite_ok = False
             l_m22_code_overwrite.Visible = False
             ' The legend for existing codes is shown again because duplicates are checked again
             ' once overwriting is off.
@@ -1572,6 +1582,7 @@ Public Class Sys500_05
     Private Sub i_m22_code_overwrite_KeyPress(ByVal sender As Object, ByVal ex As KeyPressEventArgs) Handles i_m22_code_overwrite.KeyPress
         If ex.KeyChar = vbCr Then
             If v_m22_code_overwrite = Me.i_m22_code_overwrite.Text Then
+                b_m22_code_overwrite_ok = True
                 i_m22_code_overwrite.Visible = False
                 i_m22_code_overwrite.Text = ""
                 l_m22_code_overwrite.Visible = False
@@ -1594,9 +1605,10 @@ Public Class Sys500_05
     ''' </summary>
     ''' <remarks></remarks>
     Private Sub CheckOverwriteKey()
-        ' Clicking elsewhere keeps overwriting only if exactly the four-digit code is in the box;
-        ' otherwise the box is unchecked.
-        If 4 = i_m22_code_overwrite.Text.Length And v_m22_code_overwrite = Me.i_m22_code_overwrite.Text Then
+        ' Clicking elsewhere keeps overwriting only if it was already confirmed or exactly the
+        ' four-digit code is in the box; otherwise the box is unchecked.
+        If (cb_m22_code_overwrite.Checked AndAlso b_m22_code_overwrite_ok) OrElse (4 = i_m22_code_overwrite.Text.Length And v_m22_code_overwrite = Me.i_m22_code_overwrite.Text) Then
+            b_m22_code_overwrite_ok = True
             i_m22_code_overwrite.Visible = False
             i_m22_code_overwrite.Text = ""
             l_m22_code_overwrite.Visible = False
