@@ -55,23 +55,29 @@ Public Class Sys500_05_OptOther
         ' the button cannot be pressed again while the deletes run.
         Me.Enabled = False
 
-        If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-            Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_Con.Open()
-            ' DelCmd1_go removes only m22_user rows. The DelCmd2_go call that follows is what
-            ' makes the checkbox text, "loan history also disappears", hold true.
-            DelCmd1_go(SQL_Con)
-            '整合性を保つ為に貸出履歴もクリア
-            DelCmd2_go(SQL_Con)
-            SQL_Con.Close()
-            SQL_Con.Dispose()
-            ' The cursor is reset before the completion message so it is not shown over that
-            ' dialog. The reset after End If covers the No path.
+        Try
+            If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+                Try
+                    SQL_Con.Open()
+                    ' DelCmd1_go removes only m22_user rows. The DelCmd2_go call that follows is what
+                    ' makes the checkbox text, "loan history also disappears", hold true.
+                    DelCmd1_go(SQL_Con)
+                    '整合性を保つ為に貸出履歴もクリア
+                    DelCmd2_go(SQL_Con)
+                Finally
+                    SQL_Con.Close()
+                    SQL_Con.Dispose()
+                End Try
+                ' The cursor is reset before the completion message so it is not shown over that
+                ' dialog. The reset after End If covers the No path.
+                Me.Cursor = Cursors.Default
+                MsgBox("削除しました。", MsgBoxStyle.OKOnly, "完了確認")
+            End If
+        Finally
             Me.Cursor = Cursors.Default
-            MsgBox("削除しました。", MsgBoxStyle.OKOnly, "完了確認")
-        End If
-        Me.Cursor = Cursors.Default
-        Me.Enabled = True
+            Me.Enabled = True
+        End Try
     End Sub
 
     '貸出履歴全削除
@@ -79,17 +85,23 @@ Public Class Sys500_05_OptOther
         Me.Cursor = Cursors.WaitCursor
         Me.Enabled = False
 
-        If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
-            Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_Con.Open()
-            DelCmd2_go(SQL_Con)
-            SQL_Con.Close()
-            SQL_Con.Dispose()
+        Try
+            If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+                Try
+                    SQL_Con.Open()
+                    DelCmd2_go(SQL_Con)
+                Finally
+                    SQL_Con.Close()
+                    SQL_Con.Dispose()
+                End Try
+                Me.Cursor = Cursors.Default
+                MsgBox("削除しました。", MsgBoxStyle.OKOnly, "完了確認")
+            End If
+        Finally
             Me.Cursor = Cursors.Default
-            MsgBox("削除しました。", MsgBoxStyle.OKOnly, "完了確認")
-        End If
-        Me.Cursor = Cursors.Default
-        Me.Enabled = True
+            Me.Enabled = True
+        End Try
     End Sub
 
 
