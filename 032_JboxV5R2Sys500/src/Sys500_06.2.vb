@@ -13,7 +13,7 @@ Partial Public Class Sys500_06
     Private Sub InitVars()
         ' One connection serves all four loads. It is opened before the first load and closed only
         ' after the last one.
-        Dim pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
+        Using pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
         pDBconsole.Open()
         Call Init_m14_authuser(pDBconsole)
         Call Init_m01_grade(pDBconsole)
@@ -21,6 +21,7 @@ Partial Public Class Sys500_06
         Call Init_m13_library(pDBconsole, True, True)
         pDBconsole.Close()
         pDBconsole.Dispose()
+        End Using
         ' Each combo needs at least one item, or setting SelectedIndex to 0 throws
         ' ArgumentOutOfRangeException.
         CmTateNum.SelectedIndex = 0
@@ -41,35 +42,39 @@ Partial Public Class Sys500_06
     End Sub
 
     Private Sub CardImageUpdate()
-        Dim pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
+        Using pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
         pDBconsole.Open()
         ' No WHERE clause, so every row of m13_library gets the new value.
         Dim sSQL As String = "UPDATE m13_library SET m13_default2=@m13_default2"
-        Dim pSql As New SqlClient.SqlCommand(sSQL, pDBconsole)
+        Using pSql As New SqlClient.SqlCommand(sSQL, pDBconsole)
         pSql.Parameters.AddWithValue("@m13_default2", m13_default2)
         pSql.ExecuteNonQuery()
         pSql.Dispose()
+        End Using
         ' Reload the library settings on the same connection before it closes, so the cached m13
         ' fields match what was just written.
         Init_m13_library(pDBconsole, True, False)
         pDBconsole.Close()
         pDBconsole.Dispose()
+        End Using
     End Sub
 
     Private Sub MarginUpdate(ByVal f1 As String, ByVal v1 As Integer, ByVal f2 As String, ByVal v2 As Integer)
-        Dim pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
+        Using pDBconsole As New SqlClient.SqlConnection(DB_Sql_Cons)
         pDBconsole.Open()
         ' Column names cannot be SQL parameters, so f1 and f2 go into the statement text as given
         ' and must be columns of m13_library. With no WHERE clause, every row of m13_library gets
         ' both values.
         Dim sSQL As String = "UPDATE m13_library SET " & f1 & "=" & v1.ToString & "," & f2 & "=" & v2.ToString
-        Dim pSql As New SqlClient.SqlCommand(sSQL, pDBconsole)
+        Using pSql As New SqlClient.SqlCommand(sSQL, pDBconsole)
         pSql.ExecuteNonQuery()
         pSql.Dispose()
+        End Using
         ' Reload on the open connection so the m13 margin fields reflect the new values.
         Init_m13_library(pDBconsole, False, True)
         pDBconsole.Close()
         pDBconsole.Dispose()
+        End Using
     End Sub
 
     ''' <summary>
