@@ -20,11 +20,11 @@ Partial Public Class Sys500_06
 
     '利用者リスト変更後にスクロールバーとラベル数を再設定する
     Private Sub ModUsrData()
-        ' The scrollbar is set up before the redraw; UsrDataDisp then clamps UsrDataStart to the
-        ' new count.
+        ' The redraw runs first, so UsrDataDisp clamps UsrDataStart to the new count before the
+        ' scrollbar is set up.
         UsrModFin()
-        UsrScrollCheck()
         UsrDataReDisp()
+        UsrScrollCheck()
 
         UsrListCount.Text = UsrCount.ToString & "名"
     End Sub
@@ -234,6 +234,7 @@ Partial Public Class Sys500_06
 
         Dim cn2 As New SqlConnection(DB_Sql_Cons)
         cn2.Open()
+        Try
 
         ' Inner joins: users with no matching grade or class row are never returned, so they can
         ' be neither added nor removed by a range.
@@ -265,9 +266,10 @@ Partial Public Class Sys500_06
             End If
         End While
         Dr.Close()
-
+        Finally
         cn2.Close()
         cn2.Dispose()
+        End Try
     End Sub
 
     '利用者コードによる追加
@@ -291,7 +293,7 @@ Partial Public Class Sys500_06
 
     'カード画像ファイルを印刷サイズで表示
     Private Sub DispLabelImage()
-        Dim rp As Image
+        Dim rp As Image = Nothing
         Dim bmp2 As Image
 
         Try
@@ -309,6 +311,8 @@ Partial Public Class Sys500_06
                 myCallBack, IntPtr.Zero)
             ImgDt.BackgroundImage = bmp2
         Catch ex As Exception
+        Finally
+            If rp IsNot Nothing Then rp.Dispose()
         End Try
     End Sub
 
@@ -401,8 +405,14 @@ Partial Public Class Sys500_06
         ' An empty SelectName leaves the current image unchanged.
         If frm.SelectName.Length > 0 Then
             ' SelecPath is concatenated as is, so it must end with a separator.
+            Dim prevPath As String = m13_default2
+            Dim prevImg As Image = ImgDt.BackgroundImage
             m13_default2 = frm.SelecPath & frm.SelectName
             DispLabelImage()
+            If ImgDt.BackgroundImage Is prevImg Then
+                m13_default2 = prevPath
+                MsgBox("画像ファイルを読み込めませんでした。")
+            End If
         End If
         frm.Dispose()
 
@@ -541,6 +551,7 @@ Partial Public Class Sys500_06
             MsgBox("印刷でエラーが発生しました。")
         End Try
 
+        If frm IsNot Nothing Then frm.Dispose()
         Cursor.Current = c
     End Sub
 
