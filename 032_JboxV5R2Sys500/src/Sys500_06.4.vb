@@ -385,7 +385,7 @@ Partial Public Class Sys500_06
             Return True
         End If
 
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     Private Sub Sys500_06_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
