@@ -106,7 +106,7 @@ Partial Public Class Sys500_07
         Make_Pnls_Label(Pnl_UserList, wx, wy, wh, LblTiVl, LabelVl, 0)
         Make_Pnls_Label(Pnl_UserList, wx, wy, wh, LblTiAu, LabelAu, 0)
         Make_Pnls_Label(Pnl_UserList, wx, wy, wh, LblTiIn, LabelIn, Pnl_UserList.Width - Pnl_VScrll_UserData.Width)
-        Pnl_UserList.Height = wy + (wh + WakuWh) * DispCountMax
+        Pnl_UserList.Height = wy + (wh + WakuWh) * (DispCountMax + 1)
 
         Pnl_VScrll_UserData.BackColor = Me.BackColor
         Pnl_VScrll_UserData.Width = VScrll_UserData.Width
@@ -326,6 +326,7 @@ Partial Public Class Sys500_07
     Private Sub UsrAddList_Where(ByVal Wh As String, ByVal md As String)
         Dim GrWh As String = ""
         Dim SqCn As New SqlConnection(DB_Sql_Cons)
+        Try
         SqCn.Open()
         If rb_EntranceDay1.Checked Then
             ' This is an exact equality, so only records whose m22_update is exactly April 1 at
@@ -383,7 +384,9 @@ Partial Public Class Sys500_07
         hReader.Close()
         SqCom.Dispose()
         SqCn.Close()
+        Finally
         SqCn.Dispose()
+        End Try
 
         ' The list is compressed once after all deletions, not once per row.
         If md <> "Add" Then     '"Del"
@@ -403,6 +406,7 @@ Partial Public Class Sys500_07
     Private Sub UsrAddlist_Code2(ByVal Cd As String)
         Dim EntranceDayTxt As String = ""
         Dim SqCn As New SqlConnection(DB_Sql_Cons)
+        Try
         SqCn.Open()
         Dim CnCd As String = StrChkUserCode(Cd, 20)
         Dim SqlCmd As String = "SELECT " &
@@ -481,7 +485,9 @@ Partial Public Class Sys500_07
             SqCom.Dispose()
         End If
         SqCn.Close()
+        Finally
         SqCn.Dispose()
+        End Try
         DispUsrListData()
     End Sub
 
@@ -744,7 +750,7 @@ Partial Public Class Sys500_07
             Me.Dispose()
             Return True
         End If
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     Private Sub bt_ClearCond_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_ClearCond.Click
