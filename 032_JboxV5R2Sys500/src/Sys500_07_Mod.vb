@@ -350,12 +350,14 @@ Public Class Sys500_07_Mod
         SQL_Con = New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
 
-        Call Read_m01_grade(SQL_Con)
-        Call Read_m02_class(SQL_Con)
-        Call Read_m14_authuser(SQL_Con)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            Call Read_m01_grade(SQL_Con)
+            Call Read_m02_class(SQL_Con)
+            Call Read_m14_authuser(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
 
         Call Setup_m01()
@@ -554,7 +556,9 @@ Public Class Sys500_07_Mod
 
                 SQL_Con = New SqlConnection(DB_Sql_Cons)
                 SQL_Con.Open()
+                SQL_Cmd = Nothing
 
+                Try
                 ' Every statement runs on its own for each patron, in the order m22, d03, d01,
                 ' d02. An exception partway through leaves the statements and patrons already run
                 ' changed.
@@ -593,8 +597,11 @@ Public Class Sys500_07_Mod
 
                 Next Idx
 
-                SQL_Con.Close()
-                SQL_Con.Dispose()
+                Finally
+                    If SQL_Cmd IsNot Nothing Then SQL_Cmd.Dispose()
+                    SQL_Con.Close()
+                    SQL_Con.Dispose()
+                End Try
 
                 MsgBox("修正を完了しました。")
                 Me.Close()
