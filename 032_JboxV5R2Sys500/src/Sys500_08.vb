@@ -98,11 +98,13 @@ Public Class Sys500_08
                 MsgBox("変更後の利用者番号は既に使われています。")
 
             Else
+                Dim tran As SqlTransaction = dbsqlconnection.BeginTransaction()
+                Try
                 '### m22_user ###
                 sql = "UPDATE m22_user       SET     m22_code    =@new WHERE     m22_code    =@old"
                 ' All later UPDATEs match on the same @old value, so every table is moved to the
                 ' same new number.
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -110,7 +112,7 @@ Public Class Sys500_08
 
                 '### m30_collection ###
                 sql = "UPDATE m30_collection SET m30_m22_code    =@new WHERE m30_m22_code    =@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -118,7 +120,7 @@ Public Class Sys500_08
 
                 '### d03_reserve ###
                 sql = "UPDATE d03_reserve    SET d03_m22_code    =@new WHERE d03_m22_code    =@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -127,7 +129,7 @@ Public Class Sys500_08
                 ' The _old column is rewritten as well, so no d03_reserve row keeps the old number
                 ' in either column.
                 sql = "UPDATE d03_reserve    SET d03_m22_code_old=@new WHERE d03_m22_code_old=@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -135,7 +137,7 @@ Public Class Sys500_08
 
                 '### d02_return ###
                 sql = "UPDATE d02_return     SET d02_m22_code    =@new WHERE d02_m22_code    =@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -143,7 +145,7 @@ Public Class Sys500_08
 
                 ' Same two-column rule as d03_reserve, here for d02_return.
                 sql = "UPDATE d02_return     SET d02_m22_code_old=@new WHERE d02_m22_code_old=@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -151,7 +153,7 @@ Public Class Sys500_08
 
                 '### d01_lend ###
                 sql = "UPDATE d01_lend       SET d01_m22_code    =@new WHERE d01_m22_code    =@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
@@ -159,11 +161,17 @@ Public Class Sys500_08
 
                 ' Same two-column rule again, for d01_lend.
                 sql = "UPDATE d01_lend       SET d01_m22_code_old=@new WHERE d01_m22_code_old=@old"
-                dbsqlcommand = New SqlCommand(sql, dbsqlconnection)
+                dbsqlcommand = New SqlCommand(sql, dbsqlconnection, tran)
                 dbsqlcommand.Parameters.AddWithValue("@new", CvIMEv1.StrChkUserCode(UsrCodeNew.Text, 20))
                 dbsqlcommand.Parameters.AddWithValue("@old", CvIMEv1.StrChkUserCode(UsrCodeOld.Text, 20))
                 dbsqlcommand.ExecuteNonQuery()
                 dbsqlcommand.Dispose()
+
+                tran.Commit()
+                Catch
+                    tran.Rollback()
+                    Throw
+                End Try
 
                 ' The inputs are cleared only after a full change; after either error message they
                 ' stay for correction.
@@ -193,8 +201,8 @@ Public Class Sys500_08
             Me.Dispose()
             Return True
         Else
-            ' Other keys return False without calling MyBase.ProcessDialogKey.
-            Return False
+            ' Other keys go to MyBase.ProcessDialogKey.
+            Return MyBase.ProcessDialogKey(keyData)
         End If
 
     End Function
