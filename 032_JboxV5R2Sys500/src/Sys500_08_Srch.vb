@@ -150,7 +150,7 @@ Public Class Sys500_08_Srch
         ' The last column stretches to the left edge of the scroll bar panel. The first two keep
         ' their header widths.
         Make_Pnls_Label(Pnl_UserList, w2, w3, i, LblTiCl, LabelCl, Pnl_UserList.Width - Pnl_VScrll_UserData.Width())
-        Pnl_UserList.Height = w3 + (i + WakuWh) * DispCountMax
+        Pnl_UserList.Height = w3 + (i + WakuWh) * (DispCountMax + 1)
 
         'スクロールバーサイズ
         Pnl_VScrll_UserData.BackColor = Me.BackColor
@@ -310,11 +310,14 @@ Public Class Sys500_08_Srch
             UsrNum(i) = 0
         Next
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
-        Read_m01_grade(SQL_Con)
-        Read_m02_class(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            SQL_Con.Open()
+            Read_m01_grade(SQL_Con)
+            Read_m02_class(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         Make_Pnls()
     End Sub
 
@@ -354,6 +357,7 @@ Public Class Sys500_08_Srch
         Dim SQL_RD As SqlDataReader
 
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         SQL_Con.Open()
         ' Each search replaces the list. Rows beyond the 2000-entry limit are dropped without
         ' notice.
@@ -367,15 +371,20 @@ Public Class Sys500_08_Srch
         SQL_CMD.Parameters.Add("@name", SqlDbType.NVarChar).Value = CvIMEv1.StrToZenkaku(SearchStr.Text)
         SQL_CMD.Parameters.Add("@namey", SqlDbType.NVarChar).Value = CvIMEv1.StrToZenkaku(SearchStr.Text)
         SQL_RD = SQL_CMD.ExecuteReader()
+        Try
         While SQL_RD.Read()
             UsrAddList_Add1(SQL_RD.GetSqlString(0).Value, SQL_RD.GetSqlString(1).Value, _
                             SQL_RD.GetSqlInt16(2).Value, SQL_RD.GetSqlInt16(3).Value, _
                             SQL_RD.GetSqlInt16(4).Value)
         End While
+        Finally
         SQL_RD.Close()
+        End Try
         SQL_CMD.Dispose()
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
         DispUsrListData()
 
     End Sub
