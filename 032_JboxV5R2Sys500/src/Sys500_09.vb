@@ -112,6 +112,7 @@ Public Class Sys500_09
     ''' </summary>
     Dim Rm22cMod As Boolean = False
     Dim Org_cb_UpdateDay As Integer
+    Dim UpdateDay_Reverting As Boolean = False
 
     Dim ScrlBar_Active As Boolean = False
 
@@ -836,7 +837,7 @@ Public Class Sys500_09
                 End If
                 st1 = ar1
             Case 4 'm01_code
-                ' An empty cell is not flagged and leaves the stored value empty. A numeric cell
+                ' An empty cell is flagged. A numeric cell
                 ' is looked up as a code, any other text as a name.
                 If st2.Length > 0 Then
                     ar1 = CvIMEv1.StrChkNumeric(st2, 4)
@@ -853,6 +854,8 @@ Public Class Sys500_09
                             st1 = Get_m01_code(st2).ToString
                         End If
                     End If
+                Else
+                    rs2 = 1
                 End If
             Case 5 'm02_code
                 If st2.Length > 0 Then
@@ -870,6 +873,8 @@ Public Class Sys500_09
                             st1 = Get_m02_code(st2).ToString
                         End If
                     End If
+                Else
+                    rs2 = 1
                 End If
             Case 6 'm22_number
                 ar1 = CvIMEv1.StrChkNumeric(st2, 4)
@@ -1232,11 +1237,14 @@ Public Class Sys500_09
 
     Private Sub cb_UpdateDay_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_UpdateDay.SelectedIndexChanged
         ' Re-matching discards hand picks, so it asks first once any exist.
+        If UpdateDay_Reverting Then Exit Sub
         If Rm22cMod And cb_UpdateDay.SelectedIndex <> Org_cb_UpdateDay Then
             If MsgBox("利用者番号の処理が取り消されますが変更しますか？", MsgBoxStyle.YesNo, "確認") = MsgBoxResult.Yes Then
                 UpdateDayChange()
             Else
+                UpdateDay_Reverting = True
                 cb_UpdateDay.SelectedIndex = Org_cb_UpdateDay
+                UpdateDay_Reverting = False
             End If
         Else
             UpdateDayChange()
@@ -1455,7 +1463,7 @@ Public Class Sys500_09
             Me.Dispose()
             Return True '処理済み
         Else
-            Return False '未処理
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 #End Region
@@ -1535,6 +1543,7 @@ Public Class Sys500_09
             End If
 
             SQL_Con = New SqlConnection(DB_Sql_Cons)
+            Try
             SQL_Con.Open()
 
 
@@ -1599,11 +1608,13 @@ Public Class Sys500_09
                 End If
             Next
 
-            SQL_Con.Close()
-            SQL_Con.Dispose()
+            Finally
+                SQL_Con.Close()
+                SQL_Con.Dispose()
 
-            Me.Enabled = True
-            Cursor.Current = h0
+                Me.Enabled = True
+                Cursor.Current = h0
+            End Try
             MsgBox("新学年の登録を完了しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
     End Sub
@@ -1618,9 +1629,11 @@ Public Class Sys500_09
             End If
         Next
 
-        ' Checks run in this order: format errors, then unknown codes, then ambiguous codes.
-        ' States 0, 1, 5, 6 and 7 do not block.
-        If m22codeErrCount > 0 Then
+        ' Checks run in this order: year selection, format errors, then unknown codes, then
+        ' ambiguous codes. States 0, 1, 5, 6 and 7 do not block.
+        If cb_UpdateDay.SelectedIndex <> 1 And cb_UpdateDay.SelectedIndex <> 2 Then
+            MsgBox("進級年度を選んでください。", , "進級処理")
+        ElseIf m22codeErrCount > 0 Then
             MsgBox("エラーがあるため進級処理できません。", , "進級処理")
         ElseIf m22codeUndefCount > 0 Then
             MsgBox("利用者番号が不明の利用者がいるため進級処理できません。", , "進級処理")
