@@ -375,9 +375,10 @@ Public Class Sys500_09_SearchM22Code
     ''' </summary>
     Private Sub mod_m22_update(ByVal m22_code As String, ByVal yyyy As Integer)
         Dim zSQL As String
-        Dim datacmd As SqlCommand
+        Dim datacmd As SqlCommand = Nothing
 
         Dim sqlConnection1 As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         sqlConnection1.Open()
 
         zSQL = "UPDATE m22_user SET m22_update=@m22_update WHERE m22_code=@m22_code"
@@ -385,10 +386,12 @@ Public Class Sys500_09_SearchM22Code
         datacmd.Parameters.AddWithValue("@m22_update", yyyy.ToString & "/04/01")
         datacmd.Parameters.AddWithValue("@m22_code", m22_code)
         datacmd.ExecuteNonQuery()
-        datacmd.Dispose()
         ' 終了処理
+        Finally
+        If datacmd IsNot Nothing Then datacmd.Dispose()
         sqlConnection1.Close()
         sqlConnection1.Dispose()
+        End Try
 
 
     End Sub
@@ -405,8 +408,9 @@ Public Class Sys500_09_SearchM22Code
 		' follows redraws it unchanged.
 		If SrchKey.Length > 0 Then
  			Dim sqlConnection1 As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            Dim reader As SqlDataReader
+            Dim reader As SqlDataReader = Nothing
 
+            Try
             sqlConnection1.Open()
 
             Dim zSQL As String
@@ -424,6 +428,7 @@ Public Class Sys500_09_SearchM22Code
             reader.Close()
             datacmd.Dispose()
 
+            VScrl.Value = 1
             '該当件数でバッファ確保
             ReDim d_m22_code(m22_user_count)
             ReDim d_m22_name(m22_user_count)
@@ -472,8 +477,11 @@ Public Class Sys500_09_SearchM22Code
             datacmd.Dispose()
 
             '終了処理
+            Finally
+            If reader IsNot Nothing Then reader.Close()
             sqlConnection1.Close()
             sqlConnection1.Dispose()
+            End Try
 
         Else
             MsgBox("検索文字が指定されていません。", MsgBoxStyle.OKOnly, "利用者検索")
