@@ -17,10 +17,10 @@ Public Class Sys500_11
     Private TensyutuFilePath As String = ""
     ''' <summary>
     ''' Base names for the output files. The full name is TensyutuFilePath, then the base name, then
-    ''' the date, then TensyutuFileExt.
+    ''' the date, then TensyutuFileExt; the remove dialogs put "_" before the date of the first two.
     ''' </summary>
-    Private TensyutuFileName As String = "貸出中_要確認_"
-    Private TensyutuFileTori As String = "取置本_要確認_"
+    Private TensyutuFileName As String = "貸出中_要確認"
+    Private TensyutuFileTori As String = "取置本_要確認"
     Private TensyutuFileExec As String = "転出卒業_"
     Private TensyutuFileExt As String = ".txt"
 
@@ -831,7 +831,7 @@ Public Class Sys500_11
 
         Try
             ' One file per calendar day. Each call opens it, appends one line and closes it.
-            objWriter = File.AppendText(Me.TensyutuFilePath & Me.TensyutuFileExec & "_" & VB.DateAndTime.Now.ToString("yyyyMMdd") & Me.TensyutuFileExt)
+            objWriter = File.AppendText(Me.TensyutuFilePath & Me.TensyutuFileExec & VB.DateAndTime.Now.ToString("yyyyMMdd") & Me.TensyutuFileExt)
             objWriter.WriteLine(wStr)
             objWriter.Close()
         Catch ex As Exception
