@@ -347,7 +347,7 @@ Public Class Sys700_05
 
 
                 Finally
-                    w_Sv_SqlCon.Close()
+                    If w_Sv_SqlCon IsNot Nothing Then w_Sv_SqlCon.Close()
 
                 End Try
 
