@@ -524,7 +524,7 @@ Public Class Sys700_05
             Return True
         End If
 
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
 
     End Function
 
