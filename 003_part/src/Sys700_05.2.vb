@@ -459,7 +459,7 @@ Public Class Sys700_05
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
 
     End Function
