@@ -135,7 +135,7 @@ Public Class Sys700_08
             Me.Dispose()
             Return True
         End If
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 
