@@ -313,6 +313,32 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [705] shows no auto-login user when none is set, and a server name that no connection string takes is refused.
+    <Fact> Public Sub StartupSettings705NoUserBadServer()
+        WithDb(Sub(srv, cn)
+                   Dim s As New Sys700_05
+                   OnScreen(s, Sub()
+                                   Assert.Equal("", CType(C(s, "cb_LoginUser"), ComboBox).Text)
+                                   C(s, "cb_ServerName").Text = "abc'"
+                                   Assert.Equal("サーバー接続テストに失敗しました。", Dialogs(Sub() Click(C(s, "bt_ServerConnect"))).Last())
+                               End Sub)
+               End Sub)
+    End Sub
+
+    ' A sound whose name is more than letters and digits (pi-po.wav) is still chosen when the dialog opens again.
+    <Fact> Public Sub SoundSettings705OtherName()
+        Dim snd As String = Path.Combine(Root, "sound")
+        Leaves(Sub()
+                   Directory.CreateDirectory(snd) : File.WriteAllText(Path.Combine(snd, "pi-po.wav"), "")
+                   Using d As New Sys700_05_Sound23
+                       d.Show() : CType(C(d, "cb_SoundLendOk"), ComboBox).Text = "pi-po.wav" : Click(C(d, "bt_save"))
+                   End Using
+                   Using d As New Sys700_05_Sound23
+                       d.Show() : Assert.Equal("pi-po.wav", C(d, "cb_SoundLendOk").Text)
+                   End Using
+               End Sub, "JboxSound.conf", Path.Combine("..", "sound"))
+    End Sub
+
     <Fact> Public Sub SyncStatus706()
         WithDb(Sub(srv, cn)
                    srv.Exec("jboxv2", "UPDATE d01_lend SET d01_syncflg=(CASE WHEN d01_code=3 THEN 1 ELSE 0 END)")
@@ -354,6 +380,32 @@ Public Class Sys700Tests
                                                   C(s, "VerUpMedia").Text = media
                                                   s.GetType().GetField("MediaPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(s, media)
                                                   Click(C(s, "bt_ConvStart2"))
+                                              End Sub)
+                                  Assert.Equal("b", File.ReadAllText(Path.Combine(Application.StartupPath, "JboxV51", "JboxV102.cab")))
+                              End Sub, "JboxV51", "JboxV5_ver.txt")
+                   Finally
+                       Directory.Delete(media, True)
+                   End Try
+               End Sub)
+    End Sub
+
+    ' A second media with an older (still newer than installed) archive stages its own archive, not the first media's.
+    <Fact> Public Sub StageVersionUp715SecondMedia()
+        WithDb(Sub(srv, cn)
+                   Dim media As String = Path.Combine(Path.GetTempPath(), "md" & Guid.NewGuid().ToString("N"))
+                   Directory.CreateDirectory(Path.Combine(media, "A")) : Directory.CreateDirectory(Path.Combine(media, "B"))
+                   File.WriteAllText(Path.Combine(media, "A", "JboxV103.cab"), "a") : File.WriteAllText(Path.Combine(media, "B", "JboxV102.cab"), "b")
+                   SystemVarStruct.ApplicationPath = Application.StartupPath & "\"
+                   Try
+                       Leaves(Sub()
+                                  File.WriteAllText(Path.Combine(Application.StartupPath, "JboxV5_ver.txt"), "100")
+                                  Dim s As New Sys700_15
+                                  OnScreen(s, Sub()
+                                                  For Each m As String In {"A", "B"}
+                                                      C(s, "VerUpMedia").Text = Path.Combine(media, m)
+                                                      s.GetType().GetField("MediaPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(s, Path.Combine(media, m))
+                                                      Click(C(s, "bt_ConvStart2"))
+                                                  Next
                                               End Sub)
                                   Assert.Equal("b", File.ReadAllText(Path.Combine(Application.StartupPath, "JboxV51", "JboxV102.cab")))
                               End Sub, "JboxV51", "JboxV5_ver.txt")
