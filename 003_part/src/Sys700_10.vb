@@ -446,7 +446,7 @@ Public Class Sys700_10
                 Me.Dispose()
                 Return True
         End Select
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
     Private Sub cb_UseLibsearch_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_UseLibsearch.CheckedChanged
