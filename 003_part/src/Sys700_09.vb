@@ -221,7 +221,7 @@ Public Class Sys700_09
                 ' Returning True marks F12 as handled.
                 Return True
         End Select
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 End Class
