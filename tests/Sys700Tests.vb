@@ -487,4 +487,47 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [710] A host with "-" is saved as typed; a port too long for a number shows the port error.
+    <Fact> Public Sub InternetSettingsHyphenHostAndLongPort710()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO m57_uri (m57_marc_uri,m57_sync3_uri,m57_sync3_flag,m57_proxy_addr,m57_proxy_port,m57_Protocol) VALUES ('','',1,'','-8080','1.1')")
+                   JboxV5R2_Init.JboxV5R2_InitSub(New Panel, New Label)
+                   Dim s As New Sys700_10
+                   OnScreen(s, Sub()
+                                   CType(C(s, "rb_ProxyUseOn"), RadioButton).Checked = True
+                                   C(s, "i_ProxyAddress").Text = "my-proxy.example" : C(s, "i_ProxyPort").Text = "99999999999"
+                                   Assert.True(C(s, "l_Port_Error").Visible)
+                                   C(s, "i_MARC_URI").Text = "http://marc-1.example/marc_search.php" : C(s, "i_ProxyPort").Text = "8080"
+                                   Assert.Equal({"インターネット設定を更新しました。"}, Dialogs(Sub() Click(C(s, "bt_Setup"))))
+                               End Sub)
+                   Assert.Equal("http://marc-1.example/marc_search.php|my-proxy.example|8080", Value(cn, "SELECT m57_marc_uri,m57_proxy_addr,m57_proxy_port FROM m57_uri"))
+               End Sub)
+    End Sub
+
+    ' [716] With the server out of reach the practice-database check says so, not that there is none.
+    <Fact> Public Sub PracticeModeServerDown716()
+        ConfigVarInit() : ConfigVar.dbServer = "127.0.0.1,1"
+        Dim s As New Sys700_16
+        OnScreen(s, Sub() Assert.Contains("確認できませんでした", Dialogs(Sub() Click(C(s, "bt_TryMode"))).Single()))
+    End Sub
+
+    ' [612] Two periods of one priority over a day: the new month takes the lower code, as a recount does.
+    ' Days naming a period since removed open with an empty list. With only a year picked, the apply buttons do nothing.
+    <Fact> Public Sub CalendarTiedAndRemovedPeriodsYearOnly612()
+        WithDb(Sub(srv, cn)
+                   Dim y As Integer = Today.Year, m As Integer = Today.Month, ym As String = y & "/" & m & "/"
+                   srv.Exec("jboxv2", "INSERT INTO m10_calendar (m10_code) VALUES " & String.Join(",", Enumerable.Range(0, 288).Select(Function(i) New Date(y - 9, 1, 1).AddMonths(i)).Where(Function(d) d.Year <> y OrElse d.Month <> m).Select(Function(d) "('" & d.ToString("yyyy/MM/dd") & "')")),
+                            "INSERT INTO m11b_special (m11b_code,m11b_name,m11b_startday,m11b_endday,m11b_priority) VALUES (20,N'行事','" & ym & "10','" & ym & "12',1)",
+                            "INSERT INTO m11b_special (m11b_code,m11b_name,m11b_startday,m11b_endday,m11b_priority) VALUES (10,N'休業','" & ym & "11','" & ym & "13',1)")
+                   OnScreen(New Sys700_01_Calendar, Sub() Assert.Equal("20;10;10;10", Value(cn, "SELECT m10_m11b_code FROM m10_calendar WHERE m10_m11b_code>0 ORDER BY m10_code")))
+                   srv.Exec("jboxv2", "DELETE FROM m11b_special")
+                   Dim s As New Sys700_01_Calendar
+                   OnScreen(s, Sub()
+                                   Assert.DoesNotContain(s.Controls.Find("PnlSP", True)(0).Controls.OfType(Of Label), Function(l) l.Visible AndAlso l.Text = "10")
+                                   Click(s.Controls.Find("PnlNen", True)(0).Controls.OfType(Of Label).First(Function(l) l.Text = (y - 1) & "年"))
+                                   Click(s.Controls.Find("Bt_RemakeMonth1", True)(0)) : Click(s.Controls.Find("Bt_RemakeMonth", True)(0))
+                               End Sub)
+               End Sub)
+    End Sub
+
 End Class
