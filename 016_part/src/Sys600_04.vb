@@ -180,16 +180,16 @@ Public Class Sys600_04
 
         s = (n - 1) * TabPageInNN       '開始番号
         e = s + TabPageInNN - 1         '終了番号
-        ' Values below ten get two leading spaces; page 1 reads "  0 - 49" and page 2 reads "50 -
-        ' 99".
-        If s < TabPageNN Then
+        ' Values are padded to three characters; page 1 reads "  0 -  49" and page 2 reads " 50 -
+        '  99".
+        If s < 100 Then
             retv = retv & " "
-            If s < 100 Then retv = retv & " "
+            If s < 10 Then retv = retv & " "
         End If
         retv = retv & s.ToString & " - "
-        If e < TabPageNN Then
+        If e < 100 Then
             retv = retv & " "
-            If e < 100 Then retv = retv & " "
+            If e < 10 Then retv = retv & " "
         End If
         retv = retv & e.ToString
         TabPageTextMk = retv       'タブページの名称
