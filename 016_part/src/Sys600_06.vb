@@ -230,8 +230,8 @@ Public Class Sys600_06
     End Sub
 
     ''' <summary>
-    ''' Gives the tab caption for page n. With n=2 and ofs=1 it is "21 - 40". A start below 10 gets
-    ''' two leading spaces, so page 1 reads "  1 - 20".
+    ''' Gives the tab caption for page n. With n=2 and ofs=1 it is " 21 -  40". Numbers under 100
+    ''' are padded to three characters, so page 1 reads "  1 -  20".
     ''' </summary>
     Private Function TabPageTextMk(ByVal n As Integer, ofs As Integer) As String
         TabPageTextMk = ""
@@ -240,16 +240,16 @@ Public Class Sys600_06
         st = (n - 1) * TabPageInNN + ofs
         ed = st + TabPageInNN - 1
 
-        If st < 10 Then
+        If st < 100 Then
             TabPageTextMk = TabPageTextMk & " "
-            If st < 100 Then
+            If st < 10 Then
                 TabPageTextMk = TabPageTextMk & " "
             End If
         End If
         TabPageTextMk = TabPageTextMk & st.ToString & " - "
-        If ed < 10 Then
+        If ed < 100 Then
             TabPageTextMk = TabPageTextMk & " "
-            If ed < 100 Then
+            If ed < 10 Then
                 TabPageTextMk = TabPageTextMk & " "
             End If
         End If
