@@ -172,17 +172,17 @@ Public Class Sys600_08
         Dim s As String
         Dim i As Integer, i1 As Integer
         s = ""
-        ' Tab n covers codes i to i1. n=1 gives "  0 - 49" and n=2 gives "50 - 99". Only values
-        ' under 10 get two leading spaces.
+        ' Tab n covers codes i to i1. n=1 gives "  0 -  49" and n=2 gives " 50 -  99". Values
+        ' under 100 are padded to three characters.
         i = (n - 1) * TabPageInNN : i1 = i + TabPageInNN - 1
-        If i < 10 Then
+        If i < 100 Then
             s = s & " "
-            If i < 100 Then s = s & " "
+            If i < 10 Then s = s & " "
         End If
         s = s & i.ToString & " - "
-        If i1 < 10 Then
+        If i1 < 100 Then
             s = s & " "
-            If i1 < 100 Then s = s & " "
+            If i1 < 10 Then s = s & " "
         End If
         s = s & i1.ToString
         Return s
