@@ -230,20 +230,20 @@ Public Class Sys500_12
         Dim st As Integer
         Dim ed As Integer
         ss = ""
-        ' Builds the tab caption from the code range. Page 1 gives "  0 - 49" and page 2 gives "50
-        ' - 99". Only single-digit numbers get two leading spaces.
+        ' Builds the tab caption from the code range. Page 1 gives "  0 -  49" and page 2 gives
+        ' " 50 -  99". Numbers under 100 are padded to three characters.
         st = (n - 1) * TabPageInNN
         ed = st + (TabPageInNN - 1)
-        If st < 10 Then
+        If st < 100 Then
             ss &= " "
-            If st < 100 Then
+            If st < 10 Then
                 ss &= " "
             End If
         End If
         ss = ss & st.ToString & " - "
-        If ed < 10 Then
+        If ed < 100 Then
             ss &= " "
-            If ed < 100 Then
+            If ed < 10 Then
                 ss &= " "
             End If
         End If
