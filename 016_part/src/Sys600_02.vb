@@ -252,7 +252,7 @@ Public Class Sys600_02
             Me.Dispose()
             Return True
         Else
-            Return False    '親へ
+            Return MyBase.ProcessDialogKey(keyData)    '親へ
         End If
     End Function
 
