@@ -281,15 +281,14 @@ Partial Public Class Sys600_03
     End Sub
 
     ''' <summary>
-    ''' Other keys return False without calling the base, so the base dialog-key handling does not
-    ''' run for them.
+    ''' Other keys go to the base dialog-key handling.
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         If keyData = Keys.F12 Then
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
