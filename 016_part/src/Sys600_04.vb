@@ -307,7 +307,7 @@ Public Class Sys600_04
                 Me.Dispose()
                 Return True
             Case Else
-                Return False
+                Return MyBase.ProcessDialogKey(keyData)
         End Select
     End Function
 
