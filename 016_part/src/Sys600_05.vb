@@ -467,7 +467,7 @@ Public Class Sys600_05
             MyBase.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
