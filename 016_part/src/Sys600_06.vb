@@ -342,8 +342,8 @@ Public Class Sys600_06
         Me.Dispose()
     End Sub
     ''' <summary>
-    ''' F12 disposes the control and reports the key as handled. Every other key returns False
-    ''' without the base handling.
+    ''' F12 disposes the control and reports the key as handled. Every other key goes to the base
+    ''' handling.
     ''' </summary>
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Select Case keyData
@@ -351,7 +351,7 @@ Public Class Sys600_06
                 Me.Dispose()
 
             Case Else
-                Return False
+                Return MyBase.ProcessDialogKey(keyData)
         End Select
 
         Return True
