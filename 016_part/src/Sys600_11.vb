@@ -672,7 +672,7 @@ Public Class Sys600_11
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
