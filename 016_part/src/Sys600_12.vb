@@ -36,8 +36,8 @@ Public Class Sys600_12
             Me.Dispose()
             Return True
         Else
-            ' The base is not called, so other keys are not handled as dialog keys here.
-            Return False
+            ' Other keys go to the base dialog-key handling.
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
