@@ -925,7 +925,7 @@ Handles i_m38_step.SelectedIndexChanged
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
