@@ -23,9 +23,13 @@ Public Class Sys600_02_PnlSel1
                 l_help1.Text = "蔵書が存在するので削除できません。"
                 l_help2.Text = "蔵書が存在するので無効化できません。"
                 pnl_help.Visible = True
-                ' Validity is forced to valid and hidden, so saving with books present always
-                ' writes m04_valid=0.
-                rb_valid0.Checked = True
+                ' Validity keeps the stored flag and is hidden, so saving with books present
+                ' cannot change m04_valid.
+                If LbVd.Text = "0" Then
+                    rb_valid0.Checked = True
+                Else
+                    rb_valid1.Checked = True
+                End If
                 rb_valid0.Visible = False
                 rb_valid1.Visible = False
             Else
