@@ -110,9 +110,9 @@ Partial Class Sys600_04_PnlSel1
                 d_m05_code.Text = LbCd.Text : i_m05_name.Text = LbNm.Text
 
                 l_help1.Text = "蔵書が存在するので削除できません。" : pnl_help.Visible = True
-                ' With books present, the flag is forced to valid and hidden, so saving always
-                ' stores "0".
-                rb_valid0.Checked = True : rb_valid0.Visible = False : rb_valid1.Visible = False
+                ' With books present, the stored flag is kept and hidden, so saving cannot change it.
+                If LbVd.Text = "0" Then : rb_valid0.Checked = True : Else : rb_valid1.Checked = True : End If
+                rb_valid0.Visible = False : rb_valid1.Visible = False
             ElseIf LbC2.Text <> "0" Then '除籍書のみ存在時
                 Button1.Visible = False : Button2.Visible = True : Button3.Visible = True
                 d_m05_code.Text = LbCd.Text : i_m05_name.Text = LbNm.Text
