@@ -116,7 +116,7 @@ Public Class Sys600Tests
                                  Next
                              End Sub)
                    ' Every save bumps the sync flag (1 when the row is made).
-                   Assert.Equal("第2図書室|3", Value(cn, "SELECT m05_name+'|'+CAST(m05_syncflg AS varchar) FROM m05_location WHERE m05_code=3"))
+                   Assert.Equal("第２図書室|3", Value(cn, "SELECT m05_name+'|'+CAST(m05_syncflg AS varchar) FROM m05_location WHERE m05_code=3"))
                End Sub)
     End Sub
 

@@ -43,8 +43,7 @@ Partial Class Sys600_04_PnlSel1
         Using SQLcon As New SqlClient.SqlConnection(DB_Sql_Cons)
         SQLcon.Open()
         Dim cmd As SqlClient.SqlCommand, DR As SqlClient.SqlDataReader, strSQL As String
-        ' The full-width form goes to the caller's label, while the database receives the text as
-        ' typed.
+        ' The full-width form goes to the caller's label and to the database.
         Dim wSTR As String = CvIMEv1.StrToZenkaku(i_m05_name.Text)
         ' An empty name only warns; saving still continues.
         If i_m05_name.Text.Length < 1 Then
@@ -83,7 +82,7 @@ Partial Class Sys600_04_PnlSel1
                  ",m05_valid=" & w_m05_valid & _
                  " WHERE m05_code = @code"
         cmd = New SqlClient.SqlCommand(strSQL, SQLcon)
-        cmd.Parameters.AddWithValue("@name", i_m05_name.Text) : cmd.Parameters.AddWithValue("@code", LbCd.Text)
+        cmd.Parameters.AddWithValue("@name", wSTR) : cmd.Parameters.AddWithValue("@code", LbCd.Text)
         cmd.ExecuteNonQuery() : cmd.Dispose()
         LbNm.Tag = LbCd.Tag : LbNm.Text = wSTR : LbVd.Text = w_m05_valid : LbVd.Tag = LbCd.Tag
         If rb_valid0.Checked = True Then '有効
