@@ -33,10 +33,10 @@ Public Class Sys600_01
         Dim tbn As Integer
         Dim n As Integer
         ' Code i goes to tab i \ 50 + 1 and row i Mod 50; code 137 lands on tab 3, row 37. Codes
-        ' of 500 or more give a tab above 10 and are skipped.
+        ' of 500 or more give a tab above 10 and are skipped, and so are negative codes.
         tbn = i \ TabPageInNN + 1
         n = i Mod TabPageInNN
-        If (0 < tbn) And (tbn <= TabPageNN) Then
+        If (0 <= i) And (0 < tbn) And (tbn <= TabPageNN) Then
             '旧バージョンでは、一度、無効にした財源に、新しいデータが入った場合
             '新データも消えた。
             TabPageN_Pnl(tbn).LabelVd(n).Text = valid.ToString
