@@ -21,11 +21,11 @@ Public Class Sys600_02
         Dim TN As Integer
         Dim TinN As Integer
         ' Codes map to a tab and a slot, e.g. code 137 gives tab 3, slot 37. Codes of 500 and up
-        ' fall outside tabs 1..TabPageNN and are ignored.
+        ' fall outside tabs 1..TabPageNN and are ignored, and so are negative codes.
         TN = i \ TabPageInNN + 1
         TinN = i Mod TabPageInNN
 
-        If 0 < TN And TN <= TabPageNN Then
+        If 0 <= i And 0 < TN And TN <= TabPageNN Then
             TabPageN_Pnl(TN).LabelVd(TinN).Text = valid
             TabPageN_Pnl(TN).LabelNm(TinN).Tag = TabPageN_Pnl(TN).LabelCD(TinN).Tag
             TabPageN_Pnl(TN).LabelC1(TinN).Tag = TabPageN_Pnl(TN).LabelCD(TinN).Tag
