@@ -29,8 +29,8 @@ Public Class Sys600_04
         tpn = i \ TabPageInNN + 1                   'タブページ番号
         tin = i Mod TabPageInNN                     'タブページ内詳細番号
 
-        ' Codes from 500 up fall past page 10 and are skipped.
-        If 0 < tpn And tpn <= TabPageNN Then          'タブページの範囲か
+        ' Codes from 500 up fall past page 10 and are skipped, and so are negative codes.
+        If 0 <= i And 0 < tpn And tpn <= TabPageNN Then          'タブページの範囲か
 
             TabPageN_Pnl(tpn).LabelVd(tin).Text = valid.ToString
             TabPageN_Pnl(tpn).LabelNm(tin).Tag = TabPageN_Pnl(tpn).LabelCD(tin).Tag
