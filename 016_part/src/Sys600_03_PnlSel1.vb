@@ -143,6 +143,7 @@ Public Class Sys600_03_PnlSel1
     Dim msc1 As SqlCommand
     Dim SqlCmd1 As String
     Dim SqlCn1 As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+    Try
       SqlCn1.Open()
 
       ' The row is removed only when no holding with m30_valid=0 refers to this code; otherwise
@@ -157,8 +158,10 @@ Public Class Sys600_03_PnlSel1
       ' Puts the caller back into register mode for the next time this dialog opens.
       LbVd.Tag = -1
 
+    Finally
       SqlCn1.Close()
       SqlCn1.Dispose()
+    End Try
     
       Close()
 
@@ -174,6 +177,7 @@ Public Class Sys600_03_PnlSel1
 
     Dim nRecCount As Integer
     Dim SqlCn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+    Try
       SqlCn.Open()
 
       '名称のチェック
@@ -246,8 +250,10 @@ Public Class Sys600_03_PnlSel1
         LbNm.BackColor = NonDataBackColor
       End If
 
+    Finally
       SqlCn.Close()
       SqlCn.Dispose()
+    End Try
 
       Close()
 
