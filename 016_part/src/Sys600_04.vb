@@ -114,6 +114,7 @@ Public Class Sys600_04
 
         '場所マスターデータベース読込
         cn = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         cn.Open()
         str = "SELECT m05_code,m05_name,m05_valid FROM m05_location"
         cmd = New SqlClient.SqlCommand(str, cn)
@@ -163,8 +164,10 @@ Public Class Sys600_04
         rd.Close()
         cmd.Dispose()
 
+        Finally
         cn.Close()
         cn.Dispose()
+        End Try
 
     End Sub      '場所データベース読込
 
