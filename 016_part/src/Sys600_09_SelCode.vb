@@ -28,6 +28,7 @@ Public Class Sys600_09_SelCode
         Next
 
         mySql_Cons = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         mySql_Cons.Open()
 
         sql = "SELECT m39_code FROM m39_askmarc"
@@ -42,8 +43,10 @@ Public Class Sys600_09_SelCode
             End If
         End While
         drs.Close()
+        Finally
         mySql_Cons.Close()
         mySql_Cons.Dispose()
+        End Try
     End Sub
 
     Private Sub SetOldCode()
