@@ -301,6 +301,66 @@ Public Class Sys600Tests
                End Sub)
     End Sub
 
+    ' [601] an invalid funding marked 寄贈 keeps its category when renamed; deleting an invalid funding
+    ' that copies still use deletes nothing, and its row keeps its name.
+    <Fact> Public Sub InvalidFundingKeepsCategoryAndInUseRow601()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m03_resource (m03_code,m03_name,m03_presentflag,m03_valid) VALUES (5,N'ＰＴＡ',1,1)")
+                   Exec(cn, "INSERT INTO m03_resource (m03_code,m03_name,m03_valid) VALUES (6,N'市費',1)")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m03_code) VALUES ('0001',6)")
+                   Dim s As New Sys600_01
+                   Dim name6 As String = ""
+                   OnForm(s, Sub()
+                                 Edit(s, "5", "i_m03_name", "ＰＴＡ会", "Button2")
+                                 Dialogs(Sub() Click(Code(s, "6")), Sub(d)
+                                                                        If TypeOf d Is Sys600_01_PnlSel1 Then Click(Find(d, "Button1")) Else d.Close()
+                                                                    End Sub)
+                                 name6 = CType(Field(CType(Field(s, "TabPageN_Pnl"), Array).GetValue(1), "LabelNm"), Label())(6).Text
+                             End Sub)
+                   Assert.Equal("ＰＴＡ会|1", Value(cn, "SELECT m03_name+'|'+CAST(m03_presentflag AS varchar) FROM m03_resource WHERE m03_code=5"))
+                   Assert.Equal("市費", name6)
+                   Assert.Equal("1", Value(cn, "SELECT COUNT(*) FROM m03_resource WHERE m03_code=6"))
+               End Sub)
+    End Sub
+
+    ' [602] a name typed in half-width letters is stored as the screen shows it, in full-width.
+    <Fact> Public Sub AcquisitionSourceNameStoredFullWidth602()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_02
+                   OnForm(s, Sub() Edit(s, "5", "i_m04_name", "ABC", "Button2"))
+                   Assert.Equal("ＡＢＣ", Value(cn, "SELECT m04_name FROM m04_receive WHERE m04_code=5"))
+               End Sub)
+    End Sub
+
+    ' [603]/[608] renaming an entry stored as invalid while copies use it keeps it invalid.
+    <Fact> Public Sub InvalidEntryInUseStaysInvalidOnRename603And608()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m37_present (m37_code,m37_name,m37_valid) VALUES (1,N'ＰＴＡ',1)")
+                   Exec(cn, "INSERT INTO m06_cause (m06_code,m06_name,m06_valid) VALUES (1,N'汚損',1)")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_m37_code) VALUES ('0001',1)")
+                   Exec(cn, "INSERT INTO m30_collection (m30_code,m30_remove) VALUES ('0002',1)")
+                   Dim s3 As New Sys600_03
+                   OnForm(s3, Sub() Edit(s3, "1", "i_m37_name", "ＰＴＡ会", "Button2"))
+                   Dim s8 As New Sys600_08
+                   OnForm(s8, Sub() Edit(s8, "1", "i_m06_name", "破損", "Button2"))
+                   Assert.Equal("ＰＴＡ会|1", Value(cn, "SELECT m37_name+'|'+CAST(m37_valid AS varchar) FROM m37_present"))
+                   Assert.Equal("破損|1", Value(cn, "SELECT m06_name+'|'+CAST(m06_valid AS varchar) FROM m06_cause"))
+               End Sub)
+    End Sub
+
+    ' [607] a class name longer than 30 characters is stored cut to 30, as the box shows it.
+    <Fact> Public Sub LongNdcClassNameIsCut607()
+        WithDb(Sub(cn)
+                   Dim s As New Sys600_07
+                   OnForm(s, Sub()
+                                 Click(CType(Field(s, "LblCd"), Label()).First(Function(l) l IsNot Nothing AndAlso l.Text = "1"))
+                                 Find(s, "InNdcNm").Text = New String("哲"c, 35)
+                                 Dialogs(Sub() Click(Find(s, "BtNdcMod")), Sub(d) d.Close())
+                             End Sub)
+                   Assert.Equal(New String("哲"c, 30), Value(cn, "SELECT m07_name FROM m07_ndcbig WHERE m07_code='1'"))
+               End Sub)
+    End Sub
+
     ' Mono: [611]'s 「コード　　　自動割付」 wraps in the width Mono leaves beside the box (width - 15) into lines
     ' that fit its height; [701]'s bar colour dialog opens at its designed size.
     <Fact> Public Sub MonoCaptionAndDialogSizes611()
