@@ -42,7 +42,7 @@ Public Class Sys500_12
         ' skipped by the range check.
         ipg = (i \ TabPageInNN) + 1
         iin = i Mod TabPageInNN
-        If 0 < ipg And ipg <= TabPageNN Then
+        If 0 <= i And 0 < ipg And ipg <= TabPageNN Then
             TabPageN_Pnl(ipg).LabelVd(iin).Text = valid.ToString
             TabPageN_Pnl(ipg).LabelNm(iin).Tag = TabPageN_Pnl(ipg).LabelCD(iin).Tag
             TabPageN_Pnl(ipg).LabelGr(iin).Tag = TabPageN_Pnl(ipg).LabelCD(iin).Tag
@@ -325,7 +325,7 @@ Public Class Sys500_12
             Me.Dispose()
             Return True
         Else
-            Return False
+            Return MyBase.ProcessDialogKey(keyData)
         End If
     End Function
 
