@@ -141,12 +141,23 @@ Public Class Sys500Tests
                    OnScreen(s, Sub()
                                    ' Group 1, period 0, media 1: normal loan days 14 and maximum 3.
                                    Dim box As Func(Of String, TextBox) = Function(tag) All(s).OfType(Of TextBox).First(Function(t) CStr(t.Tag) = tag)
+                                   ' A digit run too long for a number is taken while typing, then corrected.
+                                   box("1,1,1").Text = "123456789012"
                                    box("1,1,1").Text = "14" : box("1,1,2").Text = "3"
                                    ' Totals below a row's maximum are raised to it when asked.
                                    Dialogs(Sub() CType(All(s).First(Function(c) c.Name = "Bt_Mod" AndAlso c.Enabled), Button).PerformClick(), Function(d) Answer(d, "Yes"))
                                End Sub)
                    Assert.Equal("14|3", Value(cn, "SELECT CAST(m17_normal_day AS varchar)+'|'+CAST(m17_normal_max AS varchar) FROM m17_speciallend WHERE m17_m14_code=1 AND m17_m15_code=1 AND m17_m11_code=0"))
                    Assert.Equal("7", Value(cn, "SELECT m17_normal_day FROM m17_speciallend WHERE m17_m14_code=2 AND m17_m15_code=1 AND m17_m11_code=0"))
+               End Sub)
+    End Sub
+
+    ' Every group deleted in [512]: the screen opens without a group page.
+    <Fact> Public Sub LendingLimitsNoGroups503()
+        WithDb(Sub(cn)
+                   Exec(cn, "DELETE FROM m14_authuser")
+                   Dim s As New Sys500_03
+                   OnScreen(s, Sub() Assert.Empty(All(s).OfType(Of Sys500_03_User)))
                End Sub)
     End Sub
 
@@ -197,6 +208,26 @@ Public Class Sys500Tests
                End Sub)
     End Sub
 
+    ' A class of 14: the 14th is reached by scrolling; its two-line remark shows as two lines and is saved unchanged.
+    <Fact> Public Sub ClassOfFourteen504()
+        WithDb(Sub(cn)
+                   For n As Integer = 1 To 14
+                       Exec(cn, "INSERT INTO m22_user (m22_code,m22_m01_code,m22_m02_code,m22_number,m22_name,m22_info,m22_update) VALUES ('" & (100 + n).ToString("0000") & "',1,1," & n & ",N'なまえ',N'" & If(n = 14, "1行目\N2行目", "") & "','2020/04/01')")
+                   Next
+                   Dim s As New Sys500_04
+                   OnScreen(s, Sub()
+                                   Dim scrl As VScrollBar = CType(Find(s, "pnl_Scrl"), VScrollBar)
+                                   Assert.True(scrl.Enabled)
+                                   scrl.Value = scrl.Maximum - scrl.LargeChange + 1
+                                   GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(scrl, {New ScrollEventArgs(ScrollEventType.EndScroll, scrl.Value)})
+                                   Click(All(s).OfType(Of Label).First(Function(l) l.Text = "0114"))
+                                   Assert.Equal("1行目" & vbCrLf & "2行目", Find(s, "i_m22_info").Text)
+                                   Dialogs(Sub() CType(Find(s, "bt_mod"), Button).PerformClick(), Function(d) Answer(d, "OK"))
+                               End Sub)
+                   Assert.Equal("1行目\N2行目", Value(cn, "SELECT m22_info FROM m22_user WHERE m22_code='0114'"))
+               End Sub)
+    End Sub
+
     ' Picks a file in the open-file dialog as a user types it.
     Private Shared Function OpenFile(ByVal d As Form, ByVal fn As String) As Boolean
         ' Mono's dialog refuses any name while the folder it starts in (Desktop) is missing.
@@ -228,6 +259,9 @@ Public Class Sys500Tests
                                    Dialogs(Sub() CType(Find(s, "Bt_SelUserfile"), Button).PerformClick(), Function(d) OpenFile(d, fn))
                                    Assert.Equal("2件", Find(s, "l_ReadDataError").Text)
                                    Dialogs(Sub() CType(Find(s, "cb_m22_code_overwrite"), CheckBox).Checked = True, ok)
+                                   ' Ticked but not yet confirmed: nothing is replaced.
+                                   import()
+                                   Assert.Equal("さとう", Value(cn, "SELECT m22_name FROM m22_user WHERE m22_code='0201'"))
                                    Dim box As Control = Find(s, "i_m22_code_overwrite")
                                    box.Text = CStr(GetType(Sys500_05).GetField("v_m22_code_overwrite", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(s))
                                    GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ChrW(13))})
@@ -271,6 +305,7 @@ Public Class Sys500Tests
                    Assert.Equal("1 0", check(7, ""))
                    Assert.Equal("0 2", check(8, "先生"))
                    Assert.Equal("1 ", check(8, "9"))
+                   Assert.Equal("0 1", check(8, ""))
                End Sub)
     End Sub
 
@@ -408,6 +443,27 @@ Public Class Sys500Tests
                    Assert.Equal("2 2 6 " & y & " 1", row("0103"))
                    Assert.Equal("2 1 7 " & y & " 0", row("0104"))
                    Assert.Equal("1 1 0 " & (y - 1) & " 0", row("0102"))
+                   File.Delete(fn)
+               End Sub)
+    End Sub
+
+    ' A row with an empty class cell is an error and blocks the promotion; no row is changed.
+    <Fact> Public Sub PromotionEmptyClassCell509()
+        WithDb(Sub(cn)
+                   Dim y As Integer = If(Today.Month < 4, Today.Year - 1, Today.Year)
+                   For Each u In {"0101,やまだ", "0102,さとう"}
+                       Exec(cn, "INSERT INTO m22_user (m22_code,m22_name,m22_namekey,m22_m01_code,m22_m02_code,m22_update) VALUES ('" & u.Split(","c)(0) & "',N'" & u.Split(","c)(1) & "',N'" & CvIME.CvIMEv1.CnvSrchKey(u.Split(","c)(1)) & "',1,1,'" & (y - 1) & "/04/01')")
+                   Next
+                   Dim fn As String = Path.Combine(Path.GetTempPath(), "h500prm.txt")
+                   File.WriteAllLines(fn, {"利用者名" & vbTab & "学年" & vbTab & "クラス" & vbTab & "出席番号", "やまだ" & vbTab & "2" & vbTab & "1" & vbTab & "5", "さとう" & vbTab & "2" & vbTab & "" & vbTab & "6"}, Text.Encoding.GetEncoding(932))
+                   Dim s As New Sys500_09
+                   OnScreen(s, Sub()
+                                   Pick(Find(s, "cb_UpdateDay"), y & "年度の進級を行う")
+                                   Dialogs(Sub() CType(Find(s, "Bt_SelUserfile"), Button).PerformClick(), Function(d) OpenFile(d, fn))
+                                   Assert.Equal("1件", Find(s, "l_m22code_error").Text)
+                                   Dialogs(Sub() CType(Find(s, "bt_apply"), Button).PerformClick(), Function(d) Answer(d, "OK"))
+                               End Sub)
+                   Assert.Equal("0", Value(cn, "SELECT COUNT(*) FROM m22_user WHERE m22_m01_code<>1"))
                    File.Delete(fn)
                End Sub)
     End Sub
