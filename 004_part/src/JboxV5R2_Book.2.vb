@@ -428,6 +428,7 @@ Public Module JboxV5R2_Book
         ' --- Count Reserve keep
         S = "SELECT COUNT(d03_d02_code) FROM d03_reserve WHERE" & _
             " d03_d02_code<>0 AND" & _
+            " d03_valid=0 AND d03_code<>" & i_d03_code.ToString & " AND" & _
             " d03_d01_code=0 AND" & _
             "  d03_j23_code=" & i_j23_code.ToString
 
@@ -1770,7 +1771,7 @@ Public Module JboxV5R2_Book
     End Sub
 
     ''' <summary>
-    ''' This gives a returned copy to the reservation with the highest d03_order among open
+    ''' This gives a returned copy to the reservation with the lowest d03_order among open
     ''' reservations of the title that are not yet held. The copy is marked with m30_lendingflg=2,
     ''' and the held count is rewritten for the title. It returns that reservation's code, or 0 when
     ''' there is none.
@@ -1790,11 +1791,11 @@ Public Module JboxV5R2_Book
         Dim S As String
 
 
-        ' DESC puts the largest d03_order first, and only that first row is read.
+        ' The smallest d03_order (the oldest reservation) comes first, and only that first row is read.
         S = "SELECT d03_code FROM d03_reserve WHERE" & _
             " d03_valid=0 AND" & _
             " d03_j23_code=" & m30_j23_code.ToString & " AND" & _
-            " d03_d02_code=0 ORDER BY d03_order DESC"
+            " d03_d02_code=0 ORDER BY d03_order"
 
         SQL_cmd = New SqlClient.SqlCommand(S, SQL_Con)
         SQL_rd = SQL_cmd.ExecuteReader()
