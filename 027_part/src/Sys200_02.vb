@@ -607,6 +607,7 @@ Public Class Sys200_02
             If Me.ListLogN > Me.ListDispMax Then
                 Me.VScrollBarData.Maximum = Me.ListLogN - 1
                 Me.VScrollBarData.LargeChange = Me.ListDispMax
+                Me.VScrollBarData.Value = 0
                 Me.VScrollBarData.Enabled = True
             Else
                 Me.VScrollBarData.Enabled = False
