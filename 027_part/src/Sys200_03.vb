@@ -1509,6 +1509,7 @@ Public Class Sys200_03
                         ' The loan list is loaded only when a patron was found.
                         If DispMode >= 0 Then
                             Call DispLendTodayList(SQL_Con, ret_m22_code, Today.Date)
+                            Me.VScrollBarData.Value = 0
                             Call DispLendTodayList2(0)
                         End If
 
