@@ -240,6 +240,34 @@ Public Class LendingTests
                  End Sub, "UPDATE m18_authoperate SET m18_counter23=3")
     End Sub
 
+    ' 0000002 has 000000002 on loan and a reservation of title 1 whose copy 000000001 is held for them; counter 14 = 3
+    ' makes the "can collect" popup a question. Returning the other book tells them their reserved book is waiting.
+    <Fact> Public Sub ReturnTellsTheReserverTheirHeldBookIsWaiting()
+        Dim day = Function(n As Integer) Today.AddDays(n).ToString("yyyy/MM/dd")
+        WithDesk(Sub(cn)
+                     Scan(Desk(1).Sys200_02_frm, "i_m30_code", "000000002")
+                     Assert.Contains("あなたが予約した本を受け取れます。", Seen)
+                 End Sub, "UPDATE m18_authoperate SET m18_counter14=3", "UPDATE m30_collection SET m30_lendingflg=2 WHERE m30_code='000000001'",
+                 "INSERT INTO d03_reserve (d03_code,d03_m22_code,d03_m23_code,d03_j23_code,d03_m15_code,d03_order,d03_total,d03_keep,d03_ready,d03_m30_code,d03_d02_code) VALUES (1,'0000002','K1',1,1,1,1,1,1,'000000001',1000)",
+                 "INSERT INTO d01_lend (d01_code,d01_m22_code,d01_m30_code,d01_j23_code,d01_m15_code,d01_lendday,d01_planday,d01_delayday,d01_d02_code) VALUES (1,'0000002','000000002',2,1,'" & day(-3) & "','" & day(11) & "','" & day(30) & "',0)")
+    End Sub
+
+    ' The patron search dialog with 20 patrons テスト10..テスト29: scrolled down, a new search starts again at the top,
+    ' so one step down shows the second patron.
+    <Fact> Public Sub UserSearchScrollStartsAtTheTopAfterANewSearch()
+        WithDesk(Sub(cn)
+                     Dim w As New JboxV5R2_SelectUser(New TextBox) : w.Show()
+                     Dim sb As VScrollBar = CType(Find(w, "VScrollBarData"), VScrollBar)
+                     Dim scroll = Sub(v As Integer)
+                                      sb.Value = v
+                                      sb.GetType().GetMethod("OnScroll", BF).Invoke(sb, {New ScrollEventArgs(ScrollEventType.EndScroll, v)})
+                                  End Sub
+                     Scan(w, "i_SearchKey", "テスト") : scroll(5)
+                     Scan(w, "i_SearchKey", "テスト") : scroll(sb.Value + 1)
+                     Assert.Equal("0000011", CType(F(w, "LbD01"), Label())(1).Text)
+                 End Sub, Enumerable.Range(10, 20).Select(Function(i) "INSERT INTO m22_user (m22_code,m22_m14_code,m22_name,m22_namey) VALUES ('00000" & i & "',1,N'テスト" & i & "',N'テスト" & i & "')").ToArray())
+    End Sub
+
     ' Total limit 1 (m17 media 0) and an overdue loan of 0000002.
     <Fact> Public Sub LendingLimitAndOverdueRefuseTheLoan()
         Dim day = Function(n As Integer) Today.AddDays(n).ToString("yyyy/MM/dd")
