@@ -93,6 +93,7 @@ Public Class CvSelectWakutop
 
                     ImgN += 1
                 End If
+                img.Dispose()
             End If
         Next
     End Sub
