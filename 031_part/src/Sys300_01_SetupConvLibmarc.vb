@@ -15,15 +15,15 @@ Public Class Sys300_01_SetupConvLibmarc
     ''' </summary>
     Public Sub Setup()
         If Me.MrcOrig < 1 Then Me.MrcOrig = 0
-        If cb_MrcOrig.Items.Count >= Me.MrcOrig Then
+        If cb_MrcOrig.Items.Count > Me.MrcOrig Then
             cb_MrcOrig.SelectedIndex = Me.MrcOrig
         End If
         If Me.MrcSize < 1 Then Me.MrcSize = 0
-        If cb_MrcSize.Items.Count >= Me.MrcSize Then
+        If cb_MrcSize.Items.Count > Me.MrcSize Then
             cb_MrcSize.SelectedIndex = Me.MrcSize
         End If
         If Me.MrcMoji < 1 Then Me.MrcMoji = 0
-        If cb_MrcMoji.Items.Count >= Me.MrcMoji Then
+        If cb_MrcMoji.Items.Count > Me.MrcMoji Then
             cb_MrcMoji.SelectedIndex = Me.MrcMoji
         End If
         ' MrcDaku_w is set before Checked because changing Checked runs Check_mod, which compares
