@@ -500,9 +500,7 @@ Public Class JboxV5R2_Select_1_srch
         ' 選択コードセット
         If SelectName.Length > 0 Then
             cb_sr1_1.Text = SelectName
-        Else
-            ' If the table is empty, apart from code 15's extra item, the list has no items and
-            ' this line throws.
+        ElseIf cb_sr1_1.Items.Count > 0 Then
             cb_sr1_1.SelectedIndex = 0
         End If
         ElemList(RbSelectN).Prm3 = cb_sr1_1.Text
@@ -513,6 +511,7 @@ Public Class JboxV5R2_Select_1_srch
     ''' </summary>
     Private Sub bt_set_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_set.Click
         ' 設定ボタン
+        If RbSelectN < 0 Then Exit Sub
         '　入力文字変換 
         mode_flg = 1
         ' Conversion follows the current field's Ftype. Fields with Ftype 10 or above are not
