@@ -1073,6 +1073,9 @@ Public Module Sys300_01_lib1
         ' The next code is MAX(j23_code) + 1, or 1 on an empty table. With 523 as the highest code
         ' the new one is 524.
         SQL_Str = "DECLARE @j23_code_w  INTEGER" & vbCrLf _
+            & "SET XACT_ABORT ON" & vbCrLf _
+            & "BEGIN TRANSACTION" & vbCrLf _
+            & "SELECT TOP 1 @j23_code_w = j23_code FROM j23_book1 WITH (TABLOCKX, HOLDLOCK)" & vbCrLf _
             & "DECLARE j23_code_cursor CURSOR FOR" & vbCrLf _
             & "SELECT ISNULL(MAX(j23_code),0) FROM j23_book1" & vbCrLf _
             & "OPEN j23_code_cursor " & vbCrLf _
@@ -1092,7 +1095,8 @@ Public Module Sys300_01_lib1
             & "INSERT INTO j23_book3 (j23_code)VALUES(@j23_code_w)" & vbCrLf _
             & "INSERT INTO j23_book4 (j23_code)VALUES(@j23_code_w)" & vbCrLf _
             & "INSERT INTO j23_book5 (j23_code)VALUES(@j23_code_w)" & vbCrLf _
-            & "SELECT MAX(j23_code) FROM j23_book1"
+            & "COMMIT TRANSACTION" & vbCrLf _
+            & "SELECT @j23_code_w"
 
 
         Dim cmd As New System.Data.SqlClient.SqlCommand(SQL_Str, SQL_Con)
