@@ -537,7 +537,7 @@ Public Class MARC_Search
                 Acrd1 = Accmd1.ExecuteReader()
                 Do Until Acrd1.Read = False
                     '4でヒットした件数
-                    If HitCount_w <= HitMaxLimit Then
+                    If HitCount_w < HitMaxLimit Then
 
                         If IsDBNull(Acrd1.GetValue(0)) Then
                             bf_ksno(HitCount_w) = ""
