@@ -282,6 +282,38 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [301] The same-ISBN pick dialog lists each hit's 副書名 in its column (the column stayed blank).
+    <Fact> Public Sub RegistrationPickShowsSubtitles()
+        WithScreenDb(Sub(cn, web)
+                         File.WriteAllText(Path.Combine(web, "marc", "two.xml"), "<c><m23_book><m23_code>KS00000101</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ</m23_bname><m23_nname>上巻</m23_nname></m23_book>" _
+                             & "<m23_book><m23_code>KS00000102</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ</m23_bname><m23_nname>下巻</m23_nname></m23_book></c>")
+                         Using f As New Form
+                             Dim s As New Sys300_01 : f.Controls.Add(s) : f.Show()
+                             Dim col2 As String = ""
+                             Answer(Of Form)(Sub() Enter(Find(s, "i_isbn"), "9784101010014"),
+                                             Sub(d) col2 = String.Join("|", Find(d, "Pnl_Lst").Controls.OfType(Of Label)().Where(Function(l) l.Tag IsNot Nothing AndAlso l.Left = Find(d, "lb2").Left AndAlso l.Text <> "").OrderBy(Function(l) l.Top).Select(Function(l) l.Text)), "MARC_SearchSel")
+                             Assert.Equal("上巻|下巻", col2)
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' [301] F9's MARC title search, run again with the service out of reach, says so and clears the
+    ' earlier hits (it said 0 hits and left them listed).
+    <Fact> Public Sub MarcSearchServiceDown()
+        WithScreenDb(Sub(cn, web)
+                         Dim l As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+                         l.Start() : Dim port As Integer = CType(l.LocalEndpoint, Net.IPEndPoint).Port : l.Stop()
+                         Using d As New MARC_Search(False)
+                             d.NET_marcUri = "http://marc.example/marc.php" : d.NET_proxyAddr = "127.0.0.1" : d.NET_proxyPort = Value(cn, "SELECT m57_proxy_port FROM m57_uri") : d.Show()
+                             d.i_bname.Text = "ホシ" : CType(Find(d, "Bt_Search"), Button).PerformClick()
+                             Dim rows = Function() String.Join("", Find(d, "Pnl_Lst").Controls.OfType(Of Label)().Where(Function(x) x.Tag IsNot Nothing).Select(Function(x) x.Text))
+                             Assert.Contains("ほしのはなし", rows())
+                             d.NET_proxyPort = port.ToString : CType(Find(d, "Bt_Search"), Button).PerformClick()
+                             Assert.Equal("インターネットの接続中にエラーが発生しました。|", Find(d, "l_HitCount").Text & "|" & rows())
+                         End Using
+                     End Sub)
+    End Sub
+
     ' [301] A 著者記号 typed over the computed one after a MARC hit is the one stored; after a local hit the
     ' computed 巻冊記号 (the title's volume) is shown and stored.
     <Fact> Public Sub RegistrationStoresTypedMarks()
@@ -564,6 +596,21 @@ Public Class Sys300Tests
         Dim a = s.ElemList(s.RbSelectN), b = j.ElemList(j.RbSelectN)
         s.Close() : j.Close()
         Assert.Equal("著者 2 森本|著者 2 森本", a.DName & " " & a.Stype & " " & a.Prm3 & "|" & b.DName & " " & b.Stype & " " & b.Prm3)
+    End Sub
+
+    ' [308]'s and [411]'s search-item dialogs: 設定 before an item is chosen leaves the dialog open, and 寄贈者
+    ' with no donor registered gives an empty list (both threw).
+    <Fact> Public Sub SearchItemNoItemOrNoDonor()
+        WithScreenDb(Sub(cn, web)
+                         For Each d As Form In {New Sys300_06_Search_1_elem(), New JboxV5R2_Select_1_srch()}
+                             d.Show()
+                             CType(Find(d, "bt_set"), Button).PerformClick()
+                             Assert.True(d.Visible)
+                             Find(d, "GroupBox1").Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "寄贈者").Checked = True
+                             Assert.Equal(0, CType(Find(d, "cb_sr1_1"), ComboBox).Items.Count)
+                             d.Close()
+                         Next
+                     End Sub)
     End Sub
 
     ' The book editor's author and keyword pick dialogs: the twelve list rows their own code lays out are as
