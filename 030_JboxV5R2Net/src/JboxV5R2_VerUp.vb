@@ -275,7 +275,7 @@ Public Module JboxV5R2_VerUp
                     binaryReader.Close()
                     writeStream.Close()
                     readStream.Close()
-                    If File.Exists(READ_NAME) Then
+                    If GoDownload AndAlso File.Exists(READ_NAME) Then
                         File.Delete(READ_NAME)
                     End If
                     If GoDownload Then
