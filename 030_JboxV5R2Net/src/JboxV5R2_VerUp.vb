@@ -137,7 +137,7 @@ Public Module JboxV5R2_VerUp
         End Try
         UserNM = System.Web.HttpUtility.UrlEncode(Environment.UserName, UTF8Conv)
         UserFW = Environment.Version.ToString
-        UserOS = Environment.OSVersion.ToString
+        UserOS = System.Web.HttpUtility.UrlEncode(Environment.OSVersion.ToString, UTF8Conv)
         If winPrincipal.IsInRole(WindowsBuiltInRole.Administrator) Then
             UserAD = "Admin"
         Else
@@ -145,8 +145,8 @@ Public Module JboxV5R2_VerUp
         End If
         UserPT = System.Web.HttpUtility.UrlEncode(Application.StartupPath, UTF8Conv)
         UserPV = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\JboxV5R2.exe").FileVersion
-        UserSV = ConfigVar.dbServer
-        UserDB = ConfigVar.dbIdName
+        UserSV = System.Web.HttpUtility.UrlEncode(ConfigVar.dbServer, UTF8Conv)
+        UserDB = System.Web.HttpUtility.UrlEncode(ConfigVar.dbIdName, UTF8Conv)
     End Sub
 
     Public Sub JboxV5R2_VerUp_Check()
