@@ -161,7 +161,7 @@ Module JboxV5Verup_Lib3
         End Try
         UserNM = UrlEncode(UserName, enc)
         UserFW = Version.ToString
-        UserOS = OSVersion.ToString
+        UserOS = UrlEncode(OSVersion.ToString, enc)
         If myReadOnlyCollection.IsInRole(System.Security.Principal.WindowsBuiltInRole.Administrator) Then
             UserAD = "Admin"
         Else
@@ -169,8 +169,8 @@ Module JboxV5Verup_Lib3
         End If
         UserPT = UrlEncode(Application.StartupPath, enc)
         UserPV = FileVersionInfo.GetVersionInfo(Application.StartupPath & "\" & "JboxV5R2.exe").FileVersion
-        UserSV = ConfigVar.dbServer
-        UserDB = ConfigVar.dbIdName
+        UserSV = UrlEncode(ConfigVar.dbServer, enc)
+        UserDB = UrlEncode(ConfigVar.dbIdName, enc)
     End Sub
     Public Sub JboxV5R2_VerUp_Check()
         Dim myWebClient As WebClient = New WebClient()
