@@ -166,8 +166,8 @@ Module ZenviVex_Lib2
         k = Regex.Match(RecvStr, "<BODY>[\r\n\s]*(.*)")
         If k.Success = True Then
             RecvStr = k.Groups(1).ToString
-            If RecvStr.Length >= 12 Then
-                CheckStr = RecvStr.Substring(0, 12)
+            If RecvStr.Length >= 7 Then
+                CheckStr = RecvStr.Substring(0, Math.Min(12, RecvStr.Length))
                 If CheckStr = "Auth Ok Recv" Then
                     ' The number starts after the 12-character tag and one separator, so "Auth Ok
                     ' Recv 1234" gives 1234.
@@ -180,7 +180,7 @@ Module ZenviVex_Lib2
                     rs = 1
                 ElseIf CheckStr = "Auth Ok Wait" Then
                     rs = 8
-                ElseIf CheckStr = "Sync Ng" Then
+                ElseIf RecvStr.StartsWith("Sync Ng", StringComparison.Ordinal) Then
                     rs = 9
                 End If
             End If
