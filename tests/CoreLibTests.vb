@@ -58,4 +58,31 @@ Public Class CoreLibTests
         End Using
     End Sub
 
+    ' [710]'s version-up test (JboxV5R2_VerUp.test_VerUp1/2: check, then download without installing)
+    ' leaves the cab that the updater has already put in JboxV51 for JboxStartup to install.
+    <Fact> Public Sub VersionUpDownloadTestKeepsPendingCab()
+        Dim web As String = Path.Combine(Path.GetTempPath(), "vu" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = Path.Combine(Application.StartupPath, "JboxV51"), made As Boolean = Not Directory.Exists(dir)
+        Dim cab As String = Path.Combine(dir, "JboxV103.cab"), exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")   ' the check sends its version
+        Dim madeExe As Boolean = Not File.Exists(exe)
+        If madeExe Then File.Copy(GetType(LoginWin).Assembly.Location, exe)
+        Directory.CreateDirectory(Path.Combine(web, "update")) : Directory.CreateDirectory(dir)
+        File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 300))
+        File.WriteAllText(cab, New String("n"c, 300))
+        Try
+            Using ws As New WebStandIn(web)
+                JboxV5R2_Lib.NET_proxyAddr = "127.0.0.1" : JboxV5R2_Lib.NET_proxyPort = ws.Port.ToString() : JboxV5R2_Lib.NET_Protocol = "1.1"
+                JboxV5R2_Lib.NET_m13_code = "1234567890"
+                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
+                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp2(New Label))
+            End Using
+            Assert.Equal({"JboxV103.cab"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).ToArray())
+            Assert.Equal(300, New FileInfo(cab).Length)
+        Finally
+            If made Then Directory.Delete(dir, True) Else File.Delete(cab)
+            If madeExe Then File.Delete(exe)
+            Directory.Delete(web, True)
+        End Try
+    End Sub
+
 End Class
