@@ -565,6 +565,14 @@ Partial Public Class BookDbConverterForm
         'データ取り込み
         lj = 1000
 
+        sql = "SELECT COUNT(*) FROM 貸予m WHERE 貸予=2 AND jyouflg=0"
+        AcCom = New OleDb.OleDbCommand(sql, AcConR)
+        AcDrR = AcCom.ExecuteReader()
+        AcDrR.Read()
+        hit = AcDrR.GetInt32(0)
+        AcDrR.Close()
+        AcCom.Dispose()
+
         ' Only rows with 貸予=2 and jyouflg=0 are taken, in 日時 order. Each gets a code counting up
         ' from 1000.
         sql = "SELECT 日時,図書CD,会員CD,redate,優先順 FROM 貸予m WHERE 貸予=2 AND jyouflg=0 ORDER BY 日時"
@@ -685,6 +693,7 @@ Partial Public Class BookDbConverterForm
 
         'SQLサーバーに接続
         SqlCon = New SqlClient.SqlConnection(Sql_Cons_jboxv2)
+        Try
         SqlCon.Open()
 
         '準備
@@ -751,17 +760,17 @@ Partial Public Class BookDbConverterForm
             End If
         End If
 
-        'ＮＤＣ大分類カラー　
+        'ＮＤＣ大分類マスタ　
         If resBool Then
-            resBool = ConvGo_m07(SqlCon, "ＮＤＣ大分類カラー　　　7/36")
+            resBool = ConvGo_m08(SqlCon, "ＮＤＣ大分類マスタ      7/36")
             If Me.ProgPnl_Break Then
                 resBool = False
             End If
         End If
 
-        'ＮＤＣ大分類マスタ　
+        'ＮＤＣ大分類カラー　
         If resBool Then
-            resBool = ConvGo_m08(SqlCon, "ＮＤＣ大分類マスタ      8/36")
+            resBool = ConvGo_m07(SqlCon, "ＮＤＣ大分類カラー　　　8/36")
             If Me.ProgPnl_Break Then
                 resBool = False
             End If
@@ -889,10 +898,12 @@ Partial Public Class BookDbConverterForm
             End If
         End If
 
+        Finally
         If Not IsNothing(SqlCon) Then
             SqlCon.Close()
             SqlCon.Dispose()
         End If
+        End Try
 
         Return resBool
 
@@ -968,7 +979,11 @@ Partial Public Class BookDbConverterForm
 
         ' A code already set before Load skips the conversion and is reported as it is.
         If Me.ExecCode = 0 Then
-            Me.ExecCode = Me.ConvertV45
+            Try
+                Me.ExecCode = Me.ConvertV45
+            Catch ex As Exception
+                Me.ExecCode = 5
+            End Try
         End If
 
         ' The exit code and the result file always carry the same value.
