@@ -159,6 +159,9 @@ Partial Public Class BookDbConverterForm
                 Catch ex As Exception
                     ExecCode = -2
                 End Try
+                If ExecCode = 0 Then
+                    ExecCode = -1
+                End If
             Else
                 ExecCode = -1
                 MsgBox("プログラムの起動パラメータが違います。", 0 + 0, "データベース変換")
