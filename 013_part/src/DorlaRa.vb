@@ -3466,8 +3466,7 @@ Public Class DorlaRa
         Dim cmd2 As SqlCommand
         Dim str1 As String
 
-        ' d01_lenddaytime goes through ToString without a format, so its text follows the current
-        ' culture's general date pattern, unlike the other three dates.
+        ' d01_lenddaytime, like the other three dates, uses the fixed "yyyy/MM/dd HH:mm:ss" pattern.
         str1 =
             "INSERT INTO d01_lend (d01_code,d01_m22_code,d01_m30_code,d01_m23_code,d01_lenddaytime,d01_lendday,d01_planday,d01_delayday,d01_m01_code,d01_m02_code)" +
             "VALUES(" +
@@ -3477,7 +3476,7 @@ Public Class DorlaRa
             SqlEsc(d01_m30_code) + "','" +
             SqlEsc(d01_m23_code) + "'" +
             ",'" +
-            d01_lenddaytime.ToString + "','" +
+            d01_lenddaytime.ToString("yyyy/MM/dd HH:mm:ss") + "','" +
             d01_lendday.ToString("yyyy/MM/dd HH:mm:ss") + "','" +
             d01_planday.ToString("yyyy/MM/dd HH:mm:ss") + "','" +
             d01_delayday.ToString("yyyy/MM/dd HH:mm:ss") + "'" +
