@@ -135,7 +135,7 @@ Public Class DorlaRa
         Dim sql_com As SqlCommand
         Dim sql_str As String
         Dim sql_dtr As SqlDataReader
-        Dim SQL_Con As SqlConnection
+        Dim SQL_Con As SqlConnection = Nothing
         Try
             SQL_Con = New SqlConnection(Sql_Cons_jboxv2)
             SQL_Con.Open()
@@ -153,6 +153,7 @@ Public Class DorlaRa
             SQL_Con.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
+            If Not SQL_Con Is Nothing Then SQL_Con.Dispose()
         End Try
     End Function
 
@@ -714,6 +715,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -777,6 +779,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -838,6 +841,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -901,6 +905,7 @@ Public Class DorlaRa
             SQL_Con1.Close()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -962,6 +967,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -1025,6 +1031,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -1123,6 +1130,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -1487,6 +1495,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -1569,6 +1578,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -1736,6 +1746,7 @@ Public Class DorlaRa
             SQL_Con1.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
 
         Return okflg
@@ -2480,6 +2491,7 @@ Public Class DorlaRa
         cmd1.Dispose()
 
         SQL_Con1 = New OleDbConnection(AcName2)
+        Try
         SQL_Con1.Open()
 
         str1 = "SELECT COUNT(図書Cd) FROM 図書m"
@@ -2560,7 +2572,9 @@ Public Class DorlaRa
         cmd.Dispose()
 
         SQL_Con1.Close()
-        SQL_Con1.Dispose()
+        Finally
+            SQL_Con1.Dispose()
+        End Try
 
         ConvGo_m30_mod_m30_collection_KSNO(SqlConW)
         Return okflg
@@ -2673,6 +2687,7 @@ Public Class DorlaRa
             Next
         Catch ex As Exception
             okflg = False
+            SQL_Con1.Dispose()
         End Try
         Return okflg
     End Function
@@ -2875,6 +2890,7 @@ Public Class DorlaRa
             SQL_Con2.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con2.Dispose()
         End Try
 
         Select Case rtype
@@ -3149,6 +3165,7 @@ Public Class DorlaRa
 
         If d0x_type = 1 Then
             SQL_Con1 = New OleDbConnection(AcName3)
+            Try
             SQL_Con1.Open()
 
             str1 = "SELECT COUNT(日時) FROM 履歴m WHERE jyouFlg=0"
@@ -3239,7 +3256,9 @@ Public Class DorlaRa
             cmd1.Dispose()
 
             SQL_Con1.Close()
-            SQL_Con1.Dispose()
+            Finally
+                SQL_Con1.Dispose()
+            End Try
         End If
 
         If okflg Then
@@ -3556,6 +3575,7 @@ Public Class DorlaRa
             Return False
         End If
         SQL_Con1 = New OleDbConnection(AcName3)
+        Try
         SQL_Con1.Open()
 
         str1 = "DELETE FROM d03_reserve"
@@ -3622,7 +3642,9 @@ Public Class DorlaRa
         cmd1.Dispose()
 
         SQL_Con1.Close()
-        SQL_Con1.Dispose()
+        Finally
+            SQL_Con1.Dispose()
+        End Try
 
         SqlConW.Close()
         SqlConW.Open()
@@ -3671,6 +3693,7 @@ Public Class DorlaRa
             SQL_Con2.Dispose()
         Catch ex As Exception
             okflg = False
+            SQL_Con2.Dispose()
         End Try
         Return okflg
     End Function
