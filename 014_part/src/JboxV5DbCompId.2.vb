@@ -46,13 +46,13 @@ Public Class JboxV5DbCompId
 
     Private Sub MakeResFile()
         Dim sql As String
-        Dim sqlcmd As SqlCommand
+        Dim sqlcmd As SqlCommand = Nothing
         Dim rsid1 As String = ""
         Dim rsname1 As String = ""
         Dim rsid2 As String = ""
         Dim rsname2 As String = ""
-        Dim sqlrs As SqlDataReader
-        Dim sqlcon As SqlConnection
+        Dim sqlrs As SqlDataReader = Nothing
+        Dim sqlcon As SqlConnection = Nothing
 
         ' A failure in either database skips the rest of this block, and the file is still written
         ' with empty lines for any unread value.
@@ -91,6 +91,9 @@ Public Class JboxV5DbCompId
             sqlcon.Close()
             sqlcon.Dispose()
         Catch ex As Exception
+            If Not sqlrs Is Nothing Then sqlrs.Close()
+            If Not sqlcmd Is Nothing Then sqlcmd.Dispose()
+            If Not sqlcon Is Nothing Then sqlcon.Dispose()
         End Try
 
         'res書き込み
