@@ -97,8 +97,9 @@ Public Class JboxV5DbConvR1
         Dim sql As String
 
         'SQL-ServerからDB定義ファイルパスを読込む
+        Dim cn As SqlConnection = Nothing
         Try
-            Dim cn As New SqlConnection(Sql_Cons_jboxv2)
+            cn = New SqlConnection(Sql_Cons_jboxv2)
             cn.Open()
             sql = "sp_helpfile jboxv2"
             cmd = New SqlCommand(sql, cn)
@@ -112,6 +113,7 @@ Public Class JboxV5DbConvR1
         Catch ex As Exception
             ' The error is shown but not rethrown, so startup continues with an empty path.
             MsgBox(ex.Message)
+            If Not cn Is Nothing Then cn.Dispose()
         End Try
         Return dbpath
     End Function
