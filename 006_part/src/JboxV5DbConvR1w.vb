@@ -554,9 +554,10 @@ Partial Public Class JboxV5DbConvR1w
 
     Private Function GetJboxV5R2_DbPath() As String
         Dim val As String = ""
+        Dim cn As SqlConnection = Nothing
         Try
 
-            Dim cn As SqlConnection = New SqlConnection(Sql_Cons_jboxv2)
+            cn = New SqlConnection(Sql_Cons_jboxv2)
             cn.Open()
             ' Only the first row returned is read.
             Dim sql As String = "sp_helpfile jboxv2"
@@ -575,6 +576,7 @@ Partial Public Class JboxV5DbConvR1w
             ' On any failure the message is shown and "" is returned, so callers must handle an
             ' empty path.
             MsgBox(ex.Message)
+            If Not cn Is Nothing Then cn.Dispose()
         End Try
         Return val
     End Function
