@@ -95,7 +95,7 @@ Public Class JboxV5DbRemover
 		Dim filePath As String = ""
 		Dim fName As String
 
-		Dim sqlCon As SqlConnection
+		Dim sqlCon As SqlConnection = Nothing
 		Dim sqlCmd As SqlCommand
 		Dim sqlDtr As SqlDataReader
 
@@ -117,6 +117,7 @@ Public Class JboxV5DbRemover
 			sqlCon.Dispose()
 
 		Catch ex As Exception
+			If Not sqlCon Is Nothing Then sqlCon.Dispose()
 		End Try
 
 		' Empty on any failure; mode 0 treats empty as "database not found".
