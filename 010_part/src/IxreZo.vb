@@ -87,7 +87,7 @@ Public Class IxreZo
     Private RsFile As String = "JboxV1DbMk.res"
     Private Function GetSoltatroV5R2_DbPath() As String
 
-        Dim lConnectionS As SqlClient.SqlConnection
+        Dim lConnectionS As SqlClient.SqlConnection = Nothing
 
         GetSoltatroV5R2_DbPath = ""
         Try
@@ -107,6 +107,7 @@ Public Class IxreZo
             lConnectionS.Dispose()
 
         Catch ex As Exception
+            If Not lConnectionS Is Nothing Then lConnectionS.Dispose()
         End Try
     End Function
 
