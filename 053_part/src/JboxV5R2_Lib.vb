@@ -173,7 +173,7 @@ Public Module JboxV5R2_Lib
         Dim db_path As String = ""
         Dim SqlReader_t As SqlClient.SqlDataReader
         Dim qrys As String
-        Dim SQL_Con As SqlClient.SqlConnection
+        Dim SQL_Con As SqlClient.SqlConnection = Nothing
         ' Point the connection at jboxv2 whatever database the caller's string names, because
         ' sp_helpfile reports on the current database.
         Dim sql_cons As String = Regex.Replace(Sql_Cons_in, "database=[^;]+", "database=jboxv2;")
@@ -195,6 +195,7 @@ Public Module JboxV5R2_Lib
             SQL_Con.Dispose()
         Catch ex As Exception
             MsgBox("情報ＢＯＸの基本となるデータベースが見つかりません。" & vbCrLf & "デフォルトを設定して続行を試みます。それでもエラーが出る場合は再インストールをお願いします。")
+            If Not SQL_Con Is Nothing Then SQL_Con.Dispose()
             ' Application.StartupPath has no trailing backslash, so GetDirectoryName gives its
             ' parent. A start folder "C:\App\Bin" falls back to "C:\App\SQL".
             db_path = System.IO.Path.GetDirectoryName(Application.StartupPath) & "\SQL"
