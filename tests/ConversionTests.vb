@@ -134,6 +134,65 @@ Public Class ConversionTests
         End Using
     End Sub
 
+    ' [713] with 著者名のみ取り込む: JboxV5DbConvR1w adds the old authors of books already in jboxv2,
+    ' with search keys made as the rest of the program makes them (！ and ＞ dropped).
+    <Fact> Public Sub AuthorsOnlyKeysDropMarks713()
+        OnLocalServer(Sub(srv)
+                          Dim bin As String = Programs("(local)", "JboxV5DbConvR1w")
+                          srv.Exec("master", "CREATE DATABASE jboxv2", "CREATE DATABASE jbox")
+                          JboxV5R2_MakeTableDB(srv.ConnectionString("jboxv2"), SoltatroV2R2_DbDef.TblSqlDef)
+                          srv.Exec("jboxv2", "INSERT INTO m36_writerdiv (m36_code,m36_name) VALUES (1,N'著')", "INSERT INTO j23_book1 (j23_code,j23_ksno_code) VALUES (1,'K0001')")
+                          srv.Exec("jbox", V5R1().First(Function(q) q.StartsWith("CREATE TABLE m24_bookwriter")),
+                                   "INSERT INTO m24_bookwriter (m24_code,m24_line,m24_m25_name,m24_m25_namey,m24_m36_code) VALUES ('K0001',1,N'ヤマダ！タロウ＞',N'ヤマダ タロウ',1)")
+                          Using p As Process = BackupCopyTests.StartProgram(bin, "JboxV5DbConvR1w.exe", "ConvertV5R1w")
+                              Assert.True(p.WaitForExit(60000))
+                          End Using
+                          Assert.Equal("0", File.ReadAllText(Path.Combine(bin, "JboxV1Conv.res")).Trim())
+                          Assert.Equal("1|ヤマダタロウ", Rows(srv, "SELECT m24_j23_code,m24_m25_namekey FROM m24_bookwriter"))
+                          Environment.SetEnvironmentVariable("MONO_PATH", Nothing) : Directory.Delete(Path.GetDirectoryName(bin), True)
+                      End Sub)
+    End Sub
+
+    ' [713] The loader given a file that is no backup reports 17 (the screen's 復元に失敗 [ステータス：17]).
+    <Fact> Public Sub LoaderReportsBadBackup713()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            Dim t As Type = GetType(JboxV5DbLoader), bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+            Dim job As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
+            t.GetProperty("l_status", bf).SetValue(job, New Label())
+            Dim fields() As Object = {"Sql_Cons_sa1", srv.ConnectionString("jboxv2"), "Sql_Cons_sa2", srv.ConnectionString("jbox"), "DbPath", Path.GetTempPath(),
+                                      "DbName", "jbox", "DbFile", "JboxV1Bad.dat", "UsName", "jbox", "UsPass", "pw"}
+            For i As Integer = 0 To fields.Length - 1 Step 2
+                t.GetField(CStr(fields(i)), bf).SetValue(job, fields(i + 1))
+            Next
+            File.WriteAllText(Path.Combine(Application.StartupPath, "JboxV1Bad.dat"), "not a backup")
+            Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", "127.0.0.1," & srv.Port)
+            Try
+                Assert.Equal(17, t.GetMethod("RestoreV5R1", bf).Invoke(job, Nothing))
+            Finally
+                Environment.SetEnvironmentVariable("JBOX_SQL_LOCAL", Nothing)
+                File.Delete(Path.Combine(Application.StartupPath, "JboxV1Bad.dat"))
+            End Try
+        End Using
+    End Sub
+
+    ' [714] DorlaRa's six-argument start only reports the code it is given; a code of 0 converts
+    ' nothing (it names no Access files) and leaves jboxv2 as it was.
+    <Fact> Public Sub V45ConverterWithCodeZeroKeepsData714()
+        Using srv As New SqlStandIn()
+            Dim bin As String = Programs("127.0.0.1," & srv.Port, "DorlaRa")
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            JboxV5R2_MakeTableDB(srv.ConnectionString("jboxv2"), SoltatroV2R2_DbDef.TblSqlDef)
+            srv.Exec("jboxv2", "INSERT INTO m22_user (m22_code,m22_name) VALUES ('1001',N'山田　花子')")
+            Using p As Process = BackupCopyTests.StartProgram(bin, "DorlaRa.exe", "ConvertV45 0 """ & bin & """ 3 1")
+                Assert.True(p.WaitForExit(60000))
+            End Using
+            Assert.Equal("-1", File.ReadAllText(JboxV5R2_Lib.GetJboxV5R2_DbPath() & "\JboxAcConv.res").Trim())
+            Assert.Equal("1001", Rows(srv, "SELECT m22_code FROM m22_user"))
+            Environment.SetEnvironmentVariable("MONO_PATH", Nothing) : Directory.Delete(Path.GetDirectoryName(bin), True)
+        End Using
+    End Sub
+
     ' V5R1 tables and columns as 024 reads them (the V5R2 tables, changed), with two books, two users and a loan.
     Private Shared Function V5R1() As String()
         Dim s As New List(Of String) From {
