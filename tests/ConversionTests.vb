@@ -193,6 +193,24 @@ Public Class ConversionTests
         End Using
     End Sub
 
+    ' [714] as the screen starts it: a step that throws (here Mono's OleDb, on the three files) ends
+    ' DorlaRa with 5 in its result file, which the screen shows as データ変換中にエラー.
+    <Fact> Public Sub V45ConverterReportsFailedRun714()
+        Using srv As New SqlStandIn()
+            Dim bin As String = Programs("127.0.0.1," & srv.Port, "DorlaRa")
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            JboxV5R2_MakeTableDB(srv.ConnectionString("jboxv2"), SoltatroV2R2_DbDef.TblSqlDef)
+            For Each f As String In {"tsdb.mdb", "tstr.mdb", "kodb.mdb"} : File.WriteAllText(Path.Combine(bin, f), "") : Next
+            Using p As Process = BackupCopyTests.StartProgram(bin, "DorlaRa.exe", "ConvertV45 """ & bin & """ 1 1")
+                Dim ended As Boolean = p.WaitForExit(60000)
+                If Not ended Then p.Kill()
+                Assert.True(ended)
+            End Using
+            Assert.Equal("5", File.ReadAllText(JboxV5R2_Lib.GetJboxV5R2_DbPath() & "\JboxAcConv.res").Trim())
+            Environment.SetEnvironmentVariable("MONO_PATH", Nothing) : Directory.Delete(Path.GetDirectoryName(bin), True)
+        End Using
+    End Sub
+
     ' V5R1 tables and columns as 024 reads them (the V5R2 tables, changed), with two books, two users and a loan.
     Private Shared Function V5R1() As String()
         Dim s As New List(Of String) From {
