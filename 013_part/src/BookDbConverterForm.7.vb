@@ -291,6 +291,7 @@ Partial Public Class BookDbConverterForm
 
             '未返却の取得  履歴無しで                    NEW側では未対応　2016/01/08
             AcCon = New OleDb.OleDbConnection(AcName3)
+            Try
             AcCon.Open()
 
             ' Pass 1 covers history rows with no matching 貸予m row. Each row becomes a closed lend
@@ -601,7 +602,9 @@ Partial Public Class BookDbConverterForm
             AcCom.Dispose()
 
             AcCon.Close()
-            AcCon.Dispose()
+            Finally
+                AcCon.Dispose()
+            End Try
         End If
 
         ' Each update step checks cancel first. Once ret is False, through cancel here or in any
