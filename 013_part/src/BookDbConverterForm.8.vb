@@ -554,6 +554,7 @@ Partial Public Class BookDbConverterForm
             Return False
         End If
         AcConR = New System.Data.OleDb.OleDbConnection(AcName3)
+        Try
         AcConR.Open()
 
         ' Reservations are replaced, not added to, on every run.
@@ -619,7 +620,9 @@ Partial Public Class BookDbConverterForm
         AcCom.Dispose()
 
         AcConR.Close()
-        AcConR.Dispose()
+        Finally
+            AcConR.Dispose()
+        End Try
 
         '接続を開き直す
         SqlConW.Close() : SqlConW.Open()
