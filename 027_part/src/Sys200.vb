@@ -87,9 +87,9 @@ Public Class Sys200
 #Region "SQL関連処理"
 
    Private Function ReadSound1(ByVal fn As String) As String
-      ' The pattern needs a word, one space and a name with an extension. It is not anchored, so
-      ' it may match anywhere in the line.
-      Dim m As Match = Regex.Match(fn, "(\w+) (\w+\.\w+)", RegexOptions.IgnoreCase)
+      ' The pattern needs a word, one space and a name with an extension: the rest of the line,
+      ' ending with a dot and word characters, as [705]'s sound dialog reads it.
+      Dim m As Match = Regex.Match(fn, "^(\w+) (.+\.\w+)$", RegexOptions.IgnoreCase)
       If m.Success = True Then
          ' This comparison is case-sensitive even though the pattern uses IgnoreCase. "On in.wav"
          ' gives "in.wav", while "on in.wav" and "Off in.wav" give "".
