@@ -459,6 +459,21 @@ Public Module Sys200_Lib
         Return m30_stop
 
     End Function
+
+    ''' <summary>
+    ''' The loan end for media entry i: today plus the temporary days for stop items, the normalnew
+    ''' days for new items and the normal days otherwise. The stop flag takes precedence over the
+    ''' new flag.
+    ''' </summary>
+    Private Function MediaLimitDay(ByVal i As Integer, ByVal m30_new As Integer, ByVal m30_stop As Integer) As DateTime
+        If m30_stop > 0 Then
+            Return DateTime.Today.Add(New TimeSpan(ret_media_m17_temporary_day(i), 0, 0, 0))
+        ElseIf m30_new > 0 Then
+            Return DateTime.Today.Add(New TimeSpan(ret_media_m17_normalnew_day(i), 0, 0, 0))
+        End If
+        Return DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(i), 0, 0, 0))
+    End Function
+
     '貸し出し本の種類によっては撥遣制限がかかります。
     '本の属性（新着,禁帯,書誌別）に合わせた制限を戻り値で返します。
     Public Function CheckLendMediaLimit(ByRef SQL_Con As SqlConnection, _
@@ -488,18 +503,7 @@ Public Module Sys200_Lib
         'DB
         For i = 1 To ret_media_count
             If ret_media_m15_code(i) = m15_code Then
-                If m30_stop > 0 Then
-                    ' Loan length comes from the temporary days for stop items, the normalnew days
-                    ' for new items and the normal days otherwise. The stop flag takes precedence
-                    ' over the new flag.
-                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_temporary_day(i), 0, 0, 0))
-                Else
-                    If m30_new > 0 Then
-                        LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normalnew_day(i), 0, 0, 0))
-                    Else
-                        LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(i), 0, 0, 0))
-                    End If
-                End If
+                LimitDay1 = MediaLimitDay(i, m30_new, m30_stop)
                 'DB
                 SQL_String = "SELECT m13_delayday FROM m13_library"
                 ' m13_delayday is read again for every matching media entry.
@@ -713,15 +717,7 @@ Public Module Sys200_Lib
         '媒体別で最大になる日付を取得する
         LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(0), 0, 0, 0))
         For i = 1 To ret_media_count
-            If ret_media_m15_code(i) = m15_code Then
-                If m30_stop > 0 Then
-                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_temporary_day(i), 0, 0, 0))
-                ElseIf m30_new > 0 Then
-                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normalnew_day(i), 0, 0, 0))
-                Else
-                    LimitDay1 = DateTime.Today.Add(New TimeSpan(ret_media_m17_normal_day(i), 0, 0, 0))
-                End If
-            End If
+            If ret_media_m15_code(i) = m15_code Then LimitDay1 = MediaLimitDay(i, m30_new, m30_stop)
         Next
         '期限日の取得
         SQL_String = "SELECT m13_delayday FROM m13_library"
