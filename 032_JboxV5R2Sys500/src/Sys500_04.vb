@@ -263,22 +263,8 @@ Public Class Sys500_04
 
     '保存用の備考を入力用に戻す
     Private Function unconv_m22_info(ByVal m22_info As String) As String
-        Dim sb As New System.Text.StringBuilder
-        Dim i As Integer = 0
-        While i < m22_info.Length
-            If m22_info.Chars(i) = "\"c AndAlso i + 1 < m22_info.Length AndAlso (m22_info.Chars(i + 1) = "N"c OrElse m22_info.Chars(i + 1) = "\"c) Then
-                If m22_info.Chars(i + 1) = "N"c Then
-                    sb.Append(vbCrLf)
-                Else
-                    sb.Append(m22_info.Chars(i + 1))
-                End If
-                i += 2
-            Else
-                sb.Append(m22_info.Chars(i))
-                i += 1
-            End If
-        End While
-        Return sb.ToString
+        ' Only the two escapes conv_m22_info writes, "\\" and "\N", are turned back, left to right.
+        Return System.Text.RegularExpressions.Regex.Replace(m22_info, "\\([\\N])", Function(m) If(m.Groups(1).Value = "N", vbCrLf, "\"))
     End Function
 
     '一覧のタイトルを１つ作成
