@@ -188,8 +188,8 @@ Public Class Sys500_11_remove1
     Friend Function MakeExecFile_d01(ByRef SQL_Con As SqlClient.SqlConnection, ByVal m22_code As String, ByVal m22_name As String, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
         Dim i As Integer
 
+        Dim sw As System.IO.StreamWriter = Nothing
         Try
-            Dim sw As System.IO.StreamWriter
             ' One file per day, appended to. FilePath must end with a separator because the parts
             ' are joined directly.
             sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
@@ -221,6 +221,13 @@ Public Class Sys500_11_remove1
             ' Any failure in the file or a record change returns False. Books handled before it
             ' have already been changed.
             Return False
+        Finally
+            If sw IsNot Nothing Then
+                Try
+                    sw.Close()
+                Catch
+                End Try
+            End If
         End Try
         Return True
     End Function
@@ -235,13 +242,17 @@ Public Class Sys500_11_remove1
     End Sub
 
     Private Sub cb_loss_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_loss.CheckedChanged
-        ' Checking one box clears the others. Clearing a box leaves the exec button enabled.
+        ' Checking one box clears the others. Clearing the last checked box disables the exec button.
         If Me.cb_loss.Checked = True Then
             Me.cb_unknown.Checked = False
             Me.cb_return.Checked = False
             Me.pnl_Select_cb_return.Visible = False
             Me.pnl_NotSelect_cb.Visible = False
             Me.bt_exec.Enabled = True
+        ElseIf Me.cb_unknown.Checked = False And Me.cb_return.Checked = False Then
+            Me.pnl_Select_cb_return.Visible = False
+            Me.pnl_NotSelect_cb.Visible = True
+            Me.bt_exec.Enabled = False
         End If
     End Sub
 
@@ -252,6 +263,10 @@ Public Class Sys500_11_remove1
             Me.pnl_Select_cb_return.Visible = False
             Me.pnl_NotSelect_cb.Visible = False
             Me.bt_exec.Enabled = True
+        ElseIf Me.cb_loss.Checked = False And Me.cb_return.Checked = False Then
+            Me.pnl_Select_cb_return.Visible = False
+            Me.pnl_NotSelect_cb.Visible = True
+            Me.bt_exec.Enabled = False
         End If
     End Sub
 
@@ -262,6 +277,10 @@ Public Class Sys500_11_remove1
             Me.pnl_Select_cb_return.Visible = True
             Me.pnl_NotSelect_cb.Visible = False
             Me.bt_exec.Enabled = True
+        ElseIf Me.cb_loss.Checked = False And Me.cb_unknown.Checked = False Then
+            Me.pnl_Select_cb_return.Visible = False
+            Me.pnl_NotSelect_cb.Visible = True
+            Me.bt_exec.Enabled = False
         End If
     End Sub
 End Class
