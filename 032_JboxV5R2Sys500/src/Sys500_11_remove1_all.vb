@@ -262,8 +262,8 @@ Public Class Sys500_11_remove1_all
                                         ByVal FileName As String, _
                                         ByVal FileExt As String) As Boolean
 
+        Dim Sw As System.IO.StreamWriter = Nothing
         Try
-            Dim Sw As System.IO.StreamWriter
             ' There is one file per day, opened for append. Every run on the same day adds a block
             ' that starts with a #処理日時 line and ends with a blank line.
             Sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
@@ -290,6 +290,12 @@ Public Class Sys500_11_remove1_all
             Sw.WriteLine()
             Sw.Close()
         Catch ex As Exception
+            If Sw IsNot Nothing Then
+                Try
+                    Sw.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         Return True
