@@ -149,7 +149,7 @@ Public Class Sys500_11_remove2
                                      ByVal FileName As String, _
                                      ByVal FileExt As String) As Boolean
 
-        Dim sr As IO.StreamWriter
+        Dim sr As IO.StreamWriter = Nothing
 
         Try
             Dim i As Integer
@@ -164,6 +164,12 @@ Public Class Sys500_11_remove2
             sr.WriteLine()
             sr.Close()
         Catch ex As Exception
+            If sr IsNot Nothing Then
+                Try
+                    sr.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         Return True
