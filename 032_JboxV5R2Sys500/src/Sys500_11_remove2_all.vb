@@ -180,9 +180,10 @@ Public Class Sys500_11_remove2_all
     End Sub
 
     Friend Sub ListClear_d03()
-        ' Only the count is reset. Old strings stay in the arrays but are out of range for display
+        ' The count and the scroll position are reset. Old strings stay in the arrays but are out of range for display
         ' and logging.
         j23_code_count = 0
+        VScrl_d03.Value = VScrl_d03.Minimum
     End Sub
     Friend Sub ListAdd_d03_all(ByVal resday As Date, ByVal m22_code As String, ByVal m22_name As String, ByVal m30_code As String, ByVal j23_rname As String)
 
@@ -213,7 +214,7 @@ Public Class Sys500_11_remove2_all
         Try
             ' Appends to one file per day, so several runs on the same day accumulate in it. Any
             ' exception returns False.
-            Dim sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
 
@@ -230,6 +231,7 @@ Public Class Sys500_11_remove2_all
             ' The blank line separates one run's block from the next.
             sw.WriteLine()
             sw.Close()
+            End Using
         Catch ex As Exception
             Return False
         End Try
