@@ -321,7 +321,7 @@ Public Class Sys500_11_remove3
             ' Plain concatenation, so FilePath must end with a separator. For example, "logs\" &
             ' "out" & "_" & yyyyMMdd & ".txt" gives one file per day. Each run appends a block
             ' ending in a blank line.
-            Dim sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
             sw.WriteLine("#利用者" & vbTab & m22_code & vbTab & m22_name)
@@ -348,7 +348,7 @@ Public Class Sys500_11_remove3
                 End If
             Next
             sw.WriteLine()
-            sw.Close()
+            End Using
         Catch ex As Exception
             ' Any exception, including one from the database calls, returns False. Updates already
             ' made for earlier books stay in place.
