@@ -374,8 +374,8 @@ Public Class Sys500_11_remove3_all
 #Region " 実行ファイル作成 "
     Friend Function MakeExecFile_d01_all(ByRef SQL_Con As SqlClient.SqlConnection, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
 
+        Dim sw As System.IO.StreamWriter = Nothing
         Try
-            Dim sw As System.IO.StreamWriter
             ' One log file per day: FilePath & FileName & "_yyyyMMdd" & FileExt. AppendText
             ' creates the file or appends to it. FilePath is joined as is, so it must end with a
             ' separator.
@@ -406,6 +406,12 @@ Public Class Sys500_11_remove3_all
 
         Catch ex As Exception
             ' Any exception, from the file or from the database, makes this return False.
+            If sw IsNot Nothing Then
+                Try
+                    sw.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         Return True
@@ -478,6 +484,10 @@ Public Class Sys500_11_remove3_all
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_unknown.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 
@@ -488,6 +498,10 @@ Public Class Sys500_11_remove3_all
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 
@@ -498,6 +512,10 @@ Public Class Sys500_11_remove3_all
             pnl_Select_cb_return.Visible = True
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_unknown.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 End Class
