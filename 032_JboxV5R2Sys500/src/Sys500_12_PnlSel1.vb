@@ -187,7 +187,8 @@ Public Class Sys500_12_PnlSel1
         End If
         If i_m14_nm.Length > 20 Then
             MsgBox("名称は最大２０文字までです。" & vbCrLf & "２０文字を超える部分はカットされます。")
-            i_m14_name.Text = i_m14_nm.Substring(0, 20)
+            i_m14_nm = i_m14_nm.Substring(0, 20)
+            i_m14_name.Text = i_m14_nm
         End If
         sqlstr1 = "SELECT COUNT(*) FROM m14_authuser WHERE m14_code = @code"
         cm = New SqlClient.SqlCommand(sqlstr1, cn)
@@ -245,7 +246,7 @@ Public Class Sys500_12_PnlSel1
         ' The four flags can only be "0" or "1", set above from the radio buttons, so they go
         ' straight into the SQL text. Name and code go in as parameters.
         cm = New SqlClient.SqlCommand(sqlstr1, cn)
-        cm.Parameters.AddWithValue("@name", i_m14_name.Text)
+        cm.Parameters.AddWithValue("@name", i_m14_nm)
         cm.Parameters.AddWithValue("@code", LbCd.Text)
         cm.ExecuteNonQuery()
         cm.Dispose()
