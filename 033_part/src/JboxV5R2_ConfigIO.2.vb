@@ -466,6 +466,7 @@ Public Module JboxV5R2_ConfigIO
                 Loop
                 xmlr.Close()
             Catch ex As Exception
+                If Not (xmlr Is Nothing) Then xmlr.Close()
                 ProxyAddr = ""
                 ProxyPort = "-"
                 LoadFlag = False
@@ -485,8 +486,9 @@ Jump1:
     End Function
 
     Public Sub SaveConfigLunch()
+        Dim ConfigFile As StreamWriter = Nothing
         Try
-            Dim ConfigFile As StreamWriter = IO.File.CreateText(ConfigFileNameLunch)
+            ConfigFile = IO.File.CreateText(ConfigFileNameLunch)
             ConfigFile.Write("AutoRun_JboxV5" & vbTab)
             If LunchVar.Mode_JboxV5R2_AutoRun = 1 Then ConfigFile.WriteLine("On") Else ConfigFile.WriteLine("Off")
 
@@ -523,6 +525,11 @@ Jump1:
 
             ConfigFile.Close()
         Catch ex As Exception
+            Try
+                If Not (ConfigFile Is Nothing) Then ConfigFile.Close()
+            Catch
+            End Try
+            MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", 0, "設定ファイル更新")
         End Try
     End Sub
 
@@ -569,6 +576,7 @@ Jump1:
             ConfigFile.Close()
         Catch ex As Exception
             If RetryFlag Then
+              Try
                 ConfigFileW = IO.File.CreateText(ConfigFileNameLunch)
                 ConfigFileW.WriteLine("AutoRun_JboxV5" & vbTab & "On")
                 ConfigFileW.WriteLine("AutoBackup_DB" & vbTab & "On")
@@ -583,6 +591,10 @@ Jump1:
                 ConfigFileW.WriteLine("Sync_d01" & vbTab & "On")
                 ConfigFileW.Close()
                 Call LoadConfigLunch(False)
+              Catch ex2 As Exception
+                MsgBox("「情報BOX運行管理プログラム」でエラーが発生しました。管理者にお問い合わせ下さい。", , "設定ファイル作成エラー")
+                LunchVar.exec_err = True
+              End Try
             Else
                 MsgBox("「情報BOX運行管理プログラム」でエラーが発生しました。管理者にお問い合わせ下さい。", , "設定ファイル作成エラー")
                 LunchVar.exec_err = True
