@@ -80,19 +80,24 @@ Public Module JboxV5R2_ConfigIO
         Dim dr As SqlDataReader = Nothing
         Dim s_sqlcmd As String
         s_sqlcmd = "SELECT LTRIM(RTRIM(CAST(SERVERPROPERTY('productversion') AS nvarchar))),LTRIM(RTRIM(CAST(SERVERPROPERTY('productlevel'  ) AS nvarchar))),LTRIM(RTRIM(CAST(SERVERPROPERTY('edition'       ) AS nvarchar)))"
-        Cn = New SqlConnection(DB_Sql_Cons)
-        Cn.Open()
-        Cm = New SqlCommand(s_sqlcmd, Cn)
-        dr = Cm.ExecuteReader
-        If dr.Read Then
-            SQLversion = dr.GetSqlString(0).Value
-            SQLverSP = dr.GetSqlString(1).Value
-            SQLverEdit = dr.GetSqlString(2).Value
-        End If
-        dr.Close()
-        Cm.Dispose()
-        Cn.Close()
-        Cn.Dispose()
+        Try
+            Cn = New SqlConnection(DB_Sql_Cons)
+            Cn.Open()
+            Cm = New SqlCommand(s_sqlcmd, Cn)
+            dr = Cm.ExecuteReader
+            If dr.Read Then
+                SQLversion = dr.GetSqlString(0).Value
+                SQLverSP = dr.GetSqlString(1).Value
+                SQLverEdit = dr.GetSqlString(2).Value
+            End If
+        Finally
+            If Not dr Is Nothing Then dr.Close()
+            If Not Cm Is Nothing Then Cm.Dispose()
+            If Not Cn Is Nothing Then
+                Cn.Close()
+                Cn.Dispose()
+            End If
+        End Try
 
         ' The flags are reset before matching, so a repeated call reflects only the current
         ' version. If no row was read, SQLversion keeps its previous value.
@@ -123,7 +128,7 @@ Public Module JboxV5R2_ConfigIO
             s_ver = "Ｒ３モード"
             w_l_R2gokan.BackColor = w_jbox_version.BackColor
         End If
-        s_FWver = "FW" & Mid(System.Environment.Version.ToString & "    ", 2, 3)
+        s_FWver = "FW" & Mid(System.Environment.Version.ToString & "    ", 1, 3)
         w_l_R2gokan.Text = s_ver & vbCrLf & "(" & s_SQLver & "," & s_FWver & ")"
     End Sub
 
@@ -761,6 +766,7 @@ Public Module JboxV5R2_ConfigIO
 
                 input.Close()
             Catch ex As Exception
+                If Not input Is Nothing Then input.Close()
                 ProxyAddr = ""
                 ProxyPort = "-"
                 Return False
