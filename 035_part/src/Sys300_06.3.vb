@@ -360,6 +360,7 @@ Partial Public Class Sys300_06
 
         str = make_search_sql()
         conn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         conn.Open()
         cmd = New SqlCommand(str, conn)
         dr = cmd.ExecuteReader()
@@ -384,9 +385,11 @@ Partial Public Class Sys300_06
         '再表示
         DispDataList()
 
-
+        Finally
+        conn.Dispose()
         Me.Cursor = Cursors.Default
         Me.Enabled = True
+        End Try
     End Sub
 
     Private Sub bt_sakyjyo_s_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bt_sakyjyo_s.Click
@@ -401,6 +404,7 @@ Partial Public Class Sys300_06
 
         str = make_search_sql()
         conn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         conn.Open()
         cmd = New SqlCommand(str, conn)
         dr = cmd.ExecuteReader()
@@ -423,8 +427,11 @@ Partial Public Class Sys300_06
         '再表示
         DispDataList()
 
+        Finally
+        conn.Dispose()
         Me.Cursor = Cursors.Default
         Me.Enabled = True
+        End Try
 
     End Sub
 
@@ -478,6 +485,7 @@ Partial Public Class Sys300_06
             srX_prm2(jx) = ""
             srX_prm3(jx) = ""
             srX_prm1CD(jx) = 0
+            If srX_lb(jx) IsNot Nothing Then srX_lb(jx).Text = "未設定"
         Next
 
         Me.Cursor = Cursors.Default
