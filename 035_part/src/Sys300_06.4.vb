@@ -15,6 +15,7 @@ Partial Public Class Sys300_06
         Dim command As SqlCommand
         Dim command2 As SqlCommand
         Dim cn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         cn.Open()
 
         ' Codes are read from index 1 up to DataCountN, so slot 0 of d_m30_code is never used.
@@ -29,9 +30,9 @@ Partial Public Class Sys300_06
             r = command.ExecuteReader
             If r.Read Then
                 ' SqlString.Value throws if the column holds a database NULL, so a NULL reading
-                ' stops the whole run.
+                ' is taken as empty.
                 tl = r.GetSqlString(0)
-                writer = tl.Value
+                writer = If(tl.IsNull, "", tl.Value)
             Else
                 writer = ""
             End If
@@ -46,7 +47,7 @@ Partial Public Class Sys300_06
             r = command.ExecuteReader
             If r.Read Then
                 tl = r.GetSqlString(0)
-                book = tl.Value
+                book = If(tl.IsNull, "", tl.Value)
             Else
                 book = ""
             End If
@@ -65,8 +66,13 @@ Partial Public Class Sys300_06
 
         Next
 
-        cn.Close()
-        cn.Dispose()
+        Finally
+            If r IsNot Nothing Then r.Close()
+            If command IsNot Nothing Then command.Dispose()
+            If command2 IsNot Nothing Then command2.Dispose()
+            cn.Close()
+            cn.Dispose()
+        End Try
     End Sub
     Private Sub bt_SP1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_SP1.Click
         ' Without selected books there is nothing to change, so the user is warned instead.
@@ -119,9 +125,12 @@ Partial Public Class Sys300_06
         If DataCountN > 0 Then
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            ModGo_m30_libmarc()
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Me.Enabled = True
+            Try
+                ModGo_m30_libmarc()
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Me.Enabled = True
+            End Try
         Else
             MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
         End If
