@@ -43,11 +43,16 @@ Partial Public Class Sys300_06
 
 	''' <summary>
 	''' DataDispD is kept so the list stays on the same page after a reload. If the count shrank,
-	''' slots past the end come out blank.
+	''' slots past the end come out blank. If every record fits on one page, the list starts at
+	''' the first record again.
 	''' </summary>
 	Private Sub RereadDispData(ByRef SQL_Con As SqlConnection)
 
 		ReadDispData2(SQL_Con)
+
+		If DataCountN <= DataListMax Then
+			DataDispD = 0
+		End If
 
 		DispDataList()
 
