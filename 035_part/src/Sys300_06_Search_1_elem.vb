@@ -115,6 +115,7 @@ Public Class Sys300_06_Search_1_elem
         DName = w_DName
         DFld = w_DFld
         Stype = w_Stype
+        RbSelectS = w_Stype
         DPrm1 = w_DPrm1
         DPrm2 = w_DPrm2
         DPrm3 = w_DPrm3
@@ -123,6 +124,7 @@ Public Class Sys300_06_Search_1_elem
     Public Sub SelectElemRes(ByRef ElemName As String, ByRef Dtype As Integer, ByRef Stype As Integer)
         ElemName = ElemList(RbSelectN).Fname
         Dtype = ElemList(RbSelectN).Ftype
+        Stype = Me.Stype
     End Sub
 
     Private Sub RadioButton_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
@@ -415,6 +417,7 @@ Public Class Sys300_06_Search_1_elem
 
     Private Sub bt_set_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_set.Click
         ' mode_flg defaults to 2, so closing through the title bar reports the same as 中止.
+        If Me.RbSelectN < 0 Then Exit Sub
         Me.mode_flg = 1
         'ローカル変数に格納し終了
         Me.DName = Me.ElemList(Me.RbSelectN).Name
