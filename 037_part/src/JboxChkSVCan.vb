@@ -36,7 +36,7 @@ Public Class JboxChkSVCan
             'System.Windows.Forms.Application.DoEvents()は必ず必要
             Application.DoEvents()
             Threading.Thread.Sleep(100) 'SLEEP
-        Loop
+        Loop While trd Is Threading.Thread.CurrentThread
 
     End Sub
 
@@ -49,6 +49,12 @@ Public Class JboxChkSVCan
         trd.IsBackground = True
         'スレッドを開始する
         trd.Start()
+
+    End Sub
+
+    Private Sub JboxChkSVCan_FormClosed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.FormClosed, MyBase.Disposed
+        'スレッドを終了させる
+        trd = Nothing
 
     End Sub
 End Class
