@@ -53,20 +53,25 @@ Public Module JboxConst
 
         ' Uses DB_Sql_Cons, so it must run after startup has built it. Errors from opening or
         ' reading are not caught here.
-        con = New SqlConnection(DB_Sql_Cons)
-        con.Open()
-        cmd = New SqlCommand(sql, con)
-        da = cmd.ExecuteReader 'SqlDataReader
-        ' With no row, the previous SQLversion, SQLverSP and SQLverEdit values stay unchanged.
-        If da.Read = True Then
-            SQLversion = da.GetSqlString(0).Value
-            SQLverSP = da.GetSqlString(1).Value
-            SQLverEdit = da.GetSqlString(2).Value
-        End If
-        da.Close()
-        cmd.Dispose()
-        con.Close()
-        con.Dispose()
+        Try
+            con = New SqlConnection(DB_Sql_Cons)
+            con.Open()
+            cmd = New SqlCommand(sql, con)
+            da = cmd.ExecuteReader 'SqlDataReader
+            ' With no row, the previous SQLversion, SQLverSP and SQLverEdit values stay unchanged.
+            If da.Read = True Then
+                SQLversion = da.GetSqlString(0).Value
+                SQLverSP = da.GetSqlString(1).Value
+                SQLverEdit = da.GetSqlString(2).Value
+            End If
+        Finally
+            If da IsNot Nothing Then da.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            If con IsNot Nothing Then
+                con.Close()
+                con.Dispose()
+            End If
+        End Try
 
         ' Reset before matching, so at most one flag ends True.
         SQLversion2000 = False
