@@ -8,11 +8,12 @@ Partial Class JboxV5R2_BootErr_DB
     Public Function JboxV5R2_MakeTableDB(ByVal Sql_Cons_w As String, _
                                      ByRef SqlDef As String()) As Boolean
         Dim Sql_Cons_L As System.Data.SqlClient.SqlConnection
-        Dim cm As System.Data.SqlClient.SqlCommand
+        Dim cm As System.Data.SqlClient.SqlCommand = Nothing
         Dim Rc As Boolean
         Dim sqldef_s As String
         Dim sql_one As String
         Sql_Cons_L = New System.Data.SqlClient.SqlConnection(Sql_Cons_w)           '.net Conversion 
+        Try
         Sql_Cons_L.Open()                                  '.net Conversion 
         sql_one = ""
         For Each sqldef_s In SqlDef
@@ -31,8 +32,12 @@ Partial Class JboxV5R2_BootErr_DB
 
             sql_one = sql_one & sqldef_s & vbCrLf
         Next
+        Rc = True
+        Finally
+        If cm IsNot Nothing Then cm.Dispose()
         Sql_Cons_L.Close()                                '.net Conversion 
         Sql_Cons_L.Dispose()                             '.net Conversion 
+        End Try
 
         Return Rc
     End Function
