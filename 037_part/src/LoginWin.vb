@@ -429,6 +429,9 @@ Public Class LoginWin
     End Sub
 
     Protected Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
+        If KeyHook Then
+            Return MyBase.ProcessDialogKey(keyData)
+        End If
 
         Select Case keyData
             ' Returning True consumes the key, so the focused control never sees it.
@@ -561,6 +564,7 @@ Public Class LoginWin
     End Sub
     Public Sub MenuTologout()
         KeyHook = False
+        MenuTopUc.Visible = False
         Me.Controls.Remove(MenuTopUc)
         Me.Focus()
 
