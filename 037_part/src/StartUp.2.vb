@@ -160,8 +160,7 @@ Public Class StartUp
                     StartUpErrBox.ShowDialog()
                     MainWinGo = False
                     Call Application.Exit()
-                End If
-                If CheckCliebtDate() = False Then
+                ElseIf CheckCliebtDate() = False Then
                     MainWinGo = False
                     Call Application.Exit()
                 End If
