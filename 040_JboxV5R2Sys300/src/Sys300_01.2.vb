@@ -173,6 +173,9 @@ Partial Public Class Sys300_01
             " ORDER BY YEAR(m30_inputday) DESC,MONTH(m30_inputday) DESC,DAY(m30_inputday) DESC,m30_instime DESC"
 
         Sql_Cnct = New SqlClient.SqlConnection(DB_Sql_Cons)
+        SendSyukkouCommand = Nothing
+        SyukkouReader = Nothing
+        Try
         Sql_Cnct.Open()
         SendSyukkouCommand = New SqlClient.SqlCommand(SQL_Str, Sql_Cnct)
         SyukkouReader = SendSyukkouCommand.ExecuteReader()
@@ -255,10 +258,12 @@ Partial Public Class Sys300_01
             End If
             w_int = w_int + 1
         End While '１データ読込
-        SyukkouReader.Close()
-        SendSyukkouCommand.Dispose()
+        Finally
+        If SyukkouReader IsNot Nothing Then SyukkouReader.Close()
+        If SendSyukkouCommand IsNot Nothing Then SendSyukkouCommand.Dispose()
         Sql_Cnct.Close()
         Sql_Cnct.Dispose()
+        End Try
 
     End Sub
     ''' <summary>
@@ -424,6 +429,7 @@ Partial Public Class Sys300_01
         End If
 
         VScrlBar_DataListtActive = True
+        Try
         ' Only EndScroll redraws, so dragging the thumb does not query the database at each step.
         ' The scrollbar value becomes the offset into d_m30_code.
         Select Case e.Type
@@ -437,7 +443,9 @@ Partial Public Class Sys300_01
                 DataList_DispPage()
             Case Else
         End Select
+        Finally
         VScrlBar_DataListtActive = False
+        End Try
     End Sub
 #End Region
 
