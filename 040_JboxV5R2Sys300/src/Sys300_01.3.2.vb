@@ -587,8 +587,10 @@ Partial Public Class Sys300_01
     ''' offered for selection nor reported on screen.
     ''' </summary>
     Private Function SearchLocalData_KSNO(ByRef SQL_Con As SqlConnection, ByVal in_KSNO As String) As Integer
-        ' ISBN_MultiN is not reset in this function, so with an empty in_KSNO the result follows
-        ' the count left by the previous search.
+        ' Reset so that an empty in_KSNO returns 2 instead of acting on a count left by the
+        ' previous search.
+        ISBN_MultiN = 0
+
         If in_KSNO.Length > 0 Then
 
             ';ローカル書誌データの同一KSNOをみる(書誌データの存在をみる)
