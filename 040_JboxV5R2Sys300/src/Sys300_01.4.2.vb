@@ -63,12 +63,13 @@ Partial Public Class Sys300_01
         ' A Nothing ksno is sent as an empty string, so the parameter always carries a value.
         SQL_C.Parameters.AddWithValue("@ksno", If(in_ksno, ""))
         SQL_R = SQL_C.ExecuteReader()
+        Try
 
         ' The left joins can return several rows for one ksno. Only the first row is read.
         If SQL_R.Read Then
             ' Columns read with .Value but not wrapped in ISNULL must hold a value in the row,
             ' because SqlString.Value throws on a database null.
-            db_m30_volmarc = SQL_R.GetSqlString(23).Value
+            db_m30_volmarc = SQL_R.GetSqlString(38).Value
 
             db_j23_ksno_code = SQL_R.GetSqlString(1).Value
 
@@ -118,8 +119,10 @@ Partial Public Class Sys300_01
             ' The holding's NDC starts out equal to the book's NDC.
             db_m30_ndc = db_j23_ndc
         End If
+        Finally
         SQL_R.Close()
         SQL_C.Dispose()
+        End Try
 
         SearchIMarcData_Con_m30_another(db_m30_another, db_j23_MARC_ndc)
 
@@ -293,6 +296,7 @@ Partial Public Class Sys300_01
 
         ''ISBN->SQLローカルデータ検索
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con.Open()
 
         in_ISBN10 = ""
@@ -386,8 +390,10 @@ Partial Public Class Sys300_01
         End If
 
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
 
         Return input_ISBN
 
