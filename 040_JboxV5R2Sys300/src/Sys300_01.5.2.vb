@@ -68,7 +68,7 @@ Partial Public Class Sys300_01
 
     Private Sub open_i_m04_Uke_Subwin()
 
-        If ZaiSelectWin1.SelectWinFlg Then Exit Sub
+        If UkeSelectWin1.SelectWinFlg Then Exit Sub
 
         UkeSelectWin1.SelectWinFlg = True
 
@@ -85,7 +85,7 @@ Partial Public Class Sys300_01
 
     Private Sub open_i_m37_Kiz_Subwin()
 
-        If ZaiSelectWin1.SelectWinFlg Then Exit Sub
+        If KizSelectWin1.SelectWinFlg Then Exit Sub
 
         KizSelectWin1.SelectWinFlg = True
 
@@ -303,6 +303,7 @@ Partial Public Class Sys300_01
 
         Dim SqlCn2 As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SqlCn2.Open()
+        Try
 
         If ck_zeikomi.Checked = True Then
             Write_m13_library_SystemValue_int16(SqlCn2, "m13_tax2", 1)
@@ -319,8 +320,10 @@ Partial Public Class Sys300_01
 
         Write_m13_library_SystemValue_int32(SqlCn2, "m13_rate", SystemVarStruct.m13_rate)
 
-        SqlCn2.Close()
-        SqlCn2.Dispose()
+        Finally
+            SqlCn2.Close()
+            SqlCn2.Dispose()
+        End Try
 
         SystemVarStruct.m13_tax2_org = ck_zeikomi.Checked
         SystemVarStruct.m13_cal_flg_org = cb_m13_cal_flg.SelectedIndex
@@ -597,6 +600,7 @@ Partial Public Class Sys300_01
         If LcSeaWin.SelectKSNO.Length > 0 Then
             Dim SqlCn As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SqlCn.Open()
+            Try
 
             ' The record is copied to the variables and the display only when the lookup returns
             ' 0.
@@ -605,8 +609,10 @@ Partial Public Class Sys300_01
                 SearchLocalData_KSNO_SetDisplaydata()
             End If
 
-            SqlCn.Close()
-            SqlCn.Dispose()
+            Finally
+                SqlCn.Close()
+                SqlCn.Dispose()
+            End Try
 
             l_IsData.Text = "蔵書書誌  " & l_j23_ksno_code.Text
             l_IsData.BackColor = Drawing.Color.LightYellow
@@ -649,6 +655,7 @@ Partial Public Class Sys300_01
 
         Dim SqlCn2 As New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SqlCn2.Open()
+        Try
 
         If i_m30_code_manual.Checked = True Then
             Write_m13_library_SystemValue_int16(SqlCn2, "m13_equipflg23", 1)
@@ -656,8 +663,10 @@ Partial Public Class Sys300_01
             Write_m13_library_SystemValue_int16(SqlCn2, "m13_equipflg23", 0)
         End If
 
-        SqlCn2.Close()
-        SqlCn2.Dispose()
+        Finally
+            SqlCn2.Close()
+            SqlCn2.Dispose()
+        End Try
 
 
     End Sub
