@@ -483,7 +483,7 @@ Partial Public Class Sys300_01
     End Sub
     Private Sub i_m30_another_NonDefault()
         i_m30_another.BackColor = l_ReadOnly.BackColor
-        i_m30_another.ReadOnly = False
+        i_m30_another.ReadOnly = True
     End Sub
     Private Sub i_m30_another_CanInput()
         i_m30_another.BackColor = l_CanInput.BackColor
