@@ -401,17 +401,19 @@ Partial Public Class Sys300_01
 
             MyConnection = New SqlConnection(DB_Sql_Cons)
 
-            MyConnection.Open()
+            Try
+                MyConnection.Open()
 
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg02", wf.NDC_size)
-            ' Key names and properties must stay paired as here: m13_equipflg07 holds NDC_K and
-            ' m13_equipflg08 holds NDC_E.
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg07", wf.NDC_K)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg08", wf.NDC_E)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg18", wf.NDC_another)
-
-            MyConnection.Close()
-            MyConnection.Dispose()
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg02", wf.NDC_size)
+                ' Key names and properties must stay paired as here: m13_equipflg07 holds NDC_K and
+                ' m13_equipflg08 holds NDC_E.
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg07", wf.NDC_K)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg08", wf.NDC_E)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg18", wf.NDC_another)
+            Finally
+                MyConnection.Close()
+                MyConnection.Dispose()
+            End Try
             '変数セット
             m13_equipflg02 = wf.NDC_size
             m13_equipflg07 = wf.NDC_K
@@ -439,16 +441,18 @@ Partial Public Class Sys300_01
 
             MyConnection = New SqlConnection(DB_Sql_Cons)
 
-            MyConnection.Open()
+            Try
+                MyConnection.Open()
 
-            ' Only the settings passed in above are written back; the writer and library
-            ' conversions use separate m13_equipflg keys.
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg03", wf.MrcMoji)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg04", wf.MrcSize)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg15", wf.MrcDaku)
-
-            MyConnection.Close()
-            MyConnection.Dispose()
+                ' Only the settings passed in above are written back; the writer and library
+                ' conversions use separate m13_equipflg keys.
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg03", wf.MrcMoji)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg04", wf.MrcSize)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg15", wf.MrcDaku)
+            Finally
+                MyConnection.Close()
+                MyConnection.Dispose()
+            End Try
             '変数セット
             m13_equipflg03 = wf.MrcMoji
             m13_equipflg04 = wf.MrcSize
@@ -544,12 +548,14 @@ Partial Public Class Sys300_01
                 If SearchAccessData_KSNO(wf.SelectKSNO) Then '蔵書検索
                     Dim MyConnection As SqlConnection
                     MyConnection = New SqlConnection(DB_Sql_Cons)
-                    MyConnection.Open()
+                    Try
+                        MyConnection.Open()
 
-                    Call SearchAccessData_ISBN_SetToVar(MyConnection)
-
-                    MyConnection.Close()
-                    MyConnection.Dispose()
+                        Call SearchAccessData_ISBN_SetToVar(MyConnection)
+                    Finally
+                        MyConnection.Close()
+                        MyConnection.Dispose()
+                    End Try
                     Call SearchAccessData_ISBN_SetDisplaydata()
                 End If
             Else
@@ -595,16 +601,19 @@ Partial Public Class Sys300_01
         old_local_search_keyword = wf.i_keyword.Text
         If wf.SelectKSNO.Length > 0 Then
             MyConnection = New SqlConnection(DB_Sql_Cons)
-            MyConnection.Open()
+            Try
+                MyConnection.Open()
 
-            ' The record is loaded only when the search returns 0. Both calls share the one open
-            ' connection.
-            If SearchLocalData_KSNO(MyConnection, wf.SelectKSNO) = 0 Then '蔵書検索
-                Call SearchLocalData_KSNO_SetToVar(MyConnection, wf.SelectKSNO)
-                Call SearchLocalData_KSNO_SetDisplaydata()
-            End If
-            MyConnection.Close()
-            MyConnection.Dispose()
+                ' The record is loaded only when the search returns 0. Both calls share the one open
+                ' connection.
+                If SearchLocalData_KSNO(MyConnection, wf.SelectKSNO) = 0 Then '蔵書検索
+                    Call SearchLocalData_KSNO_SetToVar(MyConnection, wf.SelectKSNO)
+                    Call SearchLocalData_KSNO_SetDisplaydata()
+                End If
+            Finally
+                MyConnection.Close()
+                MyConnection.Dispose()
+            End Try
             l_IsData.Text = "蔵書書誌  " + l_j23_ksno_code.Text
             l_IsData.BackColor = Color.LightYellow
             l_IsData.Visible = True
