@@ -91,13 +91,16 @@ Partial Public Class Sys300_01
     Private Overloads Sub ReadDispData_SqlOpen()
 
         Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         SQL_Con.Open()
 
         Call ReadDispData(SQL_Con)
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
         SQL_Con = Nothing
+        End Try
 
 
     End Sub
@@ -125,13 +128,16 @@ Partial Public Class Sys300_01
     Private Overloads Sub RereadDispData_SqlOpen()
 
         Dim SQL_Con As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         SQL_Con.Open()
 
         Call RereadDispData(SQL_Con)
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
         SQL_Con = Nothing
+        End Try
 
 
     End Sub
@@ -157,6 +163,7 @@ Partial Public Class Sys300_01
         ' and orders entries within a day by insert time, latest first.
         SQL_Cmd = New SqlClient.SqlCommand(SQL_strSQL, SQL_Con)
         SQL_Rd = SQL_Cmd.ExecuteReader()
+        Try
 
 
         ' Reset before reading so an empty result leaves the count at 0 and the list shows nothing
@@ -179,11 +186,13 @@ Partial Public Class Sys300_01
 
         End While
 
+        Finally
         '--- DBクローズ ---
         SQL_Rd.Close()
 
         SQL_Cmd.Dispose()
         SQL_Cmd = Nothing
+        End Try
 
     End Sub
 
