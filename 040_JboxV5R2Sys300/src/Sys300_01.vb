@@ -96,17 +96,23 @@ Partial Public Class Sys300_01
         ' Each refresh opens its own connection and closes it once the list has been redrawn.
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
-        ReadDispData(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            ReadDispData(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub RereadDispData_SqlOpen()
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
-        RereadDispData(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            RereadDispData(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub ReadDispData2(ByRef SQL_Con As SqlConnection)
