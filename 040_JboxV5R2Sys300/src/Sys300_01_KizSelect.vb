@@ -191,12 +191,15 @@ Public Class Sys300_01_KizSelect
     Private Sub SelectLoc_S1(ByVal in_name As String)
 
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        Select_1_DispList(SQL_Con, in_name)
+            Select_1_DispList(SQL_Con, in_name)
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
