@@ -144,6 +144,8 @@ Partial Public Class Sys300_01_LocSelect
             ' grows and PnlLoc1 can scroll.
             If Ctr * (l_Loc.Height + 1) > 248 Then
                 PnlLoc1b.Size = New Size(311, Ctr * (l_Loc.Height + 1))
+            Else
+                PnlLoc1b.Size = New Size(311, 248)
             End If
             If ScrollY_int > 0 Then
                 PnlLoc1.AutoScrollPosition = New Drawing.Point(0, ScrollY_int)
@@ -213,12 +215,14 @@ Partial Public Class Sys300_01_LocSelect
     Private Sub SelectLoc_S1(in_m05_name As String)
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        SelectLoc_1_DispList(SQL_Con, in_m05_name)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            SelectLoc_1_DispList(SQL_Con, in_m05_name)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub Bt_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_Close.Click
