@@ -137,7 +137,7 @@ Public Class Sys300_01_SheSelect
                 ' out_code.
                 LbLoc1b(w_LCnt).Tag = w_code
 
-                If sel_m05_name = data_name Then '今の選択なら色を付ける
+                If sel_m31_name = data_name Then '今の選択なら色を付ける
 
                     ' A negative Tag marks the current choice: index minus 2000, e.g. row 3
                     ' becomes -1997. Indexes stay below 1000, so every marked Tag is negative and
