@@ -81,7 +81,7 @@ Partial Public Class Sys300_01_UkeSelect
         PnlName2.Size = New System.Drawing.Size(311, 248)
         ' The base 311x248 size is restored so a shorter list shrinks the panel after a longer one
         ' grew it.
-        PnlName2.AutoScrollPosition = New System.Drawing.Point(0, 0)
+        PnlName1.AutoScrollPosition = New System.Drawing.Point(0, 0)
 
 
         '実績リスト
