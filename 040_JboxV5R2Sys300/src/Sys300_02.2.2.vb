@@ -34,8 +34,8 @@ Partial Public Class Sys300_02
         Dim x, x2, y As Integer
 
 
-        ' 600000 ms keeps a tip visible for ten minutes.
-        TipWin.AutoPopDelay = 600000
+        ' 32767 ms is the longest the native tooltip keeps a tip visible.
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100  'Delay
         TipWin.ReshowDelay = 200   'Delay
         TipWin.ShowAlways = True
