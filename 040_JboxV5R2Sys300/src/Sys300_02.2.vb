@@ -308,17 +308,19 @@ Partial Public Class Sys300_02
         ' connection is closed and disposed once the reads are done.
         Dim SqlConnectionClass_ As New SqlConnection(DB_Sql_Cons)
 
-        SqlConnectionClass_.Open()
+        Try
+            SqlConnectionClass_.Open()
 
-        Read_SystemValue(SqlConnectionClass_)
-        Read_m15_media(SqlConnectionClass_)
-        Read_m03_code(SqlConnectionClass_)
-        Read_m04_code_m37_code(SqlConnectionClass_)
-        Read_m05_code_m31_code(SqlConnectionClass_)
-        Read_m36_writerdiv(SqlConnectionClass_)
-
-        SqlConnectionClass_.Close()
-        Call SqlConnectionClass_.Dispose()
+            Read_SystemValue(SqlConnectionClass_)
+            Read_m15_media(SqlConnectionClass_)
+            Read_m03_code(SqlConnectionClass_)
+            Read_m04_code_m37_code(SqlConnectionClass_)
+            Read_m05_code_m31_code(SqlConnectionClass_)
+            Read_m36_writerdiv(SqlConnectionClass_)
+        Finally
+            SqlConnectionClass_.Close()
+            Call SqlConnectionClass_.Dispose()
+        End Try
 
         ' The layout is built after the lookup reads, so a failure in a read leaves the grid
         ' uncreated and InitFin false.
