@@ -309,7 +309,7 @@ Partial Public Class Sys300_02
                 ElseIf String.Compare(Field(1), "m30_stopflg", True) = 0 Then
                     c_type(l) = 7  '禁帯出
                     v_m20_name(l) = CvIMEv1.StrToZenkaku(Field(2))
-                    d_j23_bname(l) = "  （襟帯出）"
+                    d_j23_bname(l) = "  （禁帯出）"
                     d_m30_code(l) = "(" & d_m30_code(last_l) & ")"
                     Return (True)
 
