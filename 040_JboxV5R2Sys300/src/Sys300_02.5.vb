@@ -126,6 +126,7 @@ Partial Public Class Sys300_02
         bt_ReadGo.Visible = False
         SQL_Con = New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         DataCountMaxError = False
 
@@ -211,8 +212,10 @@ Partial Public Class Sys300_02
         'm30_collectionに持ち込み分を削除する
         JboxV5R2_Lib.Clear_Temp_m30_code(SQL_Con)
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
         ' Read is re-enabled only when the run succeeded, at least one row was converted and no
         ' row was faulty. A successful run with faulty rows keeps both buttons as they were.
@@ -340,7 +343,7 @@ Partial Public Class Sys300_02
         SQL_Com.Dispose()
         ' new_j23_code starts at -1, so no keyword is written when the KSNO was not found.
         If new_j23_code > 0 Then
-            Call TableAdd_m20_keyword(SQL_Con, new_j23_code, w_m20_name, w_m20_namekey, w_m20_namey, w_m20_nameykey)
+            result = TableAdd_m20_keyword(SQL_Con, new_j23_code, w_m20_name, w_m20_namekey, w_m20_namey, w_m20_nameykey)
         End If
         Return result
     End Function
@@ -548,6 +551,7 @@ Partial Public Class Sys300_02
               " from j23_book1 WHERE j23_code =" & new_j23_code.ToString
         SQL_Com = New SqlClient.SqlCommand(SQL, SQL_Con)
         SQL_Com.ExecuteNonQuery()
+        SQL_Com.Dispose()
         Return True
     End Function
 End Class
