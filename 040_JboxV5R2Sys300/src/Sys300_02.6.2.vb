@@ -21,6 +21,7 @@ Partial Public Class Sys300_02
         bt_ReadGo.Visible = False
         '-----------------------
         SQL_Con = New SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con.Open()
         '-----------------------
         DataCountMaxError = False
@@ -83,8 +84,10 @@ Partial Public Class Sys300_02
         '-----------------------
         Clear_Temp_m30_code(SQL_Con)
         '-----------------------
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
 
         '-----------------------
         If ret = True Then
@@ -200,7 +203,7 @@ Partial Public Class Sys300_02
 
         '2015.05.19
         If new_j23_code > 0 Then
-            TableAdd_m20_keyword(SQL_Con, new_j23_code, w_m20_name, w_m20_namekey, w_m20_namey, w_m20_nameykey)
+            SQL_Result = TableAdd_m20_keyword(SQL_Con, new_j23_code, w_m20_name, w_m20_namekey, w_m20_namey, w_m20_nameykey)
         End If
 
         Return SQL_Result
