@@ -324,6 +324,7 @@ Partial Public Class Sys300_02
         '**********************************************
         '更新前のＳＱＬ接続
         SQL_Con = New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
 
         SQL_Con.Open()
 
@@ -495,8 +496,10 @@ DataConvExit:
         ' Must run after the loop: it deletes title data that no holding points to any more.
         DataConv_Notuse_j23Group(SQL_Con)
         Call Search_lib.NewbookFlgMod(SQL_Con, "")
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         If msg_m20_keyword_ksno.Length > 0 Then
             MsgBox("ＫＳＮＯキーワード登録にエラーがありました。" & vbCrLf &
                    "ファイル：" & ReadFileName.Text & ".err.txt" & vbCrLf &
