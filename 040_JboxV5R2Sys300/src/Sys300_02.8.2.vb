@@ -420,6 +420,7 @@ Partial Public Class Sys300_02
             DataCountNe = 0
             DataDispDa = 0
             DataDispDe = 0
+            PV.Dispose()
         End Try
 
 
@@ -547,6 +548,7 @@ Partial Public Class Sys300_02
         Dim wi As Integer
 
         Me.Enabled = False
+        Try
 
         wd = System.IO.Path.GetDirectoryName(ReadFileName.Text)
         wf = System.IO.Path.GetFileNameWithoutExtension(ReadFileName.Text)
@@ -558,7 +560,7 @@ Partial Public Class Sys300_02
 
         ' Rejected lines are saved for both the error-only and the both setting.
         If ResFileOut_error Or ResFileOut_both Then
-            Dim sw_ng As New System.IO.StreamWriter(wg, False, we_encode)
+            Using sw_ng As New System.IO.StreamWriter(wg, False, we_encode)
 
             ' c_LineNo is 1-based and rd_dat is 0-based, hence wi - 1. A positive c_LineNo marks a
             ' rejected line.
@@ -567,7 +569,7 @@ Partial Public Class Sys300_02
                     sw_ng.WriteLine(rd_dat(wi - 1))
                 End If
             Next
-            sw_ng.Close()
+            End Using
         End If
 
         wg = wd & "\" & wf & "_OK" & we
@@ -584,7 +586,9 @@ Partial Public Class Sys300_02
             sw_ok.Close()
         End If
 
+        Finally
         Me.Enabled = True
+        End Try
     End Sub
 
     Private Sub Sys300_02_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
