@@ -107,6 +107,7 @@ Partial Public Class Sys300_02
         base_code = System.Text.Encoding.GetEncoding(rd_moji_code)
 
         Me.Enabled = False
+        Try
 
         Dim i As Integer
 
@@ -156,7 +157,9 @@ Partial Public Class Sys300_02
             fs_OK.Close()
         End If
 
+        Finally
         Me.Enabled = True
+        End Try
 
     End Sub
 End Class
