@@ -160,14 +160,19 @@ Public Class Sys300_02_OptOther
         ' Only Yes deletes. Any other answer just restores the cursor.
         If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
             Dim SQL_Cn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_Cn.Open()
-            ' The catalogue wipe also clears lending records by running DelCmd2_go. By then
-            ' m30_collection and j23_book5 are already empty, so only its three DELETEs remove
-            ' anything.
-            DelCmd1_go(SQL_Cn)
-            DelCmd2_go(SQL_Cn)
-            SQL_Cn.Close()
-            SQL_Cn.Dispose()
+            Try
+                SQL_Cn.Open()
+                ' The catalogue wipe also clears lending records by running DelCmd2_go. By then
+                ' m30_collection and j23_book5 are already empty, so only its three DELETEs remove
+                ' anything.
+                DelCmd1_go(SQL_Cn)
+                DelCmd2_go(SQL_Cn)
+            Finally
+                SQL_Cn.Close()
+                SQL_Cn.Dispose()
+                Cursor = Cursors.Default
+                Enabled = True
+            End Try
 
             Cursor = Cursors.Default
             MsgBox("削除しました。", MsgBoxStyle.OkOnly, "完了確認")
@@ -186,12 +191,17 @@ Public Class Sys300_02_OptOther
         If MessageBox.Show("本当に削除しますか？", "削除確認", MessageBoxButtons.YesNo) = DialogResult.Yes Then
 
             Dim SQL_Cn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_Cn.Open()
+            Try
+                SQL_Cn.Open()
 
-            DelCmd2_go(SQL_Cn)
+                DelCmd2_go(SQL_Cn)
 
-            SQL_Cn.Close()
-            SQL_Cn.Dispose()
+            Finally
+                SQL_Cn.Close()
+                SQL_Cn.Dispose()
+                Cursor = Cursors.Default
+                Enabled = True
+            End Try
 
             Cursor = Cursors.Default
             MsgBox("削除しました。", MsgBoxStyle.OkOnly, "完了確認")
