@@ -25,7 +25,7 @@ Partial Public Class Sys300_02_OptOther_admin
     Friend WithEvents bt_SelDir As System.Windows.Forms.Button
     Friend WithEvents bt_BookdataWrite As System.Windows.Forms.Button
     Friend WithEvents Label3 As System.Windows.Forms.Label
-    Friend WithEvents rb_V1 As System.Windows.Forms.Panel
+    Friend WithEvents Panel2 As System.Windows.Forms.Panel
     Friend WithEvents rb_V0 As System.Windows.Forms.RadioButton
     Friend WithEvents rb_V１ As System.Windows.Forms.RadioButton
     Friend WithEvents Label4 As System.Windows.Forms.Label
@@ -39,7 +39,7 @@ Partial Public Class Sys300_02_OptOther_admin
         Me.Label2 = New System.Windows.Forms.Label
         Me.i_Delay_Days = New System.Windows.Forms.TextBox
         Me.bt_mod_d01_PlandayDay_DelayDay = New System.Windows.Forms.Button
-        Me.rb_V1 = New System.Windows.Forms.Panel
+        Me.Panel2 = New System.Windows.Forms.Panel
         Me.lb_BookdataWriteCount = New System.Windows.Forms.Label
         Me.Panel1 = New System.Windows.Forms.Panel
         Me.rb_V１ = New System.Windows.Forms.RadioButton
@@ -51,7 +51,7 @@ Partial Public Class Sys300_02_OptOther_admin
         Me.bt_SelDir = New System.Windows.Forms.Button
         Me.BoodataWritePath = New System.Windows.Forms.Label
         Me.Label6 = New System.Windows.Forms.Label
-        Me.rb_V1.SuspendLayout()
+        Me.Panel2.SuspendLayout()
         Me.Panel1.SuspendLayout()
         Me.Panel3.SuspendLayout()
         Me.SuspendLayout()
@@ -101,18 +101,18 @@ Partial Public Class Sys300_02_OptOther_admin
         Me.bt_mod_d01_PlandayDay_DelayDay.TabIndex = 4
         Me.bt_mod_d01_PlandayDay_DelayDay.Text = "過去のデータを更新する"
         '
-        'rb_V1
+        'Panel2
         '
-        Me.rb_V1.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
-        Me.rb_V1.Controls.Add(Me.lb_BookdataWriteCount)
-        Me.rb_V1.Controls.Add(Me.Panel1)
-        Me.rb_V1.Controls.Add(Me.Label3)
-        Me.rb_V1.Controls.Add(Me.bt_BookdataWrite)
-        Me.rb_V1.Controls.Add(Me.Panel3)
-        Me.rb_V1.Location = New System.Drawing.Point(16, 64)
-        Me.rb_V1.Name = "rb_V1"
-        Me.rb_V1.Size = New System.Drawing.Size(448, 112)
-        Me.rb_V1.TabIndex = 5
+        Me.Panel2.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(192, Byte), Integer), CType(CType(128, Byte), Integer))
+        Me.Panel2.Controls.Add(Me.lb_BookdataWriteCount)
+        Me.Panel2.Controls.Add(Me.Panel1)
+        Me.Panel2.Controls.Add(Me.Label3)
+        Me.Panel2.Controls.Add(Me.bt_BookdataWrite)
+        Me.Panel2.Controls.Add(Me.Panel3)
+        Me.Panel2.Location = New System.Drawing.Point(16, 64)
+        Me.Panel2.Name = "Panel2"
+        Me.Panel2.Size = New System.Drawing.Size(448, 112)
+        Me.Panel2.TabIndex = 5
         '
         'lb_BookdataWriteCount
         '
@@ -221,7 +221,7 @@ Partial Public Class Sys300_02_OptOther_admin
         'Sys300_02_OptOther_admin
         '
         Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(255, Byte), Integer), CType(CType(224, Byte), Integer), CType(CType(192, Byte), Integer))
-        Me.Controls.Add(Me.rb_V1)
+        Me.Controls.Add(Me.Panel2)
         Me.Controls.Add(Me.bt_mod_d01_PlandayDay_DelayDay)
         Me.Controls.Add(Me.i_Delay_Days)
         Me.Controls.Add(Me.Label2)
@@ -230,7 +230,7 @@ Partial Public Class Sys300_02_OptOther_admin
         Me.Font = New System.Drawing.Font("MS UI Gothic", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(128, Byte))
         Me.Name = "Sys300_02_OptOther_admin"
         Me.Size = New System.Drawing.Size(488, 256)
-        Me.rb_V1.ResumeLayout(False)
+        Me.Panel2.ResumeLayout(False)
         Me.Panel1.ResumeLayout(False)
         Me.Panel3.ResumeLayout(False)
         Me.ResumeLayout(False)
