@@ -66,9 +66,10 @@ Partial Public Class Sys300_02_OptOther_admin
 
     Private Sub bt_mod_d01_PlandayDay_DelayDay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_mod_d01_PlandayDay_DelayDay.Click
         Dim ss As String
-        Dim comm As SqlCommand
+        Dim comm As SqlCommand = Nothing
         Dim Conn As New SqlConnection(DB_Sql_Cons)
         Conn.Open()
+        Try
         ' Dates before 1800/01/01 mark records with no real date. Each statement commits on its
         ' own, so earlier steps stay applied if a later one fails.
         ss = "UPDATE d01_lend SET d01_lenddaytime=d01_lendday WHERE d01_lenddaytime<'1800/01/01'"
@@ -78,7 +79,7 @@ Partial Public Class Sys300_02_OptOther_admin
 
         ' This must run before the next DELETE, because its subquery finds the lend rows through
         ' the undated return rows that the next statement removes.
-        ss = "DELETE FROM d01_lend WHERE d01_d02_code>0 AND d01_d02_code IN ( SELECT d02_d01_code FROM d02_return WHERE d02_returnday<'1800/01/01')"
+        ss = "DELETE FROM d01_lend WHERE d01_d02_code>0 AND d01_d02_code IN ( SELECT d02_code FROM d02_return WHERE d02_returnday<'1800/01/01')"
         comm = New SqlCommand(ss, Conn)
         comm.ExecuteNonQuery()
         comm.Dispose()
@@ -110,8 +111,11 @@ Partial Public Class Sys300_02_OptOther_admin
         comm.ExecuteNonQuery()
         comm.Dispose()
 
+        Finally
+        If comm IsNot Nothing Then comm.Dispose()
         Conn.Close()
         Conn.Dispose()
+        End Try
 
     End Sub
     Private Sub bt_SelDir_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_SelDir.Click
@@ -140,21 +144,24 @@ Partial Public Class Sys300_02_OptOther_admin
         Dim HTENC As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
 
         ' The parent stays disabled during the whole export so that Application.DoEvents in the
-        ' loop cannot start a second export or other panel actions. It is re-enabled at the end
-        ' only when no exception is raised on the way.
+        ' loop cannot start a second export or other panel actions. It is re-enabled at the end,
+        ' also when an exception is raised on the way.
         Me.Parent.Enabled = False
 
         Dim Conn As New SqlConnection(DB_Sql_Cons)
+        Dim ConnIn As SqlConnection = Nothing
+        Dim LogWriter As System.IO.StreamWriter = Nothing
+        Try
         Conn.Open()
 
         ' A second connection is needed because the outer reader on Conn stays open for the whole
         ' loop, and a connection without multiple active result sets can hold only one open
         ' reader.
-        Dim ConnIn As New SqlConnection(DB_Sql_Cons)
+        ConnIn = New SqlConnection(DB_Sql_Cons)
         ConnIn.Open()
 
         '【書誌】
-        Dim LogWriter As New System.IO.StreamWriter(BookdataFilePath, False, HTENC)
+        LogWriter = New System.IO.StreamWriter(BookdataFilePath, False, HTENC)
 
         lb_BookdataWriteCount.Text = ""
 
@@ -320,14 +327,16 @@ Partial Public Class Sys300_02_OptOther_admin
         r.Close()
         comm.Dispose()
 
-        LogWriter.Close()
+        Finally
+        If LogWriter IsNot Nothing Then LogWriter.Close()
 
-        ConnIn.Close()
-        ConnIn.Dispose()
+        If ConnIn IsNot Nothing Then ConnIn.Close()
+        If ConnIn IsNot Nothing Then ConnIn.Dispose()
         Conn.Close()
         Conn.Dispose()
 
         Me.Parent.Enabled = True
+        End Try
 
     End Sub
 End Class
