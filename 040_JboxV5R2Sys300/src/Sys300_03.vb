@@ -658,6 +658,7 @@ Partial Public Class Sys300_03
             Me.Dispose()
             Return True
         End If
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 #Region "  色被せ  "
@@ -725,9 +726,9 @@ Partial Public Class Sys300_03
                     MojiClr_Name(MojiClr_N) = SQL_DR.GetSqlString(1).Value
                     MojiClr_RGBm(MojiClr_N) = BackClr_RGBv(BackClr_N)
                     If (SQL_DR.GetSqlInt16(2).Value < 160) And (SQL_DR.GetSqlInt16(3).Value < 160) And (SQL_DR.GetSqlInt16(4).Value < 160) Then
-                        MojiClr_RGBv(BackClr_N) = Color.LightGray
+                        MojiClr_RGBv(MojiClr_N) = Color.LightGray
                     Else
-                        MojiClr_RGBv(BackClr_N) = Color.DarkGray
+                        MojiClr_RGBv(MojiClr_N) = Color.DarkGray
                     End If
 
                     ' Counts stop at ColorMx (24). Later rows are written into slot 24, which the
@@ -740,6 +741,7 @@ Partial Public Class Sys300_03
                         MojiClr_N += 1
                     End If
                 Case 2
+                    BackClr_Code(BackClr_N) = SQL_DR.GetSqlInt16(0).Value
                     BackClr_Name(BackClr_N) = SQL_DR.GetSqlString(1).Value
                     BackClr_RGBv(BackClr_N) = System.Drawing.Color.FromArgb(CType(SQL_DR.GetSqlInt16(2).Value, Byte), CType(SQL_DR.GetSqlInt16(3).Value, Byte), CType(SQL_DR.GetSqlInt16(4).Value, Byte))
                     If (SQL_DR.GetSqlInt16(2).Value < 160) And (SQL_DR.GetSqlInt16(3).Value < 160) And (SQL_DR.GetSqlInt16(4).Value < 160) Then
@@ -755,9 +757,9 @@ Partial Public Class Sys300_03
                     MojiClr_Name(MojiClr_N) = SQL_DR.GetSqlString(1).Value
                     MojiClr_RGBm(MojiClr_N) = System.Drawing.Color.FromArgb(CType(SQL_DR.GetSqlInt16(2).Value, Byte), CType(SQL_DR.GetSqlInt16(3).Value, Byte), CType(SQL_DR.GetSqlInt16(4).Value, Byte))
                     If (SQL_DR.GetSqlInt16(2).Value < 160) And (SQL_DR.GetSqlInt16(3).Value < 160) And (SQL_DR.GetSqlInt16(4).Value < 160) Then
-                        MojiClr_RGBv(BackClr_N) = Color.LightGray
+                        MojiClr_RGBv(MojiClr_N) = Color.LightGray
                     Else
-                        MojiClr_RGBv(BackClr_N) = Color.DarkGray
+                        MojiClr_RGBv(MojiClr_N) = Color.DarkGray
                     End If
                     If MojiClr_N < ColorMx Then
                         MojiClr_N += 1
@@ -847,8 +849,8 @@ Partial Public Class Sys300_03
 
     Private Sub PrintProgress(ByVal Msg As String, ByVal np As Integer, ByVal na As Integer)
 
-        ' The window is built and shown on the first call only. The stop flag is cleared there and
-        ' again after the last progress event.
+        ' The window is built and shown on the first call of each job. The stop flag is cleared there
+        ' and again after the last progress event, which closes the window and readies a new one.
         If PrintProgressWin_Setup = False Then
             PrintProgressWin_Stop = False
             PrintProgressWin.ControlBox = False
@@ -900,8 +902,9 @@ Partial Public Class Sys300_03
             PrintProgressWin.Show()
         End If
         If na > 0 Then
-            PrintProgressWin_ProgressBar1.Minimum = np
+            PrintProgressWin_ProgressBar1.Minimum = 0
             PrintProgressWin_ProgressBar1.Maximum = na
+            PrintProgressWin_ProgressBar1.Value = np
         Else
             PrintProgressWin_ProgressBar1.Minimum = 0
             PrintProgressWin_ProgressBar1.Maximum = 100
@@ -928,6 +931,11 @@ Partial Public Class Sys300_03
         End If
         If prg.Count = prg.Total Then
             PrintProgressWin.Close()
+            PrintProgressWin_Setup = False
+            PrintProgressWin = New Form
+            PrintProgressWin_Bt_CAN = New Button
+            PrintProgressWin_l_Title = New Label
+            PrintProgressWin_ProgressBar1 = New ProgressBar
             PrintProgressWin_Stop = False
         End If
 
