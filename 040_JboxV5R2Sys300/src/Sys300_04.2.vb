@@ -160,6 +160,7 @@ Partial Public Class Sys300_04
         db_appl = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         ' One open connection is shared by all the master and setting reads that follow.
         db_appl.Open()
+        Try
 
         'マスタ読込
         Call Read_m03_code(db_appl)
@@ -217,8 +218,10 @@ Partial Public Class Sys300_04
 
         ' Every master and setting read must come before this close; the combo box setup below
         ' only uses values already loaded.
-        db_appl.Close()
-        db_appl.Dispose()
+        Finally
+            db_appl.Close()
+            db_appl.Dispose()
+        End Try
 
         'コンボボックスのセットアップ
         SetupSelect_m03_code(i_m03_code)                            '書誌コード
