@@ -25,7 +25,7 @@ Partial Public Class Sys300_04
         Dim sa() As String
         Dim i, n As Integer
         ' A negative st keeps the current base, so callers pass -1 to redraw in place. The base is
-        ' clamped to 0..ZousyoNoListCount.
+        ' clamped to 0..the highest top value the scroll bar can reach.
         If st >= 0 Then
             If st > ZousyoNoListCount Then
                 ZousyoNoListBase = ZousyoNoListCount
@@ -33,6 +33,7 @@ Partial Public Class Sys300_04
                 ZousyoNoListBase = st
             End If
         End If
+        If ZousyoNoListBase > ZousyoNoListCount - ZousyoNoListStep + 1 Then ZousyoNoListBase = ZousyoNoListCount - ZousyoNoListStep + 1
         If ZousyoNoListBase < 1 Then ZousyoNoListBase = 0
         If ZousyoNoListCount < ZousyoNoListStep Then
             VScrlBr.Enabled = False
@@ -266,18 +267,18 @@ Partial Public Class Sys300_04
             date_error_msg = date_error_msg + msg + "の終了日付が正しくありません" + vbCr + vbLf
         End If
 
-        ' DataMinConst1 and DataMaxConst1 mean that side is open. Both bounds are inclusive, and
-        ' the end date is widened to 23:59:59 so its whole day matches.
+        ' DataMinConst1 and DataMaxConst1 mean that side is open. The start bound is inclusive, and
+        ' the end bound is the start of the following day, exclusive, so its whole day matches.
         If (ds > DataMinConst1) Then
             If (de < DataMaxConst1) Then
                 wh_s = " AND ( " + fn + ">='" + ds.ToString("yyyy/MM/dd 00:00:00") + "' AND " + _
-                                    fn + "<='" + de.ToString("yyyy/MM/dd 23:59:59") + "')"
+                                    fn + "<'" + de.AddDays(1).ToString("yyyy/MM/dd 00:00:00") + "')"
             Else
                 wh_s = " AND " + fn + ">='" + ds.ToString("yyyy/MM/dd 00:00:00") + "'"
             End If
         Else
             If (de < DataMaxConst1) Then
-                wh_s = " AND " + fn + "<='" + de.ToString("yyyy/MM/dd 23:59:59") + "'"
+                wh_s = " AND " + fn + "<'" + de.AddDays(1).ToString("yyyy/MM/dd 00:00:00") + "'"
             Else
                 wh_s = ""
             End If
@@ -526,7 +527,9 @@ Partial Public Class Sys300_04
                         PatLineN, PatType, _
                         Get_NDC_Color(NDC_Make), NDC_Make, Color.Black, _
                         lName, Selabel_2, Selabel_3)
+            If d_SelabelBase1.Image IsNot Nothing Then d_SelabelBase1.Image.Dispose()
             d_SelabelBase1.Image = Bmp1.GetThumbnailImage(selabel_Width, 48, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
+            If d_SelabelBase2.Image IsNot Nothing Then d_SelabelBase2.Image.Dispose()
             d_SelabelBase2.Image = Bmp1.GetThumbnailImage(selabel_Width, 48, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
             ' The thumbnails are separate images, so the source bitmap can be freed here.
             Bmp1.Dispose()
@@ -538,7 +541,9 @@ Partial Public Class Sys300_04
                         PatLineN, PatType, _
                         Get_NDC_Color(NDC_Make), NDC_Make, Color.Black, _
                         lName, Selabel_2, Selabel_3)
+            If d_SelabelBase1.Image IsNot Nothing Then d_SelabelBase1.Image.Dispose()
             d_SelabelBase1.Image = Bmp1.GetThumbnailImage(selabel_Width, 96, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
+            If d_SelabelBase2.Image IsNot Nothing Then d_SelabelBase2.Image.Dispose()
             d_SelabelBase2.Image = Bmp1.GetThumbnailImage(selabel_Width, 96, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
             Bmp1.Dispose()
         End If
@@ -548,7 +553,9 @@ Partial Public Class Sys300_04
                         PatLineN, PatType, _
                         Get_NDC_Color(NDC_Make), NDC_Make, Color.Black, _
                         lName, Selabel_2, Selabel_3)
+            If d_SelabelBase1.Image IsNot Nothing Then d_SelabelBase1.Image.Dispose()
             d_SelabelBase1.Image = Bmp1.GetThumbnailImage(selabel_Width, 144, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
+            If d_SelabelBase2.Image IsNot Nothing Then d_SelabelBase2.Image.Dispose()
             d_SelabelBase2.Image = Bmp1.GetThumbnailImage(selabel_Width, 144, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
             Bmp1.Dispose()
         End If
@@ -560,7 +567,9 @@ Partial Public Class Sys300_04
                     3, 0, _
                     Color.Blue, NDCMrk1, Color.Black, _
                     "", "", "")
+        If d_SelabelBase1.Image IsNot Nothing Then d_SelabelBase1.Image.Dispose()
         d_SelabelBase1.Image = Bmp1.GetThumbnailImage(120, 144, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
+        If d_SelabelBase2.Image IsNot Nothing Then d_SelabelBase2.Image.Dispose()
         d_SelabelBase2.Image = Bmp1.GetThumbnailImage(120, 144, AddressOf GetThumbnailImageAbort, IntPtr.Zero)
         Bmp1.Dispose()
     End Sub
