@@ -190,6 +190,7 @@ Partial Public Class Sys300_04
         Dim Data_reader As SqlDataReader
         Dim SQL_str As String
         SQL_Con.Open()
+        Try
         For i_loop = 0 To ZousyoNoListCount - 1
             If Fst Then
                 XlsReportCtrlWrk.Page.Start(1, PageRows)
@@ -236,9 +237,11 @@ Partial Public Class Sys300_04
             End If
 
         Next
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
         bmp.Dispose()
+        End Try
 
         XlsReportCtrlWrk.Page.End()
 
@@ -510,8 +513,11 @@ Partial Public Class Sys300_04
         End If
         ' The control is disabled during printing so that a second click cannot start another run.
         Me.Enabled = False
-        Call print_Selabel()
-        Me.Enabled = True
+        Try
+            Call print_Selabel()
+        Finally
+            Me.Enabled = True
+        End Try
 
     End Sub
 
@@ -674,6 +680,8 @@ Partial Public Class Sys300_04
         e.Graphics.DrawString(tabName, _
             e.Font, tabForeBrush, New RectangleF _
             (e.Bounds.X, e.Bounds.Y, e.Bounds.Width, e.Bounds.Height), sft)
+        tabBackBrush.Dispose()
+        sft.Dispose()
     End Sub
 
     Private Sub Sys300_04_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
