@@ -124,10 +124,11 @@ Public Class Sys300_08
         If Read1Keyword_active = False Then
 
             Read1Keyword_active = True
-
-            Call getKeywordMarc()
-
-            Read1Keyword_active = False
+            Try
+                Call getKeywordMarc()
+            Finally
+                Read1Keyword_active = False
+            End Try
         End If
     End Sub
 
@@ -139,31 +140,34 @@ Public Class Sys300_08
         timer.Stop()
 
         Dim SQL_Con As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        ' カウンタを+1
-        tryN += 1
-        lb_try.Text = tryN.ToString
-        Windows.Forms.Application.DoEvents()
+            ' カウンタを+1
+            tryN += 1
+            lb_try.Text = tryN.ToString
+            Windows.Forms.Application.DoEvents()
+            If Me.IsDisposed Then Return
 
-        ' KSNOを１つ取得する
-        ksnoString = GetNetKSNO(SQL_Con)
-        lb_ksno.Text = ksnoString
+            ' KSNOを１つ取得する
+            ksnoString = GetNetKSNO(SQL_Con)
+            lb_ksno.Text = ksnoString
 
-        ' あればキーワードをＸＭＬから読み込んで登録
-        If ksnoString.Length > 0 Then
-            If downloadKeyword(SQL_Con, ksnoString) = True Then
-                downloadKeywordOk(SQL_Con, ksnoString)
+            ' あればキーワードをＸＭＬから読み込んで登録
+            If ksnoString.Length > 0 Then
+                If downloadKeyword(SQL_Con, ksnoString) = True Then
+                    downloadKeywordOk(SQL_Con, ksnoString)
+                End If
             End If
-        End If
 
-        ' ステータスの表示
-        RedrowCount(SQL_Con)
+            ' ステータスの表示
+            RedrowCount(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
-
-        timer.Start()
+            If Not Me.IsDisposed Then timer.Start()
+        End Try
 
     End Sub
     Private Function GetNetKSNO(ByRef SQL_Con As SqlConnection) As String
