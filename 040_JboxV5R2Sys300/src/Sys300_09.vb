@@ -110,14 +110,17 @@ Public Class Sys300_09
             ' "C:\data\KSNO01.mdb" and the temporary copy is "C:\data\KSNO01.mdb_w".
             efn = SystemVarStruct.AccessDbPath + "\" + IO.Path.GetFileName(ReadAccesssDbName)
 
-            'コピー作成
-            System.IO.File.Copy(ReadAccesssDbName, efn + "_w", True)
-            'コピーが終わったら旧ファイルをdeleteし、新ファイルをnameをrenameする
-            System.IO.File.Delete(efn)
-            System.IO.File.Move(efn + "_w", efn)
-            Cursor.Current = cr
-            Me.Enabled = True
-            pnl_DbRead.Visible = False
+            Try
+                'コピー作成
+                System.IO.File.Copy(ReadAccesssDbName, efn + "_w", True)
+                'コピーが終わったら旧ファイルをdeleteし、新ファイルをnameをrenameする
+                System.IO.File.Delete(efn)
+                System.IO.File.Move(efn + "_w", efn)
+            Finally
+                Cursor.Current = cr
+                Me.Enabled = True
+                pnl_DbRead.Visible = False
+            End Try
 
         End If
 
