@@ -194,13 +194,15 @@ Public Class EditBook_Item
         Dim Sql As String
 
         SqlConnection1.Open()
+        Dim SqlTransaction1 As SqlClient.SqlTransaction = SqlConnection1.BeginTransaction()
+        Try
 
         ' All old rows go first, so saving again never duplicates a line and a slot cleared on
         ' screen disappears from the table. If every title box is empty, the book ends up with no
         ' entries at all.
         Sql = "DELETE FROM m27_item WHERE m27_j23_code=@j23_code"
 
-        SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+        SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
         SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
         SqlCommand1.ExecuteNonQuery()
         SqlCommand1.Dispose()
@@ -216,7 +218,7 @@ Public Class EditBook_Item
                 & ",@m36_code" _
                 & ",@bnameykey,@fnameykey,@wnameykey)"
 
-            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
             SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
             ' Appending "" turns a Nothing result into an empty string, so the column receives ''
             ' instead of a parameter with no value. The title and reading fields are passed
@@ -253,7 +255,7 @@ Public Class EditBook_Item
                 & ",@m36_code" _
                 & ",@bnameykey,@fnameykey,@wnameykey)"
 
-            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
             SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
             SqlCommand1.Parameters.AddWithValue("@bname", StrToZenkakuL(i_m27_bname2.Text, 180) & "")
             SqlCommand1.Parameters.AddWithValue("@bnamey", StrToZenkakuL(i_m27_bnamey2.Text, 180) & "")
@@ -278,7 +280,7 @@ Public Class EditBook_Item
                 & ",@m36_code" _
                 & ",@bnameykey,@fnameykey,@wnameykey)"
 
-            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
             SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
             SqlCommand1.Parameters.AddWithValue("@bname", StrToZenkakuL(i_m27_bname3.Text, 180) & "")
             SqlCommand1.Parameters.AddWithValue("@bnamey", StrToZenkakuL(i_m27_bnamey3.Text, 180) & "")
@@ -303,7 +305,7 @@ Public Class EditBook_Item
                 & ",@m36_code" _
                 & ",@bnameykey,@fnameykey,@wnameykey)"
 
-            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
             SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
             SqlCommand1.Parameters.AddWithValue("@bname", StrToZenkakuL(i_m27_bname4.Text, 180) & "")
             SqlCommand1.Parameters.AddWithValue("@bnamey", StrToZenkakuL(i_m27_bnamey4.Text, 180) & "")
@@ -328,7 +330,7 @@ Public Class EditBook_Item
                 & ",@m36_code" _
                 & ",@bnameykey,@fnameykey,@wnameykey)"
 
-            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1)
+            SqlCommand1 = New SqlClient.SqlCommand(Sql, SqlConnection1, SqlTransaction1)
             SqlCommand1.Parameters.AddWithValue("@j23_code", j23_code)
             SqlCommand1.Parameters.AddWithValue("@bname", StrToZenkakuL(i_m27_bname5.Text, 180) & "")
             SqlCommand1.Parameters.AddWithValue("@bnamey", StrToZenkakuL(i_m27_bnamey5.Text, 180) & "")
@@ -343,6 +345,12 @@ Public Class EditBook_Item
             SqlCommand1.ExecuteNonQuery()
             SqlCommand1.Dispose()
         End If
+
+        SqlTransaction1.Commit()
+        Catch
+            SqlConnection1.Dispose()
+            Throw
+        End Try
 
         ' This is reached only when every command succeeds. An exception from any ExecuteNonQuery
         ' leaves the method before this line.
