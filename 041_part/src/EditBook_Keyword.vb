@@ -322,6 +322,7 @@ Public Class EditBook_Keyword
 
             Call Keyword_Del(SQL_Con, cur_j23_code, i_SearchKeyword_org, i_SearchKeywordy_org)
             Call Keyword_Add(SQL_Con, cur_j23_code, i_SearchKeyword.Text, i_SearchKeywordy.Text)
+            Call RereadDispData(SQL_Con)
 
             SQL_Con.Close()
             SQL_Con.Dispose()
