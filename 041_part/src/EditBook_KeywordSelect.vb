@@ -47,6 +47,7 @@ Public Class EditBook_KeywordSelect
 		ReadDispData2(SQL_Con)
 
 		DataDispD = 0
+		VScrlBar_DataList.Value = 0
 		DispDataList()
 	End Sub
 	Private Sub RereadDispData(ByRef SQL_Con As SqlConnection)
