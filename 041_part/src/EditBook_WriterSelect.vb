@@ -47,6 +47,7 @@ Public Class EditBook_WriterSelect
         ' A new search always starts from the first row. RereadDispData keeps the current top row
         ' instead.
         DataDispD = 0
+        VScrlBar_DataList.Value = 0
         DispDataList()
 
     End Sub
