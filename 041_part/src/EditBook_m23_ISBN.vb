@@ -319,12 +319,15 @@ Public Class EditBook_m23_ISBN
         Call MakeDispListarea()
         Dim SQL_Con As System.Data.SqlClient.SqlConnection
         SQL_Con = New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
-        j23_code = Get_j23_code_by_m30_code(SQL_Con, cur_m30_code)
-        Call Get_ISBN10_13_from_j23_code(SQL_Con, j23_code)
-        Call Read_ISBN_DataList(SQL_Con, j23_code)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            SQL_Con.Open()
+            j23_code = Get_j23_code_by_m30_code(SQL_Con, cur_m30_code)
+            Call Get_ISBN10_13_from_j23_code(SQL_Con, j23_code)
+            Call Read_ISBN_DataList(SQL_Con, j23_code)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
         l_old_ISBN10.Text = "現在値：" + j23_isbn10
         l_old_ISBN13.Text = "現在値：" + j23_isbn13
@@ -351,6 +354,8 @@ Public Class EditBook_m23_ISBN
             If i_isbn10.Text.Length = 0 Then
                 i_isbn10.BackColor = Color.White
                 i_isbn13.Text = ""
+                isbn10_new = ""
+                isbn13_new = ""
                 isbn_def = True
             ElseIf i_isbn10.Text.Length = 9 Then
                 If cal_isbn10(i_isbn10.Text, isbn10_new, isbn13_new) = True Then
@@ -390,6 +395,8 @@ Public Class EditBook_m23_ISBN
             If i_isbn13.Text.Length = 0 Then
                 i_isbn13.BackColor = Color.White
                 i_isbn10.Text = ""
+                isbn10_new = ""
+                isbn13_new = ""
                 isbn_def = True
             ElseIf i_isbn13.Text.Length = 12 Then
                 If cal_isbn13(i_isbn13.Text, isbn10_new, isbn13_new) = True Then
