@@ -152,6 +152,7 @@ Public Class JboxV5R2_SelectBook
         ' Stays disabled while the dialog is open so no other slot or search can start. It is
         ' re-enabled after any result.
         Me.Enabled = False
+        Try
 
         Elem1SearchWin.SelectElem(srX_lb(tag), _
                                   srX_name(tag), srX_fld(tag), srX_sty1(tag), _
@@ -167,7 +168,10 @@ Public Class JboxV5R2_SelectBook
             SetParentLabel(tag, Elem1SearchWin)
         End If
 
-        Me.Enabled = True
+        Finally
+            Me.Enabled = True
+            Elem1SearchWin.Dispose()
+        End Try
 
     End Sub
 
@@ -507,6 +511,9 @@ Public Class JboxV5R2_SelectBook
             srX_prm2(i) = ""
             srX_prm3(i) = ""
             srX_prm1CD(i) = 0
+            If srX_lb(i) IsNot Nothing Then
+                srX_lb(i).Text = "未設定"
+            End If
         Next i
 
     End Sub
