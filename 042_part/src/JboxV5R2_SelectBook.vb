@@ -38,6 +38,7 @@ Public Class JboxV5R2_SelectBook
     Dim srX_prm1CD(srX_max) As Integer                          '検索条件漢字コード値
     Public Sub Init1()
         Dim cn As New SqlClient.SqlConnection(DB_Sql_Cons)      'データベース接続オブジェクトの設定
+        Try
         cn.Open()                                               'データベース接続オープン
         Call Read_SystemValue(cn)
         Call Read_m03_code(cn)
@@ -51,8 +52,10 @@ Public Class JboxV5R2_SelectBook
         SystemVarStruct.m13_tax_org = SystemVarStruct.m13_tax
         SystemVarStruct.m13_tax2_org = SystemVarStruct.m13_tax2
         SystemVarStruct.m13_cal_flg_org = SystemVarStruct.m13_cal_flg
+        Finally
         cn.Close()                                              'データベース接続クローズ
         cn.Dispose()                                            'データベース接続解放
+        End Try
         'メディア選択コンボボックスセットアップ
         Call SetupSelect_m15_code(i_m15_code)
         'NDC先頭文字選択コンボボックスセットアップ
@@ -346,6 +349,7 @@ Public Class JboxV5R2_SelectBook
             srX_prm2(i) = ""
             srX_prm3(i) = ""
             srX_prm1CD(i) = 0
+            If srX_lb(i) IsNot Nothing Then srX_lb(i).Text = "未設定"
         Next
     End Sub
     '検索条件クリアボタン処理
