@@ -109,6 +109,7 @@ Public Class JboxV5R2_j23_book6
             If LoadConfig() Then
                 DB_Sql_Cons = DbConnectionString()
                 Dim SqlCon As SqlConnection = New SqlConnection(DB_Sql_Cons)
+                Try
                 SqlCon.Open()
                 ' The loop ends when a block finds no rows or is cancelled. And evaluates both
                 ' sides, so the block runs before ExecCancel is checked. A record the called
@@ -134,8 +135,10 @@ Public Class JboxV5R2_j23_book6
                 End While
 
 
+                Finally
                 SqlCon.Close()
                 SqlCon.Dispose()
+                End Try
             End If
 
         End If
