@@ -107,6 +107,7 @@ Public Module CvSelabel
         myGraphics.DrawLine(myPen, 385, 29, 385, 131)
         myGraphics.DrawLine(myPen, 371, 145, 29, 145)
         myGraphics.DrawLine(myPen, 15, 131, 15, 29)
+        myPen.Dispose()
         myPen = New Pen(WkClr, 10)
         ' This is the inner 10 px border. Sweeps of 92 degrees starting one degree early overlap
         ' the thick straight lines at the joins.
@@ -122,6 +123,7 @@ Public Module CvSelabel
         ' 180-high block reaches past the 160-high label layout.
         If NDC1.Length > 0 Then MakeSelabel_sub1(myGraphics, NDC1, myFont, myCWBrush, myCSBrush, 60, 180, fX, fY)
         ' The large code character font is no longer needed once the corner is drawn.
+        myFont.Dispose()
         myFont = New Font("ＭＳ Ｐゴシック", CsC, FontStyle.Regular)
         ' NDC1 must not be Nothing, because .Length would throw. With a code character, the text
         ' centre moves from x 200 to 210 to clear the corner block.
@@ -142,7 +144,14 @@ Public Module CvSelabel
             myGraphics.DrawString(l1, myFont, myCFBrush, 0, 0, myStringFormat)
             myGraphics.ResetTransform()
         End If
-        ' Only the Graphics is released; the bitmap stays with the caller.
+        ' The drawing objects are released; the bitmap stays with the caller.
+        myPen.Dispose()
+        myFont.Dispose()
+        myCWBrush.Dispose()
+        myCSBrush.Dispose()
+        myCFBrush.Dispose()
+        myStringFormat.Dispose()
+        imgAtt.Dispose()
         myGraphics.Dispose()
     End Sub
 
@@ -184,6 +193,7 @@ Public Module CvSelabel
         myGraphics.DrawLine(myPen, 15, 291, 15, 29)
         ' This line divides the two text rows.
         myGraphics.DrawLine(myPen, 25, 165, 375, 165)
+        myPen.Dispose()
         myPen = New Pen(WkClr, 10)
         myGraphics.DrawArc(myPen, 25, 25, 30, 30, 179, 92)
         myGraphics.DrawArc(myPen, 345, 25, 30, 30, 269, 92)
@@ -195,6 +205,8 @@ Public Module CvSelabel
         myGraphics.DrawLine(myPen, 25, 280, 25, 40)
         ' For two lines, the corner block is 80 px wide and runs the full label height.
         If NDC1.Length > 0 Then MakeSelabel_sub1(myGraphics, NDC1, myFont, myCWBrush, myCSBrush, 80, 320, fX, fY)
+        myPen.Dispose()
+        myFont.Dispose()
         myFont = New Font("ＭＳ Ｐゴシック", CsC, FontStyle.Regular)
         If NDC1.Length > 0 Then
             myStringFormat.Alignment = StringAlignment.Center
@@ -219,6 +231,12 @@ Public Module CvSelabel
             myGraphics.DrawString(l2, myFont, myCFBrush, 0, 0, myStringFormat)
             myGraphics.ResetTransform()
         End If
+        myFont.Dispose()
+        myCWBrush.Dispose()
+        myCSBrush.Dispose()
+        myCFBrush.Dispose()
+        myStringFormat.Dispose()
+        imgAtt.Dispose()
         myGraphics.Dispose()
     End Sub
 
@@ -269,6 +287,7 @@ Public Module CvSelabel
             ' These two lines divide the three text rows.
             myGraphics.DrawLine(myPen, 25, 180, 375, 180)
             myGraphics.DrawLine(myPen, 25, 300, 375, 300)
+            myPen.Dispose()
             myPen = New Pen(WkClr, 10)
             myGraphics.DrawArc(myPen, 25, 25, 30, 30, 179, 92)
             myGraphics.DrawArc(myPen, 345, 25, 30, 30, 269, 92)
@@ -281,7 +300,9 @@ Public Module CvSelabel
             ' A single space counts as no code character here. Its length is still above 0,
             ' though, so the text below keeps the 210 layout.
             If NDC1.Length > 0 And NDC1 <> " " Then MakeSelabel_sub1(myGraphics, NDC1, myFont, myCWBrush, myCSBrush, 120, 290, fX, fY)
+            myPen.Dispose()
         End If
+        myFont.Dispose()
         myFont = New Font("ＭＳ Ｐゴシック", CsC, FontStyle.Regular)
         If NDC1.Length > 0 Then
             myStringFormat.Alignment = StringAlignment.Center
@@ -314,6 +335,12 @@ Public Module CvSelabel
             myGraphics.DrawString(l3, myFont, myCFBrush, 0, 0, myStringFormat)
             myGraphics.ResetTransform()
         End If
+        myFont.Dispose()
+        myCWBrush.Dispose()
+        myCSBrush.Dispose()
+        myCFBrush.Dispose()
+        myStringFormat.Dispose()
+        imgAtt.Dispose()
         myGraphics.Dispose()
     End Sub
 
@@ -417,7 +444,7 @@ Public Module CvSelabel
             Case "W"
                 myImage = SelabelBmpData.Selebel_W.Image
             Case "X"
-                myImage = SelabelBmpData.Selebel_Z.Image
+                myImage = SelabelBmpData.Selebel_X.Image
             Case "Y"
                 myImage = SelabelBmpData.Selebel_Y.Image
             Case "Z"
@@ -430,6 +457,7 @@ Public Module CvSelabel
                              New Rectangle(New System.Drawing.Point(0, 0), myImage.Size), _
                              0, 0, myImage.Width, myImage.Height, GraphicsUnit.Pixel, _
                              imgAtt)
+        imgAtt.Dispose()
     End Sub
 
 End Module
