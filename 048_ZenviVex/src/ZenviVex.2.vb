@@ -219,11 +219,13 @@ Public Class ZenviVex
 
     Private Sub bt_Sync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_Sync.Click
 
-        Me.Cursor = Cursors.Hand
+        Me.Cursor = Cursors.WaitCursor
 
-        DBSync_main()
-
-        Me.Cursor = Cursors.Default
+        Try
+            DBSync_main()
+        Finally
+            Me.Cursor = Cursors.Default
+        End Try
 
     End Sub
 
