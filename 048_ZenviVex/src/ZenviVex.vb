@@ -175,6 +175,7 @@ Public Class ZenviVex
 
         Catch ex As Exception
 
+            System.Diagnostics.Trace.TraceError(ex.ToString())
             Dim match As Match = Regex.Match(ex.Message, "SyncStatus")
             If match.Success Then
             End If
@@ -501,12 +502,12 @@ Public Class ZenviVex
 
         MakeFile2(fn_step2, "Start")
 
-        send_str = "?ID=" & db_m13_code _
-                    & "&PW=" & db_m13_password _
-                    & "&SV=" & DB_Server _
-                    & "&DB=" & DB_Name _
+        send_str = "?ID=" & UrlEncode(db_m13_code) _
+                    & "&PW=" & UrlEncode(db_m13_password) _
+                    & "&SV=" & UrlEncode(DB_Server) _
+                    & "&DB=" & UrlEncode(DB_Name) _
                     & "&PC=" & Cl_NAME _
-                    & "&IP=" & Cl_IP _
+                    & "&IP=" & UrlEncode(Cl_IP) _
                     & "&M30D=" & dt_dummy _
                     & "&M30E=" & dt_dummy _
                     & "&M30F=" & dt_dummy _
