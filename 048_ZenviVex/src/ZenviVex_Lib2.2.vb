@@ -73,14 +73,14 @@ Module ZenviVex_Lib2
             ' The value is in milliseconds. It covers obtaining the request stream and the
             ' response.
             httpReq.Timeout = 60000 '60sec
-            Dim reqStream As System.IO.Stream
-            reqStream = req.GetRequestStream()
+            Using reqStream As System.IO.Stream = req.GetRequestStream()
             'データを送信する
             Dim postData As Byte() = NET_enc.GetBytes(PostStr)
             reqStream.Write(postData, 0, postData.Length)
             reqStream.Close()
+            End Using
             'サーバーからの応答を受信する
-            Dim objResp As System.Net.WebResponse = req.GetResponse()
+            Using objResp As System.Net.WebResponse = req.GetResponse()
             '応答データを受信するストリームを取得する
             Dim resStream As System.IO.Stream = objResp.GetResponseStream()
             '受信して表示
@@ -91,6 +91,7 @@ Module ZenviVex_Lib2
             '閉じる
             sr.Close()
             resStream.Close()
+            End Using
 
         Catch ex As Exception
             Server_IO_application = "<BODY>Sync Ng"
