@@ -204,6 +204,7 @@ Module ZenviVex_Lib3
                 dr.Close()
                 cm.Dispose()
             Catch ex As Exception
+                DB_CONNECT.Close()
                 Return False
             End Try
 
@@ -341,6 +342,7 @@ Module ZenviVex_Lib3
                 ' If a query fails partway, the mode found by the earlier checks is still
                 ' returned.
                 CheckModDbSync = db_mode
+                DB_CONNECT.Close()
                 Exit Function
             End Try
 
@@ -569,6 +571,7 @@ Module ZenviVex_Lib3
                 Catch ex1 As Exception
                 End Try
                 CheckNewDbSync = 0
+                DB_CONNECT.Close()
                 Exit Function
             End Try
 
@@ -682,12 +685,14 @@ Module ZenviVex_Lib3
 
         DB_CONNECT = New SqlConnection(DB_Sql_Cons)
         DB_CONNECT.Open()
+        Try
         Sql = "UPDATE m05_location SET m05_syncflg=1"
         cm = New SqlCommand(Sql, DB_CONNECT)
         cm.ExecuteNonQuery()
         cm.Dispose()
-
-        DB_CONNECT.Close()
+        Finally
+            DB_CONNECT.Close()
+        End Try
 
     End Sub
 
@@ -704,6 +709,7 @@ Module ZenviVex_Lib3
 
         DB_CONNECT = New SqlConnection(DB_Sql_Cons)
         DB_CONNECT.Open()
+        Try
         Sql = "UPDATE m30_collection SET m30_syncflg=1"
         cm = New SqlCommand(Sql, DB_CONNECT)
         cm.ExecuteNonQuery()
@@ -729,8 +735,9 @@ Module ZenviVex_Lib3
         cm = New SqlCommand(Sql, DB_CONNECT)
         cm.ExecuteNonQuery()
         cm.Dispose()
-
-        DB_CONNECT.Close()
+        Finally
+            DB_CONNECT.Close()
+        End Try
 
     End Sub
 
@@ -747,13 +754,14 @@ Module ZenviVex_Lib3
         DB_CONNECT = New SqlConnection(DB_Sql_Cons)
         DB_CONNECT.Open()
 
+        Try
         Sql = "UPDATE m31_bookshelf SET m31_syncflg=1"
         cm = New SqlCommand(Sql, DB_CONNECT)
         cm.ExecuteNonQuery()
         cm.Dispose()
-
-
-        DB_CONNECT.Close()
+        Finally
+            DB_CONNECT.Close()
+        End Try
 
     End Sub
 
@@ -771,13 +779,14 @@ Module ZenviVex_Lib3
         DB_CONNECT = New SqlConnection(DB_Sql_Cons)
         DB_CONNECT.Open()
 
+        Try
         Sql = "UPDATE d01_lend SET d01_syncflg=1"
         cm = New SqlCommand(Sql, DB_CONNECT)
         cm.ExecuteNonQuery()
         cm.Dispose()
-
-
-        DB_CONNECT.Close()
+        Finally
+            DB_CONNECT.Close()
+        End Try
 
     End Sub
 
