@@ -81,12 +81,13 @@ Module ZenviVex_Lib3
         ' If the age query returns no row, Timer keeps 900, which is not over 1800, so the lock is
         ' not taken.
         Timer = 900
+        Dim con As SqlConnection = Nothing
         Try
 
             '------------------------------------
             ' Connection
             '------------------------------------
-            Dim con As New SqlConnection(DB_Sql_Cons)
+            con = New SqlConnection(DB_Sql_Cons)
             Dim com As SqlCommand
             Dim rdr As SqlDataReader
 
@@ -141,6 +142,8 @@ Module ZenviVex_Lib3
 
 
         Catch ex As Exception
+        Finally
+            If con IsNot Nothing Then con.Close()
         End Try
         Return (flg)
     End Function
@@ -167,6 +170,7 @@ Module ZenviVex_Lib3
             com = New SqlCommand(Sql, con)
             com.ExecuteNonQuery()
             com.Dispose()
+            con.Close()
 
         Catch ex As Exception
         End Try
@@ -335,6 +339,7 @@ Module ZenviVex_Lib3
                 com.Dispose()
 
             Catch ex As Exception
+                con.Close()
                 Return (False)
             End Try
             con.Close()
@@ -498,6 +503,7 @@ Module ZenviVex_Lib3
 
                 End If
             Catch ex As Exception
+                con.Close()
                 Return (flag)
             End Try
 
@@ -830,6 +836,7 @@ Module ZenviVex_Lib3
                 Catch ex2 As Exception
 
                 End Try
+                con.Close()
                 Return (0)
             End Try
 
