@@ -62,6 +62,7 @@ Module ZenviVex_Lib3_d01
                             ' ResetNewDbSync_d01 receives the force value before it is cleared.
                             ResetNewDbSync_d01(resF_d01_Force)
                             resF_d01_Force = 0
+                            resF_d01_old = 0
                         Case 2
                             send_d01_code_block_LP(d01_code_list_send_mode, resF)
                         Case 3
@@ -115,6 +116,7 @@ Module ZenviVex_Lib3_d01
                 db_cmd.Dispose()
 
             Catch e As Exception
+                DB_Sql_Con.Close()
                 Return False
             End Try
             DB_Sql_Con.Close()
@@ -131,6 +133,7 @@ Module ZenviVex_Lib3_d01
         Dim code As Long
         Dim DB_Sql_Con As SqlClient.SqlConnection
         d01_code_block = ""
+        Dim code_start As Long = d01_code_last
         Try
             DB_Sql_Con = New SqlClient.SqlConnection(DB_Sql_Cons)
             DB_Sql_Con.Open()
@@ -165,12 +168,18 @@ Module ZenviVex_Lib3_d01
             db_cmd.Dispose()
             DB_Sql_Con.Close()
         Catch e As Exception
+            d01_code_last = code_start
+            If DB_Sql_Con IsNot Nothing Then DB_Sql_Con.Close()
+            Exit Sub
         End Try
         ' One code or none read means only the starting code came back and the list is finished,
         ' so mode advances. A failed send leaves mode unchanged and this step runs again next
         ' round.
         If 1 < code_no Then
-            If send_d01_code_block(resF) = False Then Exit Sub
+            If send_d01_code_block(resF) = False Then
+                d01_code_last = code_start
+                Exit Sub
+            End If
         Else
             mode -= 1
         End If
@@ -321,6 +330,7 @@ Module ZenviVex_Lib3_d01
         d01_data_block = ""
         Dim DB_Sql_Con As SqlClient.SqlConnection
         DB_Sql_Con = New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         DB_Sql_Con.Open()
         Dim db_cmd As SqlClient.SqlCommand
         Dim db_source As String
@@ -371,6 +381,11 @@ Module ZenviVex_Lib3_d01
         Loop
         db_reader.Close()
         db_cmd.Dispose()
+        Catch e As Exception
+            DB_Sql_Con.Close()
+            DB_Sql_Con.Dispose()
+            Return 0
+        End Try
         DB_Sql_Con.Close()
         DB_Sql_Con.Dispose()
         Try
