@@ -44,7 +44,7 @@ Module ZenviVex_Lib3_m05
                         If resF_m05_Force <> 1 Then m05_data_sync_Set()
                         resF_m05_old = 1
                     End If
-                    ' Modes count down one per pass. Mode 5 marks every record, 4 sends the lowest
+                    ' Modes count down one per pass. Mode 5 marks every record unless force is 1, 4 sends the lowest
                     ' code, 3 sends the highest, 2 sends the code list in blocks, and 1 resets the
                     ' server request and leaves mode 0.
                     Select Case m05_code_list_send_mode
@@ -90,10 +90,12 @@ Module ZenviVex_Lib3_m05
     Private Sub send_m05_code_block_LP(ByRef mode As Integer, ByVal resF As Integer)
         Dim bcnt As Integer = 0
         Dim code As Integer
+        Dim code_start As Long = m05_code_last
 
         m05_code_block = ""
+        Dim DB_Connect_m05 As SqlConnection = Nothing
         Try
-            Dim DB_Connect_m05 As New SqlConnection(DB_Sql_Cons)
+            DB_Connect_m05 = New SqlConnection(DB_Sql_Cons)
             DB_Connect_m05.Open()
             Dim sql_string As String
             ' The >= makes each block restart at the last code of the previous block, sent in full
@@ -123,12 +125,19 @@ Module ZenviVex_Lib3_m05
             DB_Command_m05.Dispose()
             DB_Connect_m05.Close()
         Catch ex As Exception
+            m05_code_last = code_start
+            Exit Sub
+        Finally
+            If DB_Connect_m05 IsNot Nothing Then DB_Connect_m05.Dispose()
         End Try
 
-        ' A block with one row holds only the repeated code from the previous block, so one row or
-        ' none ends the list and moves to mode 1.
-        If bcnt > 1 Then
-            If send_m05_code_block(resF) = False Then Exit Sub
+        ' After the first block, a block with one row holds only the repeated code from the
+        ' previous block, so one row or none ends the list and moves to mode 1.
+        If bcnt > 1 Or (bcnt = 1 And code_start < 0) Then
+            If send_m05_code_block(resF) = False Then
+                m05_code_last = code_start
+                Exit Sub
+            End If
         Else
             mode -= 1
         End If
@@ -196,6 +205,10 @@ Module ZenviVex_Lib3_m05
     End Sub
 
     Private Sub send_m05_code_block_UP(ByRef mode As Integer, ByVal resF As Integer)
+        If resF_m05_Force = 1 Then
+            mode -= 1
+            Exit Sub
+        End If
         Dim DB_Connect_m05 As New SqlConnection(DB_Sql_Cons)
         DB_Connect_m05.Open()
         Dim sql_string As String
