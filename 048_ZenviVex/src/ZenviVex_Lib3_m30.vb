@@ -78,9 +78,9 @@ Module ZenviVex_Lib3_m30
                 ' 3, 2, 1.
                 If res_mainte_m44 = 1 Or resF_m30_Force > 0 Or m30_code_list_send_mode > 0 Then
 
-                    ' resF_m30_old is Private to this module and is only ever set to 1 here. The
-                    ' mode-5 setup (cursor reset and full flag set) therefore runs on the first
-                    ' code-list request after load, and later requests reuse the current mode.
+                    ' resF_m30_old is Private to this module. It is set to 1 here and cleared when
+                    ' step 1 closes the run, so the mode-5 setup (cursor reset and full flag set)
+                    ' runs at the start of each code-list run.
                     If resF_m30_old = 0 Then
                         m30_code_list_send_mode = 5
 
@@ -101,6 +101,7 @@ Module ZenviVex_Lib3_m30
                         Case 1
                             ResetRRcv_m30()
                             m30_code_list_send_mode -= 1
+                            resF_m30_old = 0
                             ' resF_m30_Force is passed on before it is cleared, so a forced run is
                             ' reported only once.
                             ResetNewDbSync_m30(resF_m30_Force)
@@ -170,6 +171,7 @@ Module ZenviVex_Lib3_m30
 
         m30_code_block = ""
         i = 0
+        Dim first_block As Boolean = (m30_code_last = "")
 
         Try
             Dim Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons)
@@ -227,9 +229,9 @@ Module ZenviVex_Lib3_m30
 
         ' Greater than 1, not 0, because the query uses >= on m30_code_last, so each block starts
         ' with the last code of the previous one. A result of only that repeated code (i = 1)
-        ' means nothing new is left, and mode moves on to 1. A failed query leaves i at 0 and also
-        ' moves on.
-        If i > 1 Then
+        ' means nothing new is left, and mode moves on to 1. The first block has no repeated
+        ' code, so one code is enough there. A failed query leaves i at 0 and also moves on.
+        If i > 1 Or (i = 1 And first_block) Then
 
             If send_m30_code_block(resF) = False Then
                 Exit Sub
@@ -523,6 +525,7 @@ Module ZenviVex_Lib3_m30
 
         Sql_Con.Open()
 
+        Try
         For i = 0 To SyncCount_m30_data - 1     '### 改造番号
 
             If make_m30_data_block_Read1(Sql_Con, m30_code, m30_j23_code, m30_j23_ksno) = False Then
@@ -549,18 +552,22 @@ Module ZenviVex_Lib3_m30
             Add_db_j23_codes(m30_j23_code)
 
         Next
-
+        Finally
         Sql_Con.Close()
 
         Sql_Con.Dispose()
+        End Try
 
         Try
             If db_m30_codes_n > 0 Then
                 If send_m30_data_block(resF) Then
                     reset_m30_data_sync()
+                Else
+                    m30_code_list_str = ""
                 End If
             Else
                 send_m30_data_none(resF)
+                m30_code_list_str = ""
             End If
 
         Catch ex As Exception
@@ -968,7 +975,7 @@ Module ZenviVex_Lib3_m30
             Else
                 m30_data_block_1 += ",NULL"
             End If
-            m30_data_block_1 += ",'" & reader.GetSqlString(32).Value & "'"
+            m30_data_block_1 += ",'" & SqlStrConv2(reader.GetSqlString(32).Value) & "'"
             m30_data_block_1 += "," & reader.GetSqlInt16(33).ToString
             m30_data_block_1 += ",'" & reader.GetSqlDateTime(34).Value.ToString("yyyy/MM/dd") & "'"
             m30_data_block_1 += "," & reader.GetSqlInt16(35).ToString
@@ -976,7 +983,7 @@ Module ZenviVex_Lib3_m30
             m30_data_block_1 += ",'" & reader.GetSqlDateTime(37).Value.ToString("yyyy/MM/dd") & "'"
             m30_data_block_1 += ",'" & reader.GetSqlDateTime(38).Value.ToString("yyyy/MM/dd") & "'"
             m30_data_block_1 += ",'" & "2100/01/01" & "'"
-            m30_data_block_1 += ",'" & reader.GetSqlString(41).Value & "'"
+            m30_data_block_1 += ",'" & SqlStrConv2(reader.GetSqlString(41).Value) & "'"
 
             m30_data_block_1 += vbLf
 
