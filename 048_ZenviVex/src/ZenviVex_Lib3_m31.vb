@@ -11,6 +11,8 @@ Module ZenviVex_Lib3_m31
         ' reported.
         If (NET_syncFlg = 0) Then
             resF_m31_Force = GoForce
+            resF_m31_old = 0
+            Reset_m31_control_list_cd()
             ' A VB array bound is the upper index, so this gives SyncCount_m31_data + 1 slots.
             ' That covers the TOP SyncCount_m31_data rows read by send_m31_data_block_LP.
             db_m31_codes_m05 = New Integer(SyncCount_m31_data) {}
@@ -109,8 +111,8 @@ Module ZenviVex_Lib3_m31
         Dim ov_db_str As String
         Dim readed_count As Integer = 0
         m31_code_block = ""
+        Dim conSl As New SqlClient.SqlConnection(DB_Sql_Cons)
         Try
-            Dim conSl As New SqlClient.SqlConnection(DB_Sql_Cons)
             conSl.Open()
             ' Paging by key: only keys above the last sent key, in ascending order, so ov_db ends
             ' on the largest key in the block.
@@ -137,8 +139,11 @@ Module ZenviVex_Lib3_m31
             sqlCom.Dispose()
             conSl.Close()
         Catch s As Exception
+            Exit Sub
+        Finally
+            conSl.Dispose()
         End Try
-        If (readed_count > 1) Then
+        If (readed_count > 0) Then
             If (send_m31_code_block(resF) = False) Then
                 Exit Sub
             End If
@@ -218,10 +223,10 @@ Module ZenviVex_Lib3_m31
     Private Sub send_m31_code_block_UP(ByRef mode As Integer, ByVal resF As Integer)
         Dim conSl As New SqlClient.SqlConnection(DB_Sql_Cons)
         conSl.Open()
-        ' Marks every row pending for the data phase.
+        ' Unless force is 1, marks every row pending for the data phase.
         Dim SQLstr As String = "UPDATE m31_bookshelf SET m31_syncflg=1"
         Dim sqlCom As New SqlClient.SqlCommand(SQLstr, conSl)
-        sqlCom.ExecuteNonQuery()
+        If (resF_m31_Force <> 1) Then sqlCom.ExecuteNonQuery()
         sqlCom.Dispose()
         conSl.Close()
         mode -= 1
@@ -238,7 +243,7 @@ Module ZenviVex_Lib3_m31
             Dim SQLstr As String
             ' Deletion entries for codes that are still in m31_bookshelf are removed before the
             ' batch is built.
-            SQLstr = "DELETE FROM del_m31_bookshelf WHERE del_m31_m05_code IN ( SELECT m31_m05_code FROM m31_bookshelf) AND del_m31_code IN ( SELECT m31_code FROM m31_bookshelf)"
+            SQLstr = "DELETE FROM del_m31_bookshelf WHERE EXISTS ( SELECT 1 FROM m31_bookshelf WHERE m31_bookshelf.m31_m05_code=del_m31_bookshelf.del_m31_m05_code AND m31_bookshelf.m31_code=del_m31_bookshelf.del_m31_code)"
 
             Dim sqlCom As New SqlClient.SqlCommand(SQLstr, conSl)
             sqlCom.ExecuteNonQuery()
@@ -309,6 +314,7 @@ Module ZenviVex_Lib3_m31
         db_m31_codes_n = 0
         m31_data_block = ""
         Dim conSl As New SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         conSl.Open()
         Dim SQLstr As String = "SELECT TOP " + SyncCount_m31_data.ToString + " m31_m05_code,m31_code,m31_name,m31_image," + db_m05_m31_cast_str + " FROM m31_bookshelf WHERE m31_syncflg>0 ORDER BY " + db_m05_m31_cast_str
         sqlComD = New SqlClient.SqlCommand(SQLstr, conSl)
@@ -330,7 +336,9 @@ Module ZenviVex_Lib3_m31
         readerD.Close()
         sqlComD.Dispose()
         conSl.Close()
+        Finally
         conSl.Dispose()
+        End Try
         Try
             If (db_m31_codes_n > 0) Then
                 ' Sync flags are lowered only after the server accepts the block; on failure the
