@@ -258,6 +258,7 @@ Public Module JboxV5R2_Backup
         Dim aFs As New System.IO.FileStream(fn, IO.FileMode.Create)
         Dim zw As New ZipOutputStream(aFs)
         Dim ze As ZipEntry
+        Try
 
         ' Every entry after this is encrypted. DbRestoreDataCheck and DbRestoreData open archives
         ' with the same literal.
@@ -278,10 +279,12 @@ Public Module JboxV5R2_Backup
             DbDumpTableZip(tb, zw, tn, ver, BackupStatusMsg)
             If BackupBreak = True Then Exit For
         Next
+        Finally
         ' The streams are closed before the delete so the file is no longer held open. An aborted
         ' backup leaves no file.
         zw.Close()
         aFs.Close()
+        End Try
         If BackupBreak Then System.IO.File.Delete(fn)
         Cursor.Current = Cursors.Default
     End Sub
@@ -393,8 +396,8 @@ Public Module JboxV5R2_Backup
                 MsgBox("バックアップファイルが読めません。" & vbCrLf & _
                        "情報ＢＯＸ V5R2 のデータでないかバックアップデータが壊れている可能性があります。", 0, "データリストア")
             End Try
-            zr.Close()
-            I.Close()
+            If zr IsNot Nothing Then zr.Close()
+            If I IsNot Nothing Then I.Close()
         End If
 
         Return huruki_ok
@@ -435,6 +438,7 @@ Public Module JboxV5R2_Backup
         ver = 0
 
         Dim strSQL As String
+        Try
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
 
@@ -478,10 +482,12 @@ Public Module JboxV5R2_Backup
             End If
         Loop
 
+        Finally
         '接続オブジェクトの破棄
-        SQL_Con.Close()
+        If SQL_Con IsNot Nothing Then SQL_Con.Close()
         zr.Close()
         I.Close()
+        End Try
 
         ' After an abort, all data tables are emptied. The flag is then reset so the next run
         ' starts unaborted.
@@ -543,7 +549,7 @@ Public Module JboxV5R2_Backup
                         z = z + 1
                         dats = d(z)
                         If Left(dats, 3) = "---" Then Exit While
-                        dats = dats.Replace("\n", vbCrLf).Replace("\\", "\").Replace("\\", "\").Replace(vbCrLf, "\n")
+                        dats = UnescapeDumpLine(dats)
                         ' Rows that fail RowValuesRegex are skipped without notice.
                         If Not RowValuesRegex.IsMatch(dats) Then Continue While
                         ' The column list comes from the header, so inserts go by column name, not
@@ -578,6 +584,30 @@ Public Module JboxV5R2_Backup
             End If
         End If
     End Sub
+
+    ''' <summary>
+    ''' Reverses the row escaping of DbDumpTableZip in one pass: \\ becomes \ and \n becomes a line break.
+    ''' </summary>
+    Private Function UnescapeDumpLine(ByVal s As String) As String
+        Dim sb As New System.Text.StringBuilder(s.Length)
+        Dim k As Integer = 0
+        While k < s.Length
+            If s(k) = "\"c AndAlso k + 1 < s.Length Then
+                If s(k + 1) = "\"c Then
+                    sb.Append("\"c)
+                    k = k + 2
+                    Continue While
+                ElseIf s(k + 1) = "n"c Then
+                    sb.Append(vbCrLf)
+                    k = k + 2
+                    Continue While
+                End If
+            End If
+            sb.Append(s(k))
+            k = k + 1
+        End While
+        Return sb.ToString()
+    End Function
 
     ''' <summary>
     ''' 　　DBテーブルのダンプ（ZipFile）
