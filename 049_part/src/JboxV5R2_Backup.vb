@@ -264,6 +264,14 @@ Public Module JboxV5R2_Backup
                 If BackupBreak Then File.Delete(fn)
             Catch ex As Exception
                 fsok = False
+                Try
+                    If zw IsNot Nothing Then zw.Close()
+                Catch
+                End Try
+                Try
+                    BackupStream.Close()
+                Catch
+                End Try
                 MsgBox("バックアップファイルの作成中にエラーが発生しました。" & _
                        vbCrLf & "ファイルの作成中に「メディアの容量が一杯になった」または「書き込みに失敗しました」。" & _
                        vbCrLf & "バックアップ先の残り容量を確認してください。" & _
@@ -404,6 +412,8 @@ Public Module JboxV5R2_Backup
         tn = zr.GetNextEntry()
         If tn Is Nothing = True Then
             MsgBox("バックアップデータが壊れています。")
+            zr.Close()
+            BackupStream.Close()
             Return False
         End If
         RestoreStatusTtl.Text = "データベース読込中"
@@ -411,6 +421,7 @@ Public Module JboxV5R2_Backup
 
         '全データを削除する
         SQL_Con = New SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con.Open()
         'ユーザー管理テーブルはm22_user/m21_user両方処理は自動更新によるトリガー処理に任せる
         str_SQL = "SELECT COUNT(*) FROM d01_lend" '※ジャーナル記録によるトリガー処理を外す為とデーターが多い場合の負荷軽減の為全件据え置きを消去する前に抽出せずに削除する
@@ -454,10 +465,12 @@ Public Module JboxV5R2_Backup
                 Exit Do
             End If
         Loop
+        Finally
         SQL_Con.Close()
 
         zr.Close()
         BackupStream.Close()
+        End Try
 
         ' ClearDbData also empties s00_version, which removes the marker row inserted above.
         If BackupBreak Then
@@ -607,7 +620,7 @@ Public Module JboxV5R2_Backup
                         line = bc(po)
                         If Left(line, 3) = "---" Then Exit Do
                         '改行コード,¥,"を処理する
-                        line = line.Replace("\n", vbCrLf).Replace("\\", "\").Replace("\\", "\").Replace(vbCrLf, "\n")
+                        line = Regex.Replace(line, "\\[\\n]", Function(m As Match) If(m.Value = "\n", vbCrLf, "\"))
                         ' Only comma lists of NULL, single-quoted strings with doubled quotes, or
                         ' plain numbers pass, so the line goes into VALUES (...) as exactly one
                         ' row. A rejected line throws after this table was deleted and earlier
@@ -698,6 +711,7 @@ Public Module JboxV5R2_Backup
 
         If table.Length > 0 Then
             SQL_Con = New SqlConnection(DB_Sql_Cons)
+            Try
             SQL_Con.Open()
             ' The count is read in a separate statement before SELECT *, so it can differ from the
             ' number of rows written. It feeds the progress text and the n: line.
@@ -746,10 +760,9 @@ Public Module JboxV5R2_Backup
                             Case "nvarchar"
                                 records = records & ",'" & SQL_Sdr.GetSqlString(i).Value.Replace("'", "''") & "'"
                             Case "datetime"
-                                ' SqlDateTime.ToString follows the current culture, so restore
-                                ' relies on SQL Server parsing the date text in this machine's
-                                ' format.
-                                records = records & ",'" & SQL_Sdr.GetSqlDateTime(i).ToString & "'"
+                                ' The date is written in ISO 8601 form with milliseconds, which
+                                ' SQL Server parses independently of this machine's format.
+                                records = records & ",'" & SQL_Sdr.GetDateTime(i).ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture) & "'"
                             Case "decimal"
                                 ' Str() always uses "." as the decimal point and puts a space
                                 ' before non-negative numbers. IsValueList accepts that space
@@ -780,8 +793,10 @@ Public Module JboxV5R2_Backup
                 ' deletes the file.
                 If BackupBreak Then Exit Do
             Loop
-            SQL_Sdr.Close()
+            Finally
+            If SQL_Sdr IsNot Nothing Then SQL_Sdr.Close()
             SQL_Con.Close()
+            End Try
             If ar_lnum < 1 Then
                 ' An empty table gets "Dummy" where the column line would be. The entry still has
                 ' five lines, and restore reads n:0 and empties the table.
