@@ -122,18 +122,24 @@ Partial Public Class JboxV5VerupJboxV5
                     End If
 
                     myRes = CType(myHr.GetResponse(), HttpWebResponse)
-                    myStm = myRes.GetResponseStream()
-                    myBr = New BinaryReader(myStm)
-                    myFsw = File.Create(myFn & "ww")
-                    myBw = New BinaryWriter(myFsw)
+                    Using myRes
+                        myStm = myRes.GetResponseStream()
+                        Using myStm
+                            myBr = New BinaryReader(myStm)
+                            myFsw = File.Create(myFn & "ww")
+                            Using myFsw
+                                myBw = New BinaryWriter(myFsw)
 
-                    myBw.Write(myBr.ReadBytes(104857600))  '100Meg
+                                myBw.Write(myBr.ReadBytes(104857600))  '100Meg
 
-                    '--後片付け
-                    myBw.Close()
-                    myBr.Close()
-                    myFsw.Close()
-                    myStm.Close()
+                                '--後片付け
+                                myBw.Close()
+                                myBr.Close()
+                                myFsw.Close()
+                                myStm.Close()
+                            End Using
+                        End Using
+                    End Using
 
                     If File.Exists(myFn) Then
                         File.Delete(myFn)
