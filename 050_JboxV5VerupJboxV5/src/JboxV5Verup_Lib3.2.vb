@@ -74,6 +74,7 @@ Module JboxV5Verup_Lib3
                 sql_reader.Close()
                 sql_commnd.Dispose()
             Catch ex As Exception
+                nccn.Close()
                 Return False
             End Try
             nccn.Close()
