@@ -91,6 +91,7 @@ Module JboxV5Verup_Lib3
                 dr.Close()
                 cmd.Dispose()
             Catch ex As Exception
+                cn.Close()
                 Return False
             End Try
             cn.Close()
@@ -141,9 +142,9 @@ Module JboxV5Verup_Lib3
         Next
 
         objDrv = ObjCls.GetDrive(Path.GetPathRoot(Application.StartupPath))
-        Dsk_TS = CLng(objDrv.FreeSpace) / 1024 / 1024
+        Dsk_TS = CLng(objDrv.TotalSize) / 1024 / 1024
         Dsk_AS = CLng(objDrv.AvailableSpace) / 1024 / 1024
-        Dsk_FS = CLng(objDrv.TotalSize) / 1024 / 1024
+        Dsk_FS = CLng(objDrv.FreeSpace) / 1024 / 1024
 
         UserID = NET_m13_code
         UserPC = UrlEncode(MachineName, enc)
