@@ -110,7 +110,7 @@ Partial Public Class StartUp
                 conn.Open()
 
                 '★DB生成
-                sql = "create database jboxv2 on (name = jboxv2,filename = '" & _
+                sql = "if db_id('jboxv2') is null create database jboxv2 on (name = jboxv2,filename = '" & _
                       root & "SQL\jboxv2.mdf')" & _
                     "log    on (name = jboxv2_tst_log, filename = '" & _
                       root & "SQL\jboxv2_log.ldf')"
@@ -120,7 +120,7 @@ Partial Public Class StartUp
 
                 '★ログインID現況
                 sqlcmd = New SqlCommand( _
-                    "sp_addlogin 'jboxv2','<JBOXV2_PASSWORD>','jboxv2',null,0xD76A2D0685CD2E4BAF7674E25B1E9798", _
+                    "if suser_sid('jboxv2') is null exec sp_addlogin 'jboxv2','<JBOXV2_PASSWORD>','jboxv2',null,0xD76A2D0685CD2E4BAF7674E25B1E9798", _
                     conn)
                 sqlcmd.ExecuteNonQuery()
                 sqlcmd.Dispose()
@@ -129,7 +129,7 @@ Partial Public Class StartUp
                 sqlcmd.ExecuteNonQuery()
                 sqlcmd.Dispose()
 
-                sqlcmd = New SqlCommand("sp_grantdbaccess jboxv2", conn)
+                sqlcmd = New SqlCommand("if user_id('jboxv2') is null exec sp_grantdbaccess jboxv2", conn)
                 sqlcmd.ExecuteNonQuery()
                 sqlcmd.Dispose()
 
