@@ -51,9 +51,10 @@ Public Class JboxV5VerupLunch
 
         If cb_TEST.Checked Then
             VersionURI_Base &= "TEST/"
+            VersionURI = VersionURI_Base & "JboxV5Lunch_Ver.txt"
         End If
 
-        Dim uristream As IO.Stream
+        Dim uristream As IO.Stream = Nothing
         Try
             uristream = wclient.OpenRead(VersionURI)
             Dim sReader As StreamReader = New StreamReader(uristream)
@@ -76,6 +77,9 @@ Public Class JboxV5VerupLunch
             Me.Close()
 
         Catch ex As Exception
+        Finally
+            If uristream IsNot Nothing Then uristream.Close()
+            wclient.Dispose()
         End Try
 
         Me.Dispose()
