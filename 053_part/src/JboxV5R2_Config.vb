@@ -74,6 +74,7 @@ Public Module JboxV5R2_Config
 
         ' Opening the writer replaces any existing file.
         xw = New XmlTextWriter(ConfigFileName, System.Text.Encoding.UTF8)
+        Try
         xw.Formatting = Formatting.Indented
         xw.Indentation = 4
 
@@ -116,7 +117,9 @@ Public Module JboxV5R2_Config
         xw.WriteEndElement()
         xw.WriteEndDocument()
         xw.Flush()
-        xw.Close()
+        Finally
+            xw.Close()
+        End Try
 
 
     End Sub
@@ -166,7 +169,9 @@ Public Module JboxV5R2_Config
             If ans = DialogResult.Yes Then
 
 
-                CreateConfig()
+                If CreateConfig() = False Then
+                    Return False
+                End If
             Else
                 MsgBox("情報ＢＯＸを終了します。" & vbCrLf &
                        "設定ファイルが無いため次回も起動できません。" & vbCrLf &
