@@ -596,6 +596,7 @@ Partial Public Module JboxV5R2_Init
                 SQL = "CREATE TABLE f02_OsusumeBooks" & _
                     "(ii SMALLINT NOT NULL DEFAULT 0 , " & _
                     "jj SMALLINT NOT NULL DEFAULT 0 ," & _
+                    "nn SMALLINT NOT NULL DEFAULT 0 , " & _
                     "xx SMALLINT NOT NULL DEFAULT 0 , " & _
                     "ksno VARCHAR(64) NOT NULL DEFAULT '', " & _
                     "msg VARCHAR(1024) NOT NULL DEFAULT '',f02_updtime DATETIME " & " NOT NULL DEFAULT getDate(), f02_syncflg SMALLINT NOT NULL DEFAULT 1) "
