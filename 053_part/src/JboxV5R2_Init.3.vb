@@ -23,6 +23,7 @@ Partial Public Module JboxV5R2_Init
         Dim SQL_Cnt As Integer
         Dim SQL_Fix As Boolean = False
         Dim SQL_Fix2 As Boolean = False
+        Dim SQL_Ins As Boolean = False
         Dim SQL_Str As String
         SQL_Str = "SELECT TOP 1 * FROM d03_reserve"
 
@@ -43,6 +44,7 @@ Partial Public Module JboxV5R2_Init
                 SQL_Str = "INSERT INTO d03_reserve(d03_code,d03_valid)VALUES(999,1)"
                 SQL_Cmd = New SqlCommand(SQL_Str, SQL_Con)
                 SQL_Cmd.ExecuteNonQuery()
+                SQL_Ins = True
             Catch ex As Exception
 
             Finally
@@ -68,11 +70,13 @@ Partial Public Module JboxV5R2_Init
 
         '空データ
         SQL_Str = "DELETE FROM d03_reserve WHERE d03_code=999 AND d03_valid=1"
-        ' This delete runs on every call, whether or not the throwaway row was inserted above. It
+        ' This delete runs only when the throwaway row was inserted above. It
         ' removes any row with d03_code 999 and d03_valid 1.
-        SQL_Cmd = New SqlCommand(SQL_Str, SQL_Con)
-        SQL_Cmd.ExecuteNonQuery()
-        SQL_Cmd.Dispose()
+        If SQL_Ins Then
+            SQL_Cmd = New SqlCommand(SQL_Str, SQL_Con)
+            SQL_Cmd.ExecuteNonQuery()
+            SQL_Cmd.Dispose()
+        End If
 
         ' Errors from the ALTER, such as the column already existing, are ignored.
         If SQL_Fix2 = False Then
@@ -288,6 +292,7 @@ Partial Public Module JboxV5R2_Init
         ' A connection with an open SqlDataReader cannot run another command unless MARS is
         ' enabled, so the updates inside the read loops go through this second connection.
         SQL_Con2 = New SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con2.Open()
 
 
@@ -356,8 +361,10 @@ Partial Public Module JboxV5R2_Init
 
         End If
 
+        Finally
         SQL_Con2.Close()
         SQL_Con2.Dispose()
+        End Try
 
     End Sub
 
