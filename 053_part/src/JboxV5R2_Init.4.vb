@@ -424,6 +424,7 @@ Partial Public Module JboxV5R2_Init
 
             SQL_Con2.Open()
 
+            Try
             '0から9,:,-,/,;,+に半角をあてはめる
             mod_01101_d01_lend_hankaku_2(SQL_Con, SQL_Con2, "０", lbf)
             mod_01101_d01_lend_hankaku_2(SQL_Con, SQL_Con2, "１", lbf)
@@ -441,8 +442,14 @@ Partial Public Module JboxV5R2_Init
             mod_01101_d01_lend_hankaku_2(SQL_Con, SQL_Con2, "；", lbf)
             mod_01101_d01_lend_hankaku_2(SQL_Con, SQL_Con2, "＋", lbf)
 
+            Finally
             SQL_Con2.Close()
             SQL_Con2.Dispose()
+            End Try
+
+            If lbf.Text <> "" Then
+                Exit Sub
+            End If
 
             ' Errors here are swallowed, so a failed marker INSERT only means the conversion runs
             ' again. That is harmless because converted rows no longer match.
@@ -606,6 +613,7 @@ Partial Public Module JboxV5R2_Init
 
             SQL_Con2.Open()
 
+            Try
             '0から9,:,-,/,;,+に半角をあてはめる
             mod_01202_d02_return_hankaku_2(SQL_Con, SQL_Con2, "０", lbf)
             mod_01202_d02_return_hankaku_2(SQL_Con, SQL_Con2, "１", lbf)
@@ -623,8 +631,14 @@ Partial Public Module JboxV5R2_Init
             mod_01202_d02_return_hankaku_2(SQL_Con, SQL_Con2, "；", lbf)
             mod_01202_d02_return_hankaku_2(SQL_Con, SQL_Con2, "＋", lbf)
 
+            Finally
             SQL_Con2.Close()
             SQL_Con2.Dispose()
+            End Try
+
+            If lbf.Text <> "" Then
+                Exit Sub
+            End If
 
             Try
                 SQL_ver = "INSERT INTO s00_version (k) VALUES ('" & SQL_ver & "')"
