@@ -65,7 +65,7 @@ Partial Public Module JboxV5R2_Init
                         & "IF @d01_code_w > 0" & vbCrLf _
                         & " BEGIN" & vbCrLf _
                         & "  UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" & vbCrLf _
-                        & "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" & vbCrLf _
+                        & "  UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" & vbCrLf _
                         & " END" & vbCrLf _
                         & "IF @d01_code_w=0" & vbCrLf _
                         & " BEGIN" & vbCrLf _
@@ -73,7 +73,7 @@ Partial Public Module JboxV5R2_Init
                         & "  IF @d01_code_w > 0" & vbCrLf _
                         & "   BEGIN" & vbCrLf _
                         & "    UPDATE d01_lend   SET d01_d02_code=@d02_code WHERE d01_code=@d01_code_w" & vbCrLf _
-                        & "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=@d02_returnday WHERE d02_code=@d02_code" & vbCrLf _
+                        & "    UPDATE d02_return SET d02_d01_code=@d01_code_w,d02_d01_lendday=(SELECT d01_lendday FROM d01_lend WHERE d01_code=@d01_code_w) WHERE d02_code=@d02_code" & vbCrLf _
                         & "   END" & vbCrLf _
                         & " END" & vbCrLf _
                         & "IF @d01_code_w=0" & vbCrLf _
@@ -242,8 +242,9 @@ Partial Public Module JboxV5R2_Init
             '-----
             Dim SQL_Con2 As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
             SQL_Con2.Open()
-            ' This call is outside any Try. A failure here propagates, and the marker below is not
-            ' written.
+            ' A failure in these calls propagates after the second connection is closed, and the
+            ' marker below is not written.
+            Try
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "０")
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "１")
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "２")
@@ -259,8 +260,10 @@ Partial Public Module JboxV5R2_Init
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "／")
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "；")
             mod_01302_d03_reserve_hankaku_2(SQL_Con, SQL_Con2, "＋")
+            Finally
             SQL_Con2.Close()
             SQL_Con2.Dispose()
+            End Try
 
             '--------------------------------------------------
             Try
@@ -369,7 +372,7 @@ Partial Public Module JboxV5R2_Init
         ststus_msg.Text = msg
         Application.DoEvents()
 
-        sql_str = "SELECT d02_code,d02_returnday,d02_d01_lendday,d01_lenddaytime FROM d02_return JOIN d01_lend ON d01_code=d02_d01_code WHERE d02_d01_lendday<>d01_lendday"
+        sql_str = "UPDATE d02_return SET d02_d01_lendday=d01_lendday FROM d02_return JOIN d01_lend ON d01_code=d02_d01_code WHERE d02_d01_lendday<>d01_lendday"
         sql_com = New SqlCommand(sql_str, SQL_Con)
         sql_com.ExecuteNonQuery()
         sql_com.Dispose()
