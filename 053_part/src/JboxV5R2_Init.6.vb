@@ -18,8 +18,8 @@ Partial Public Module JboxV5R2_Init
         ' This lets the label repaint before the SQL calls block the UI thread.
         Application.DoEvents()
 
-        ' An exception in any statement ends the remaining updates without a report. Statements
-        ' already run stay applied, because no transaction is used.
+        ' An exception in any statement ends the remaining updates and is reported in a message
+        ' box. Statements already run stay applied, because no transaction is used.
         Try
             ' Each update applies only while all three components are still 0, so colours already
             ' set are kept and a rerun changes nothing. A colour deliberately stored as 0,0,0 is
@@ -119,7 +119,7 @@ Partial Public Module JboxV5R2_Init
             SqlCom.Dispose()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' The label is reset even when an update failed.
         ststus_msg.Text = "更新中"
@@ -191,7 +191,7 @@ Partial Public Module JboxV5R2_Init
             SqlCom.Dispose()
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
         ' The label is reset even when an update failed.
         ststus_msg.Text = "更新中"
@@ -352,10 +352,10 @@ Partial Public Module JboxV5R2_Init
     End Sub
 
     Private Sub SkipFrm_SetMessage(ByVal Msg As String)
-        ' Restarting the count and closing the window makes every new message wait the full delay
+        ' Restarting the count and hiding the window makes every new message wait the full delay
         ' again.
         MsgControl_Count = 0
-        SkipFrm.Close()
+        SkipFrm.Hide()
         SkipFrm.InitCanSetMessage(Msg)
         MsgControl_Work = True
     End Sub
