@@ -30,6 +30,7 @@ Partial Public Module JboxV5R2_Init
 
         '一旦セッション切断
         con = New SqlConnection(DB_Sql_Cons)
+        Try
         con.Open()
 
         ' These two steps use a connection of their own, which is closed before the next one is
@@ -38,12 +39,15 @@ Partial Public Module JboxV5R2_Init
 
         Call Start_j23_book6_remaker(con)
 
+        Finally
         con.Close()
         con.Dispose()
+        End Try
 
         ' A second connection serves every remaining database step and stays open until all of
         ' them have run.
         con = New SqlConnection(DB_Sql_Cons)
+        Try
         con.Open()
 
         Call mod_00000_s00_version(con, ststus_msg, "データベースバージョン更新")
@@ -247,8 +251,10 @@ Partial Public Module JboxV5R2_Init
         End If
 
         ' Closed before the file moves, which take no connection.
+        Finally
         con.Close()
         con.Dispose()
+        End Try
 
         '09.10.13   印刷用　XLS ファイルをドキュメント配下に移動
         move_XLS()
