@@ -16,10 +16,13 @@ Module JboxV5R2_Lib2
         ConStr = JboxV5R2_Lib.DbConnectionString()
 
         Dim SQL_Con As SqlConnection = New SqlConnection(ConStr) 'SqlConnection を作成
-        SQL_Con.Open()
-        Stop_j23_book6_remaker2(SQL_Con)
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            SQL_Con.Open()
+            Stop_j23_book6_remaker2(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         System.Threading.Thread.Sleep(250)
 
     End Sub
