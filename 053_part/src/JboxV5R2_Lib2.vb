@@ -14,10 +14,12 @@ Public Module JboxV5R2_Lib2
         Dim SQL_Con As New SqlConnection(w_Constr)
         SQL_Con.Open()
 
-        Stop_j23_book6_remaker2(SQL_Con)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            Stop_j23_book6_remaker2(SQL_Con)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         System.Threading.Thread.Sleep(250)
     End Sub
     Public Sub Stop_j23_book6_remaker2(ByRef SQL_Con As SqlConnection)
@@ -150,6 +152,7 @@ Public Module JboxV5R2_Lib2
             w_SqlCmd.Parameters.AddWithValue("@j23_writerykeylist", If(ConvSrchKey(m24_m25_namey_all), ""))
             w_SqlCmd.ExecuteNonQuery()
         Catch ex As Exception
+            Throw
         Finally
             w_SqlCmd.Dispose()
         End Try
@@ -218,7 +221,7 @@ Public Module JboxV5R2_Lib2
                 m24_m25_nameykey = ConvSrchKey(j_m24_m25_namey(i))
                 If m24_m25_nameykey.Length < 1 Then m24_m25_nameykey = " "
 
-                ' A failed insert is swallowed and the loop goes on with the next entry.
+                ' A failed insert is passed on to the caller.
                 Try
                     w_Sql = "INSERT INTO m24_bookwriter " + _
                             "(m24_j23_code,m24_line,m24_m25_name,m24_m25_namey,m24_m36_code,m24_m25_namekey,m24_m25_nameykey,m24_syncflg)" + _
@@ -237,6 +240,7 @@ Public Module JboxV5R2_Lib2
                     w_sqlCmd.Parameters.AddWithValue("@m24_m25_nameykey", m24_m25_nameykey)
                     w_sqlCmd.ExecuteNonQuery()
                 Catch ex As Exception
+                    Throw
                 Finally
                     w_sqlCmd.Dispose()
                 End Try
