@@ -83,11 +83,10 @@ Public Module JboxV5R2_Lib3
                     "              FROM d03_reserve WHERE d03_valid=0 AND d03_d01_code<=0 AND d03_j23_code=" & j23_code.ToString & _
                     " AND d03_code<=" & d03_code.ToString _
             )
-            ' Counts distinct items already assigned to any reservation of the title, with no
-            ' d03_valid filter.
+            ' Counts distinct items already assigned to open valid reservations of the title.
             d03_mediatype_code = CheckReserveBookKeep_m22_get_sql_COUNT(SQL_Con, _
                     "SELECT COUNT(DISTINCT d03_m30_code)" & _
-                    " FROM d03_reserve WHERE d03_d02_code>0 AND d03_j23_code=" & j23_code.ToString _
+                    " FROM d03_reserve WHERE d03_valid=0 AND d03_d01_code<=0 AND d03_d02_code>0 AND d03_j23_code=" & j23_code.ToString _
             )
             ' Kept when assigned items reach the queue position: 2 items cover positions 1 and 2
             ' but not 3.
