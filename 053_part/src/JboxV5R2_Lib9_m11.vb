@@ -210,29 +210,29 @@ Public Module JboxV5R2_Lib9_m11
                     If SQL_Reader.Read() Then
                         Dim ret_I16 As SqlTypes.SqlInt16
                         ret_I16 = SQL_Reader.GetSqlInt16(0)
-                        ret_media_m17_normal_day(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normal_day(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(1)
-                        ret_media_m17_normal_max(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normal_max(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(2)
-                        ret_media_m17_normal_ext(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normal_ext(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(3)
-                        ret_media_m17_normal_res(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normal_res(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(4)
-                        ret_media_m17_normalnew_day(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normalnew_day(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(5)
-                        ret_media_m17_normalnew_max(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normalnew_max(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(6)
-                        ret_media_m17_normalnew_ext(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normalnew_ext(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(7)
-                        ret_media_m17_normalnew_res(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_normalnew_res(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(8)
-                        ret_media_m17_temporary_day(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_temporary_day(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(9)
-                        ret_media_m17_temporary_max(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_temporary_max(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(10)
-                        ret_media_m17_temporary_ext(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_temporary_ext(i) = ret_I16.Value
                         ret_I16 = SQL_Reader.GetSqlInt16(11)
-                        ret_media_m17_temporary_res(i) = ret_I16.Value
+                        If Not ret_I16.IsNull Then ret_media_m17_temporary_res(i) = ret_I16.Value
                     End If
                     SQL_Reader.Close()
                 End With
