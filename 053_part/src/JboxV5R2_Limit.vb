@@ -49,6 +49,7 @@ Public Module JboxV5R2_Limit
                         "MAX(m17_temporary_max),MAX(m17_temporary_res)" & _
                         " FROM m17_speciallend" & _
                         " GROUP BY m17_m14_code,m17_m11_code" & _
+                        " HAVING SUM(CASE WHEN m17_m15_code=0 THEN 1 ELSE 0 END)>0" & _
                         " ORDER BY m17_m14_code,m17_m11_code"
 
         SQL_Com = New SqlCommand(Strsql, SQL_Con)
