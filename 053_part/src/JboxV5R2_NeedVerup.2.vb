@@ -21,6 +21,8 @@ Public Class JboxV5R2_NeedVerup
     Sub MyClock(ByVal sender As Object, ByVal e As System.EventArgs)
         tmn -= 1
         If tmn <= 0 Then
+            DirectCast(sender, System.Windows.Forms.Timer).Stop()
+            DirectCast(sender, System.Windows.Forms.Timer).Dispose()
             Me.Dispose()
         Else
             tm.Text = "(" & tmn.ToString & ")"
