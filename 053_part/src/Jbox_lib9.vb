@@ -130,7 +130,7 @@ Public Module JboxV5R2_Limit
         Read_m14_authuser(SQL_Con)
         Read_m11_special_name(SQL_Con)
 
-        sql = "SELECT COUNT(*) FROM m17_speciallend WHERE m17_m15_code=0"
+        sql = "SELECT COUNT(*) FROM (SELECT m17_m14_code,m17_m11_code FROM m17_speciallend GROUP BY m17_m14_code,m17_m11_code) AS g"
         c_SQL = New SqlCommand(sql, SQL_Con)
         c_Rec = c_SQL.ExecuteReader
         c_Rec.Read()
