@@ -4,7 +4,8 @@ Public Module Search_lib
 
     '#46 Newbook#
     Public Sub NewbookFlgMod(ByRef SQL_Con As SqlConnection, ByVal wh As String)
-        Dim SQL_Com As SqlCommand
+        Dim SQL_Com As SqlCommand = Nothing
+        Try
         '<STEP1>
         '---UPDATE---
         SQL_Com = New SqlCommand("UPDATE m30_collection SET m30_newbook = 0 WHERE m30_newbook = 1 AND m30_valid=0 and m30_newbookday< getDate() " & wh, SQL_Con)
@@ -17,6 +18,9 @@ Public Module Search_lib
         SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
         '</STEP2>
+        Finally
+            If SQL_Com IsNot Nothing Then SQL_Com.Dispose()
+        End Try
     End Sub
 
     Public Function JboxSearch_keywordlist(ByVal keydowrd As String) As String()
@@ -60,6 +64,10 @@ Public Module Search_lib
         w1 = JboxSearch_where_(sw)
         '
         '開始文字による採用・非採用条件判断
+        Select Case whmd
+            Case 1
+                w1 = Replace(w1, "@A@", "")
+        End Select
         w1 = Replace(w1, "@B@", "%")
         w1 = Replace(w1, "@A@", "%")
         '
