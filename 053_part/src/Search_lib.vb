@@ -99,6 +99,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         where = Replace(sqlwh, "@F@", "m24_m25_namekey")
@@ -119,6 +121,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "m24_m25_namekey"), ")", "OR(", Replace(sqlwh, "@F@", "m24_m25_nameykey"), ")"}
@@ -142,6 +146,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         where = Replace(sqlwh, "@F@", "m20_namekey")
@@ -163,6 +169,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "m20_namekey"), ")", "OR(", Replace(sqlwh, "@F@", "m20_nameykey"), ")"}
@@ -186,6 +194,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "j23_pname"), ")", "OR(", Replace(sqlwh, "@F@", "j23_sname"), ")"}
@@ -208,6 +218,8 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@B@", "%")
                 sqlwh = Replace(sqlwh, "@A@", "")
             Case Else  'and/or
+                sqlwh = Replace(sqlwh, "@B@", "%")
+                sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "j23_pnamey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_snamey"), ")"}
