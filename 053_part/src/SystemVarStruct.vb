@@ -164,13 +164,16 @@ Public Module SystemVarStruct
         sqlstex = "SELECT " & Vn & " FROM m18_authoperate WHERE m18_code=" & m18_code.ToString
         SQL_Com = New SqlCommand(sqlstex, SQL_Con)
         SQL_Sted = SQL_Com.ExecuteReader()
-        If SQL_Sted.Read Then
-            retNo = SQL_Sted.GetSqlInt16(0).Value         '設定
-        Else
-            retNo = 0
-        End If
-        SQL_Sted.Close()
-        SQL_Com.Dispose()
+        Try
+            If SQL_Sted.Read Then
+                retNo = SQL_Sted.GetSqlInt16(0).Value         '設定
+            Else
+                retNo = 0
+            End If
+        Finally
+            SQL_Sted.Close()
+            SQL_Com.Dispose()
+        End Try
         Return retNo
     End Function
 
