@@ -170,6 +170,7 @@ Public Class JboxV5backupCopy
 
 
             '移行に必要なファイルを探す。
+            If System.IO.Directory.Exists(Path_JboxV5R2_AutoBackup) Then
             di = New System.IO.DirectoryInfo(directoryPath)
             fis = di.GetFiles
 
@@ -187,6 +188,7 @@ Public Class JboxV5backupCopy
                     End If
                 End If
             Next
+            End If
 
         Catch ex As Exception
         End Try
