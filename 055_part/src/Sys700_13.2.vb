@@ -181,8 +181,8 @@ Public Class Sys700_13
         Dim WorkBlock(WorkBlockSize) As Byte
         Dim ReadLen As Integer
         Dim BackupFilename As String
-        Dim FStream1 As FileStream
-        Dim ZStream1 As Zip.ZipInputStream
+        Dim FStream1 As FileStream = Nothing
+        Dim ZStream1 As Zip.ZipInputStream = Nothing
         Dim ZFile1 As Zip.ZipFile
         Dim EtMeta1 As Zip.ZipEntry
 
@@ -200,6 +200,7 @@ Public Class Sys700_13
             Return ReturnB
         End Try
 
+        Try
         FStream1 = New FileStream([BackupFilename], System.IO.FileMode.Open, _
                                  System.IO.FileAccess.Read, System.IO.FileShare.Read)
         ZStream1 = New Zip.ZipInputStream(FStream1)
@@ -223,12 +224,15 @@ Public Class Sys700_13
                 ' FileMode.Create overwrites any temp file left by an earlier run.
                 FStreamOut1 = New FileStream(Me.DbPath & "\" & JboxV1_tmpFile, FileMode.Create, _
                                     FileAccess.Write, FileShare.Write)
+                Try
                 Do
                     ReadLen = ZStream1.Read(WorkBlock, 0, WorkBlock.Length)
                     If ReadLen <= 0 Then Exit Do
                     FStreamOut1.Write(WorkBlock, 0, ReadLen)
                 Loop
+                Finally
                 FStreamOut1.Close()
+                End Try
                 FStreamOut1 = Nothing
                 ZStream1.Close()
                 ZStream1 = Nothing
@@ -239,6 +243,12 @@ Public Class Sys700_13
                 Exit Do
             End If
         Loop
+        Catch ex As Exception
+            ReturnB = False
+        Finally
+            If ZStream1 IsNot Nothing Then ZStream1.Close()
+            If FStream1 IsNot Nothing Then FStream1.Close()
+        End Try
 
         Return ReturnB
     End Function
@@ -256,6 +266,7 @@ Public Class Sys700_13
         ' DbPath, read only after WaitForExit returns. The UI thread blocks until the helper ends.
         proc1 = System.Diagnostics.Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbRemover.exe", "JboxV5DbRemove")
         proc1.WaitForExit()
+        proc1.Dispose()
 
         'resファイルからExitCodeを読みだす
         Try
@@ -284,6 +295,7 @@ Public Class Sys700_13
 
         proc1 = System.Diagnostics.Process.Start(SystemVarStruct.ApplicationPath & "IxreZo.exe", "JboxV5DbMake")
         proc1.WaitForExit()
+        proc1.Dispose()
 
         'resファイルからExitCodeを読みだす
         Try
@@ -312,6 +324,7 @@ Public Class Sys700_13
 
         proc1 = System.Diagnostics.Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbLoader.exe", "RestoreV5R1")
         proc1.WaitForExit()
+        proc1.Dispose()
 
         'resファイルからExitCodeを読みだす
         Try
@@ -343,6 +356,7 @@ Public Class Sys700_13
 
         proc1 = System.Diagnostics.Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbConvR1.exe", "ConvertV5R1")
         proc1.WaitForExit()
+        proc1.Dispose()
 
         'resファイルからExitCodeを読みだす
         Try
@@ -378,6 +392,7 @@ Public Class Sys700_13
 
         proc1 = System.Diagnostics.Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbCompId.exe")
         proc1.WaitForExit()
+        proc1.Dispose()
 
         'JboxV1V2Id.resから学校Idと学校名を読みだす
         Try
