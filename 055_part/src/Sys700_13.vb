@@ -182,9 +182,10 @@ Public Class Sys700_13
         'ZIPファイルのパスワードをセット
         Z_Isi.Password = JboxV1_PassWord
         Dim Vl_Zen As ZipEntry
-        Dim F_Out As FileStream
+        Dim F_Out As FileStream = Nothing
         Dim iresult As Integer
 
+        Try
         Do
             'ZIPファイルの情報を取得
             Vl_Zen = Z_Isi.GetNextEntry()
@@ -218,6 +219,18 @@ Public Class Sys700_13
                 Exit Do
             End If
         Loop
+        Catch ex As Exception
+            If Not (F_Out Is Nothing) Then
+                F_Out.Close()
+            End If
+            If Not (Z_Isi Is Nothing) Then
+                Z_Isi.Close()
+            End If
+            If Not (W_Fsi Is Nothing) Then
+                W_Fsi.Close()
+            End If
+            b_return = False
+        End Try
         Return b_return
     End Function
     Private Function JboxV1_RemoveV1DB() As Boolean
@@ -364,6 +377,7 @@ Public Class Sys700_13
             V2schid = SR.ReadLine()
             V2schname = SR.ReadLine()
         Catch ex As Exception
+            Return False
         Finally
             If Not (SR Is Nothing) Then
                 SR.Close()
