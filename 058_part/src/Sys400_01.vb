@@ -118,11 +118,11 @@ Public Class Sys400_01
         Dim m30_checkdate As System.Data.SqlTypes.SqlDateTime
 
         ' Shows the latest ResListMax log rows, by input time, within the period; the end bound
-        ' takes the end control's earliest date with 23:59:59 appended.
+        ' takes the end control's latest date with 23:59:59 appended.
         comm = "SELECT TOP " + ResListMax.ToString + " d30_checkdate,d30_m30_code,d30_isbn,d30_isbn13,d30_j23_rname,d30_m05_name,d30_m31_name,d30_status,d30_backcolors " + _
                 " FROM d30_checklog " + _
                 " WHERE '" + i_CheckDate_s.GetDateMin.ToString("yyyy/MM/dd 00:00:00") + "'<=d30_checkdate " + _
-                " AND d30_checkdate<='" + i_CheckDate_e.GetDateMin.ToString("yyyy/MM/dd 23:59:59") + "' " + _
+                " AND d30_checkdate<='" + i_CheckDate_e.GetDateMax.ToString("yyyy/MM/dd 23:59:59") + "' " + _
                 " ORDER BY d30_inputdate DESC"
 
         Command = New System.Data.SqlClient.SqlCommand(comm, SQL_Con)
@@ -684,6 +684,7 @@ Public Class Sys400_01
 
         SQL_Con = New System.Data.SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         Check_m30_code_CheckDate(SQL_Con, checkdate)
         ' The list is shifted before the data is read so row 1 is empty when
@@ -710,8 +711,10 @@ Public Class Sys400_01
         ' A log row is written for every scan, including book numbers that match nothing.
         Check_m30_code_WriteLog(SQL_Con)
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub Check_m30_code_SendToDisplay()
