@@ -138,9 +138,10 @@ Public Class Sys400_01_CheckFromFile
         Dim s As String
         Dim sr As New StreamReader(fn)
         ResListDataN = 0
+        Try
         Do While sr.Peek() > -1
             s = sr.ReadLine()
-            If s.Substring(0, 1) = "#" Then
+            If s.Length = 0 OrElse s.Substring(0, 1) = "#" Then
             Else
                 ' At most 16000 lines are kept. The array has slots 0 to 16000, but slot 16000 is
                 ' never filled.
@@ -152,7 +153,9 @@ Public Class Sys400_01_CheckFromFile
                 ResListDataN = ResListDataN + 1
             End If
         Loop
-        sr.Close()
+        Finally
+            sr.Close()
+        End Try
     End Sub
 
     Private Sub ResList_Clear1(ByVal i As Integer)
@@ -308,11 +311,11 @@ Public Class Sys400_01_CheckFromFile
 
         Dim t1 As String
         Dim t2 As String
-        Dim con As SqlConnection
+        Dim con As SqlConnection = Nothing
 
         Dim SR As StreamReader
-        Dim WR1 As StreamWriter
-        Dim WR2 As StreamWriter
+        Dim WR1 As StreamWriter = Nothing
+        Dim WR2 As StreamWriter = Nothing
 
         Dim d_year As Integer
 
@@ -327,6 +330,7 @@ Public Class Sys400_01_CheckFromFile
 
 
         SR = New StreamReader(fn)
+        Try
         If System.IO.File.Exists(e1) Then
             System.IO.File.Delete(e1)
         End If
@@ -414,11 +418,15 @@ Public Class Sys400_01_CheckFromFile
             End If
         Loop
 
-        con.Close()
-        con.Dispose()
-        WR2.Close()
-        WR1.Close()
-        SR.Close()
+        Finally
+            If con IsNot Nothing Then
+                con.Close()
+                con.Dispose()
+            End If
+            If WR2 IsNot Nothing Then WR2.Close()
+            If WR1 IsNot Nothing Then WR1.Close()
+            SR.Close()
+        End Try
 
     End Sub
 #End Region
