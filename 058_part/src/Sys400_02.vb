@@ -307,6 +307,7 @@ Public Class Sys400_02
             VScrlBar_DataList.LargeChange = DataListMax
             VScrlBar_DataList.Minimum = 0
             VScrlBar_DataList.Maximum = DataCountN - 1
+            VScrlBar_DataList.Value = 0
         Else
             VScrlBar_DataList.Visible = False
         End If
@@ -412,6 +413,15 @@ Public Class Sys400_02
             d_lendday(i) = d_lendday(i + 1)
             d_planday(i) = d_planday(i + 1)
         Next
+        l_CountN.Text = DataCountN.ToString() & "件"
+        If DataCountN > DataListMax Then
+            VScrlBar_DataList.Maximum = DataCountN - 1
+            If DataDispD > DataCountN - DataListMax Then DataDispD = DataCountN - DataListMax
+            VScrlBar_DataList.Value = DataDispD
+        Else
+            VScrlBar_DataList.Visible = False
+            DataDispD = 0
+        End If
         DataList_DispPage()
     End Sub
 
