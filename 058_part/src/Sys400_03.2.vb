@@ -248,6 +248,7 @@ Public Class Sys400_03
         Dim i As Integer
 
         DataDispD = 0
+        VScrlBar_DataList.Value = 0
         ' LargeChange is 20, so the highest Value the user can reach is Maximum - LargeChange + 1
         ' = DataCountN - 20, and the last page ends on the last row. E.g. 45 rows give Maximum 44
         ' and top Value 25, showing rows 26 to 45.
@@ -506,8 +507,8 @@ Public Class Sys400_03
                     Call RefreshDataList_DispPage()
                 End If
             End If
+            bt_job_executing = False
         End If
-        bt_job_executing = False
 
     End Sub
     Private Sub bt_dtl_Click(ByVal sender As Object, ByVal e As EventArgs)
@@ -524,6 +525,7 @@ Public Class Sys400_03
                 Dim MyChild As Sys400_03_Detail
                 MyChild = New Sys400_03_Detail(d_m23_code(p), 0, d_status(p))
                 MyChild.ShowDialog()
+                MyChild.Dispose()
                 Me.Focus()
             End If
             bt_job_executing = False
@@ -958,10 +960,13 @@ Public Class Sys400_03
         Dim sy_Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons) '  SQLコネク
         sy_Sql_Con.Open()
         Me.Enabled = False
-        Call PrintReserveList(sy_Sql_Con)
-        Me.Enabled = True
-        sy_Sql_Con.Close()
-        sy_Sql_Con.Dispose()
+        Try
+            Call PrintReserveList(sy_Sql_Con)
+        Finally
+            Me.Enabled = True
+            sy_Sql_Con.Close()
+            sy_Sql_Con.Dispose()
+        End Try
     End Sub
     Private Sub bt_KeepList_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bt_KeepList.Click
         Dim sy_Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons) '  SQLコネク
