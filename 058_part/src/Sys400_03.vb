@@ -578,7 +578,7 @@ Partial Class Sys400_03
 
             ' The reservation is invalidated before BookKeepingCancel runs. Its counts then
             ' already exclude this reservation, which the single-held-copy check depends on.
-            If MessageBox.Show("本当に予約をキャンセルしますか？", "予約キャンセル", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+            If p > 0 AndAlso MessageBox.Show("本当に予約をキャンセルしますか？", "予約キャンセル", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 BookReserveCancel(d_d03_code(p))
                 BookKeepingCancel(d_d03_code(p))
                 RefreshDataList_DispPage()
@@ -690,9 +690,9 @@ Partial Class Sys400_03
         Dim cmd As SqlClient.SqlCommand
         Dim sql As String
 
-        ' Only the copy code is blanked. d03_d02_code is reset later, by Job_KeepBook's sweep or
-        ' by clearing all holds.
-        sql = "UPDATE d03_reserve SET d03_m30_code='' WHERE d03_m30_code>' ' AND d03_d02_code>0 AND d03_j23_code=" & j23_code.ToString
+        ' The copy code is blanked and d03_d02_code is reset together, so the released row no
+        ' longer counts as a held copy.
+        sql = "UPDATE d03_reserve SET d03_m30_code='',d03_d02_code=0 WHERE d03_m30_code>' ' AND d03_d02_code>0 AND d03_j23_code=" & j23_code.ToString
         cmd = New SqlClient.SqlCommand(sql, SQL_Con)
         cmd.ExecuteNonQuery()
         cmd.Dispose()
@@ -733,6 +733,7 @@ Partial Class Sys400_03
         ' 該当する行の受付pointerが保存されている
         Lbl = sender
         p = Lbl.Tag
+        If p <= 0 Then bt_job_executing = False : Exit Sub
         ' The detail dialog is modal. The busy flag stays set until it closes, so a second click
         ' is ignored meanwhile.
         A_Sys400_03_Detail = New Sys400_03_Detail(d_m23_code(p), 0, d_statusStr(p))
