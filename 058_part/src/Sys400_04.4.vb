@@ -544,6 +544,8 @@ Partial Public Class Sys400_04
             + "ORDER BY " + od
         cmd = New SqlCommand(sql, SQL_Con)
         dr = cmd.ExecuteReader()
+        sw = Nothing
+        Try
 
         ' Code page 932 is Shift-JIS, and the other option writes UTF-8. False overwrites any
         ' existing file at that path.
@@ -593,11 +595,15 @@ Partial Public Class Sys400_04
                 & TrmChr1 & Get_m04_name(dr.GetSqlInt16(6).Value) _
                 & TrmChr3)
         End While
-        ' The writer is closed before the reader so the file is flushed even though the reader is
-        ' still open.
-        sw.Close()
-        dr.Close()
-        cmd.Dispose()
+        Finally
+            ' The writer is closed before the reader so the file is flushed even though the reader is
+            ' still open.
+            If (sw IsNot Nothing) Then
+                sw.Close()
+            End If
+            dr.Close()
+            cmd.Dispose()
+        End Try
 
     End Sub
 
