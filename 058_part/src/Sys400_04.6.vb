@@ -100,6 +100,7 @@ Partial Public Class Sys400_04
         SQL_Com = New SqlCommand(SQL_Str, SQL_Con)
         SQL_DR = SQL_Com.ExecuteReader
 
+        Try
         Do Until SQL_DR.Read = False
             Cout = Cout + 1
             NewRowCnt = NewRowCnt + 1
@@ -256,8 +257,10 @@ Partial Public Class Sys400_04
                 PriceTotal = PriceTotal + SQL_DR.GetSqlInt32(4).Value
             End If
         Loop
+        Finally
         SQL_DR.Close()
         SQL_Com.Dispose()
+        End Try
 
         If OutFlg = True Then
             ' ページを終了する。
@@ -309,7 +312,7 @@ Partial Public Class Sys400_04
         Dim Trm As String
         Dim Rtn As String
 
-        Dim Sw As StreamWriter
+        Dim Sw As StreamWriter = Nothing
 
         Dim Var18 As SqlInt32
 
@@ -322,6 +325,7 @@ Partial Public Class Sys400_04
         SQL_Com = New SqlCommand(SQL_Str, SQL_Con)
         SQL_DR = SQL_Com.ExecuteReader
 
+        Try
         If rb_ChrCode1_1.Checked = True Then
             Sw = New StreamWriter(SvFilePath & fn, False, System.Text.Encoding.GetEncoding(932))
         Else
@@ -359,9 +363,13 @@ Partial Public Class Sys400_04
                             Trm & Gets_m15_name(SQL_DR.GetSqlInt16(20).Value) & _
                             Trm & Gets_Date(SQL_DR.GetSqlDateTime(23).Value.ToString("yyyy/MM/dd")) & Rtn)
         Loop
-        Sw.Close()
+        Finally
+        If Sw IsNot Nothing Then
+            Sw.Close()
+        End If
         SQL_DR.Close()
         SQL_Com.Dispose()
+        End Try
     End Sub
 #End Region
 #End Region
