@@ -88,6 +88,7 @@ Partial Public Class Sys400_04
         End If
         sqlCmd = New SqlCommand(sqlSyntax, SQL_Con)
         dataReader = sqlCmd.ExecuteReader()
+        Try
 
         Do While dataReader.Read
 
@@ -181,8 +182,10 @@ Partial Public Class Sys400_04
             End If
         Loop
 
+        Finally
         dataReader.Close()
         sqlCmd.Dispose()
+        End Try
 
         ' Page.End closes the last page before the save and view options are set.
         If OutFlg Then XlsReportCtrlWrk.Page.End()
@@ -213,7 +216,7 @@ Partial Public Class Sys400_04
         Dim QuaChr1 As String
         Dim QuaChr2 As String
         Dim QuaChr3 As String
-        Dim SW As System.IO.StreamWriter
+        Dim SW As System.IO.StreamWriter = Nothing
         ' For CSV, QuaChr2 is "," with a quote on each side, so a row reads "a","b","c". For tab
         ' output QuaChr is empty and fields are joined by tabs alone.
         QuaChr1 = QuaChr
@@ -233,6 +236,7 @@ Partial Public Class Sys400_04
         sqlCmd = New SqlCommand(sqlSyntax, SQL_Con)
 
         dataReader = sqlCmd.ExecuteReader()
+        Try
 
         If rb_ChrCode1_1.Checked = True Then
             ' Code page 932 is Shift-JIS. Encoding.UTF8 makes StreamWriter write a byte-order
@@ -309,9 +313,11 @@ Partial Public Class Sys400_04
                            QuaChr3)
             Loop
         End With
-        SW.Close()
+        Finally
+        If SW IsNot Nothing Then SW.Close()
         dataReader.Close()
         sqlCmd.Dispose()
+        End Try
 
     End Sub
 #End Region
@@ -416,6 +422,7 @@ Partial Public Class Sys400_04
         sqlCmd = New SqlCommand(sqlSyntax, SQL_Con)
 
         dataReader = sqlCmd.ExecuteReader()
+        Try
         iRec = 0
         l_convPercent.Visible = True
         Disp_XlsMake()
@@ -453,9 +460,11 @@ Partial Public Class Sys400_04
             XlsReportCtrlWrk.Pos(17, iRec).Value = Get_m06_name(dataReader.GetSqlInt16(24).Value)
             XlsReportCtrlWrk.Pos(18, iRec).Value = Gets_Date(dataReader.GetSqlDateTime(25).Value.ToString("yyyy/MM/dd"))
         Loop
+        Finally
         ' The reader is closed before the page is ended and the file written.
         dataReader.Close()
         sqlCmd.Dispose()
+        End Try
         Disp_XlsWrite()
         XlsReportCtrlWrk.Page.End()
         ' Written in Excel 97-2003 format to SvFilePath & fn, with no preview.
