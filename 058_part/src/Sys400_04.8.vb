@@ -64,6 +64,7 @@ Partial Public Class Sys400_04
         SQL_Sel = "SELECT " & sl & " FROM " & fr & " WHERE " & wh & " ORDER BY " & od
         SQL_Cmd = New SqlCommand(SQL_Sel, SQL_Con)
         SQL_Dr = SQL_Cmd.ExecuteReader()
+        Try
 
         ' The counting pass must read every row, because date breaks decide the number of pages as
         ' well as the row count.
@@ -194,8 +195,10 @@ Partial Public Class Sys400_04
             End If
         Loop
 
+        Finally
         SQL_Dr.Close()
         SQL_Cmd.Dispose()
+        End Try
 
         If OutFlg = True Then
             XlsReportCtrlWrk.Page.End()
@@ -260,6 +263,7 @@ Partial Public Class Sys400_04
             ' Encoding.UTF8 makes StreamWriter write a byte order mark at the start of the file.
             objWrite = New StreamWriter(SvFilePath & fn, False, Encoding.UTF8)                     'UTF-8
         End If
+        Try
 
         ' The header order must match the field order in the data lines below.
         objWrite.WriteLine(RecChr & "'蔵書番号" & QuaTrm & "'書名　巻次" & QuaTrm & "'著者名" & QuaTrm & "'各巻書名・独立著作" & QuaTrm & _
@@ -275,20 +279,20 @@ Partial Public Class Sys400_04
             End If
 
             objWrite.WriteLine(RecChr & _
-                SQL_Dr.GetSqlString(0).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(11).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(17).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(12).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(13).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(14).Value & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(0).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(11).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(17).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(12).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(13).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(14).Value, QuaChr) & QuaTrm & _
                 Wk & QuaTrm & _
-                SQL_Dr.GetSqlString(2).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(15).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(16).Value & QuaTrm & _
-                SQL_Dr.GetSqlString(3).Value & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(2).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(15).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(16).Value, QuaChr) & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(3).Value, QuaChr) & QuaTrm & _
                 Gets_Date(SQL_Dr.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")) & QuaTrm & _
                 JboxV5R2_Lib.Get_m04_name(SQL_Dr.GetSqlInt16(6).Value) & QuaTrm & _
-                SQL_Dr.GetSqlString(18).Value & "/" & SQL_Dr.GetSqlString(19).Value & QuaTrm & _
+                Dbl_Qua(SQL_Dr.GetSqlString(18).Value & "/" & SQL_Dr.GetSqlString(19).Value, QuaChr) & QuaTrm & _
                 JboxV5R2_Lib.Get_m03_name(SQL_Dr.GetSqlInt16(22).Value) & QuaTrm & _
                 JboxV5R2_Lib.Gets_m15_name(SQL_Dr.GetSqlInt16(20).Value) & QuaTrm & _
                 Gets_Date(SQL_Dr.GetSqlDateTime(23).Value.ToString("yyyy/MM/dd")) & QuaTrm & _
@@ -297,11 +301,18 @@ Partial Public Class Sys400_04
 
         Loop
 
+        Finally
         objWrite.Close()
         SQL_Dr.Close()
         SQL_Cmd.Dispose()
+        End Try
 
     End Sub
+
+    Private Function Dbl_Qua(ByVal s As String, ByVal QuaChr As String) As String
+        If QuaChr = "" Then Return s
+        Return s.Replace(QuaChr, QuaChr & QuaChr)
+    End Function
 
     ''' <summary>
     ''' sl, fr, wh and od are ByRef, so the SELECT list, FROM, WHERE and ORDER BY built here go back
@@ -497,6 +508,7 @@ Partial Public Class Sys400_04
         SQL_Sel = "SELECT " & sl & " FROM " & fr & " WHERE " & wh & " ORDER BY " & od
         SQL_Cmd = New SqlCommand(SQL_Sel, SQL_Con)
         SQL_Dr = SQL_Cmd.ExecuteReader()
+        Try
 
 
         Do While SQL_Dr.Read = True
@@ -617,8 +629,10 @@ Partial Public Class Sys400_04
         If OutFlg = True Then
             XlsReportCtrlWrk.Cell("**小計価格").Value = intWk
         End If
+        Finally
         SQL_Dr.Close()
         SQL_Cmd.Dispose()
+        End Try
 
         If OutFlg = True Then
             XlsReportCtrlWrk.Page.End()
