@@ -124,33 +124,33 @@ Partial Public Class Sys400_04
             With Bf
 
                 DataLines = strPreChr & _
-                SQL_Reader.GetSqlString(0).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(0).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(11).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(11).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(17).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(17).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(12).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(12).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(13).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(13).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(14).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(14).Value, QuaChr) & _
                 TrmChrs & _
                 l_bibaino & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(2).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(2).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(15).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(15).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(16).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(16).Value, QuaChr) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(3).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(3).Value, QuaChr) & _
                 TrmChrs & _
                 Gets_Date(SQL_Reader.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")) & _
                 TrmChrs & _
                 Get_m04_name(SQL_Reader.GetSqlInt16(6).Value) & _
                 TrmChrs & _
-                SQL_Reader.GetSqlString(18).Value & "/" & SQL_Reader.GetSqlString(19).Value & _
+                EscCsvField(SQL_Reader.GetSqlString(18).Value, QuaChr) & "/" & EscCsvField(SQL_Reader.GetSqlString(19).Value, QuaChr) & _
                  TrmChrs & _
                 Get_m03_name(SQL_Reader.GetSqlInt16(22).Value) & _
                 TrmChrs & _
@@ -174,6 +174,15 @@ Partial Public Class Sys400_04
 
 
     End Sub
+    '***********************************************************************************************
+    '*  処理概要    :   CSV の項目値を出力用に整える
+    '***********************************************************************************************
+    Private Function EscCsvField(ByVal s As String, ByVal q As String) As String
+        If q.Length = 0 Then
+            Return s.Replace(vbCrLf, " ").Replace(vbCr, " ").Replace(vbLf, " ")
+        End If
+        Return s.Replace(q, q & q)
+    End Function
     '***********************************************************************************************
     '*  処理概要    :   変換の進捗割合を表示する
     '***********************************************************************************************
@@ -326,6 +335,7 @@ Partial Public Class Sys400_04
         ' otherwise let a second click start another run on the same connection.
         Me.Enabled = False
 
+        Try
         If rb_list1.Checked = True Then
 
             Call Exec_1(SQL_Con, wh, sl, fr, od)
@@ -362,10 +372,12 @@ Partial Public Class Sys400_04
 
         End If
 
+        Finally
         ' The control is re-enabled before the connection is released.
         Me.Enabled = True
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
 
     End Sub
 
