@@ -73,6 +73,7 @@ Partial Public Class Sys400_04
     Private Sub Init2()
         'SQL
         Dim SQLcon As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
 
         '接続オープン
         SQLcon.Open()
@@ -100,10 +101,12 @@ Partial Public Class Sys400_04
         '帳票タイトル
         m13_name = JboxV5R2_Lib.Read_m13_library_SystemValue_string(SQLcon, "m13_name")
 
+        Finally
         '接続クローズ
         SQLcon.Close()
         ' Dispose runs after Close so the connection object is released as well as closed.
         SQLcon.Dispose()
+        End Try
 
         'データベース参照コンボボックス
         JboxV5R2_Lib.SetupSelect_m03_code(Me.i_m03_code)
