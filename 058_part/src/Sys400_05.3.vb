@@ -300,6 +300,7 @@ Partial Public Class Sys400_05
 
         Dim Cn As SqlConnection = New SqlConnection(DB_Sql_Cons)
         Cn.Open()
+        Try
 
         Read_m01_grade(Cn)         ' 学年マスタ
         Read_m02_class(Cn)         ' クラスマスタ
@@ -323,8 +324,10 @@ Partial Public Class Sys400_05
         DataList2_DispPage()
         DataList3_DispPage()
 
-        Cn.Close()
-        Cn.Dispose()
+        Finally
+            Cn.Close()
+            Cn.Dispose()
+        End Try
 
         ' The grade selector is filled after the connection is closed, so it does not use the
         ' connection opened here.
