@@ -233,6 +233,7 @@ Partial Public Class Sys400_05
             ' This layout always leaves the lending date empty. PrintOperationListGo2 fills it.
             XlsReportCtrlWrk.Cell("**貸出日", 0, rec_pageLimit).Value = ""
         Loop
+        XlsReportCtrlWrk.Page.End()
 
         'Open Excel WorkSheet
         XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_2_Xl
@@ -348,6 +349,7 @@ Partial Public Class Sys400_05
             End If
 
         Loop
+        XlsReportCtrlWrk.Page.End()
 
         'Open Excel WorkSheet
         XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_3_Xl
@@ -403,7 +405,7 @@ Partial Public Class Sys400_05
         Dim conAccess As SqlConnection
         conAccess = New SqlConnection(DB_Sql_Cons)
         conAccess.Open()
-        bt_job2_executing = True
+        bt_job3_executing = True
         ReadDispData3(conAccess)
         DataList3_DispPage()
         bt_job3_executing = False
@@ -473,11 +475,14 @@ Partial Public Class Sys400_05
         ' Disabling the control keeps its buttons and filters from firing again while the preview
         ' is being built.
         Me.Enabled = False
-        PrintLendListGo(conAccess)
-        Me.Enabled = True
-        bt_job1_executing = False
-        conAccess.Close()
-        conAccess.Dispose()
+        Try
+            PrintLendListGo(conAccess)
+        Finally
+            Me.Enabled = True
+            bt_job1_executing = False
+            conAccess.Close()
+            conAccess.Dispose()
+        End Try
     End Sub
 
     Private Sub bt_OperationList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_OperationList.Click
@@ -490,16 +495,19 @@ Partial Public Class Sys400_05
         Me.Enabled = False
         ' The checkbox picks the list231 layout, which adds the lending date column. It is read
         ' only here, at print time.
-        If cb_WithLendday.Checked Then
-            PrintOperationListGo2(conAccess)
-        Else
-            PrintOperationListGo1(conAccess)
-        End If
-        Me.Enabled = True
-        bt_job1_executing = False
+        Try
+            If cb_WithLendday.Checked Then
+                PrintOperationListGo2(conAccess)
+            Else
+                PrintOperationListGo1(conAccess)
+            End If
+        Finally
+            Me.Enabled = True
+            bt_job1_executing = False
 
-        conAccess.Close()
-        conAccess.Dispose()
+            conAccess.Close()
+            conAccess.Dispose()
+        End Try
     End Sub
 
     Private Sub Check_TimeALL()
