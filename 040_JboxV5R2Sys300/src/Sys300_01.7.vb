@@ -480,15 +480,17 @@ Partial Public Class Sys300_01
 
             MyConnection = New SqlConnection(DB_Sql_Cons)
 
-            MyConnection.Open()
+            Try
+                MyConnection.Open()
 
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg05", wf.MrcMoji)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg06", wf.MrcSize)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg16", wf.MrcDaku)
-            Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg17", wf.MrcOrig)
-
-            MyConnection.Close()
-            MyConnection.Dispose()
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg05", wf.MrcMoji)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg06", wf.MrcSize)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg16", wf.MrcDaku)
+                Call Write_m13_library_SystemValue_int16(MyConnection, "m13_equipflg17", wf.MrcOrig)
+            Finally
+                MyConnection.Close()
+                MyConnection.Dispose()
+            End Try
             '変数セット
             m13_equipflg05 = wf.MrcMoji
             m13_equipflg06 = wf.MrcSize
@@ -562,12 +564,14 @@ Partial Public Class Sys300_01
                 If SearchIMarcData_KSNO(wf.SelectKSNO) Then '蔵書検索
                     Dim MyConnection As SqlConnection
                     MyConnection = New SqlConnection(DB_Sql_Cons)
-                    MyConnection.Open()
+                    Try
+                        MyConnection.Open()
 
-                    Call SearchIMarcData_ISBN_SetToVar(MyConnection)
-
-                    MyConnection.Close()
-                    MyConnection.Dispose()
+                        Call SearchIMarcData_ISBN_SetToVar(MyConnection)
+                    Finally
+                        MyConnection.Close()
+                        MyConnection.Dispose()
+                    End Try
                     Call SearchIMarcData_ISBN_SetDisplaydata()
                 End If
             End If
