@@ -54,7 +54,7 @@ Public Class Sys300_01_ZaiSelect
         Dim selectY As Integer = 0
 
         PnlName2.Size = New Size(311, 248)
-        PnlName2.AutoScrollPosition = New Point(0, 0)
+        PnlName1.AutoScrollPosition = New Point(0, 0)
 
         Do While ZikDataReader.Read()
 
