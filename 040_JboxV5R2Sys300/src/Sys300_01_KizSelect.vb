@@ -54,8 +54,8 @@ Public Class Sys300_01_KizSelect
         Dim sety As Integer = 0
         With PnlName2
             .Size = New Size(311, 248)
-            .AutoScrollPosition = New Point(0, 0)
         End With
+        PnlName1.AutoScrollPosition = New Point(0, 0)
         While SQL_Reader.Read
             ' Rows past the limit are not shown, but the reader is still read to the end.
             If n >= LimitName Then Continue While
