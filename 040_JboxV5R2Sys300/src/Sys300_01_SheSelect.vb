@@ -261,12 +261,14 @@ Public Class Sys300_01_SheSelect
 
         '----- 選択場所検索１の表示 -----
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        SelectLoc_1_DispList(SQL_Con, in_m05_name, in_m31_name)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            SelectLoc_1_DispList(SQL_Con, in_m05_name, in_m31_name)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
