@@ -216,12 +216,14 @@ Partial Public Class Sys300_01_UkeSelect
         Dim SQL_Con As SqlConnection
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        Select_1_DispList(SQL_Con, in_name)
-
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            Select_1_DispList(SQL_Con, in_name)
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
       
 
     End Sub
