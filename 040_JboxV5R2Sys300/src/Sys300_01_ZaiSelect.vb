@@ -188,12 +188,14 @@ Public Class Sys300_01_ZaiSelect
 
     Private Sub SelectLoc_S1(ByVal in_name As String)
         Dim MstSQL_Con As New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
-        MstSQL_Con.Open()
+        Try
+            MstSQL_Con.Open()
 
-        Call Select_1_DispList(MstSQL_Con, in_name)
-
-        MstSQL_Con.Close()
-        MstSQL_Con.Dispose()
+            Call Select_1_DispList(MstSQL_Con, in_name)
+        Finally
+            MstSQL_Con.Close()
+            MstSQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub Bt_Close_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_Close.Click
