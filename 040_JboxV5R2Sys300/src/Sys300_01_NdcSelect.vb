@@ -548,15 +548,18 @@ Public Class Sys300_01_NdcSelect
         ' One connection serves all three list refreshes. This works because each refresh closes
         ' its reader before the next one opens, and a SqlConnection allows only one open reader at
         ' a time.
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        SelectNDC_1_DispList(SQL_Con, in_m07_code)
-        SelectNDC_2_DispList(SQL_Con, in_m07_code)
-        SelectNDC_3_DispList(SQL_Con, in_m07_code)
+            SelectNDC_1_DispList(SQL_Con, in_m07_code)
+            SelectNDC_2_DispList(SQL_Con, in_m07_code)
+            SelectNDC_3_DispList(SQL_Con, in_m07_code)
 
-        ' SQL-Server 切断
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            ' SQL-Server 切断
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
@@ -567,14 +570,17 @@ Public Class Sys300_01_NdcSelect
 
         'SQL-Server 接続
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        SelectNDC_2_DispList(SQL_Con, in_m07_code)
-        SelectNDC_3_DispList(SQL_Con, in_m07_code)
+            SelectNDC_2_DispList(SQL_Con, in_m07_code)
+            SelectNDC_3_DispList(SQL_Con, in_m07_code)
 
-        ' SQL-Server 切断
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            ' SQL-Server 切断
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
@@ -582,13 +588,16 @@ Public Class Sys300_01_NdcSelect
 
         'SQL-Server 接続
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        SelectNDC_3_DispList(SQL_Con, in_m07_code)
+            SelectNDC_3_DispList(SQL_Con, in_m07_code)
 
-        ' SQL-Server 切断
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            ' SQL-Server 切断
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
