@@ -78,6 +78,7 @@ Partial Public Class Sys300_01
         ' sent, and the command then fails for a missing parameter.
         cm.Parameters.AddWithValue("@ksno", If(in_ksno, ""))
         sr = cm.ExecuteReader()
+        Try
         ' Columns are read by position, so these indexes must follow the SELECT list exactly. For
         ' example, 23 is the raw j23_volume and 38 is the ISNULL-wrapped copy of it. Columns
         ' without ISNULL must not be NULL, because SqlString.Value throws SqlNullValueException on
@@ -132,10 +133,12 @@ Partial Public Class Sys300_01
             db_m30_ndc = db_j23_ndc
 
         End If
+        Finally
         ' The reader is closed before ReadKeywordData uses the same connection. Without MARS, a
         ' connection allows only one open reader at a time.
         sr.Close()
         cm.Dispose()
+        End Try
 
         'IMARC取得
 
@@ -223,6 +226,7 @@ Partial Public Class Sys300_01
         If in_ISBN.Length = 0 Then Return False
 
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
+        Try
         SQL_Con.Open()
         ' Cleared so that values from the previous scan are not carried into this search.
         in_ISBN10 = ""
@@ -307,8 +311,10 @@ Partial Public Class Sys300_01
             End If
         End If
 
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
 
         '書誌データを発見したか否かがこの関数の戻り値
         Return flgFromLocalDB
@@ -671,6 +677,7 @@ Partial Public Class Sys300_01
     Private Sub i_m30_code_manual_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles i_m30_code_manual.CheckedChanged
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         If i_m30_code_manual.Checked = True Then
             Write_m13_library_SystemValue_int16(SQL_Con, "m13_equipflg23", 1)
@@ -678,8 +685,10 @@ Partial Public Class Sys300_01
             Write_m13_library_SystemValue_int16(SQL_Con, "m13_equipflg23", 0)
         End If
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         BackInGo()
     End Sub
 
@@ -698,6 +707,7 @@ Partial Public Class Sys300_01
 
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         If ck_zeikomi.Checked = True Then
             Write_m13_library_SystemValue_int16(SQL_Con, "m13_tax2", 1)
@@ -712,8 +722,10 @@ Partial Public Class Sys300_01
         '掛率
         Write_m13_library_SystemValue_int32(SQL_Con, "m13_rate", SystemVarStruct.m13_rate)
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
         SystemVarStruct.m13_tax2_org = ck_zeikomi.Checked
         SystemVarStruct.m13_cal_flg_org = cb_m13_cal_flg.SelectedIndex
