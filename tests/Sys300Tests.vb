@@ -146,6 +146,37 @@ Public Class Sys300Tests
                    End Sub)
     End Sub
 
+    ' The ISBN dialog: an ISBN typed and then cleared leaves the title with no ISBN at 更新 (the one typed
+    ' before was handed back).
+    <Fact> Public Sub IsbnDialogClearedGivesNoIsbn()
+        WithEditor(Sub(cn, ed, rf)
+                       WithDialog(Of EditBook_m23_ISBN)(ed, "ＩＳＢＮ", Sub(d)
+                                                                        Find(d, "i_isbn10").Text = "4834000826"
+                                                                        Find(d, "i_isbn10").Text = ""
+                                                                        CType(Find(d, "bt_ISBN_mod"), Button).PerformClick()
+                                                                    End Sub)
+                       Assert.Equal("", Find(ed, "i_isbn").Text)
+                   End Sub)
+    End Sub
+
+    ' The keyword dialog: a keyword picked in the list and changed by 修正 is listed as changed (the list
+    ' kept the old one).
+    <Fact> Public Sub KeywordModifyRedrawsList()
+        WithEditor(Sub(cn, ed, rf)
+                       Dim listed As String = ""
+                       WithDialog(Of EditBook_Keyword)(ed, "キーワード", Sub(d)
+                                                                        Find(d, "i_SearchKeyword").Text = "ちょうちょ"
+                                                                        CType(Find(d, "bt_KeydowrdAdd"), Button).PerformClick()
+                                                                        Dim rows = Function() Find(d, "Pnl_DataList").Controls.OfType(Of Label)().Where(Function(l) TypeOf l.Tag Is Integer AndAlso CInt(l.Tag) > 0)
+                                                                        Click(rows().First(Function(l) l.Text = "ちょうちょ"))
+                                                                        Find(d, "i_SearchKeyword").Text = "あおむし"
+                                                                        CType(Find(d, "bt_KeywordMod"), Button).PerformClick()
+                                                                        listed = String.Join("|", rows().Select(Function(l) l.Text))
+                                                                    End Sub)
+                       Assert.Equal("あおむし|アオムシ", listed)
+                   End Sub)
+    End Sub
+
     ' ---------- menu screens [301]-[311] ----------
 
     ' A fresh database jboxt (library L1, 7-digit copy codes) whose MARC service is the web stand-in
@@ -330,6 +361,20 @@ Public Class Sys300Tests
                              Enter(Find(s, "i_kakaku"), "800") : Enter(Find(s, "i_zousyono"), "0000003")
                          End Using
                          Assert.Equal("XY|2", Value(cn, "SELECT m30_writermarc FROM m30_collection WHERE m30_code='0000002'") & "|" & Value(cn, "SELECT m30_volmarc FROM m30_collection WHERE m30_code='0000003'"))
+                     End Sub)
+    End Sub
+
+    ' [301] The shelf pick list marks the shelf now chosen (each shelf was compared with the room's name).
+    <Fact> Public Sub ShelfPickMarksCurrentShelf()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO m05_location (m05_code,m05_name) VALUES (1,N'図書室')")
+                         Exec(cn, "INSERT INTO m31_bookshelf (m31_m05_code,m31_code,m31_name) VALUES (1,1,N'Ａ棚')")
+                         Exec(cn, "INSERT INTO m31_bookshelf (m31_m05_code,m31_code,m31_name) VALUES (1,2,N'Ｂ棚')")
+                         Using f As New Form
+                             Dim p As New Sys300_01_SheSelect : f.Controls.Add(p) : f.Show()
+                             p.SelectLoc(New TextBox, New TextBox, "図書室", "Ｂ棚")
+                             Assert.Equal("Ｂ棚", String.Join("|", Find(p, "PnlLoc1").Controls.OfType(Of Label)().Where(Function(l) TypeOf l.Tag Is Integer AndAlso CInt(l.Tag) < 0).Select(Function(l) l.Text)))
+                         End Using
                      End Sub)
     End Sub
 
