@@ -579,17 +579,17 @@ Partial Public Class Sys400_04
                 r1_tanka = ""
             End If
 
-            sw.WriteLine(TrmChr2 & dr.GetSqlString(0).Value _
-                & TrmChr1 & dr.GetSqlString(11).Value _
-                & TrmChr1 & dr.GetSqlString(17).Value _
-                & TrmChr1 & dr.GetSqlString(12).Value _
-                & TrmChr1 & dr.GetSqlString(13).Value _
-                & TrmChr1 & dr.GetSqlString(14).Value _
+            sw.WriteLine(TrmChr2 & Dbl_Qua(dr.GetSqlString(0).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(11).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(17).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(12).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(13).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(14).Value, QuaChr) _
                 & TrmChr1 & r1_tanka _
-                & TrmChr1 & dr.GetSqlString(2).Value _
-                & TrmChr1 & dr.GetSqlString(15).Value _
-                & TrmChr1 & dr.GetSqlString(16).Value _
-                & TrmChr1 & dr.GetSqlString(3).Value _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(2).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(15).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(16).Value, QuaChr) _
+                & TrmChr1 & Dbl_Qua(dr.GetSqlString(3).Value, QuaChr) _
                 & TrmChr1 & Gets_Date(dr.GetSqlDateTime(5).Value _
                                         .ToString("yyyy/MM/dd")) _
                 & TrmChr1 & Get_m04_name(dr.GetSqlInt16(6).Value) _
