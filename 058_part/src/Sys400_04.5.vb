@@ -265,20 +265,20 @@ Partial Public Class Sys400_04
                 f3 = ""
             End If
             ' Fields appear in the same order as the header line above; both must change together.
-            wFILE.WriteLine(STR_ & reader.GetSqlString(0).Value & _
-                    STR20 & reader.GetSqlString(11).Value & _
-                    STR20 & reader.GetSqlString(17).Value & _
-                    STR20 & reader.GetSqlString(12).Value & _
-                    STR20 & reader.GetSqlString(13).Value & _
-                    STR20 & reader.GetSqlString(14).Value & _
+            wFILE.WriteLine(STR_ & Dbl_Qua(reader.GetSqlString(0).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(11).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(17).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(12).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(13).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(14).Value, QuaChr) & _
                     STR20 & f3 & _
-                    STR20 & reader.GetSqlString(2).Value & _
-                    STR20 & reader.GetSqlString(15).Value & _
-                    STR20 & reader.GetSqlString(16).Value & _
-                    STR20 & reader.GetSqlString(3).Value & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(2).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(15).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(16).Value, QuaChr) & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(3).Value, QuaChr) & _
                     STR20 & Gets_Date(reader.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")) & _
                     STR20 & Get_m04_name(reader.GetSqlInt16(6).Value) & _
-                    STR20 & reader.GetSqlString(18).Value & "/" & reader.GetSqlString(19).Value & _
+                    STR20 & Dbl_Qua(reader.GetSqlString(18).Value, QuaChr) & "/" & Dbl_Qua(reader.GetSqlString(19).Value, QuaChr) & _
                     STR20 & Get_m03_name(reader.GetSqlInt16(22).Value) & _
                     STR20 & Gets_m15_name(reader.GetSqlInt16(20).Value) & _
                     STREND)
