@@ -345,20 +345,20 @@ Partial Public Class Sys400_04
             Else
                 TmpPrice = ""
             End If
-            Sw.WriteLine(Qua & SQL_DR.GetSqlString(0).Value & _
-                            Trm & SQL_DR.GetSqlString(11).Value & _
-                            Trm & SQL_DR.GetSqlString(17).Value & _
-                            Trm & SQL_DR.GetSqlString(12).Value & _
-                            Trm & SQL_DR.GetSqlString(13).Value & _
-                            Trm & SQL_DR.GetSqlString(14).Value & _
+            Sw.WriteLine(Qua & Dbl_Qua(SQL_DR.GetSqlString(0).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(11).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(17).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(12).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(13).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(14).Value, QuaChr) & _
                             Trm & TmpPrice & _
-                            Trm & SQL_DR.GetSqlString(2).Value & _
-                            Trm & SQL_DR.GetSqlString(15).Value & _
-                            Trm & SQL_DR.GetSqlString(16).Value & _
-                            Trm & SQL_DR.GetSqlString(3).Value & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(2).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(15).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(16).Value, QuaChr) & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(3).Value, QuaChr) & _
                             Trm & Gets_Date(SQL_DR.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")) & _
                             Trm & Get_m04_name(SQL_DR.GetSqlInt16(6).Value) & _
-                            Trm & SQL_DR.GetSqlString(18).Value & "/" & SQL_DR.GetSqlString(19).Value & _
+                            Trm & Dbl_Qua(SQL_DR.GetSqlString(18).Value, QuaChr) & "/" & Dbl_Qua(SQL_DR.GetSqlString(19).Value, QuaChr) & _
                             Trm & Get_m03_name(SQL_DR.GetSqlInt16(22).Value) & _
                             Trm & Gets_m15_name(SQL_DR.GetSqlInt16(20).Value) & _
                             Trm & Gets_Date(SQL_DR.GetSqlDateTime(23).Value.ToString("yyyy/MM/dd")) & Rtn)
