@@ -276,38 +276,38 @@ Partial Public Class Sys400_04
                 ' Field order must match the header line above. Ordinals are positions in the sl
                 ' select list.
                 .WriteLine(QuaChr1 &
-                           dataReader.GetSqlString(0).Value &
+                           Dbl_Qua(dataReader.GetSqlString(0).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(11).Value &
+                           Dbl_Qua(dataReader.GetSqlString(11).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(17).Value &
+                           Dbl_Qua(dataReader.GetSqlString(17).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(12).Value &
+                           Dbl_Qua(dataReader.GetSqlString(12).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(13).Value &
+                           Dbl_Qua(dataReader.GetSqlString(13).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(14).Value &
+                           Dbl_Qua(dataReader.GetSqlString(14).Value, QuaChr) &
                            QuaChr2 &
                            wrPrice &
                            QuaChr2 &
-                           dataReader.GetSqlString(2).Value &
+                           Dbl_Qua(dataReader.GetSqlString(2).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(15).Value &
+                           Dbl_Qua(dataReader.GetSqlString(15).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(16).Value &
+                           Dbl_Qua(dataReader.GetSqlString(16).Value, QuaChr) &
                            QuaChr2 &
-                           dataReader.GetSqlString(3).Value &
+                           Dbl_Qua(dataReader.GetSqlString(3).Value, QuaChr) &
                            QuaChr2 &
                            Gets_Date(dataReader.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")) &
                            QuaChr2 &
                            Get_m04_name(dataReader.GetSqlInt16(6).Value) &
-                           QuaChr2 & dataReader.GetSqlString(18).Value & "/" & dataReader.GetSqlString(19).Value &
+                           QuaChr2 & Dbl_Qua(dataReader.GetSqlString(18).Value, QuaChr) & "/" & Dbl_Qua(dataReader.GetSqlString(19).Value, QuaChr) &
                            QuaChr2 &
                            Get_m03_name(dataReader.GetSqlInt16(22).Value) &
                            QuaChr2 &
                            Gets_m15_name(dataReader.GetSqlInt16(20).Value) &
                            QuaChr2 &
-                           dataReader.GetSqlString(24).Value &
+                           Dbl_Qua(dataReader.GetSqlString(24).Value, QuaChr) &
                            QuaChr2 &
                            Gets_Date(dataReader.GetSqlDateTime(23).Value.ToString("yyyy/MM/dd")) &
                            QuaChr3)
