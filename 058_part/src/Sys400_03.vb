@@ -583,8 +583,8 @@ Partial Class Sys400_03
                 BookKeepingCancel(d_d03_code(p))
                 RefreshDataList_DispPage()
             End If
+            bt_job_executing = False
         End If
-        bt_job_executing = False
     End Sub
 
     '========================================================================
