@@ -1232,11 +1232,13 @@ Partial Class Sys400_03
         ' The control is disabled while the workbook is built, so no other button can start a
         ' second print into the shared report control.
         Me.Enabled = False
-        PrintReserveList(SQL_Con)
-
-        Me.Enabled = True
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            PrintReserveList(SQL_Con)
+        Finally
+            Me.Enabled = True
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
@@ -1252,11 +1254,13 @@ Partial Class Sys400_03
         '
         SQL_Con.Open()
         Me.Enabled = False
-        PrintKeepList(SQL_Con)
-
-        Me.Enabled = True
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            PrintKeepList(SQL_Con)
+        Finally
+            Me.Enabled = True
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
@@ -1272,11 +1276,13 @@ Partial Class Sys400_03
         '
         SQL_Con.Open()
         Me.Enabled = False
-
-        PrintCardData(SQL_Con)
-        Me.Enabled = True
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            PrintCardData(SQL_Con)
+        Finally
+            Me.Enabled = True
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
