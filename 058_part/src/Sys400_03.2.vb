@@ -972,20 +972,26 @@ Public Class Sys400_03
         Dim sy_Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons) '  SQLコネク
         sy_Sql_Con.Open()
         Me.Enabled = False
-        Call PrintKeepList(sy_Sql_Con)
-        Me.Enabled = True
-        sy_Sql_Con.Close()
-        sy_Sql_Con.Dispose()
+        Try
+            Call PrintKeepList(sy_Sql_Con)
+        Finally
+            Me.Enabled = True
+            sy_Sql_Con.Close()
+            sy_Sql_Con.Dispose()
+        End Try
     End Sub
     Private Sub bt_ReserveCard_Click(ByVal sender As Object, ByVal e As EventArgs) Handles bt_ReserveCard.Click
         Dim sy_Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons) '  SQLコネク
 
         sy_Sql_Con.Open()
         Me.Enabled = False
-        Call PrintCardData(sy_Sql_Con)
-        Me.Enabled = True
-        sy_Sql_Con.Close()
-        sy_Sql_Con.Dispose()
+        Try
+            Call PrintCardData(sy_Sql_Con)
+        Finally
+            Me.Enabled = True
+            sy_Sql_Con.Close()
+            sy_Sql_Con.Dispose()
+        End Try
     End Sub
     ''' <summary>
     ''' Disposing removes this screen.
