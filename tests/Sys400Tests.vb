@@ -458,6 +458,78 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' A result list with a blank line (here its last) opens; the blank line is no row.
+    <Fact> Public Sub ResultListWithBlankLineOpens401()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_01
+                   Dim fn As String = Path.Combine(Root, "UserData", "chk_失敗.txt")
+                   Directory.CreateDirectory(Path.GetDirectoryName(fn))
+                   File.WriteAllText(fn, "999999" & vbTab & "2026/12/10" & vbTab & vbTab & vbTab & "該当する蔵書番号がありません。" & vbTab & vbTab & vbTab & vbTab & "8" & vbCrLf & vbCrLf)
+                   OnScreen(s, Sub()
+                                   Dim d As New Sys400_01_CheckFromFile(s)
+                                   Calls(d, "ResList_Read", fn) : Calls(d, "ResList_Disp")
+                                   Assert.Equal(1, CInt(F(d, "ResListDataN")))
+                               End Sub)
+               End Sub)
+    End Sub
+
+    ' A return on the overdue list takes the row off and counts one fewer.
+    <Fact> Public Sub OverdueCountFollowsReturn402()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_02
+                   OnScreen(s, Sub()
+                                   Click(CType(F(s, "lst_bt_ret"), Label())(1))
+                                   Assert.Equal("1件", C(s, "l_CountN").Text)
+                               End Sub, "Yes")
+               End Sub)
+    End Sub
+
+    ' The cancel and detail cells of an empty row do nothing; the reservations stay.
+    <Fact> Public Sub EmptyReservationRowIgnoresClicks403()
+        WithDb(Sub(cn)
+                   Dim s = CType(Activator.CreateInstance(GetType(Sys400_01).Assembly.GetType("Sys400_03")), Control)
+                   OnScreen(s, Sub()
+                                   Click(CType(F(s, "lst_bt_can"), Label())(30))
+                                   Click(CType(F(s, "lst_bt_dtl"), Label())(30))
+                               End Sub, "Yes")
+                   Assert.Equal("0;0", Value(cn, "SELECT d03_valid FROM d03_reserve ORDER BY d03_code"))
+               End Sub)
+    End Sub
+
+    ' The lost-book ledger gives each book's reporter and loss date (not its unknown date).
+    <Fact> Public Sub LostLedgerGivesLossDay404()
+        WithDb(Sub(cn)
+                   Using c As New SqlCommand("UPDATE m30_collection SET m30_lossflg=1,m30_lossday='" & Day(4) & "',m30_unknownday='" & Day(9) & "',m30_m22_code='U2' WHERE m30_code='000003'", cn) : c.ExecuteNonQuery() : End Using
+                   Dim s As New Sys400_04
+                   OnScreen(s, Sub()
+                                   CType(C(s, "rb_list4"), RadioButton).Checked = True
+                                   CType(C(s, "rb_type2"), RadioButton).Checked = True
+                                   CType(C(s, "rb_ChrCode1_2"), RadioButton).Checked = True
+                                   Click(C(s, "Bt_EXEC"))
+                                   Dim lines = File.ReadAllLines(Path.Combine(Root, "UserData", CStr(F(s, "SvFileBase")) & ".TSV"), Text.Encoding.UTF8)
+                                   Assert.Equal(2, lines.Length)
+                                   Assert.StartsWith("000003" & vbTab, lines(1))
+                                   Assert.EndsWith(vbTab & "佐藤太郎" & vbTab & Day(4), lines(1))
+                               End Sub, "OK")
+               End Sub)
+    End Sub
+
+    ' A CSV ledger doubles a quote inside a field, so the columns stay where they are.
+    <Fact> Public Sub CsvLedgerDoublesQuotes404()
+        WithDb(Sub(cn)
+                   Using c As New SqlCommand("UPDATE m30_collection SET m30_remove=1,m30_removeday='" & Day(3) & "' WHERE m30_code='000002'; UPDATE j23_book1 SET j23_rname=N'星の""話""' WHERE j23_code=1", cn) : c.ExecuteNonQuery() : End Using
+                   Dim s As New Sys400_04
+                   OnScreen(s, Sub()
+                                   CType(C(s, "rb_list5"), RadioButton).Checked = True
+                                   CType(C(s, "rb_type3"), RadioButton).Checked = True
+                                   CType(C(s, "rb_ChrCode1_2"), RadioButton).Checked = True
+                                   Click(C(s, "Bt_EXEC"))
+                                   Dim lines = File.ReadAllLines(Path.Combine(Root, "UserData", CStr(F(s, "SvFileBase")) & ".CSV"), Text.Encoding.UTF8)
+                                   Assert.StartsWith("""000002"",""星の""""話""""""", lines(1))
+                               End Sub, "OK")
+               End Sub)
+    End Sub
+
     ' The 403 detail, 411 history and 401 file-check dialogs keep their designed size (Mono scaled
     ' AutoScaleBaseSize forms by its own font metrics, past a 1280 px wide screen).
     <Fact> Public Sub DialogsKeepDesignSize()
