@@ -117,6 +117,32 @@ Public Class ConversionTests
                       End Sub)
     End Sub
 
+    ' [713] A backup whose entry is damaged (its data no longer matches its CRC) is reported as a failed
+    ' extraction, and the screen is usable again.
+    <Fact> Public Sub DamagedBackupReportsExtractionFailure713()
+        OnLocalServer(Sub(srv)
+                          Dim bin As String = Programs("(local)", "JboxV5DbRemover", "SQLDMO")
+                          srv.Exec("master", "CREATE DATABASE jboxv2")
+                          JboxV5R2_MakeTableDB(srv.ConnectionString("jboxv2"), SoltatroV2R2_DbDef.TblSqlDef)
+                          Dim zip As String = Path.Combine(bin, "..", "v5r1.zip")
+                          Dim data() As Byte = Text.Encoding.ASCII.GetBytes("JBOXV5R1-BACKUP-DATA")
+                          Dim crc As New ICSharpCode.SharpZipLib.Checksum.Crc32()
+                          crc.Update(data)
+                          Using z As New ZipOutputStream(File.Create(zip))
+                              z.PutNextEntry(New ZipEntry("JboxV1Temp.dat") With {.CompressionMethod = CompressionMethod.Stored, .Size = data.Length, .Crc = crc.Value})
+                              z.Write(data, 0, data.Length)
+                          End Using
+                          Dim b() As Byte = File.ReadAllBytes(zip)
+                          Dim at As Integer = New Text.ASCIIEncoding().GetString(b).IndexOf("BACKUP")
+                          b(at) = AscW("X"c) : File.WriteAllBytes(zip, b)
+                          Dim s As New Sys700_13
+                          GetType(Sys700_13).GetField("RsPath", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(s, bin)
+                          Dim said = Run(s, "JboxV5R1_Filename", zip)
+                          Assert.Equal({"バックアップファイルの展開に失敗しました。"}, said)
+                          Environment.SetEnvironmentVariable("MONO_PATH", Nothing) : Directory.Delete(Path.GetDirectoryName(bin), True)
+                      End Sub)
+    End Sub
+
     ' [714] Sys700_14 starts DorlaRa with "ConvertV45 <folder of the chosen tsdb.mdb> <grade> <history>" and
     ' reads the code it leaves in DbPath\JboxAcConv.res (DbPath: jboxv2's folder, which both look up).
     ' The conversion stops where it opens the Access files: Mono has no OleDb (its OleDbConnection
