@@ -907,15 +907,21 @@ Public Class Sys400_02
         ' Disabling the whole control blocks other input while the template is filled and
         ' previewed.
         Me.Enabled = False
-        PrintDataList()
-        Me.Enabled = True
+        Try
+            PrintDataList()
+        Finally
+            Me.Enabled = True
+        End Try
         Return
     End Sub
 
     Private Sub bt_DelayCard_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_DelayCard.Click
         Me.Enabled = False
-        PrintCardList()
-        Me.Enabled = True
+        Try
+            PrintCardList()
+        Finally
+            Me.Enabled = True
+        End Try
         Return
     End Sub
 
