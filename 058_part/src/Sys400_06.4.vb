@@ -351,11 +351,14 @@ Partial Public Class Sys400_06
         SQL_Con.Open()
         bt_job1_executing = True
         Me.Enabled = False
-        PrintRankUserListGo(SQL_Con)
-        Me.Enabled = True
-        bt_job1_executing = False
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            PrintRankUserListGo(SQL_Con)
+        Finally
+            Me.Enabled = True
+            bt_job1_executing = False
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub bt_OperationList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bt_OperationList.Click
@@ -366,11 +369,14 @@ Partial Public Class Sys400_06
         SQL_Con.Open()
         bt_job2_executing = True
         Me.Enabled = False
-        PrintRankBookListGo(SQL_Con)
-        Me.Enabled = True
-        bt_job2_executing = False
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            PrintRankBookListGo(SQL_Con)
+        Finally
+            Me.Enabled = True
+            bt_job2_executing = False
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
