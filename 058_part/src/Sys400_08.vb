@@ -874,13 +874,14 @@ Public Class Sys400_08
         bt_job1_executing = True
         Me.Enabled = False
 
-        PrintLendListGo(SQL_Conn)
-
-        Me.Enabled = True
-        bt_job1_executing = False
-
-        SQL_Conn.Close()
-        SQL_Conn.Dispose()
+        Try
+            PrintLendListGo(SQL_Conn)
+        Finally
+            Me.Enabled = True
+            bt_job1_executing = False
+            SQL_Conn.Close()
+            SQL_Conn.Dispose()
+        End Try
 
     End Sub
 
