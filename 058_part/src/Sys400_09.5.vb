@@ -36,9 +36,12 @@ Partial Public Class Sys400_09
         ' The panel is disabled while printing so no other button or picker can be used until the
         ' report is done.
         Me.Enabled = False
-        print_SexDay(l_Connection, l_where, p_no, p_name, p_Contain)
-        Me.Enabled = True
-        l_Connection.Close() : l_Connection.Dispose()
+        Try
+            print_SexDay(l_Connection, l_where, p_no, p_name, p_Contain)
+        Finally
+            Me.Enabled = True
+            l_Connection.Close() : l_Connection.Dispose()
+        End Try
 
     End Sub
 #End Region
@@ -60,9 +63,12 @@ Partial Public Class Sys400_09
         make_d01_NDC1(l_Connection, cb4_CountE, cb4_CountK, cb4_CountAll)
         Me.Enabled = False
         ' This report receives only p_no, unlike the other two print calls.
-        print_ClassMonth(l_Connection, l_where, p_no)
-        Me.Enabled = True
-        l_Connection.Close() : l_Connection.Dispose()
+        Try
+            print_ClassMonth(l_Connection, l_where, p_no)
+        Finally
+            Me.Enabled = True
+            l_Connection.Close() : l_Connection.Dispose()
+        End Try
 
     End Sub
 #End Region
@@ -82,9 +88,12 @@ Partial Public Class Sys400_09
         make_where_NDC(l_where, p_no, p_name, p_Contain, l5_DateTimeS.Value, l5_DateTimeE.Value, cb5_grade, cb5_class)
         make_d01_NDC1(l_Connection, cb5_CountE, cb5_CountK, cb5_CountAll)
         Me.Enabled = False
-        print_PersonMonth(l_Connection, l_where, p_no, p_name, p_Contain)
-        Me.Enabled = True
-        l_Connection.Close() : l_Connection.Dispose()
+        Try
+            print_PersonMonth(l_Connection, l_where, p_no, p_name, p_Contain)
+        Finally
+            Me.Enabled = True
+            l_Connection.Close() : l_Connection.Dispose()
+        End Try
 
     End Sub
 #End Region
