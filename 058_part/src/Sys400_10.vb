@@ -537,10 +537,13 @@ Public Class Sys400_10
         make_m30_ndc1w(SQL_Con)
         ' The screen is disabled only while the report is built and previewed.
         Me.Enabled = False
-        print_Touke1(SQL_Con)
-        Me.Enabled = True
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            print_Touke1(SQL_Con)
+        Finally
+            Me.Enabled = True
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
         Return
     End Sub
     ''' <summary>
