@@ -669,13 +669,19 @@ Public Class Sys400_01_ListAll
                         End If
                     End If
                     Me.Enabled = False
-                    PrintGo_All(Me.OutputMode)              '印刷処理
-                    Me.Enabled = True
+                    Try
+                        PrintGo_All(Me.OutputMode)              '印刷処理
+                    Finally
+                        Me.Enabled = True
+                    End Try
                 End If
             Case 2  'リスト131
                 Me.Enabled = False
-                PrintGo_Error(Me.OutputMode)                '印刷処理
-                Me.Enabled = True
+                Try
+                    PrintGo_Error(Me.OutputMode)                '印刷処理
+                Finally
+                    Me.Enabled = True
+                End Try
             Case 3  'リスト130
                 If Me.l_BookCount_Left.Text.Length > 0 Then
                     If CInt(Me.l_BookCount_Left.Text) > 2000 Then
@@ -684,8 +690,11 @@ Public Class Sys400_01_ListAll
                         End If
                     End If
                     Me.Enabled = False
-                    PrintGo_All(Me.OutputMode)              '印刷処理
-                    Me.Enabled = True
+                    Try
+                        PrintGo_All(Me.OutputMode)              '印刷処理
+                    Finally
+                        Me.Enabled = True
+                    End Try
                 End If
             Case 4  'リスト133
                 If Me.l_BookCount_Checked.Text.Length > 0 Then
@@ -695,8 +704,11 @@ Public Class Sys400_01_ListAll
                         End If
                     End If
                     Me.Enabled = False
-                    PrintGo_All(Me.OutputMode)              '印刷処理
-                    Me.Enabled = True
+                    Try
+                        PrintGo_All(Me.OutputMode)              '印刷処理
+                    Finally
+                        Me.Enabled = True
+                    End Try
                 End If
         End Select
     End Sub
