@@ -699,7 +699,7 @@ Partial Public Class Sys300_02
 
                 v_m20_name(l) = CvIMEv1.StrToZenkaku(Field(2))
 
-                d_j23_bname(l) = "  （襟帯出）"
+                d_j23_bname(l) = "  （禁帯出）"
 
                 d_m30_code(l) = "(" & d_m30_code(last_l) & ")"
 
@@ -848,7 +848,7 @@ Partial Public Class Sys300_02
                 v_m30_code(l) = CvIMEv1.StrToHankaku(Field(2))
             End If
 
-            d_j23_bname(l) = "  （襟帯出）"
+            d_j23_bname(l) = "  （禁帯出）"
 
             d_m30_code(l) = "(" & v_m30_code(l) & ")"
 
