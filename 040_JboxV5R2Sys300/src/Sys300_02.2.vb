@@ -50,9 +50,9 @@ Partial Public Class Sys300_02
     '''</summary>
     '''<remarks>表示域を作る</remarks>
     Private Sub MakeDispListarea()
-        ' 600000 ms keeps a tooltip up for 10 minutes. It appears 0.1 s after hovering and 0.2 s
-        ' when moving between controls.
-        TipWin.AutoPopDelay = 600000 '表示が消えるまでの時間 ミリ秒
+        ' 32767 ms is the longest the native tooltip keeps a tip up. It appears 0.1 s after hovering
+        ' and 0.2 s when moving between controls.
+        TipWin.AutoPopDelay = 32767 '表示が消えるまでの時間 ミリ秒
         TipWin.InitialDelay = 100 'カーソル位置からラベルまでの時間 ミリ秒
         TipWin.ReshowDelay = 200
         TipWin.ShowAlways = True
