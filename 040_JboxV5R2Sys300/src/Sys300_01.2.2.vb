@@ -379,8 +379,8 @@ Partial Public Class Sys300_01
 
         Dim cn0 As SqlConnection
 
-        ' Tooltips stay up for 600000 ms (10 minutes) and appear after 100 ms.
-        TipWin.AutoPopDelay = 600000
+        ' Tooltips stay up for 32767 ms, the native tooltip's longest, and appear after 100 ms.
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100
         TipWin.ReshowDelay = DataCountMax
         TipWin.ShowAlways = True
