@@ -269,6 +269,7 @@ Partial Public Class Sys300_02
         Dim SqlCn As System.Data.SqlClient.SqlConnection
 
         SqlCn = New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
+        Try
         SqlCn.Open()
 
         'テーブルデータ読込
@@ -279,8 +280,10 @@ Partial Public Class Sys300_02
         Call Read_m05_code_m31_code(SqlCn) '帯区テーブル
         Call Read_m36_writerdiv(SqlCn) '役割区分テーブル
 
+        Finally
         SqlCn.Close()
         SqlCn.Dispose()
+        End Try
 
         ' Runs after the master tables are read and the connection is closed; layout needs no
         ' database access.
