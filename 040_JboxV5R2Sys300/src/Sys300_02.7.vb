@@ -48,6 +48,7 @@ Partial Public Class Sys300_02
         '接続
         SQL_Con = New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
 
         cout_win.ProgressBar1.Minimum = 1
         cout_win.ProgressBar1.Maximum = DataCountNa
@@ -277,8 +278,10 @@ Partial Public Class Sys300_02
         Search_lib.NewbookFlgMod(SQL_Con, "")
 
         '切断
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Finally
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
         '>>>-------->20090801 検索キーワードエラー出力対応追加
 
