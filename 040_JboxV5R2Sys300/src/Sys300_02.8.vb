@@ -121,13 +121,10 @@ Partial Public Class Sys300_02
         Dim fileNG_base As String = PathOnly & "\" & fileName_base & "_NG" & ext_base   'エラーファイル
         Dim fileOK_base As String = PathOnly & "\" & fileName_base & "_OK" & ext_base   '正常ファイル
 
-        Dim fs_NG As System.IO.StreamWriter
-        Dim fs_OK As System.IO.StreamWriter
-
         ' The NG file is written when ResFileOut_error or ResFileOut_both is set, but the OK file
         ' only for ResFileOut_both. With neither set, nothing is written.
         If ResFileOut_error Or ResFileOut_both Then
-            fs_NG = New System.IO.StreamWriter(fileNG_base, False, base_code)
+            Using fs_NG As New System.IO.StreamWriter(fileNG_base, False, base_code)
 
             ' c_LineNo is indexed from 1 and rd_dat from 0, so line i is rd_dat(i - 1), and
             ' c_LineNo needs at least DataCountNa + 1 entries. A value above zero marks a failed
@@ -139,11 +136,11 @@ Partial Public Class Sys300_02
                 End If
             Next i
 
-            fs_NG.Close()
+            End Using
         End If
 
         If ResFileOut_both Then
-            fs_OK = New System.IO.StreamWriter(fileOK_base, False, base_code)
+            Using fs_OK As New System.IO.StreamWriter(fileOK_base, False, base_code)
 
             For i = 1 To DataCountNa
                 ' This is the opposite test, so each of the DataCountNa lines goes into exactly
@@ -154,7 +151,7 @@ Partial Public Class Sys300_02
                 End If
             Next i
 
-            fs_OK.Close()
+            End Using
         End If
 
         Finally
