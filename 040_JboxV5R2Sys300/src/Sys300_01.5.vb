@@ -638,7 +638,7 @@ Partial Public Class Sys300_01
 
         End If
 
-        Return False
+        Return MyBase.ProcessDialogKey(keyData)
 
     End Function
 
