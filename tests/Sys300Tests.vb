@@ -505,6 +505,35 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [304] The bulk-import screen passes Tab on, so the focus moves (it kept every key but F12).
+    <Fact> Public Sub BulkImportTabMovesFocus()
+        WithScreenDb(Sub(cn, web)
+                         Using f As New Form
+                             Dim s As New Sys300_02 : f.Controls.Add(s) : f.Show()
+                             Dim b As Control = Find(s, "bt_OptOther") : b.Select()
+                             Dim key As MethodInfo = GetType(Control).GetMethod("ProcessDialogKey", BindingFlags.NonPublic Or BindingFlags.Instance)
+                             Assert.True(CBool(key.Invoke(s, {Keys.Tab})))
+                             Assert.NotSame(b, s.ActiveControl)
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' [304] The admin panel's date repair drops the loan whose return has no real date and keeps
+    ' the other: loan 1 came back as return 2 (undated), loan 2 as return 1.
+    <Fact> Public Sub BulkImportAdminRepairsUndatedReturns()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO d01_lend (d01_code,d01_m30_code,d01_lendday,d01_planday,d01_delayday,d01_d02_code) VALUES (1,'0000101','2024/05/01','2024/05/15','2024/06/01',2)")
+                         Exec(cn, "INSERT INTO d01_lend (d01_code,d01_m30_code,d01_lendday,d01_planday,d01_delayday,d01_d02_code) VALUES (2,'0000102','2024/05/02','2024/05/16','2024/06/02',1)")
+                         Exec(cn, "INSERT INTO d02_return (d02_code,d02_m30_code,d02_returnday,d02_d01_code,d02_d01_lendday) VALUES (1,'0000102','2024/05/10',2,'2024/05/02')")
+                         Exec(cn, "INSERT INTO d02_return (d02_code,d02_m30_code,d02_d01_code,d02_d01_lendday) VALUES (2,'0000101',1,'2024/05/01')")
+                         Using f As New Form
+                             Dim a As New Sys300_02_OptOther_admin(14, 30) : f.Controls.Add(a) : f.Show()
+                             CType(Find(a, "bt_mod_d01_PlandayDay_DelayDay"), Button).PerformClick()
+                         End Using
+                         Assert.Equal("1:2|1:1", Value(cn, "SELECT COUNT(*) FROM d01_lend") & ":" & Value(cn, "SELECT d01_code FROM d01_lend") & "|" & Value(cn, "SELECT COUNT(*) FROM d02_return") & ":" & Value(cn, "SELECT d02_code FROM d02_return"))
+                     End Sub)
+    End Sub
+
     ' Points a print screen's report at the shipped templates (Data/Xls of the repository) and its
     ' preview (the control's field _report) at file xls.
     Private Shared Sub PrintTo(ByVal screen As Control, ByVal report As String, ByVal xls As String)
