@@ -136,8 +136,8 @@ Public Class Sys500_12
     End Sub
     Private Sub ReadData_m14_authuser()
         Dim myConnection As SqlConnection
-        Dim myCommand As SqlCommand
-        Dim myReader As SqlDataReader
+        Dim myCommand As SqlCommand = Nothing
+        Dim myReader As SqlDataReader = Nothing
         Dim mySQL As String
         Dim m14_code As SqlTypes.SqlInt16
         Dim m14_name As SqlTypes.SqlString
@@ -158,6 +158,7 @@ Public Class Sys500_12
         'DB接続
 
         myConnection = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         myConnection.Open()
 
         mySQL = "SELECT m14_code,m14_name,m14_groupflg,m14_sumflg,m14_updateflg,m14_m19_commendflg " & _
@@ -222,7 +223,11 @@ Public Class Sys500_12
 
         'クローズ
         myConnection.Close()
-        myConnection.Dispose()
+        Finally
+            If myReader IsNot Nothing Then myReader.Close()
+            If myCommand IsNot Nothing Then myCommand.Dispose()
+            myConnection.Dispose()
+        End Try
 
     End Sub
     Private Function TabPageTextMk(ByVal n As Integer) As String
