@@ -507,6 +507,48 @@ Public Class Sys500Tests
                End Sub)
     End Sub
 
+    ' [511]'s lent-books dialog: a choice checked and cleared again leaves nothing to do, so exec is off again.
+    <Fact> Public Sub TransferChoiceClearedDisablesExec511()
+        Using d As New Sys500_11_remove1
+            Dim loss As CheckBox = CType(Find(d, "cb_loss"), CheckBox)
+            loss.Checked = True
+            Assert.True(Find(d, "bt_exec").Enabled)
+            loss.Checked = False
+            Assert.False(Find(d, "bt_exec").Enabled)
+        End Using
+    End Sub
+
+    ' [511]'s lent-books log: when a record change fails partway, the lines already written still reach the file.
+    <Fact> Public Sub TransferLogKeptWhenAChangeFails511()
+        Const bf As BindingFlags = BindingFlags.Instance Or BindingFlags.NonPublic
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "h21l" & Guid.NewGuid().ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(dir)
+        Using d As New Sys500_11_remove1
+            GetType(Sys500_11_remove1).GetMethod("ListAdd_d01", bf).Invoke(d, {New Date(2024, 5, 1), "0000123", "あおむし"})
+            CType(Find(d, "cb_loss"), CheckBox).Checked = True
+            ' The connection is not open, so the first record change throws.
+            Assert.False(CBool(GetType(Sys500_11_remove1).GetMethod("MakeExecFile_d01", bf).Invoke(d, {New SqlConnection(), "0602", "そつぎょう", dir, "貸出中", ".txt"})))
+        End Using
+        Dim log As String = File.ReadAllText(Directory.GetFiles(dir).Single())
+        Assert.Contains("#利用者" & vbTab & "0602", log)
+        Assert.Contains(vbTab & "紛失" & vbTab & "2024/05/01" & vbTab & "0000123", log)
+        Directory.Delete(dir, True)
+    End Sub
+
+    ' [512]'s group dialog stores the name as it shows it on the screen: converted to full width.
+    <Fact> Public Sub GroupNameStoredAsShown512()
+        WithDb(Sub(cn)
+                   Dim lb = Enumerable.Range(0, 9).Select(Function(i) New Label).ToArray()
+                   lb(0).Text = "3" : lb(0).Tag = 3 : lb(8).Tag = -1
+                   Using d As New Sys500_12_PnlSel1(lb(0), lb(1), lb(2), lb(3), lb(4), lb(5), lb(6), lb(7), lb(8), Color.Gray)
+                       Find(d, "i_m14_name").Text = "PTA"
+                       Click(Find(d, "Button2"))
+                   End Using
+                   Assert.Equal("ＰＴＡ", lb(1).Text)
+                   Assert.Equal("ＰＴＡ", Value(cn, "SELECT m14_name FROM m14_authuser WHERE m14_code=3"))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub UserGroups512()
         WithDb(Sub(cn)
                    Exec(cn, "INSERT INTO m22_user (m22_code,m22_m14_code,m22_name) VALUES ('0001',1,N'あい')")
