@@ -56,6 +56,16 @@ Public Class StartupTests
         End Try
     End Sub
 
+    ' The cancel dialog of the server retries: shown, hidden and disposed as CheckDB_SV does; its pump
+    ' thread ends with it.
+    <Fact> Public Sub RetryCancelDialogThreadEnds()
+        Dim d As New JboxChkSVCan
+        d.Visible = True : Application.DoEvents()
+        Dim t As Threading.Thread = CType(GetType(JboxChkSVCan).GetField("trd", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(d), Threading.Thread)
+        d.Visible = False : d.Dispose()
+        Assert.True(t.Join(3000))
+    End Sub
+
     ' The login keypad: the pointer over tile 1 lights it (the hit test reads the tile picture's
     ' pixel under the pointer) and a click on it enters "1", as the keyboard's 2 does.
     <Fact> Public Sub KeypadTileTakesAClick()
