@@ -316,7 +316,7 @@ Public Class Sys500_11_remove1_all
     End Sub
 
     ''' <summary>
-    ''' Only checking is handled here. Unchecking leaves bt_exec enabled and the panels unchanged.
+    ''' Checking one box clears the others. Clearing the last checked box disables bt_exec again.
     ''' </summary>
     Private Sub cb_loss_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_loss.CheckedChanged
         If cb_loss.Checked Then
@@ -325,6 +325,10 @@ Public Class Sys500_11_remove1_all
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_unknown.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
     Private Sub cb_unknown_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_unknown.CheckedChanged
@@ -334,6 +338,10 @@ Public Class Sys500_11_remove1_all
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
     Private Sub cb_return_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_return.CheckedChanged
@@ -345,6 +353,10 @@ Public Class Sys500_11_remove1_all
             pnl_Select_cb_return.Visible = True
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_unknown.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 End Class
