@@ -395,8 +395,11 @@ Public Class Sys500_11_remove3
             ' Loss and unknown hide both messages. Only force-return shows the warning panel.
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
-            ' Once enabled, the button stays enabled even if the box is cleared again.
             bt_exec.Enabled = True
+        ElseIf Not cb_unknown.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 
@@ -407,6 +410,10 @@ Public Class Sys500_11_remove3
             pnl_Select_cb_return.Visible = False
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_return.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 
@@ -417,6 +424,10 @@ Public Class Sys500_11_remove3
             pnl_Select_cb_return.Visible = True
             pnl_NotSelect_cb.Visible = False
             bt_exec.Enabled = True
+        ElseIf Not cb_loss.Checked AndAlso Not cb_unknown.Checked Then
+            pnl_Select_cb_return.Visible = False
+            pnl_NotSelect_cb.Visible = True
+            bt_exec.Enabled = False
         End If
     End Sub
 End Class
