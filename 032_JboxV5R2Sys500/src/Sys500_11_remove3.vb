@@ -360,7 +360,7 @@ Public Class Sys500_11_remove3
     Friend Function MakeExecFile_d03(ByRef SQL_Con As SqlClient.SqlConnection, ByVal m22_code As String, ByVal m22_name As String, _
                                 ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
         Try
-            Dim sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
             sw.WriteLine("#利用者" & vbTab & m22_code & vbTab & m22_name)
@@ -372,7 +372,7 @@ Public Class Sys500_11_remove3
                 sw.WriteLine(vbTab & "取置解除" & vbTab & d_d03_reserveday(i) & vbTab & d_d03_m23_code(i) & vbTab & d_d03_j23_rname(i))
             Next
             sw.WriteLine()
-            sw.Close()
+            End Using
         Catch ex As Exception
             Return False
         End Try
