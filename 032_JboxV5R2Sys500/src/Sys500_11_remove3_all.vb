@@ -442,8 +442,8 @@ Public Class Sys500_11_remove3_all
 #Region " 実行ファイル作成 "
     Friend Function MakeExecFile_d03_all(ByRef SQL_Con As SqlClient.SqlConnection, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
 
+        Dim sw As System.IO.StreamWriter = Nothing
         Try
-            Dim sw As System.IO.StreamWriter
             sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             Dim i As Integer
@@ -457,6 +457,12 @@ Public Class Sys500_11_remove3_all
             sw.Close()
 
         Catch ex As Exception
+            If sw IsNot Nothing Then
+                Try
+                    sw.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         Return True
