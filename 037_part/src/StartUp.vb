@@ -199,8 +199,7 @@ Public Class StartUp
                     JboxV5R2_BootErr_DB.Dispose()
                     MainWinGo = False
                     Application.Exit()
-                End If
-                If CheckCliebtDate() = False Then
+                ElseIf CheckCliebtDate() = False Then
                     MainWinGo = False
                     Application.Exit()
                 End If
