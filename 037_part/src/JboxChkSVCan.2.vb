@@ -27,7 +27,7 @@ Public Class JboxChkSVCan
     Friend CanFlag As Boolean = False
 
     Private Sub ThreadTask()
-        While True
+        While trd Is System.Threading.Thread.CurrentThread
 
             Application.DoEvents()
             System.Threading.Thread.Sleep(100)
@@ -43,5 +43,10 @@ Public Class JboxChkSVCan
         trd.IsBackground = True
         'スレッドの動作を開始する
         trd.Start()
+    End Sub
+
+    Private Sub JboxChkSVCan_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+        'スレッドを終了させる
+        trd = Nothing
     End Sub
 End Class
