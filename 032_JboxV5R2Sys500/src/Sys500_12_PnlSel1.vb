@@ -151,6 +151,7 @@ Public Class Sys500_12_PnlSel1
         Dim cn As New SqlClient.SqlConnection(DB_Sql_Cons)
         Dim cm As SqlClient.SqlCommand
         Dim sqlstr1 As String
+        Try
         cn.Open()
         ' The subquery turns the delete into a no-op while any m22_user row still uses the code.
         ' The labels above are reset either way.
@@ -162,7 +163,9 @@ Public Class Sys500_12_PnlSel1
         ' -1 tells the caller the code now has no record, so reopening it runs Init1 in new mode.
         LbVd.Tag = -1                              '   データ更新
         cn.Close()
-        cn.Dispose()
+        Finally
+            cn.Dispose()
+        End Try
         Close()
     End Sub
 
@@ -172,6 +175,7 @@ Public Class Sys500_12_PnlSel1
         Dim dr As SqlDataReader
         Dim sqlstr1 As String
         Dim tmp_cnt As Integer
+        Try
         cn.Open()
         Dim m14_groupflg As String                       '   団体区分
         Dim m14_sumflg As String                         '   集計フラグ
@@ -283,7 +287,9 @@ Public Class Sys500_12_PnlSel1
         LbC1.BackColor = LbCd.BackColor            '   背景色
         LbC2.BackColor = LbCd.BackColor            '   背景色
         cn.Close()
-        cn.Dispose()
+        Finally
+            cn.Dispose()
+        End Try
         Close()
     End Sub
 
