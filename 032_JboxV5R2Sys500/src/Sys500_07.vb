@@ -782,7 +782,7 @@ Partial Public Class Sys500_07
         ' header name.
         Dim f As String = Application.StartupPath & "\..\UserData\AutoBackup\UserData.csv"
         Try
-            Dim sw As New System.IO.StreamWriter(f, False, System.Text.Encoding.GetEncoding(932))
+            Using sw As New System.IO.StreamWriter(f, False, System.Text.Encoding.GetEncoding(932))
             Dim RecCount As Integer
             sw.WriteLine("利用者コード,年,クラス,出席番号,性別,名前,利用者ヨミ,利用者グループ")
             For RecCount = 1 To UserCount
@@ -798,7 +798,7 @@ Partial Public Class Sys500_07
                             str_m22_validflg(UsrVld(RecCount)) & ":" & _
                             UsrInf(RecCount))
             Next
-            sw.Close()
+            End Using
         Catch ex As Exception
             MsgBox("ファイルの作成に失敗しました。ファイルを開いている時は閉じてください。", MsgBoxStyle.Critical, "利用者ファイル出力")
         End Try
