@@ -797,7 +797,7 @@ Public Class Sys500_11
     Private Function tensyutu_m22_data_log(ByVal m22_code As String) As Boolean
         Dim w_i As Integer
         Dim w_Status As String
-        Dim objWriter As StreamWriter
+        Dim objWriter As StreamWriter = Nothing
         Dim w_year As Integer = 1799
         w_i = getI_m22_code_list(m22_code)
         ' A code that is not in the buffer logs nothing and is treated as success.
@@ -835,6 +835,12 @@ Public Class Sys500_11
             objWriter.WriteLine(wStr)
             objWriter.Close()
         Catch ex As Exception
+            If objWriter IsNot Nothing Then
+                Try
+                    objWriter.Close()
+                Catch
+                End Try
+            End If
             Return False
         End Try
         Return True
