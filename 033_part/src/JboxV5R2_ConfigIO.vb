@@ -780,11 +780,12 @@ Public Module JboxV5R2_ConfigIO
     End Function
 
     ''' <summary>
-    ''' Errors are swallowed, so a failed save is not reported to the user.
+    ''' A failed save closes the file and is reported to the user.
     ''' </summary>
     Public Sub SaveConfigLunch()
+        Dim writer As StreamWriter = Nothing
         Try
-            Dim writer As StreamWriter = File.CreateText(ConfigFileNameLunch)
+            writer = File.CreateText(ConfigFileNameLunch)
             writer.Write("AutoRun_JboxV5" & vbTab)
             ' Only the value 1 is saved as "On"; any other number is saved as "Off".
             If LunchVar.Mode_JboxV5R2_AutoRun = 1 Then
@@ -851,7 +852,11 @@ Public Module JboxV5R2_ConfigIO
 
             writer.Close()
         Catch ex As Exception
-
+            Try
+                If Not writer Is Nothing Then writer.Close()
+            Catch
+            End Try
+            MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", vbOKOnly, "設定ファイル更新")
         End Try
     End Sub
 
@@ -922,8 +927,9 @@ Public Module JboxV5R2_ConfigIO
             ' On the first failure, for example a missing file, a default file is written and read
             ' once more with RetryFlag False, so there is at most one retry. These defaults differ
             ' from LunchVarInit: the backup copy is Off here. An error while writing this file is
-            ' not caught.
+            ' reported like a failed retry.
             If RetryFlag Then
+              Try
                 Dim writer As StreamWriter = File.CreateText(ConfigFileNameLunch)
                 writer.WriteLine("AutoRun_JboxV5" & vbTab & "On")
 
@@ -944,6 +950,10 @@ Public Module JboxV5R2_ConfigIO
 
                 writer.Close()
                 LoadConfigLunch(False)
+              Catch ex2 As Exception
+                MsgBox("「情報BOX運行管理プログラム」でエラーが発生しました。管理者にお問い合わせ下さい。", vbOKOnly, "設定ファイル作成エラー")
+                LunchVar.exec_err = True
+              End Try
             Else
                 MsgBox("「情報BOX運行管理プログラム」でエラーが発生しました。管理者にお問い合わせ下さい。", vbOKOnly, "設定ファイル作成エラー")
                 LunchVar.exec_err = True
