@@ -312,6 +312,7 @@ Public Module JboxV5R2_ConfigIO
         Dim output As XmlTextWriter = Nothing
 
         output = New XmlTextWriter(ConfigFileNameLogin, System.Text.Encoding.UTF8)
+        Try
 
         output.Formatting = Formatting.Indented
         output.Indentation = 4
@@ -420,7 +421,9 @@ Public Module JboxV5R2_ConfigIO
         output.WriteEndElement()
         output.WriteEndDocument()
         output.Flush()
-        output.Close()
+        Finally
+            output.Close()
+        End Try
     End Sub
 
     Public Function LoadConfig() As Boolean
