@@ -213,6 +213,7 @@ Public Module JboxV5R2_ConfigIO
     Public Sub SaveConfig2()
         Dim xmlw As XmlTextWriter = Nothing
         xmlw = New XmlTextWriter(ConfigFileNameLogin, System.Text.Encoding.UTF8)
+        Try
         xmlw.Formatting = Formatting.Indented
         xmlw.Indentation = 4
         xmlw.WriteStartDocument()
@@ -248,7 +249,9 @@ Public Module JboxV5R2_ConfigIO
         xmlw.WriteEndElement()
         xmlw.WriteEndDocument()
         xmlw.Flush()
-        xmlw.Close()
+        Finally
+            xmlw.Close()
+        End Try
     End Sub
 
     Public Function LoadConfig() As Boolean
