@@ -45,6 +45,10 @@ Public Module Search_lib
 
         keyw = JboxSearch_keywordlist(keyword)
         sqlwh = JboxSearch_where_(keyw)
+        Select Case whmd
+            Case 1     'or/and
+                sqlwh = Replace(sqlwh, "@A@", "")
+        End Select
         sqlwh = Replace(sqlwh, "@B@", "%")
         sqlwh = Replace(sqlwh, "@A@", "%")
         sqlwh = Replace(sqlwh, "@C@", "AND")
