@@ -1,5 +1,6 @@
 Imports System.Data.SqlClient
 Imports System.IO
+Imports System.Reflection
 Imports ICSharpCode.SharpZipLib.Zip
 Imports Xunit
 
@@ -83,6 +84,84 @@ Public Class CoreLibTests
             If madeExe Then File.Delete(exe)
             Directory.Delete(web, True)
         End Try
+    End Sub
+
+    ' A database made by the program's own table definitions; job gets an open connection.
+    Private Shared Sub WithDb(ByVal job As Action(Of SqlStandIn, SqlConnection))
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2")
+            DB_Sql_Cons = DbConnectionStringServer("127.0.0.1," & srv.Port, "", False, 5)
+            JboxV5R2_MakeTableDB(DB_Sql_Cons, SoltatroV2R2_DbDef.TblSqlDef)
+            Using cn As New SqlConnection(DB_Sql_Cons)
+                cn.Open()
+                job(srv, cn)
+            End Using
+        End Using
+    End Sub
+    Private Shared Function Value(ByVal cn As SqlConnection, ByVal sql As String) As String
+        Using c As New SqlCommand(sql, cn)
+            Return Convert.ToString(c.ExecuteScalar())
+        End Using
+    End Function
+    ' A startup step of JboxV5R2_Init (private), run as JboxV5R2_InitSub runs it.
+    Private Shared Sub InitStep(ByVal name As String, ByVal ParamArray args() As Object)
+        GetType(JboxV5R2_Init).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, args)
+    End Sub
+
+    <Fact> Public Sub StartupMakesTheRecommendedBooksTableWithItsKey()
+        ' A database from before the table: the startup step makes it, keyed by group and row.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "DROP TABLE f02_OsusumeBooks")
+                   InitStep("mod_00313_f02_OsusumeBooks", cn, New Label, "")
+                   srv.Exec("jboxv2", "INSERT INTO f02_OsusumeBooks (ii,jj,nn,xx,ksno) VALUES (1,1,1,1,'K1')",
+                            "INSERT INTO f02_OsusumeBooks (ii,jj,nn,xx,ksno) VALUES (1,1,2,1,'K2')")
+                   Assert.ThrowsAny(Of Exception)(Sub() srv.Exec("jboxv2", "INSERT INTO f02_OsusumeBooks (ii,jj,nn,xx,ksno) VALUES (1,1,1,0,'K3')"))
+                   Assert.Equal("2", Value(cn, "SELECT COUNT(*) FROM f02_OsusumeBooks"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub StartupKeepsAReservationNumbered999()
+        ' The step's throwaway row is 999 (valid 1); a real cancelled reservation 999 stays.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO d03_reserve (d03_code,d03_valid,d03_m22_code,d03_j23_code) VALUES (999,1,'U1',5)")
+                   InitStep("mod_00317_d03_reserve", cn, New Label, "")
+                   Assert.Equal("U1", Value(cn, "SELECT d03_m22_code FROM d03_reserve WHERE d03_code=999"))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub StartupMatchesAReturnToItsLoanWithTheLoansLendDay()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO d01_lend (d01_code,d01_m22_code,d01_m30_code,d01_lendday,d01_lenddaytime) VALUES (7,'U1','000001','2026/01/10','2026/01/10 10:00:00')",
+                            "INSERT INTO d02_return (d02_code,d02_m22_code,d02_m30_code,d02_returnday) VALUES (3,'U1','000001','2026/01/20')")
+                   InitStep("mod_01203_d02_return_d01_lend", cn, New Label, "", New Label)
+                   Assert.Equal("3", Value(cn, "SELECT d01_d02_code FROM d01_lend WHERE d01_code=7"))
+                   Assert.Equal(New Date(2026, 1, 10), CDate(Value(cn, "SELECT d02_d01_lendday FROM d02_return WHERE d02_code=3")))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub StartupSetsAReturnsLendDayFromItsLoan()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO d01_lend (d01_code,d01_m22_code,d01_m30_code,d01_lendday,d01_d02_code) VALUES (7,'U1','000001','2026/01/10',3)",
+                            "INSERT INTO d02_return (d02_code,d02_m22_code,d02_m30_code,d02_returnday,d02_d01_code,d02_d01_lendday) VALUES (3,'U1','000001','2026/01/20',7,'2026/01/20')")
+                   InitStep("mod_01304_d02_return_d02_d01_lendday", cn, New Label, "")
+                   Assert.Equal(New Date(2026, 1, 10), CDate(Value(cn, "SELECT d02_d01_lendday FROM d02_return WHERE d02_code=3")))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub ItemOfADoneReservationIsNotKeptForTheNext()
+        ' U1's reservation of title 5 was served (returned copy 000001 kept, then lent to U1);
+        ' U2's reservation of the same title has no copy kept yet.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO d03_reserve (d03_code,d03_m22_code,d03_j23_code,d03_m30_code,d03_d02_code,d03_d01_code) VALUES (1,'U1',5,'000001',3,7)",
+                            "INSERT INTO d03_reserve (d03_code,d03_m22_code,d03_j23_code) VALUES (2,'U2',5)")
+                   Assert.False(JboxV5R2_Lib3.CheckReserveBookKeep_m22(cn, "U2", ""))
+               End Sub)
+    End Sub
+
+    <Fact> Public Sub KanjiTitleSearchStartsWith()
+        ' The search screen's 「で始まる」 (mode 1) against 「を含む」 (mode 0).
+        Assert.DoesNotContain("'%", Search_lib.JboxSearch_title_kanji("ABC", 1))
+        Assert.Contains("'%", Search_lib.JboxSearch_title_kanji("ABC", 0))
     End Sub
 
 End Class
