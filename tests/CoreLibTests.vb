@@ -158,6 +158,31 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub StartupRaisesAGroupsTotalAfterGroupsWithoutADefault()
+        ' Groups 1 and 2 have a row for medium 5 only; group 3's total (medium 0) is below its
+        ' medium 5 row, so the startup check offers to raise it, and はい raises it.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO m17_speciallend (m17_m14_code,m17_m15_code,m17_m11_code,m17_normal_max) VALUES (1,5,1,2)",
+                            "INSERT INTO m17_speciallend (m17_m14_code,m17_m15_code,m17_m11_code,m17_normal_max) VALUES (2,5,1,2)",
+                            "INSERT INTO m17_speciallend (m17_m14_code,m17_m15_code,m17_m11_code,m17_normal_max) VALUES (3,0,1,1)",
+                            "INSERT INTO m17_speciallend (m17_m14_code,m17_m15_code,m17_m11_code,m17_normal_max) VALUES (3,5,1,3)")
+                   Dim tm As New Timer With {.Interval = 200}
+                   AddHandler tm.Tick, Sub()
+                                           For Each d As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                               Dim b = d.Controls.OfType(Of Button)().FirstOrDefault(Function(x) {"Yes", "はい"}.Contains(x.Text.Replace("&", "")))
+                                               If d.Modal AndAlso b IsNot Nothing Then d.BeginInvoke(Sub() b.PerformClick())
+                                           Next
+                                       End Sub
+                   tm.Start()
+                   Try
+                       JboxV5R2_Limit.Check_m17_speciallend(cn)
+                   Finally
+                       tm.Dispose()
+                   End Try
+                   Assert.Equal("3", Value(cn, "SELECT m17_normal_max FROM m17_speciallend WHERE m17_m14_code=3 AND m17_m15_code=0"))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub KanjiTitleSearchStartsWith()
         ' The search screen's 「で始まる」 (mode 1) against 「を含む」 (mode 0).
         Assert.DoesNotContain("'%", Search_lib.JboxSearch_title_kanji("ABC", 1))
