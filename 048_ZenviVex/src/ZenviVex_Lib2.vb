@@ -98,6 +98,8 @@ Module ZenviVex_Lib2
     '-------------------------------------------------------------------------------
     Public Function Server_IO_Download(ByVal download_uri As String, ByVal WriteFileName As String) As Boolean
         Server_IO_Download = True
+        Dim webResponse As System.Net.HttpWebResponse = Nothing
+        Dim fsMustdown As System.IO.Stream = Nothing
         Try
             Dim WReq2 As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(download_uri), System.Net.HttpWebRequest)
 
@@ -116,14 +118,14 @@ Module ZenviVex_Lib2
             End If
 
             ' No Timeout is set here, so the HttpWebRequest default of 100 seconds applies.
-            Dim webResponse As System.Net.HttpWebResponse = DirectCast(WReq2.GetResponse(), System.Net.HttpWebResponse)
+            webResponse = DirectCast(WReq2.GetResponse(), System.Net.HttpWebResponse)
 
             Dim resStream As System.IO.Stream = webResponse.GetResponseStream()
             Dim br As New System.IO.BinaryReader(resStream)
 
             ' The body goes to a side file with "ww" appended. The target is replaced only after
             ' the whole body has been written.
-            Dim fsMustdown As System.IO.Stream = System.IO.File.Create(WriteFileName & "ww")
+            fsMustdown = System.IO.File.Create(WriteFileName & "ww")
             Dim brMustdown As New System.IO.BinaryWriter(fsMustdown)
             ' At most 1024*1024*100 = 104,857,600 bytes are read. Anything past that is not
             ' written.
@@ -140,6 +142,8 @@ Module ZenviVex_Lib2
             System.IO.File.Move(WriteFileName & "ww", WriteFileName)
 
         Catch ex As Exception
+            If fsMustdown IsNot Nothing Then fsMustdown.Close()
+            If webResponse IsNot Nothing Then webResponse.Close()
             Server_IO_Download = False
         End Try
     End Function
