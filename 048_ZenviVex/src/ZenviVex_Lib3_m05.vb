@@ -53,6 +53,7 @@ Module ZenviVex_Lib3_m05
                             m05_code_list_send_mode -= 1
                             ResetNewDbSync_m05(resF_m05_Force)
                             resF_m05_Force = 0
+                            resF_m05_old = 0
                         Case 2
                             send_m05_code_block_LP(m05_code_list_send_mode, resF)
                         Case 3
