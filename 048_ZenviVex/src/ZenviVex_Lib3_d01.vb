@@ -248,6 +248,10 @@ Module ZenviVex_Lib3_d01
     End Sub
 
     Private Sub send_d01_code_block_UP(ByRef mode As Integer, ByVal resF As Integer)
+        If resF_d01_Force = 1 Then
+            mode -= 1
+            Exit Sub
+        End If
         Dim DB_Sql_Con As SqlClient.SqlConnection = New SqlClient.SqlConnection(DB_Sql_Cons)
         Dim db_cmd As SqlClient.SqlCommand
         DB_Sql_Con.Open()
