@@ -348,6 +348,10 @@ Module ZenviVex_Lib3_m30
     End Sub
 
     Private Sub send_m30_code_block_UP(ByRef mode As Integer, ByVal resF As Integer)
+        If resF_m30_Force = 1 Then
+            mode -= 1
+            Exit Sub
+        End If
         Dim Sql_Cmd As SqlClient.SqlCommand
 
         Dim sql_msg As String
