@@ -172,10 +172,10 @@ Module ZenviVex_Lib3_d01
             If DB_Sql_Con IsNot Nothing Then DB_Sql_Con.Close()
             Exit Sub
         End Try
-        ' One code or none read means only the starting code came back and the list is finished,
-        ' so mode advances. A failed send leaves mode unchanged and this step runs again next
-        ' round.
-        If 1 < code_no Then
+        ' After the first block, one code or none read means only the starting code came back and
+        ' the list is finished, so mode advances. The first block has no repeated code, so one code
+        ' is enough there. A failed send leaves mode unchanged and this step runs again next round.
+        If 1 < code_no Or (code_no = 1 And code_start < 0) Then
             If send_d01_code_block(resF) = False Then
                 d01_code_last = code_start
                 Exit Sub
