@@ -172,9 +172,10 @@ Module ZenviVex_Lib3_m30
         m30_code_block = ""
         i = 0
         Dim first_block As Boolean = (m30_code_last = "")
+        Dim code_start As String = m30_code_last
+        Dim Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons)
 
         Try
-            Dim Sql_Con As New SqlClient.SqlConnection(DB_Sql_Cons)
 
             Sql_Con.Open()
 
@@ -224,16 +225,20 @@ Module ZenviVex_Lib3_m30
             Sql_Con.Close()
 
         Catch err As Exception
-
+            m30_code_last = code_start
+            Sql_Con.Close()
+            Exit Sub
         End Try
 
         ' Greater than 1, not 0, because the query uses >= on m30_code_last, so each block starts
         ' with the last code of the previous one. A result of only that repeated code (i = 1)
         ' means nothing new is left, and mode moves on to 1. The first block has no repeated
-        ' code, so one code is enough there. A failed query leaves i at 0 and also moves on.
+        ' code, so one code is enough there. A failed query or send puts the cursor back and
+        ' leaves mode unchanged, so the same block is read and sent again on the next pass.
         If i > 1 Or (i = 1 And first_block) Then
 
             If send_m30_code_block(resF) = False Then
+                m30_code_last = code_start
                 Exit Sub
             End If
 
