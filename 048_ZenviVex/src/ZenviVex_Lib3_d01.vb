@@ -476,7 +476,7 @@ Module ZenviVex_Lib3_d01
         ' reset, 9 deletions. With base "sync" and step 4, "sync.php" becomes "sync_d01_4.php",
         ' followed by ?ID= and db_m13_code.
         Dim i_uri As String = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_d01_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
-        Dim sendstr As String = "PW=" & db_m13_password & "&SV=" & DB_Server & "&DB=" & DB_Name & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
+        Dim sendstr As String = "PW=" & System.Web.HttpUtility.UrlEncode(db_m13_password) & "&SV=" & System.Web.HttpUtility.UrlEncode(DB_Server) & "&DB=" & System.Web.HttpUtility.UrlEncode(DB_Name) & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
         If 0 < PostName.Length Then
             ' PostStr is appended as is, without URL encoding.
             sendstr = sendstr & "&" & PostName & "=" & PostStr
