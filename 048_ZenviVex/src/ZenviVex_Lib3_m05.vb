@@ -418,9 +418,9 @@ Module ZenviVex_Lib3_m05
         ' "_m05_4.php".
         Dim url As String = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_m05_" & stp.ToString & ".php") &
                                 "?ID=" & db_m13_code & url_opt
-        Dim PostingStr As String = "PW=" & db_m13_password &
-                                   "&SV=" & DB_Server &
-                                   "&DB=" & DB_Name &
+        Dim PostingStr As String = "PW=" & System.Web.HttpUtility.UrlEncode(db_m13_password) &
+                                   "&SV=" & System.Web.HttpUtility.UrlEncode(DB_Server) &
+                                   "&DB=" & System.Web.HttpUtility.UrlEncode(DB_Name) &
                                    "&PC=" & Cl_NAME &
                                    "&IP=" & Cl_IP
         If PostName.Length > 0 Then PostingStr &= "&" & PostName & "=" & SqlStrConv1(PostStr)
