@@ -1374,7 +1374,7 @@ Module ZenviVex_Lib3_m30
 
         url_str = Replace(NET_syncUri, sync_uri_base & ".php", sync_uri_base & "_m30_" & stp.ToString & ".php") & "?ID=" & db_m13_code & url_opt
 
-        post_str = "PW=" & db_m13_password & "&SV=" & DB_Server & "&DB=" & DB_Name & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
+        post_str = "PW=" & System.Web.HttpUtility.UrlEncode(db_m13_password) & "&SV=" & System.Web.HttpUtility.UrlEncode(DB_Server) & "&DB=" & System.Web.HttpUtility.UrlEncode(DB_Name) & "&PC=" & Cl_NAME & "&IP=" & Cl_IP
 
         If PostName.Length > 0 Then
             ' Only the payload goes through SqlStrConv1, and only when a post name is given.
