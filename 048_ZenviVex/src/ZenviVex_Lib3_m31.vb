@@ -431,7 +431,7 @@ Module ZenviVex_Lib3_m31
         ' Each step has its own script: "<base>.php" becomes "<base>_m31_<stp>.php". Step 1 is
         ' status, 2 data, 3 none, 4 codes, 6 reset and 9 deletions.
         Dim urid As String = Replace(NET_syncUri, sync_uri_base + ".php", sync_uri_base + "_m31_" + stp.ToString + ".php") + "?ID=" + db_m13_code + url_opt
-        Dim nvc As String = "PW=" + db_m13_password + "&SV=" + DB_Server + "&DB=" + DB_Name + "&PC=" + Cl_NAME + "&IP=" + Cl_IP
+        Dim nvc As String = "PW=" + System.Web.HttpUtility.UrlEncode(db_m13_password) + "&SV=" + System.Web.HttpUtility.UrlEncode(DB_Server) + "&DB=" + System.Web.HttpUtility.UrlEncode(DB_Name) + "&PC=" + Cl_NAME + "&IP=" + Cl_IP
         If (PostName.Length > 0) Then
             ' A payload is posted only when a post name is given.
             nvc = nvc + "&" + PostName + "=" + SqlStrConv1(PostStr)
