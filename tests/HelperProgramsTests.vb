@@ -123,6 +123,39 @@ Public Class HelperProgramsTests
         End Try
     End Sub
 
+    ' The main program's backup and restore (049 DbDump, DbRestoreData, as [707]/[708] run them): a
+    ' name holding backslashes and a line break, and a time with milliseconds, come back as written.
+    <Fact> Public Sub BackupRestoresTextAndTimeAsWritten()
+        Dim bin As String = Nothing, root As String = NewRoot(bin)
+        Try
+            Using srv As New SqlStandIn()
+                MakeDb(srv)
+                DB_Sql_Cons = srv.ConnectionString("jboxv2")
+                Dim name As String = "a\\b" & vbCrLf & "c", t As New Date(2024, 5, 6, 7, 8, 9, 120)
+                Using c As New SqlConnection(DB_Sql_Cons)
+                    c.Open()
+                    Dim ins As New SqlCommand("INSERT INTO m36_writerdiv (m36_code,m36_name,m36_instime) VALUES (7,@n,@t)", c)
+                    ins.Parameters.AddWithValue("@n", name) : ins.Parameters.AddWithValue("@t", t)
+                    ins.ExecuteNonQuery()
+                End Using
+                Dim fn As String = Path.Combine(root, "b.jzp")
+                DbDump(fn, New Label)
+                Assert.True(DbRestoreDataCheck(fn, New Label, New Label))
+                Assert.True(DbRestoreData(fn, New Label, New Label))
+                Using c As New SqlConnection(DB_Sql_Cons)
+                    c.Open()
+                    Using r As SqlDataReader = New SqlCommand("SELECT m36_name,m36_instime FROM m36_writerdiv WHERE m36_code=7", c).ExecuteReader()
+                        Assert.True(r.Read())
+                        Assert.Equal(name, r.GetString(0))
+                        Assert.Equal(t, r.GetDateTime(1))
+                    End Using
+                End Using
+            End Using
+        Finally
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
     ' JboxLunch (061): with AutoRun on, the launcher starts the main program when it opens, and stays
     ' in the tray.
     <Fact> Public Sub LauncherStartsMainProgram()
