@@ -70,18 +70,20 @@ Module ZenviVex_Lib2
             httpWebReq2.Timeout = 600000
 
             'PostDataの書き込み
-            Dim reqStream1 As System.IO.Stream = httpWebReq.GetRequestStream()
+            Using reqStream1 As System.IO.Stream = httpWebReq.GetRequestStream()
             Dim reqBloba1() As Byte = NET_enc.GetBytes(PostStr)
             reqStream1.Write(reqBloba1, 0, reqBloba1.Length)
             reqStream1.Close()
+            End Using
 
             'サーバーから受信
-            Dim webResponse As System.Net.WebResponse = httpWebReq.GetResponse()
+            Using webResponse As System.Net.WebResponse = httpWebReq.GetResponse()
             Dim resStream As System.IO.Stream = webResponse.GetResponseStream()
             Dim sr As New System.IO.StreamReader(resStream, NET_enc)
             Server_IO_application = sr.ReadToEnd()
             sr.Close()
             resStream.Close()
+            End Using
 
         Catch ex As Exception
             ' Any failure becomes this text, including an HTTP error status, which GetResponse
