@@ -67,19 +67,21 @@ Module JboxV5Verup_Lib2
 			request.Method = "POST"
 			request.ContentType = "application/x-www-form-urlencoded;"
 			request.Timeout = 60000
-			Dim req_stream As Stream = request.GetRequestStream
+			Using req_stream As Stream = request.GetRequestStream
 			Dim postBytes As Byte()
 			postBytes = NET_enc.GetBytes(PostStr)
 			req_stream.Write(postBytes, 0, postBytes.Length)
 			req_stream.Close()
+			End Using
 			' ---------- Serverからデータを受信 ----------
-			Dim resp As System.Net.HttpWebResponse = CType(request.GetResponse(), System.Net.HttpWebResponse)
+			Using resp As System.Net.HttpWebResponse = CType(request.GetResponse(), System.Net.HttpWebResponse)
 			Dim res_stream As Stream = resp.GetResponseStream()
 			Dim sr As StreamReader = New StreamReader(res_stream, NET_enc)
 			Dim res As String = sr.ReadToEnd()
 			sr.Close()
 			res_stream.Close()
 			Server_IO_application = res
+			End Using
 		Catch ex As Exception
 			Server_IO_application = "<BODY>Sync Ng"
 		End Try
@@ -103,19 +105,21 @@ Module JboxV5Verup_Lib2
             request.Method = "POST"
             request.ContentType = "application/x-www-form-urlencoded;"
 			request.Timeout = 60000
-            Dim req_stream As Stream = request.GetRequestStream
+            Using req_stream As Stream = request.GetRequestStream
             Dim postBytes As Byte()
             postBytes = NET_enc.GetBytes(PostStr)
             req_stream.Write(postBytes, 0, postBytes.Length)
             req_stream.Close()
+            End Using
             ' ---------- Serverからデータを受信 ----------
-            Dim resp As System.Net.HttpWebResponse = CType(request.GetResponse(), System.Net.HttpWebResponse)
+            Using resp As System.Net.HttpWebResponse = CType(request.GetResponse(), System.Net.HttpWebResponse)
             Dim res_stream As Stream = resp.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(res_stream, NET_enc)
             Dim res As String = sr.ReadToEnd()
             sr.Close()
             res_stream.Close()
             Server_IO_Verup_application = res
+            End Using
             ' ------------------------------
         Catch ex As Exception
             Server_IO_Verup_application = ex.Message
