@@ -979,6 +979,7 @@ Module ZenviVex_Lib3
         Dim rdr As SqlDataReader = Nothing
         con = New SqlConnection(DB_Sql_Cons)
         con.Open()
+        Try
 
 
         '-----------------------------------------------
@@ -990,7 +991,9 @@ Module ZenviVex_Lib3
         com.ExecuteNonQuery()
         com.Dispose()
 
-        con.Close()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -1007,6 +1010,7 @@ Module ZenviVex_Lib3
         Dim rdr As SqlDataReader = Nothing
         con = New SqlConnection(DB_Sql_Cons)
         con.Open()
+        Try
 
 
         '-----------------------------------------------
@@ -1040,7 +1044,9 @@ Module ZenviVex_Lib3
         com.Dispose()
 
 
-        con.Close()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -1055,6 +1061,7 @@ Module ZenviVex_Lib3
         Dim rdr As SqlDataReader = Nothing
         con = New SqlConnection(DB_Sql_Cons)
         con.Open()
+        Try
 
 
         '-----------------------------------------------
@@ -1066,7 +1073,9 @@ Module ZenviVex_Lib3
         com.ExecuteNonQuery()
         com.Dispose()
 
-        con.Close()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
@@ -1082,6 +1091,7 @@ Module ZenviVex_Lib3
         Dim rdr As SqlDataReader = Nothing
         con = New SqlConnection(DB_Sql_Cons)
         con.Open()
+        Try
 
 
         '-----------------------------------------------
@@ -1093,7 +1103,9 @@ Module ZenviVex_Lib3
         com.ExecuteNonQuery()
         com.Dispose()
 
-        con.Close()
+        Finally
+            con.Close()
+        End Try
 
     End Sub
 
