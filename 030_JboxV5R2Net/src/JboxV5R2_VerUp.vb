@@ -118,9 +118,9 @@ Public Module JboxV5R2_VerUp
             Mem_VF = Convert.ToInt64(mbo("FreeVirtualMemory")) / 1024
         Next
         drv = fs.GetDrive(System.IO.Path.GetPathRoot(Application.StartupPath))
-        Dsk_TS = CLng(drv.FreeSpace) / 1024 / 1024
+        Dsk_TS = CLng(drv.TotalSize) / 1024 / 1024
         Dsk_AS = CLng(drv.AvailableSpace) / 1024 / 1024
-        Dsk_FS = CLng(drv.TotalSize) / 1024 / 1024
+        Dsk_FS = CLng(drv.FreeSpace) / 1024 / 1024
         UserID = NET_m13_code
         UserPC = System.Web.HttpUtility.UrlEncode(Environment.MachineName, UTF8Conv)
         Try
