@@ -215,7 +215,7 @@ Public Class JboxV5backup
                             Case "nvarchar"
                                 onerec = onerec & ",'" + dr.GetSqlString(fc).Value.Replace("'", "''") + "'"
                             Case "datetime"
-                                onerec = onerec & ",'" + dr.GetSqlDateTime(fc).ToString + "'"
+                                onerec = onerec & ",'" + dr.GetDateTime(fc).ToString("yyyy-MM-dd'T'HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture) + "'"
                             Case "decimal"
                                 ' Str puts a leading space before non-negative numbers, e.g.
                                 ' Str(5) gives " 5".
