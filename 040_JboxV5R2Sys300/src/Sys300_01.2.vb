@@ -450,8 +450,8 @@ Partial Public Class Sys300_01
 #End Region
 
     Private Sub Init2()
-        ' Tooltips stay up for 600000 ms, which is ten minutes.
-        TipWin.AutoPopDelay = 600000
+        ' Tooltips stay up for 32767 ms, the longest the native tooltip allows.
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100
         TipWin.ReshowDelay = DataCountMax
         TipWin.ShowAlways = True
