@@ -371,8 +371,8 @@ Partial Public Class Sys300_06
     Dim InitFin As Boolean = False
 
     Private Sub Init2()
-        ' 600000 ms keeps a tooltip up for ten minutes.
-        TipWin.AutoPopDelay = 600000
+        ' 32767 ms is the longest the native tooltip keeps a tip up.
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100
         TipWin.ReshowDelay = 200
         TipWin.ShowAlways = True
