@@ -146,7 +146,7 @@ Public Class LOCAL_Search
         '２次初期化（起動画面表示後）
 
         'ヘルプツールチップを初期化する
-        TipWin.AutoPopDelay = 600000
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100
         TipWin.ReshowDelay = 200
         '常に表示
