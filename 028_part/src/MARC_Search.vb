@@ -192,9 +192,9 @@ Public Class MARC_Search
 
         use_accessDB = accessDB
 
-        ' Keeps a tooltip up for 600 seconds, so long titles cut off in a cell can be read in
-        ' full.
-        TipWin.AutoPopDelay = 600000
+        ' Keeps a tooltip up for 32767 ms (the native limit), so long titles cut off in a cell
+        ' can be read in full.
+        TipWin.AutoPopDelay = 32767
         TipWin.InitialDelay = 100
         TipWin.ReshowDelay = 200
         TipWin.ShowAlways = True
