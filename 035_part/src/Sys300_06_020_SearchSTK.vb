@@ -101,9 +101,11 @@ Partial Public Class Sys300_06
 			VScrlBar_DataList.Minimum = 0
 			VScrlBar_DataList.Maximum = DataCountN - 1
 		Else
-			' With eight or fewer records every row fits, so the bar is disabled. DataDispD is not
-			' reset here.
+			' With eight or fewer records every row fits, so the bar is disabled and the list starts
+			' at the first record again.
 			VScrlBar_DataList.Enabled = False
+			VScrlBar_DataList.Value = 0
+			DataDispD = 0
 
 		End If
 
