@@ -42,6 +42,8 @@ Public Class JboxV5R2_BookList2
             VScrlBar_DataList.Maximum = DataCountN - 1
         Else
             VScrlBar_DataList.Enabled = False
+            VScrlBar_DataList.Value = 0
+            DataDispD = 0
         End If
         DataList_DispPage()
 
