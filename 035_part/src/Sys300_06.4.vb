@@ -81,9 +81,12 @@ Partial Public Class Sys300_06
             ' again meanwhile.
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            ModGo_m30_newbook()
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Me.Enabled = True
+            Try
+                ModGo_m30_newbook()
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Me.Enabled = True
+            End Try
         Else
             MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
         End If
@@ -92,9 +95,12 @@ Partial Public Class Sys300_06
         If DataCountN > 0 Then
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            ModGo_m30_askmarc_m30_label(2)
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Me.Enabled = True
+            Try
+                ModGo_m30_askmarc_m30_label(2)
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Me.Enabled = True
+            End Try
         Else
             MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
         End If
@@ -103,9 +109,12 @@ Partial Public Class Sys300_06
         If DataCountN > 0 Then
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            ModGo_m30_askmarc_m30_label(1)
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Me.Enabled = True
+            Try
+                ModGo_m30_askmarc_m30_label(1)
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Me.Enabled = True
+            End Try
         Else
             MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
         End If
@@ -114,9 +123,12 @@ Partial Public Class Sys300_06
         If DataCountN > 0 Then
             Me.Enabled = False
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            ModGo_m30_writermarc()
-            Me.Cursor = System.Windows.Forms.Cursors.Default
-            Me.Enabled = True
+            Try
+                ModGo_m30_writermarc()
+            Finally
+                Me.Cursor = System.Windows.Forms.Cursors.Default
+                Me.Enabled = True
+            End Try
         Else
             MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
         End If
