@@ -672,6 +672,7 @@ Partial Public Class Sys300_06
         cntd = 0
 
         conn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         conn.Open()
 
         ' The new-book date is the receive date plus m13_newbook days. It is recomputed from
@@ -735,8 +736,10 @@ Partial Public Class Sys300_06
             NewbookFlgMod(conn, str_sql1)
         End If
 
-        conn.Close()
-        conn.Dispose()
+        Finally
+            conn.Close()
+            conn.Dispose()
+        End Try
 
     End Sub
     ''' <summary>
@@ -758,6 +761,7 @@ Partial Public Class Sys300_06
         Dim sw_select As Boolean
 
         conn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         conn.Open()
 
         For ix = 1 To DataCountN
@@ -821,8 +825,10 @@ Partial Public Class Sys300_06
             End If
         Next
 
-        conn.Close()
-        conn.Dispose()
+        Finally
+            conn.Close()
+            conn.Dispose()
+        End Try
 
     End Sub
     ''' <summary>
@@ -839,6 +845,7 @@ Partial Public Class Sys300_06
         Dim write_Namacd As String
         Dim ix As Integer '直列に書き込み
         conn = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Try
         conn.Open()
 
         For ix = 1 To DataCountN
@@ -876,8 +883,10 @@ Partial Public Class Sys300_06
             cmd.Dispose()
         Next
 
-        conn.Close()
-        conn.Dispose()
+        Finally
+            conn.Close()
+            conn.Dispose()
+        End Try
 
     End Sub
 #End Region
