@@ -306,6 +306,7 @@ Partial Public Class Sys300_04
 
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
         For i_loop = 0 To ZousyoNoListCount - 1
             If Fst Then
                 XlsReportCtrlWrk.Page.Start(1, PageRows_Card)
@@ -392,9 +393,11 @@ Partial Public Class Sys300_04
                 End If
             End If
         Next
+        Finally
         SQL_Con.Close()
         SQL_Con.Dispose()
         Bmp.Dispose()
+        End Try
 
         XlsReportCtrlWrk.Page.End()
 
@@ -537,8 +540,11 @@ Partial Public Class Sys300_04
             Exit Sub
         End If
         Me.Enabled = False
-        Call print_Card()
-        Me.Enabled = True
+        Try
+            Call print_Card()
+        Finally
+            Me.Enabled = True
+        End Try
 
     End Sub
     Private Sub Cb1_Paper_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cb1_Paper.SelectedIndexChanged
