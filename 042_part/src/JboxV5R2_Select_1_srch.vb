@@ -209,6 +209,7 @@ Public Class JboxV5R2_Select_1_srch
         ' 項目選択へ飛ぶ
         ElemName = ElemList(RbSelectN).FName
         Dtype = ElemList(RbSelectN).Ftype
+        Stype = ElemList(RbSelectN).Stype
     End Sub
     '  チェックされた要素　を表示する
     Public mode_flg As Integer = 2
