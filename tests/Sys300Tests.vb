@@ -440,6 +440,21 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [311] データ取込 into a data folder that is not there fails, and the screen is usable again (it
+    ' stayed disabled behind its busy panel).
+    <Fact> Public Sub OfflineMarcImportFails()
+        WithScreenDb(Sub(cn, web)
+                         SystemVarStruct.AccessDbPath = Path.Combine(web, "nofolder")
+                         File.WriteAllText(Path.Combine(web, "KSNO2024.mdb"), "jet")
+                         Using f As New Form
+                             Dim s As New Sys300_09 : f.Controls.Add(s) : f.Show()
+                             Assert.ThrowsAny(Of IOException)(Sub() ChooseFile(Sub() CType(Find(s, "bt_read_accessDB"), Button).PerformClick(), Path.Combine(web, "KSNO2024.mdb")))
+                             Assert.True(s.Enabled)
+                             Assert.False(Find(s, "pnl_DbRead").Visible)
+                         End Using
+                     End Sub)
+    End Sub
+
     ' Clicks a control that is no button (a label used as one).
     Private Shared Sub Click(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
@@ -573,6 +588,19 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [305] A background-only colour (m09_colorflg2 2) chosen for the library name is shown by its name
+    ' (its code was never stored, so the label kept its placeholder).
+    <Fact> Public Sub CopyBarcodeLabelsBackOnlyColour()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO m09_color (m09_code,m09_name,m09_rvalue,m09_gvalue,m09_bvalue,m09_colorflg2) VALUES (40,N'青',0,0,255,2)")
+                         Exec(cn, "UPDATE m13_library SET m13_equipflg11=40")
+                         Using f As New Form
+                             Dim s As New Sys300_03 : f.Controls.Add(s) : f.Show()
+                             Assert.Equal("青", Find(s, "i_m13_bar_color").Text)
+                         End Using
+                     End Sub)
+    End Sub
+
     ' [306] A copy chosen by its number gets a book card and a spine label (three-line pattern 1).
     <Fact> Public Sub SpineLabelsAndCards()
         WithScreenDb(Sub(cn, web)
@@ -591,6 +619,29 @@ Public Class Sys300Tests
                          End Using
                          Assert.Contains("そらのいろ", XlsText(Path.Combine(web, "card.xls")))
                          Assert.Equal("0000001", XlsText(Path.Combine(web, "spine.xls")))
+                     End Sub)
+    End Sub
+
+    ' [306] Scrolled to the end of a 24-copy list, two copies deleted: the 22 left fit the page and the
+    ' list starts at the first again (it kept its top row, hiding the first two with the bar disabled).
+    <Fact> Public Sub SpineLabelListShrinks()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         For i As Integer = 2 To 24
+                             Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code) VALUES ('" & i.ToString("0000000") & "',7)")
+                         Next
+                         Using f As New Form
+                             Dim s As New Sys300_04 : f.Controls.Add(s) : f.Show()
+                             For i As Integer = 1 To 24
+                                 Enter(Find(s, "i_1_m30_code"), i.ToString("0000000"))
+                             Next
+                             Dim bar As VScrollBar = CType(Find(s, "VScrlBr"), VScrollBar)
+                             bar.Value = 2
+                             GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.EndScroll, 2)})
+                             Assert.Equal("0000003", s.lb_st(1).Text)
+                             Click(s.lb_dl(1)) : Click(s.lb_dl(1))
+                             Assert.Equal("0000001", s.lb_st(1).Text)
+                         End Using
                      End Sub)
     End Sub
 
@@ -643,6 +694,50 @@ Public Class Sys300Tests
                              Dim dlg As Form = Nothing
                              Answer(Of Form)(Sub() CType(Find(s, "bt_ModExec"), Button).PerformClick(), Sub(d) dlg = d, "Sys300_06_ModExec")
                              Assert.True(dlg.IsDisposed)
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' [308] 条件クリア empties the extra conditions and their labels say so again (they kept showing
+    ' the cleared condition).
+    <Fact> Public Sub BulkChangeClearShowsNoCondition()
+        WithScreenDb(Sub(cn, web)
+                         Using f As New Form
+                             Dim s As New Sys300_06 : f.Controls.Add(s) : f.Show()
+                             Answer(Of Form)(Sub() CType(Find(s, "bt_sr1"), Button).PerformClick(),
+                                             Sub(d)
+                                                 Find(d, "GroupBox1").Controls.OfType(Of RadioButton)().First(Function(r) r.Text = "書名").Checked = True
+                                                 Find(d, "i_srch_tx3").Text = "そら"
+                                                 CType(Find(d, "bt_set"), Button).PerformClick()
+                                             End Sub, "Sys300_06_Search_1_elem")
+                             Assert.StartsWith("書名:", Find(s, "lb_sr1").Text)
+                             CType(Find(s, "bt_clear_s"), Button).PerformClick()
+                             Assert.Equal("未設定", Find(s, "lb_sr1").Text)
+                         End Using
+                     End Sub)
+    End Sub
+
+    ' [308] Scrolled to the end of a 10-copy list, two copies taken out: the eight left fit the page and
+    ' the list starts at the first again (it kept its top row, hiding the first two with the bar disabled).
+    <Fact> Public Sub BulkChangeListShrinks()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         For i As Integer = 2 To 10
+                             Exec(cn, "INSERT INTO m30_collection (m30_code,m30_j23_code) VALUES ('" & i.ToString("0000000") & "',7)")
+                         Next
+                         Using f As New Form
+                             Dim s As New Sys300_06 : f.Controls.Add(s) : f.Show()
+                             For i As Integer = 1 To 10
+                                 Enter(Find(s, "i_1_m30_code"), i.ToString("0000000"))
+                             Next
+                             Dim bar As VScrollBar = CType(Find(s, "VScrlBar_DataList"), VScrollBar)
+                             bar.Value = 2
+                             GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.EndScroll, 2)})
+                             Dim fl As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                             Dim code = CType(GetType(Sys300_06).GetField("lst_m30_code", fl).GetValue(s), Label()), cancel = CType(GetType(Sys300_06).GetField("lst_i_can", fl).GetValue(s), Label())
+                             Assert.Equal("0000003", code(1).Text)
+                             Click(cancel(1)) : Click(cancel(1))
+                             Assert.Equal("0000001", code(1).Text)
                          End Using
                      End Sub)
     End Sub
