@@ -188,11 +188,10 @@ Public Class Sys500_11_remove1
     Friend Function MakeExecFile_d01(ByRef SQL_Con As SqlClient.SqlConnection, ByVal m22_code As String, ByVal m22_name As String, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
         Dim i As Integer
 
-        Dim sw As System.IO.StreamWriter = Nothing
         Try
             ' One file per day, appended to. FilePath must end with a separator because the parts
             ' are joined directly.
-            sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
             sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
             sw.WriteLine("#利用者" & vbTab & m22_code & vbTab & m22_name)
 
@@ -216,18 +215,11 @@ Public Class Sys500_11_remove1
                 End If
             Next
             sw.WriteLine()
-            sw.Close()
+            End Using
         Catch ex As Exception
             ' Any failure in the file or a record change returns False. Books handled before it
             ' have already been changed.
             Return False
-        Finally
-            If sw IsNot Nothing Then
-                Try
-                    sw.Close()
-                Catch
-                End Try
-            End If
         End Try
         Return True
     End Function

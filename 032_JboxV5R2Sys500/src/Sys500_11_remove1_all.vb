@@ -262,11 +262,10 @@ Public Class Sys500_11_remove1_all
                                         ByVal FileName As String, _
                                         ByVal FileExt As String) As Boolean
 
-        Dim Sw As System.IO.StreamWriter = Nothing
         Try
             ' There is one file per day, opened for append. Every run on the same day adds a block
             ' that starts with a #処理日時 line and ends with a blank line.
-            Sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using Sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             Sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
             Dim i As Integer
@@ -288,14 +287,8 @@ Public Class Sys500_11_remove1_all
                 End If
             Next
             Sw.WriteLine()
-            Sw.Close()
+            End Using
         Catch ex As Exception
-            If Sw IsNot Nothing Then
-                Try
-                    Sw.Close()
-                Catch
-                End Try
-            End If
             Return False
         End Try
         Return True

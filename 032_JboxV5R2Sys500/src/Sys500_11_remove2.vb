@@ -149,27 +149,19 @@ Public Class Sys500_11_remove2
                                      ByVal FileName As String, _
                                      ByVal FileExt As String) As Boolean
 
-        Dim sr As IO.StreamWriter = Nothing
-
         Try
             Dim i As Integer
             ' There is one file per day, and each call appends to it. FilePath is joined as plain
             ' text, so it must end with a path separator.
-            sr = IO.File.AppendText(FilePath + FileName + "_" + Now.ToString("yyyyMMdd") + FileExt)
+            Using sr As IO.StreamWriter = IO.File.AppendText(FilePath + FileName + "_" + Now.ToString("yyyyMMdd") + FileExt)
             sr.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
             sr.WriteLine("#利用者" & vbTab & m22_code & vbTab & m22_name)
             For i = 0 To j23_code_count - 1
                 sr.WriteLine(vbTab & "取置解除" & vbTab & d_d03_reserveday(i) & vbTab & d_d03_m23_code(i) & vbTab & d_d03_j23_rname(i))
             Next
             sr.WriteLine()
-            sr.Close()
+            End Using
         Catch ex As Exception
-            If sr IsNot Nothing Then
-                Try
-                    sr.Close()
-                Catch
-                End Try
-            End If
             Return False
         End Try
         Return True

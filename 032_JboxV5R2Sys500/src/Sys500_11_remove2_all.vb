@@ -230,7 +230,6 @@ Public Class Sys500_11_remove2_all
             Next
             ' The blank line separates one run's block from the next.
             sw.WriteLine()
-            sw.Close()
             End Using
         Catch ex As Exception
             Return False

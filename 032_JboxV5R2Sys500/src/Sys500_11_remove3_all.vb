@@ -374,12 +374,11 @@ Public Class Sys500_11_remove3_all
 #Region " 実行ファイル作成 "
     Friend Function MakeExecFile_d01_all(ByRef SQL_Con As SqlClient.SqlConnection, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
 
-        Dim sw As System.IO.StreamWriter = Nothing
         Try
             ' One log file per day: FilePath & FileName & "_yyyyMMdd" & FileExt. AppendText
             ' creates the file or appends to it. FilePath is joined as is, so it must end with a
             ' separator.
-            sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             Dim i As Integer
             ' Each run writes a header line, one line per entry, then a blank line that separates
@@ -402,16 +401,10 @@ Public Class Sys500_11_remove3_all
                 End If
             Next
             sw.WriteLine()
-            sw.Close()
+            End Using
 
         Catch ex As Exception
             ' Any exception, from the file or from the database, makes this return False.
-            If sw IsNot Nothing Then
-                Try
-                    sw.Close()
-                Catch
-                End Try
-            End If
             Return False
         End Try
         Return True
@@ -442,9 +435,8 @@ Public Class Sys500_11_remove3_all
 #Region " 実行ファイル作成 "
     Friend Function MakeExecFile_d03_all(ByRef SQL_Con As SqlClient.SqlConnection, ByVal FilePath As String, ByVal FileName As String, ByVal FileExt As String) As Boolean
 
-        Dim sw As System.IO.StreamWriter = Nothing
         Try
-            sw = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
+            Using sw As System.IO.StreamWriter = System.IO.File.AppendText(FilePath & FileName & "_" & Now.ToString("yyyyMMdd") & FileExt)
 
             Dim i As Integer
             sw.WriteLine("#処理日時" & vbTab & Now.ToString("yyyyMMdd HH:mm:ss"))
@@ -454,15 +446,9 @@ Public Class Sys500_11_remove3_all
                 sw.WriteLine(vbTab & "取置解除" & vbTab & d_d03_m22_code(i) & vbTab & d_d03_m22_name(i) & vbTab & d_d03_reserveday(i) & vbTab & d_d03_m23_code(i) & vbTab & d_d03_j23_rname(i))
             Next
             sw.WriteLine()
-            sw.Close()
+            End Using
 
         Catch ex As Exception
-            If sw IsNot Nothing Then
-                Try
-                    sw.Close()
-                Catch
-                End Try
-            End If
             Return False
         End Try
         Return True
