@@ -489,9 +489,8 @@ Jump1:
     End Function
 
     Public Sub SaveConfigLunch()
-        Dim ConfigFile As StreamWriter = Nothing
         Try
-            ConfigFile = IO.File.CreateText(ConfigFileNameLunch)
+            Using ConfigFile As StreamWriter = IO.File.CreateText(ConfigFileNameLunch)
             ConfigFile.Write("AutoRun_JboxV5" & vbTab)
             If LunchVar.Mode_JboxV5R2_AutoRun = 1 Then ConfigFile.WriteLine("On") Else ConfigFile.WriteLine("Off")
 
@@ -526,12 +525,8 @@ Jump1:
                 ConfigFile.WriteLine("SystemTestVersion" & vbTab & "5219")
             End If
 
-            ConfigFile.Close()
+            End Using
         Catch ex As Exception
-            Try
-                If Not (ConfigFile Is Nothing) Then ConfigFile.Close()
-            Catch
-            End Try
             MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", 0, "設定ファイル更新")
         End Try
     End Sub

@@ -786,9 +786,8 @@ Public Module JboxV5R2_ConfigIO
     ''' A failed save closes the file and is reported to the user.
     ''' </summary>
     Public Sub SaveConfigLunch()
-        Dim writer As StreamWriter = Nothing
         Try
-            writer = File.CreateText(ConfigFileNameLunch)
+            Using writer As StreamWriter = File.CreateText(ConfigFileNameLunch)
             writer.Write("AutoRun_JboxV5" & vbTab)
             ' Only the value 1 is saved as "On"; any other number is saved as "Off".
             If LunchVar.Mode_JboxV5R2_AutoRun = 1 Then
@@ -853,12 +852,8 @@ Public Module JboxV5R2_ConfigIO
                 writer.WriteLine("SystemTestVersion" & vbTab & "5219")
             End If
 
-            writer.Close()
+            End Using
         Catch ex As Exception
-            Try
-                If Not writer Is Nothing Then writer.Close()
-            Catch
-            End Try
             MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", vbOKOnly, "設定ファイル更新")
         End Try
     End Sub
