@@ -143,7 +143,7 @@ Public Class Sys400_05
         wsql_top = wsql_top & "SELECT d01_m30_code"                 '0-m30_code
         wsql_top = wsql_top & ",ISNULL(j23_rname,'')"               '1-書名
         wsql_top = wsql_top & ",d01_m22_code"                       '2-m22_code
-        wsql_top = wsql_top & ",ISNULL(m22_name,-1)"                '3-m22_name
+        wsql_top = wsql_top & ",ISNULL(m22_name,'')"                '3-m22_name
         wsql_top = wsql_top & ",ISNULL(m22_m01_code,-1)"            '4-m22_m01_code
         wsql_top = wsql_top & ",ISNULL(m22_m02_code,-1)"            '5-m22_m02_code
         wsql_top = wsql_top & ",ISNULL(m22_number,-1)"              '6-m22_number
@@ -1218,7 +1218,7 @@ Public Class Sys400_05
 
         Loop
 
-        XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_2_Xl
+        XlsReportCtrlWrk.Option.SaveName = OutputXlsPath & List_3_Xl
         XlsReportCtrlWrk.Option.ViewZoom = VBReport.XlsReportCtrl.xlViewZoom.ToPage
         XlsReportCtrlWrk.Option.ViewWindowState = System.Windows.Forms.FormWindowState.Maximized
         XlsReportCtrlWrk.Option.ProgressDialog = False
@@ -1297,6 +1297,7 @@ Public Class Sys400_05
 
     Private Sub cb_Order_YCN_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb_Order_YCN.CheckedChanged
         Call RefreshDataList1_DispPage()
+        Call RefreshDataList2_DispPage()
         If cb_Order_YCN.Checked = True Then
             ' Page breaks per class apply only with year-class-number order, so the options are
             ' shown only with it.
