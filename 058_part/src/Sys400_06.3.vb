@@ -103,6 +103,7 @@ Partial Public Class Sys400_06
         Dim c As System.Globalization.Calendar = _
             System.Globalization.CultureInfo.InvariantCulture.Calendar
         conn = New SqlConnection(DB_Sql_Cons)
+        Try
         conn.Open()
         Read_m01_grade(conn)
         Read_m02_class(conn)
@@ -143,8 +144,10 @@ Partial Public Class Sys400_06
         ReadDispData1(conn)
         ReadDispData2(conn)
 
+        Finally
         conn.Close()
         conn.Dispose()
+        End Try
 
         Setup_Selector1()
         Setup_Selector2()
