@@ -642,7 +642,9 @@ Public Class Sys400_08
                     OutL = 0
                 End If
             End While
-            XlsReportCtrlWrk.Cell("**合計冊数").Value = "合計 " + MaxCount.ToString + "冊"
+            If PageCount > 0 Then
+                XlsReportCtrlWrk.Cell("**合計冊数").Value = "合計 " + MaxCount.ToString + "冊"
+            End If
 
             SQL_DR.Close()
             SQL_Com.Dispose()
@@ -655,6 +657,8 @@ Public Class Sys400_08
         XlsReportCtrlWrk.Option.ViewCaption = "貸出記録"                      '表示専用イーエクセルのキャプション設定
         XlsReportCtrlWrk.Option.ViewUseExcelHide = True                    '表示イーエクセルの最小化可能
         XlsReportCtrlWrk.Out.PreView()
+        If IsNothing(PdH) = False Then PdH.Dispose()
+        If IsNothing(PdF) = False Then PdF.Dispose()
 
     End Sub
 
@@ -738,7 +742,7 @@ Public Class Sys400_08
 #Region "貸出数 i1_coutL"
 
     Private Sub i1_CountS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles i1_CountS.TextChanged
-        If i1_CountS_w = i1_CountS.Text Then
+        If i1_CountS_w = i1_CountS.Text AndAlso i1_CountE_w = i1_CountE.Text Then
             bt1_refresh.Enabled = False
         Else
             bt1_refresh.Enabled = True
@@ -750,7 +754,7 @@ Public Class Sys400_08
     ''' these boxes directly, so a date or class change also applies text not yet confirmed.
     ''' </summary>
     Private Sub i1_CountE_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles i1_CountE.TextChanged
-        If i1_CountE_w = i1_CountE.Text Then
+        If i1_CountS_w = i1_CountS.Text AndAlso i1_CountE_w = i1_CountE.Text Then
             bt1_refresh.Enabled = False
         Else
             bt1_refresh.Enabled = True
@@ -792,6 +796,7 @@ Public Class Sys400_08
                 Dim Img As Image
                 Img = Image.FromStream(New System.IO.MemoryStream(System.IO.File.ReadAllBytes(FileName)))
                 LblImg.BackgroundImage = Img.GetThumbnailImage(LblImg.Width, LblImg.Height, New Image.GetThumbnailImageAbort(AddressOf GetThumbnailImageAbort), IntPtr.Zero)
+                Img.Dispose()
                 PatDtNone.Visible = False
             Catch ex As Exception
             End Try
