@@ -103,6 +103,7 @@ Public Class Sys400_08_FileOutput
             sw = New StreamWriter(Me.i_OutputFileName.Text, False, System.Text.Encoding.UTF8)
         End If
 
+        Try
         sw.WriteLine("#処理日時" & w_term & Now.ToString("yyyyMMdd HH:mm:ss"))
         sw.WriteLine("利用者コード" & w_term _
                     & "利用者名" & w_term _
@@ -158,12 +159,17 @@ Public Class Sys400_08_FileOutput
             cm.Dispose()
         Next
 
-        '  閉じる.
-        cn.Close()
-        cn.Dispose()
+        Finally
+            '  閉じる.
+            If rd IsNot Nothing Then rd.Close()
+            If cm IsNot Nothing Then cm.Dispose()
+            If cn IsNot Nothing Then
+                cn.Close()
+                cn.Dispose()
+            End If
 
-
-        sw.Close()
+            sw.Close()
+        End Try
 
         MsgBox("利用者の読書記録をファイルを作成しました。", MsgBoxStyle.OkOnly, "読書記録ファイル出力")
 
