@@ -76,8 +76,8 @@ Partial Public Class Sys400_09
                         & "SELECT " _
                         & "  m22_m01_code" _
                         & ",m22_m02_code" _
-                        & ",m22_number" _
-                        & ",m22_name" _
+                        & ",ISNULL(m22_number,9999) AS m22_number" _
+                        & ",ISNULL(m22_name,'') AS m22_name" _
                         & ",0" _
                         & ",0" _
                         & ",m22_code" _
@@ -118,16 +118,18 @@ Partial Public Class Sys400_09
                         & " m22_m01_code" _
                         & ",m22_m02_code" _
                         & ",ISNULL(m22_number,9999)" _
+                        & ",m22_code" _
                         & ",(YEAR(d01_lendday) * 12 + MONTH(d01_lendday))" _
                         & " )"
         ' ORDER BY covers the whole UNION and keeps each student's rows adjacent. The change
         ' detection in the reader loop depends on this order.
         strSQL = strSQL _
-                        & "ORDER BY m22_m01_code,m22_m02_code,m22_number"
+                        & "ORDER BY m22_m01_code,m22_m02_code,m22_number,m22_code"
         SQL_Cmd = New SqlCommand(strSQL, SQL_Con)
         '------------------------
         Dim SQL_Reader As SqlDataReader
         SQL_Reader = SQL_Cmd.ExecuteReader()
+        Try
         '------------------------
         For IX = 0 To NdcKindNforPrn
             MonthCnt(IX) = 0
@@ -229,8 +231,10 @@ Partial Public Class Sys400_09
             print_ClassMonth_Goukei(nRow, "【合計】", stRow, MonthSum1, NdcKindNforPrn)
         End If
 
-        SQL_Reader.Close()
-        SQL_Cmd.Dispose()
+        Finally
+            SQL_Reader.Close()
+            SQL_Cmd.Dispose()
+        End Try
 
         XlsReportCtrlWrk.Page.End()
 
@@ -694,18 +698,21 @@ Partial Public Class Sys400_09
         Dim SQL_Cls As String
         SQL_Cls = ""
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQL_Con.Open()
-        make_where_NDC(wh1, wh2, wh1gc, wh2gc, l1_DateTimeS.Value, l1_DateTimeE.Value, cb1_grade, cb1_class)
-        '' NDC確定と集計は分けないと激しく遅くなる
-        make_d01_NDC1(SQL_Con, cb1_CountE, cb1_CountK, cb1_CountAll)
+        Try
+            SQL_Con.Open()
+            make_where_NDC(wh1, wh2, wh1gc, wh2gc, l1_DateTimeS.Value, l1_DateTimeE.Value, cb1_grade, cb1_class)
+            '' NDC確定と集計は分けないと激しく遅くなる
+            make_d01_NDC1(SQL_Con, cb1_CountE, cb1_CountK, cb1_CountAll)
 
-        '' データ取得＆EXCELデータ出力
-        Enabled = False
-        print_ClassNDC(SQL_Con, wh1, wh2)
-        Enabled = True
-        '' 終了
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            '' データ取得＆EXCELデータ出力
+            Enabled = False
+            print_ClassNDC(SQL_Con, wh1, wh2)
+        Finally
+            Enabled = True
+            '' 終了
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub bt2_PersonNDC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt2_PersonNDC.Click
