@@ -109,6 +109,9 @@ Public Class Sys400_09
         Call Read_m02_class(SQL_Con)
         Call Read_m22_user_Count(SQL_Con)
 
+        SQL_Con.Close()
+        SQL_Con.Dispose()
+
 
         Call Setup_Selector_ClassNDC()
         Call Setup_Selector_PersonNDC()
@@ -209,7 +212,7 @@ Public Class Sys400_09
             SQL_NDC = SQL_Rea.GetSqlString(0)
             ' InStr position: '0'→1 … '9'→10, 'A'→11 … 'Z'→36. '~' and other codes give 0, so
             ' NdcName(0) and indices above 36 never decide a column.
-            NdcName(InStr("0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ", SQL_NDC.Value)) = 1
+            If Not SQL_NDC.IsNull Then NdcName(InStr("0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ", SQL_NDC.Value)) = 1
         End While
         SQL_Rea.Close()
         SQL_Com.Dispose()
@@ -231,9 +234,9 @@ Public Class Sys400_09
         XlsReportCtrlWrk.Page.Begin(Prnt_1_Sh, "1")
 
         'テーブル作成 
-        SQL_SQL = "SELECT  MAX(d01_m01_code),MAX(d01_m02_code),d01_NDC1,COUNT(*) FROM d01_lend WHERE d01_valid=0 AND d01_sumflg=0 AND " & wh & " " & _
-                  "GROUP BY d01_m01_code,d01_m02_code,d01_NDC1 " & _
-                  "ORDER BY d01_m01_code,d01_m02_code,d01_NDC1"
+        SQL_SQL = "SELECT  MAX(d01_m01_code),MAX(d01_m02_code),ISNULL(d01_NDC1,'~'),COUNT(*) FROM d01_lend WHERE d01_valid=0 AND d01_sumflg=0 AND " & wh & " " & _
+                  "GROUP BY d01_m01_code,d01_m02_code,ISNULL(d01_NDC1,'~') " & _
+                  "ORDER BY d01_m01_code,d01_m02_code,ISNULL(d01_NDC1,'~')"
         SQL_Com = New SqlCommand(SQL_SQL, SQL_Con)
         SQL_Rea = SQL_Com.ExecuteReader
 
@@ -513,7 +516,7 @@ Public Class Sys400_09
             d01_name = SQL_Rea.GetSqlString(3).Value
             d04_NDC = SQL_Rea.GetSqlString(4).Value
             d04_cnt = SQL_Rea.GetSqlInt32(5).Value
-            NdcCnt(InStr("0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ", SQL_Rea.GetSqlString(4).Value)) = SQL_Rea.GetSqlInt32(5).Value
+            NdcCnt(InStr("0123456789ABCDEFGHIJKLMNOPQRSTUVWXYZ", SQL_Rea.GetSqlString(4).Value)) += SQL_Rea.GetSqlInt32(5).Value
 
             pckey_chg1 = False
             pckey_chg2 = False
@@ -1348,12 +1351,14 @@ Public Class Sys400_09
         Next
 
         ' Index 0 holds codes outside 0-9A-Z, such as '~'. It is printed after the letter columns
-        ' and is not added to NdcSum or to the running sums.
+        ' and is added to NdcSum and to the running sums.
         XlsReportCtrlWrk.Pos(Ofs + 1 + NdcKind, 4 + nRow).Value = NdcCnt(0)
+        NdcSum = NdcSum + NdcCnt(0)
+        NdcSum2(0) += NdcCnt(0)
+        NdcSum1(0) += NdcCnt(0)
         XlsReportCtrlWrk.Pos(Ofs + 2 + NdcKind, 4 + nRow).Value = NdcSum
 
-        ' Cleared so the next group starts from zero. The callers assign counts rather than add
-        ' them, so a stale value would otherwise carry over.
+        ' Cleared so the next group starts from zero, so a stale value does not carry over.
         For k = 0 To NdcMax
             NdcCnt(k) = 0
         Next
@@ -1396,6 +1401,7 @@ Public Class Sys400_09
             End If
         Next
         XlsReportCtrlWrk.Pos(1 + NdcKind, 4 + nRow).Value = NdcSum1(0)
+        NdcSum = NdcSum + NdcSum1(0)
         XlsReportCtrlWrk.Pos(1 + NdcKind, 4 + nRow).Attr.BackColor = 22
         XlsReportCtrlWrk.Pos(2 + NdcKind, 4 + nRow).Value = NdcSum
         XlsReportCtrlWrk.Pos(2 + NdcKind, 4 + nRow).Attr.BackColor = 22
@@ -1505,21 +1511,24 @@ Public Class Sys400_09
         Dim wh As String = ""
 
         SQL_Con = New SqlConnection(DB_Sql_Cons)
-        SQL_Con.Open()
+        Try
+            SQL_Con.Open()
 
-        '選択欄から条件文の作成 
-        wh = make_where_NDC(l1_DateTimeS.Value, l1_DateTimeE.Value, cb1_grade, cb1_class)
+            '選択欄から条件文の作成 
+            wh = make_where_NDC(l1_DateTimeS.Value, l1_DateTimeE.Value, cb1_grade, cb1_class)
 
-        '集計コードの作成 
-        Call make_d01_NDC1(SQL_Con, wh, cb1_CountE, cb1_CountK, cb1_CountAll)
+            '集計コードの作成 
+            Call make_d01_NDC1(SQL_Con, wh, cb1_CountE, cb1_CountK, cb1_CountAll)
 
-        '条件に合致する項目を印字 
-        Me.Enabled = False
-        Call print_ClassNDC(SQL_Con, wh)
-        Me.Enabled = True
+            '条件に合致する項目を印字 
+            Me.Enabled = False
+            Call print_ClassNDC(SQL_Con, wh)
+        Finally
+            Me.Enabled = True
 
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
 
     End Sub
 
