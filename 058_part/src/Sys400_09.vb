@@ -62,13 +62,14 @@ Partial Public Class Sys400_09
         ' follow the user's regional calendar.
         Dim cal As System.Globalization.Calendar = System.Globalization.CultureInfo.InvariantCulture.Calendar
 
-        Dim i_cn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Using i_cn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         i_cn.Open()
 
         ' All three reads share the one connection opened above, so it must be open before them.
         Read_m01_grade(i_cn)
         Read_m02_class(i_cn)
         Read_m22_user_Count(i_cn)
+        End Using
 
         ' Each tab has its own grade combo box; cb1 to cb5 follow the tab order class NDC, pupil
         ' NDC, sex/weekday, class month, pupil month.
