@@ -50,18 +50,20 @@ Public Class Sys400_11
             '接続文字列とコネクションオブジェクト生成
             SqlCon = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
-            SqlCon.Open()
+            Try
+                SqlCon.Open()
 
-            '一覧表示・検索対象が除籍済の時に対応
-            If JboxV5R2_Lib.m30_code_exist_all_0(SqlCon, m30_code) Then
-                Me.BookList2_1.zousyo_modlist_add(m30_code)
-                Me.BookList2_1.DispDataList()
-            Else
-                MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, Me.WinTitle)
-            End If
-
-            SqlCon.Close()
-            SqlCon.Dispose()
+                '一覧表示・検索対象が除籍済の時に対応
+                If JboxV5R2_Lib.m30_code_exist_all_0(SqlCon, m30_code) Then
+                    Me.BookList2_1.zousyo_modlist_add(m30_code)
+                    Me.BookList2_1.DispDataList()
+                Else
+                    MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, Me.WinTitle)
+                End If
+            Finally
+                SqlCon.Close()
+                SqlCon.Dispose()
+            End Try
 
 
         ElseIf JboxV5R2_Lib.cal_Zousyono(st, m30_code, True) Then
@@ -119,31 +121,35 @@ Public Class Sys400_11
     Private Sub m30_list_add(ByVal sql As String)
         'データベースコネクション生成・オープン
         Dim SqlCon As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SqlCmd As SqlCommand = Nothing
+        Dim SqlRd As SqlDataReader = Nothing
 
-        SqlCon.Open()
+        Try
+            SqlCon.Open()
 
 
-        'SQLコマンド生成
-        Dim SqlCmd As New SqlCommand(sql, SqlCon)
+            'SQLコマンド生成
+            SqlCmd = New SqlCommand(sql, SqlCon)
 
-        '検索実行・データリーダー生成
-        Dim SqlRd As SqlDataReader = SqlCmd.ExecuteReader
+            '検索実行・データリーダー生成
+            SqlRd = SqlCmd.ExecuteReader
 
-        '---------------------------------------------------------------------------
-        '   データリーダー入出力処理
-        '---------------------------------------------------------------------------
-        While SqlRd.Read
+            '---------------------------------------------------------------------------
+            '   データリーダー入出力処理
+            '---------------------------------------------------------------------------
+            While SqlRd.Read
 
-            '蔵書リストに加える
-            Me.BookList2_1.zousyo_modlist_add(SqlRd.GetSqlString(0).Value)
-        End While
+                '蔵書リストに加える
+                Me.BookList2_1.zousyo_modlist_add(SqlRd.GetSqlString(0).Value)
+            End While
+        Finally
+            If SqlRd IsNot Nothing Then SqlRd.Close()
+            If SqlCmd IsNot Nothing Then SqlCmd.Dispose()
 
-        SqlRd.Close()
-        SqlCmd.Dispose()
-
-        '接続解除・オブジェクト開放
-        SqlCon.Close()
-        SqlCon.Dispose()
+            '接続解除・オブジェクト開放
+            SqlCon.Close()
+            SqlCon.Dispose()
+        End Try
 
         Me.BookList2_1.DispDataList()
     End Sub
@@ -151,29 +157,33 @@ Public Class Sys400_11
     Private Sub m30_list_del(ByVal sql As String)
         'データベースコネクション生成・オープン
         Dim SqlCon As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+        Dim SqlCmd As SqlCommand = Nothing
+        Dim SqlRd As SqlDataReader = Nothing
 
-        SqlCon.Open()
+        Try
+            SqlCon.Open()
 
 
-        'SQLコマンド生成
-        Dim SqlCmd As New SqlCommand(sql, SqlCon)
+            'SQLコマンド生成
+            SqlCmd = New SqlCommand(sql, SqlCon)
 
-        '検索実行・データリーダー生成
-        Dim SqlRd As SqlDataReader = SqlCmd.ExecuteReader
+            '検索実行・データリーダー生成
+            SqlRd = SqlCmd.ExecuteReader
 
-        '---------------------------------------------------------------------------
-        '   データリーダー入出力処理
-        '---------------------------------------------------------------------------
-        While SqlRd.Read
-            Me.BookList2_1.zousyo_modlist_del(SqlRd.GetSqlString(0).Value)
-        End While
+            '---------------------------------------------------------------------------
+            '   データリーダー入出力処理
+            '---------------------------------------------------------------------------
+            While SqlRd.Read
+                Me.BookList2_1.zousyo_modlist_del(SqlRd.GetSqlString(0).Value)
+            End While
+        Finally
+            If SqlRd IsNot Nothing Then SqlRd.Close()
+            If SqlCmd IsNot Nothing Then SqlCmd.Dispose()
 
-        SqlRd.Close()
-        SqlCmd.Dispose()
-
-        '接続解除・オブジェクト開放
-        SqlCon.Close()
-        SqlCon.Dispose()
+            '接続解除・オブジェクト開放
+            SqlCon.Close()
+            SqlCon.Dispose()
+        End Try
 
         Me.BookList2_1.DispDataList()
     End Sub
@@ -196,26 +206,28 @@ Public Class Sys400_11
         ' database.
         Me.Enabled = False
 
-        '蔵書データの取得
-        Select Case Me.i_cmd.Text
-            Case "CLR"
-                m30_list_clear()
+        Try
+            '蔵書データの取得
+            Select Case Me.i_cmd.Text
+                Case "CLR"
+                    m30_list_clear()
 
-            Case "ADD"
-                m30_list_add(Me.i_sql.Text)
+                Case "ADD"
+                    m30_list_add(Me.i_sql.Text)
 
-            Case "DEL"
-                m30_list_del(Me.i_sql.Text)
+                Case "DEL"
+                    m30_list_del(Me.i_sql.Text)
 
-        End Select
+            End Select
+        Finally
+            'ボタンを押せるようにする
+            Me.Enabled = True
+            Me.Cursor = Cursors.Default
 
-        'ボタンを押せるようにする
-        Me.Enabled = True
-        Me.Cursor = Cursors.Default
-
-        ' Clearing the command box re-raises TextChanged (stopped by the empty-text check) and
-        ' lets the same command text fire again next time.
-        Me.i_cmd.Text = ""
+            ' Clearing the command box re-raises TextChanged (stopped by the empty-text check) and
+            ' lets the same command text fire again next time.
+            Me.i_cmd.Text = ""
+        End Try
 
     End Sub
 
