@@ -360,6 +360,7 @@ Public Class Sys400_11_rireki
         ' Both counters are reset so a reload after toggling copies starts from the first row.
         DataCountN = 0
         DataDispD = 0
+        VScrlBar_DataList.Value = VScrlBar_DataList.Minimum
 
         Dim sqlstringc As String
         Dim j_connect As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
