@@ -91,6 +91,7 @@ Public Class Sys400_12
                 d_m22_m01_code(DataCountN) = -1
                 d_m22_m02_code(DataCountN) = -1
                 d_m22_number(DataCountN) = -1
+                d_reserveday(DataCountN) = ""
                 m_cnt2 = DataCountN  '取置本の処理位置
                 m_cnt1 = DataCountN  '蔵書本の処理位置
 
@@ -554,11 +555,11 @@ Public Class Sys400_12
                     sCom1.Parameters.AddWithValue("@m30_code", m30_code)
                     sCom1.ExecuteNonQuery()
                     sCom1.Dispose()
+                    msg = "「" & m30_code & "」を取置きしました"
+                    sCn.Close()
+                    sCn.Dispose()
+                    Return True
                 End If
-                msg = "「" & m30_code & "」を取置きしました"
-                sCn.Close()
-                sCn.Dispose()
-                Return True
             Else
                 msg = "「" & m30_code & "」はすでに取置き済みです"
             End If
