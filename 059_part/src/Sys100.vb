@@ -35,10 +35,13 @@ Public Class Sys100
     End Sub
     Private Sub Init2()
         Dim Conn As New SqlConnection(DB_Sql_Cons)
-        Conn.Open()
-        Read_SystemValue(Conn)
-        Conn.Close()
-        Conn.Dispose()
+        Try
+            Conn.Open()
+            Read_SystemValue(Conn)
+        Finally
+            Conn.Close()
+            Conn.Dispose()
+        End Try
         ' Panels are built only after the system values are read.
         Sys100_0X_Disp(CurMd)
     End Sub
