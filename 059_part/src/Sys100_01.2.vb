@@ -220,7 +220,7 @@ Partial Public Class Sys100_01
 		KeysButtonNo = CType(buttonObj.Tag, Integer)
 
 		' The caret is read before the underscores are removed, and the text is split around it.
-		CurPos = lblKeyword.SelectionStart
+		CurPos = Microsoft.VisualBasic.Left(lblKeyword.Text, lblKeyword.SelectionStart).Replace("＿", "").Length
 
 		lblKeyword.Text = lblKeyword.Text.Replace("＿", "")
 		lastLetter = Microsoft.VisualBasic.Left(lblKeyword.Text, CurPos)
@@ -298,7 +298,7 @@ Partial Public Class Sys100_01
 
     Protected Overloads Overrides Function ProcessDialogKey(ByVal keyData As System.Windows.Forms.Keys) As Boolean
         Dim searchwordStr As String
-        ' Every other key falls through to the default False, and the base handling is not called.
+        ' Every other key falls through to the base handling.
         If lblKeyword.Focused Then
             If keyData = Keys.Enter Then
                 ' Enter is consumed even when the length check refuses the search.
@@ -310,6 +310,7 @@ Partial Public Class Sys100_01
             End If
         Else
         End If
+        Return MyBase.ProcessDialogKey(keyData)
 
     End Function
 End Class
