@@ -80,10 +80,10 @@ Partial Public Class Sys100_01
         Dim i As Integer
         Dim j As Integer
 
-        ' KeyTop and KeysLocation are paired by index and must stay the same length; only an empty
-        ' key top skips a button.
+        ' KeyTop and KeysLocation are paired by index and must stay the same length; an empty or
+        ' "Ｆ" key top skips a button.
         For i = 0 To KeyTop.Length - 1
-            If KeyTop(i) <> "" Then
+            If KeyTop(i) <> "" And KeyTop(i) <> "Ｆ" Then
                 KeysButton(i) = New Button
                 KeysButton(i).BackColor = Color.FromArgb(255, 96, 38)
                 KeysButton(i).Font = New Font("ＭＳ Ｐゴシック", 27.75!, FontStyle.Regular, GraphicsUnit.Point, CType(128, Byte))
@@ -129,9 +129,9 @@ Partial Public Class Sys100_01
         Input_char = sender
         iKeyNo = Input_char.Tag
 
-        CurPos = lblKeyword.SelectionStart
+        CurPos = Strings.Left(lblKeyword.Text, lblKeyword.SelectionStart).Replace("＿", "").Length
         ' Any "＿" is stripped before the text is split at the caret, so it never reaches the
-        ' search; CurPos was read before the strip.
+        ' search; CurPos counts only the kept characters before the caret.
         lblKeyword.Text = lblKeyword.Text.Replace("＿", "")
         Dim StrLeft As String = Strings.Left(lblKeyword.Text, CurPos)
         Dim StrRight As String = Strings.Right(lblKeyword.Text, lblKeyword.Text.Length - CurPos)
@@ -482,7 +482,7 @@ Partial Public Class Sys100_01
 
         If lblKeyword.Focused = True Then
             ' Enter in the keyword box runs the title search and returns True so the key goes no
-            ' further; any other key falls through with the default False.
+            ' further; any other key goes on to the base processing.
             If keyData = Keys.Enter Then
                 If Check_SearchTextLength(lblKeyword.Text, strKeywordTrm) Then
                     JboxSearch01_title(strKeywordTrm)
@@ -492,6 +492,7 @@ Partial Public Class Sys100_01
         Else
         End If
 
+        Return MyBase.ProcessDialogKey(keyData)
     End Function
 
 End Class
