@@ -586,7 +586,7 @@ Public Class Sys100_Books
         Dim jname As String
         Dim kname As String
         Dim IMG As String = ""
-        Dim imagefile As System.Drawing.Image
+        Dim imagefile As System.Drawing.Image = Nothing
 
         Dim imgread As String
         Dim nLine As Integer = 0
@@ -666,6 +666,7 @@ Public Class Sys100_Books
 
             ' IMG stays empty when no shelf row matched, which shows the no-image message. A file
             ' that exists but cannot be loaded shows lb_LocationMsg3 instead.
+            Dim oldImage As System.Drawing.Image = pnl_LocationImage.BackgroundImage
             If IMG.Length > 0 AndAlso File.Exists(IMG) Then
                 Try
                     lb_LocationMsg1.Visible = False
@@ -678,8 +679,10 @@ Public Class Sys100_Books
                     pnl_LocationImage.BackgroundImage = imagefile.GetThumbnailImage(pnl_LocationImage.Width, pnl_LocationImage.Height, _
                                             New Drawing.Image.GetThumbnailImageAbort(AddressOf GetThumbnailImageAbort), _
                                             New IntPtr)
+                    imagefile.Dispose()
 
                 Catch ex As Exception
+                    If imagefile IsNot Nothing Then imagefile.Dispose()
                     lb_LocationMsg3.Visible = True
                     pnl_LocationImage.BackgroundImage = Nothing
                 End Try
@@ -691,6 +694,7 @@ Public Class Sys100_Books
                 pnl_LocationImage.BackgroundImage = Nothing
 
             End If
+            If oldImage IsNot Nothing Then oldImage.Dispose()
         End If
     End Sub
 
