@@ -1028,7 +1028,7 @@ Public Class Sys100_Res
 
 
         If cb_newbook_first.Checked Then
-            sqlorder = "m30_newbook DESC,"
+            sqlorder = "newbook_first DESC,"
         End If
 
         If whr.Length < 1 Then
@@ -1062,8 +1062,8 @@ Public Class Sys100_Res
             sqlWhere += "INNER JOIN m20_keyword ON j23_book1.j23_code = m20_j23_code" + vbCrLf
         End If
 
-        ' m30_collection is joined when new arrivals go first (the sort prefix and the selected
-        ' m30_newbook column need it) or when the condition names its m30_ columns (a copy code).
+        ' m30_collection is joined when new arrivals go first or when the condition names its m30_
+        ' columns (a copy code).
         If cb_newbook_first.Checked OrElse InStr(whr, "m30_") > 0 Then
             sqlWhere += "LEFT JOIN m30_collection ON j23_book1.j23_code = m30_j23_code" + vbCrLf
         End If
@@ -1082,7 +1082,7 @@ Public Class Sys100_Res
         '２０１３／０２／２２
         sqlForm1name = "SELECT DISTINCT j23_book1.j23_code ,j23_book1.j23_bname, j23_book1.j23_bnamey ,j23_book2.j23_pnamey ,j23_book2.j23_pdate,j23_book2.j23_pname "
         If cb_newbook_first.Checked Then
-            sqlForm1name += ",m30_newbook "
+            sqlForm1name += ",CASE WHEN EXISTS( SELECT * FROM m30_collection nb WHERE nb.m30_j23_code=j23_book1.j23_code AND nb.m30_newbook=1 ) THEN 1 ELSE 0 END AS newbook_first "
         End If
         lst_f = String.Concat(sqlForm1name, vbCrLf, sqlWhere, vbCrLf _
                       , "ORDER BY ", sqlorder, lst_cr(odr))
@@ -1129,7 +1129,7 @@ Public Class Sys100_Res
 
     ''' <summary>
     ''' Ten entries go on each sheet page. A new page is started only while entries remain, so 25
-    ''' hits print as 10, 10 and 5. Unlike the on-screen list, these reads use .Value, which throws
+    ''' hits print as 10, 10 and 5. Unlike the on-screen list, most of these reads use .Value, which throws
     ''' on a NULL column.
     ''' </summary>
     Private Sub PrintResultSheet()
@@ -1188,8 +1188,8 @@ Public Class Sys100_Res
             SqlCmd1 = New SqlClient.SqlCommand(sqlstr, SqlCn1)
             SqlMyData1 = SqlCmd1.ExecuteReader
             If SqlMyData1.Read() Then
-                lb_nm1 = SqlMyData1.GetSqlString(1).Value
-                lb_nm2 = SqlMyData1.GetSqlString(2).Value
+                lb_nm1 = If(SqlMyData1.IsDBNull(1), "", SqlMyData1.GetString(1))
+                lb_nm2 = If(SqlMyData1.IsDBNull(2), "", SqlMyData1.GetString(2))
             Else
                 lb_nm1 = ""
                 lb_nm2 = ""
