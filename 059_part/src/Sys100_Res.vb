@@ -755,12 +755,12 @@ exitSetLabel:
 
         '
         If cb_newbook_first.Checked Then
-            m30_where = "m30_newbook DESC,"
+            m30_where = "newbook_first DESC,"
         Else
             m30_where = ""
         End If
 
-        If whr.Length < 1 Then
+        If whr Is Nothing OrElse whr.Length < 1 Then
             MsgBox("検索条件がありません。")
             Exit Sub
         End If
@@ -810,7 +810,7 @@ exitSetLabel:
         '(3)×　Cnt⇒Lst　処理部/////////////////////////////////////////////////////////////////
         Dim JboxV5R2_Counts As String = "SELECT DISTINCT count( j23_book1.j23_code ) " & vbCrLf & sqlFrom
         Dim JboxV5R2_Lists As String = "SELECT DISTINCT j23_book1.j23_code ,j23_book1.j23_rname, j23_book1.j23_rnamey ,j23_book2.j23_pnamey ,j23_book2.j23_pdate,j23_book2.j23_pname "
-        If cb_newbook_first.Checked Then JboxV5R2_Lists += ",m30_newbook "
+        If cb_newbook_first.Checked Then JboxV5R2_Lists += ",CASE WHEN EXISTS( SELECT * FROM m30_collection nb WHERE nb.m30_j23_code=j23_book1.j23_code AND nb.m30_newbook=1 ) THEN 1 ELSE 0 END AS newbook_first "
         JboxV5R2_Lists += (vbCrLf & sqlFrom & vbCrLf & "ORDER BY " & m30_where & sqlOrderBy(odr))
 
         Dim conn1 As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
@@ -936,6 +936,7 @@ exitSetLabel:
             Else
                 j23_pname = ""
                 m15_name = ""
+                j23_pdate = ""
             End If
             dr.Close()
 
