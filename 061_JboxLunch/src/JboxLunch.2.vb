@@ -465,6 +465,9 @@ Public Class JboxLunch
                         End If
                         ' File.Copy without overwrite throws if the target exists, so an earlier
                         ' staged copy is removed first.
+                        If Not Directory.Exists(Application.StartupPath & "\JboxV51") Then
+                            Directory.CreateDirectory(Application.StartupPath & "\JboxV51")
+                        End If
                         If FileExists1(Application.StartupPath & "\JboxV51\" & cab) Then
                             File.Delete(Application.StartupPath & "\JboxV51\" & cab)
                         End If
@@ -693,6 +696,7 @@ Public Class JboxLunch
         ' Guards against a nested run if messages are pumped while a tick is being handled.
         If Not TimerActive Then
             TimerActive = True
+            Try
             ' Incremented before the checks, so the first tick after start is 1 and the start-up
             ' copy runs 60 seconds in.
             TimeN = TimeN + 1
@@ -754,7 +758,9 @@ Public Class JboxLunch
             Else
                 Cb_Backup_Fin.Checked = False
             End If
-            TimerActive = False
+            Finally
+                TimerActive = False
+            End Try
         End If
     End Sub
 
