@@ -544,8 +544,8 @@ Public Class JboxLunch
 
                     If cb_VERS < DiskVers Then
 
-                        If IO.Directory.Exists(Application.StartupPath & "\bin1") = False Then
-                            System.IO.Directory.CreateDirectory(Application.StartupPath & "\bin1")
+                        If IO.Directory.Exists(Application.StartupPath & "\JboxV51") = False Then
+                            System.IO.Directory.CreateDirectory(Application.StartupPath & "\JboxV51")
                         End If
                         If IO.Directory.Exists(Application.StartupPath & "\bin2") = False Then
                             System.IO.Directory.CreateDirectory(Application.StartupPath & "\bin2")
@@ -641,6 +641,8 @@ Public Class JboxLunch
                                 End If
                                 ChackPre2 = RegImDayVer
                             End If
+                        Else
+                            ChackPre2 = RegImDayVer
                         End If
                         ChackPre1 = RegImDay
                     End If
@@ -804,6 +806,7 @@ Public Class JboxLunch
         ' is skipped entirely and TimeN does not advance for it.
         If TimerActive = False Then
             TimerActive = True
+            Try
 
             TimeN = TimeN + 1
             If TimeN > TimeTck2 Then
@@ -885,7 +888,9 @@ Public Class JboxLunch
             Else
                 Cb_Backup_Fin.Checked = False
             End If
-            TimerActive = False
+            Finally
+                TimerActive = False
+            End Try
         End If
 
     End Sub
