@@ -138,13 +138,13 @@ Module Lunch_Lib
         '############  HTTP POST URIまたはHTTP GET URI  読み込み
 
         Dim gif As String = ""
+        Dim myResponse As WebResponse = Nothing
+        Dim myRequestStream As Stream = Nothing
+        Dim myReader As StreamReader = Nothing
         Try
 
 
-            Dim myResponse As WebResponse
             Dim myResponseStream As Stream
-            Dim myRequestStream As Stream
-            Dim myReader As StreamReader
             Dim myString As String
             Dim myRequest As WebRequest
             Dim mySendData As Byte()
@@ -203,6 +203,13 @@ Module Lunch_Lib
             gif = "<BODY>Ng"
             InetErrFlag = True
 
+        Finally
+            Try
+                If myRequestStream IsNot Nothing Then myRequestStream.Close()
+                If myReader IsNot Nothing Then myReader.Close()
+                If myResponse IsNot Nothing Then myResponse.Close()
+            Catch
+            End Try
         End Try
         Return gif
     End Function
