@@ -189,12 +189,15 @@ Partial Public Class Sys400_06
         Dim SQL_Con As New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
 
         SQL_Con.Open()
-        bt_job1_executing = True
-        ReadDispData1(SQL_Con)
-        DataList1_DispPage()
-        bt_job1_executing = False
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            bt_job1_executing = True
+            ReadDispData1(SQL_Con)
+            DataList1_DispPage()
+        Finally
+            bt_job1_executing = False
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub cb1_Rank_Page_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb1_Rank_Page.CheckedChanged
@@ -280,12 +283,15 @@ Partial Public Class Sys400_06
         SQL_Con = New System.Data.SqlClient.SqlConnection(DB_Sql_Cons)
 
         SQL_Con.Open()
-        bt_job2_executing = True
-        ReadDispData2(SQL_Con)
-        DataList2_DispPage()
-        bt_job2_executing = False
-        SQL_Con.Close()
-        SQL_Con.Dispose()
+        Try
+            bt_job2_executing = True
+            ReadDispData2(SQL_Con)
+            DataList2_DispPage()
+        Finally
+            bt_job2_executing = False
+            SQL_Con.Close()
+            SQL_Con.Dispose()
+        End Try
     End Sub
 
     Private Sub cb2_Rank_Page_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles cb2_Rank_Page.CheckedChanged
