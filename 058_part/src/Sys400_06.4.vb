@@ -241,11 +241,11 @@ Partial Public Class Sys400_06
     End Sub
 
     ''' <summary>
-    ''' The refresh button is enabled only while this box differs from its value at the last
-    ''' refresh.
+    ''' The refresh button is enabled only while either count box differs from its value at the
+    ''' last refresh.
     ''' </summary>
     Private Sub i1_CountS_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles i1_CountS.TextChanged
-        If i1_CountS_w = i1_CountS.Text Then
+        If i1_CountS_w = i1_CountS.Text AndAlso i1_CountE_w = i1_CountE.Text Then
             bt1_refresh.Enabled = False
         Else
             bt1_refresh.Enabled = True
@@ -253,7 +253,7 @@ Partial Public Class Sys400_06
     End Sub
 
     Private Sub i1_CountE_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles i1_CountE.TextChanged
-        If i1_CountE_w = i1_CountE.Text Then
+        If i1_CountS_w = i1_CountS.Text AndAlso i1_CountE_w = i1_CountE.Text Then
             bt1_refresh.Enabled = False
         Else
             bt1_refresh.Enabled = True
