@@ -91,7 +91,7 @@ Partial Public Class Sys400_05
         Dim sql As String
 
         ''''SQL文３〜４
-        sql = "SELECT d01_m30_code,ISNULL(j23_rname,''),d01_m22_code,ISNULL(m22_name,-1),ISNULL(m22_m01_code,-1),ISNULL(m22_m02_code,-1),ISNULL(m22_number,-1),d01_lendday,d01_planday,ISNULL(j23_cnote,''),d01_lendflg,ISNULL(m30_info,''),ISNULL(m30_askmarc_str,''),d01_m15_code,d01_m30_stopflg "
+        sql = "SELECT d01_m30_code,ISNULL(j23_rname,''),d01_m22_code,ISNULL(m22_name,''),ISNULL(m22_m01_code,-1),ISNULL(m22_m02_code,-1),ISNULL(m22_number,-1),d01_lendday,d01_planday,ISNULL(j23_cnote,''),d01_lendflg,ISNULL(m30_info,''),ISNULL(m30_askmarc_str,''),d01_m15_code,d01_m30_stopflg "
         If m22_flg = True Then
             ' Appends three columns at ordinals 15 to 17: the count of d03_reserve rows with
             ' d03_valid=0 and d03_d02_code=0 for the item's m30_j23_code, then the title code and
