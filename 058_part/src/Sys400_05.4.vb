@@ -427,9 +427,8 @@ Partial Public Class Sys400_05
     End Sub
 
     Private Sub cb_Order_YCN_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cb_Order_YCN.CheckedChanged
-        ' Only the lending list is refreshed here. Reordering affects the operation list the next
-        ' time it is refreshed or printed.
         RefreshDataList1_DispPage()
+        RefreshDataList2_DispPage()
         ' The page-break boxes are shown only while ordering by class, matching the print loops,
         ' which read them only then.
         If cb_Order_YCN.Checked Then
