@@ -384,6 +384,17 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    <Fact> Public Sub LoanOfRemovedUserShowsNoName405()
+        WithDb(Sub(cn)
+                   Using cm As New SqlCommand("DELETE FROM m22_user WHERE m22_code='U3'", cn) : cm.ExecuteNonQuery() : End Using
+                   Dim s As New Sys400_05
+                   OnScreen(s, Sub()
+                                   Dim codes = CType(F(s, "lst1_m22_code"), Label()).Skip(1).Select(Function(x) x.Text).ToList()
+                                   Assert.Equal("", CType(F(s, "lst1_m22_name"), Label())(codes.IndexOf("U3") + 1).Text)
+                               End Sub)
+               End Sub)
+    End Sub
+
     <Fact> Public Sub Statistics409()
         WithDb(Sub(cn)
                    Dim s As New Sys400_09
