@@ -395,6 +395,23 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    <Fact> Public Sub ReadingRecordTotalsStayOnTheirPages408()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_08
+                   OnScreen(s, Sub()
+                                   ' From 0 loans on, U1 and U2 (none in the last week) are listed after U3; they get no page.
+                                   CType(C(s, "l1_DateTimeS"), DateTimePicker).Value = Today.AddDays(-7)
+                                   C(s, "i1_CountS").Text = "0"
+                                   Click(C(s, "bt1_refresh"))
+                                   Assert.Equal(3, CInt(F(s, "DataCountN1")))
+                                   Clear("Xls330.xls")
+                                   Click(C(s, "bt_RankUserList"))
+                                   Dim b = Book("Xls330.xls")
+                                   Assert.Equal("鈴木一郎 合計 1冊", b("B2") & " " & b("E3"))
+                               End Sub, "OK")
+               End Sub)
+    End Sub
+
     <Fact> Public Sub Statistics409()
         WithDb(Sub(cn)
                    Dim s As New Sys400_09
