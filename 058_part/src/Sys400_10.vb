@@ -193,7 +193,7 @@ Public Class Sys400_10
 
         '期首在庫= (1):期間前受入かつ(除籍前または(同日 または 期間内除籍))
         s3 = " WHERE m30_ownflg = 0 AND m30_valid=0 AND m30_receiveday<'" & ssDateS & "' " &
-                        "AND ( ( m30_remove<0  AND m30_removeday<'" & ssDateS & "' )" &
+                        "AND ( ( m30_remove<0 )" &
                         "OR    ( m30_remove>=0 AND m30_removeday>='" & ssDateS & "' ) )"
         SQL_Com = New SqlClient.SqlCommand(sSql & s3 & S_KEY & s2, SQL_Con)
         Reader = SQL_Com.ExecuteReader
