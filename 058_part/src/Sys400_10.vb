@@ -530,6 +530,7 @@ Public Class Sys400_10
         Dim s1 As String = ""
         Dim SQL_Con As New SqlClient.SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
+        Try
         ' The classification columns in m30_collection are rewritten on every print, from the
         ' current check boxes, before any counting. The order matters: ndc1 first, then ndc1w
         ' derived from it.
@@ -537,7 +538,6 @@ Public Class Sys400_10
         make_m30_ndc1w(SQL_Con)
         ' The screen is disabled only while the report is built and previewed.
         Me.Enabled = False
-        Try
             print_Touke1(SQL_Con)
         Finally
             Me.Enabled = True
