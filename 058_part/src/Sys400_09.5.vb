@@ -29,6 +29,7 @@ Partial Public Class Sys400_09
         ' One connection serves both the setup call and the print, and is closed only after
         ' printing.
         l_Connection = New SqlConnection(DB_Sql_Cons) : l_Connection.Open()
+        Try
         ' Called after the pickers are snapped so the filter uses the whole-month range, not the
         ' raw picked times.
         make_where_NDC(l_where, p_no, p_name, p_Contain, l3_DateTimeS.Value, l3_DateTimeE.Value, cb3_grade, cb3_class)
@@ -36,7 +37,6 @@ Partial Public Class Sys400_09
         ' The panel is disabled while printing so no other button or picker can be used until the
         ' report is done.
         Me.Enabled = False
-        Try
             print_SexDay(l_Connection, l_where, p_no, p_name, p_Contain)
         Finally
             Me.Enabled = True
@@ -59,11 +59,11 @@ Partial Public Class Sys400_09
         l4_DateTimeE.Value = l4_DateTimeS.Value.AddYears(1).AddSeconds(-1)
 
         l_Connection = New SqlConnection(DB_Sql_Cons) : l_Connection.Open()
+        Try
         make_where_NDC(l_where, p_no, p_name, p_Contain, l4_DateTimeS.Value, l4_DateTimeE.Value, cb4_grade, cb4_class)
         make_d01_NDC1(l_Connection, cb4_CountE, cb4_CountK, cb4_CountAll)
         Me.Enabled = False
         ' This report receives only p_no, unlike the other two print calls.
-        Try
             print_ClassMonth(l_Connection, l_where, p_no)
         Finally
             Me.Enabled = True
@@ -85,10 +85,10 @@ Partial Public Class Sys400_09
         l5_DateTimeE.Value = l5_DateTimeS.Value.AddYears(1).AddSeconds(-1)
 
         l_Connection = New SqlConnection(DB_Sql_Cons) : l_Connection.Open()
+        Try
         make_where_NDC(l_where, p_no, p_name, p_Contain, l5_DateTimeS.Value, l5_DateTimeE.Value, cb5_grade, cb5_class)
         make_d01_NDC1(l_Connection, cb5_CountE, cb5_CountK, cb5_CountAll)
         Me.Enabled = False
-        Try
             print_PersonMonth(l_Connection, l_where, p_no, p_name, p_Contain)
         Finally
             Me.Enabled = True
