@@ -726,6 +726,7 @@ Partial Public Class Sys400_09
         SQL_Cls = ""
         SQL_Con = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
         SQL_Con.Open()
+        Try
         make_where_NDC(wh1, wh2, wh1gc, wh2gc, l2_DateTimeS.Value, l2_DateTimeE.Value, cb2_grade, cb2_class)
         '' NDC確定と集計は分けないと激しく遅くなる
         make_d01_NDC1(SQL_Con, cb2_CountE, cb2_CountK, cb2_CountAll)
@@ -733,10 +734,12 @@ Partial Public Class Sys400_09
         '' データ取得＆EXCELデータ出力
         Enabled = False
         print_PersonNDC(SQL_Con, wh1, wh2, wh1gc, wh2gc)
+        Finally
         Enabled = True
         '' 終了
         SQL_Con.Close()
         SQL_Con.Dispose()
+        End Try
     End Sub
 
 End Class
