@@ -452,6 +452,23 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' Pupils of one class without numbers (both 0) each keep their own loans in the person x month report.
+    <Fact> Public Sub PupilsWithoutNumberApart409()
+        WithDb(Sub(cn)
+                   For Each q As String In {"UPDATE m22_user SET m22_number=0 WHERE m22_code='U1'", "INSERT INTO m22_user (m22_code,m22_m01_code,m22_m02_code,m22_name,m22_sex) VALUES ('U4',1,1,N'田中次郎',1)",
+                                            "INSERT INTO d01_lend (d01_m13_code,d01_code,d01_m22_code,d01_m30_code,d01_m23_code,d01_j23_code,d01_m15_code,d01_m05_code,d01_lendday,d01_lenddaytime,d01_planday,d01_d02_code,d01_m14_code,d01_m01_code,d01_m02_code,d01_sex) VALUES ('L1',13,'U4','000001','U4',1,1,1,'" & Day(3) & "','" & Day(3) & "','" & Day(-11) & "',0,1,1,1,1)"}
+                       Using c As New SqlCommand(q, cn) : c.ExecuteNonQuery() : End Using
+                   Next
+                   Dim s As New Sys400_09
+                   OnScreen(s, Sub()
+                                   Clear("Xls366.xls")
+                                   Click(C(s, "bt5_PersonMonth"))
+                                   Dim b = Book("Xls366.xls")
+                                   Assert.Equal("山田花子 5 田中次郎 1", b("B5") & " " & b("O5") & " " & b("B6") & " " & b("O6"))
+                               End Sub)
+               End Sub)
+    End Sub
+
     <Fact> Public Sub Withdrawal411()
         WithDb(Sub(cn)
                    Dim s As New Sys400_11
