@@ -469,6 +469,21 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' A copy whose withdrawal was undone (通常 again, the withdrawal day left) counts in the opening stock as in the closing one.
+    <Fact> Public Sub UndoneWithdrawalInOpeningStock410()
+        WithDb(Sub(cn)
+                   Using c As New SqlCommand("UPDATE m30_collection SET m30_remove=-1,m30_removeday='" & Day(10) & "' WHERE m30_code='000001'", cn) : c.ExecuteNonQuery() : End Using
+                   Dim s As New Sys400_10
+                   OnScreen(s, Sub()
+                                   CType(C(s, "l1_DateTimeS"), DateTimePicker).Value = Today.AddDays(-100)
+                                   Clear("Xls191.xls")
+                                   Click(C(s, "bt1_Toukei1"))
+                                   Dim b = Book("Xls191.xls")
+                                   Assert.Equal("9 2 2", b("A10") & " " & b("C10") & " " & b("J10"))
+                               End Sub)
+               End Sub)
+    End Sub
+
     <Fact> Public Sub Withdrawal411()
         WithDb(Sub(cn)
                    Dim s As New Sys400_11
