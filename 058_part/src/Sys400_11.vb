@@ -57,27 +57,33 @@ Partial Public Class Sys400_11
             w_zousyo = Mid(w_m30_code, 2)
 
             Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQLConn.Open()
-            If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
-                Me.BookList2_1.zousyo_modlist_add(w_zousyo)
-                Call Me.BookList2_1.DispDataList()
-            Else
-                MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
-            End If
-            SQLConn.Close()
-            SQLConn.Dispose()
+            Try
+                SQLConn.Open()
+                If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
+                    Me.BookList2_1.zousyo_modlist_add(w_zousyo)
+                    Call Me.BookList2_1.DispDataList()
+                Else
+                    MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
+                End If
+            Finally
+                SQLConn.Close()
+                SQLConn.Dispose()
+            End Try
 
         ElseIf JboxV5R2_Lib.cal_Zousyono(w_m30_code, w_zousyo, True) Then
             Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQLConn.Open()
-            If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
-                Me.BookList2_1.zousyo_modlist_add(w_zousyo)
-                Call Me.BookList2_1.DispDataList()
-            Else
-                MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
-            End If
-            SQLConn.Close()
-            SQLConn.Dispose()
+            Try
+                SQLConn.Open()
+                If JboxV5R2_Lib.m30_code_exist_all_0(SQLConn, w_zousyo) Then
+                    Me.BookList2_1.zousyo_modlist_add(w_zousyo)
+                    Call Me.BookList2_1.DispDataList()
+                Else
+                    MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
+                End If
+            Finally
+                SQLConn.Close()
+                SQLConn.Dispose()
+            End Try
         Else
             MsgBox("蔵書番号ではありません。", 0, WinTitle)
         End If
@@ -109,34 +115,44 @@ Partial Public Class Sys400_11
 
     Private Sub m30_list_add(ByVal sql As String)
         Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQLConn.Open()
+        Dim cmd As SqlClient.SqlCommand = Nothing
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+            SQLConn.Open()
 
-        Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, SQLConn)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            Call Me.BookList2_1.zousyo_modlist_add(dr.GetSqlString(0).Value)
-        End While
-        dr.Close()
-        cmd.Dispose()
-        SQLConn.Close()
-        SQLConn.Dispose()
+            cmd = New SqlClient.SqlCommand(sql, SQLConn)
+            dr = cmd.ExecuteReader()
+            While dr.Read()
+                Call Me.BookList2_1.zousyo_modlist_add(dr.GetSqlString(0).Value)
+            End While
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            SQLConn.Close()
+            SQLConn.Dispose()
+        End Try
 
         ' The list is redrawn once after all rows are added, not per row.
         Call Me.BookList2_1.DispDataList()
     End Sub
     Private Sub m30_list_del(ByVal sql As String)
         Dim SQLConn As New SqlClient.SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        SQLConn.Open()
+        Dim cmd As SqlClient.SqlCommand = Nothing
+        Dim dr As SqlClient.SqlDataReader = Nothing
+        Try
+            SQLConn.Open()
 
-        Dim cmd As SqlClient.SqlCommand = New SqlClient.SqlCommand(sql, SQLConn)
-        Dim dr As SqlClient.SqlDataReader = cmd.ExecuteReader()
-        While dr.Read()
-            Call Me.BookList2_1.zousyo_modlist_del(dr.GetSqlString(0).Value)
-        End While
-        dr.Close()
-        cmd.Dispose()
-        SQLConn.Close()
-        SQLConn.Dispose()
+            cmd = New SqlClient.SqlCommand(sql, SQLConn)
+            dr = cmd.ExecuteReader()
+            While dr.Read()
+                Call Me.BookList2_1.zousyo_modlist_del(dr.GetSqlString(0).Value)
+            End While
+        Finally
+            If dr IsNot Nothing Then dr.Close()
+            If cmd IsNot Nothing Then cmd.Dispose()
+            SQLConn.Close()
+            SQLConn.Dispose()
+        End Try
 
         Call Me.BookList2_1.DispDataList()
     End Sub
@@ -149,15 +165,17 @@ Partial Public Class Sys400_11
             Me.Cursor = Cursors.WaitCursor
             Me.Enabled = False
 
-            Select Case Me.i_cmd.Text
-                Case "CLR" : Call m30_list_clear()
-                Case "ADD" : Call m30_list_add(Me.i_sql.Text)
-                Case "DEL" : Call m30_list_del(Me.i_sql.Text)
-            End Select
-
-            Me.Enabled = True
-            Me.Cursor = Cursors.Default
-            Me.i_cmd.Text = ""
+            Try
+                Select Case Me.i_cmd.Text
+                    Case "CLR" : Call m30_list_clear()
+                    Case "ADD" : Call m30_list_add(Me.i_sql.Text)
+                    Case "DEL" : Call m30_list_del(Me.i_sql.Text)
+                End Select
+            Finally
+                Me.Enabled = True
+                Me.Cursor = Cursors.Default
+                Me.i_cmd.Text = ""
+            End Try
 
         End If
     End Sub
