@@ -70,18 +70,20 @@ Public Class Sys400_11
             '接続文字列とコネクションオブジェクト生成
             SqlCon = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
 
-            SqlCon.Open()
+            Try
+                SqlCon.Open()
 
-            '一覧表示・検索対象が除籍済の時に対応
-            If JboxV5R2_Lib.m30_code_exist_all_0(SqlCon, m30_code) Then
-                Me.BookList2_1.zousyo_modlist_add(m30_code)
-                Me.BookList2_1.DispDataList()
-            Else
-                MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, Me.WinTitle)
-            End If
-
-            SqlCon.Close()
-            SqlCon.Dispose()
+                '一覧表示・検索対象が除籍済の時に対応
+                If JboxV5R2_Lib.m30_code_exist_all_0(SqlCon, m30_code) Then
+                    Me.BookList2_1.zousyo_modlist_add(m30_code)
+                    Me.BookList2_1.DispDataList()
+                Else
+                    MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, Me.WinTitle)
+                End If
+            Finally
+                SqlCon.Close()
+                SqlCon.Dispose()
+            End Try
 
         Else
             MsgBox("蔵書番号ではありません。", MsgBoxStyle.OkOnly, Me.WinTitle)
