@@ -590,6 +590,19 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' A title whose only row is a held copy (its reservation ended) shows no reserve date.
+    <Fact> Public Sub HeldTitleWithoutBorrowerShowsNoDate412()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_12
+                   OnScreen(s, Sub()
+                                   Using c As New SqlCommand("UPDATE d03_reserve SET d03_valid=1 WHERE d03_code=1", cn) : c.ExecuteNonQuery() : End Using
+                                   Scan(C(s, "i_m30_code"), "000001")
+                                   Dim row As Integer = Array.FindIndex(CType(F(s, "lst_m30_code"), Label()), Function(l) l IsNot Nothing AndAlso l.Text = "000001")
+                                   Assert.Equal("", CType(F(s, "lst_reserveday"), Label())(row).Text)
+                               End Sub)
+               End Sub)
+    End Sub
+
     ' The 403 detail, 411 history and 401 file-check dialogs keep their designed size (Mono scaled
     ' AutoScaleBaseSize forms by its own font metrics, past a 1280 px wide screen).
     <Fact> Public Sub DialogsKeepDesignSize()
