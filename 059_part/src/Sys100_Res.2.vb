@@ -1208,6 +1208,7 @@ Public Class Sys100_Res
             Else
                 lb_nm = ""
                 m15_name = ""
+                lb_yy = ""
             End If
             SqlMyData1.Close()
             SqlCmd1 = New SqlClient.SqlCommand(sqlstr3, SqlCn1)
