@@ -326,4 +326,15 @@ Public Class LendingTests
                  End Sub)
     End Sub
 
+    ' OPAC: with new arrivals first, a title with a new and an older copy is listed once, first.
+    <Fact> Public Sub OpacNewArrivalsFirstListsATitleOnce()
+        WithDesk(Sub(cn)
+                     Dim fm As New Form : fm.Show()
+                     Dim o As Sys100 = OpacSearch(fm, "グリ"), res As Object = F(o, "Sys100Res")
+                     CType(Find(CType(res, Control), "cb_newbook_first"), CheckBox).Checked = True
+                     Assert.Equal("2件見つかりました。", Find(CType(res, Control), "l_finds").Text)
+                     Assert.Equal("ぐりとぐらのえんそく", CType(F(CType(F(res, "Res1_typ1_value"), Array).GetValue(1), "lb_b1"), Label).Text)
+                 End Sub, "INSERT INTO m30_collection (m30_code,m30_j23_ksno_code,m30_j23_code,m30_m15_code,m30_search_flg1,m30_search_flg2,m30_newbookday) VALUES ('000000004','K3',3,1,1,1,'" & Today.AddDays(30).ToString("yyyy/MM/dd") & "')")
+    End Sub
+
 End Class
