@@ -337,4 +337,18 @@ Public Class LendingTests
                  End Sub, "INSERT INTO m30_collection (m30_code,m30_j23_ksno_code,m30_j23_code,m30_m15_code,m30_search_flg1,m30_search_flg2,m30_newbookday) VALUES ('000000004','K3',3,1,1,1,'" & Today.AddDays(30).ToString("yyyy/MM/dd") & "')")
     End Sub
 
+    ' OPAC print: a title without a media row gets no year, not the year of the title printed before it.
+    <Fact> Public Sub OpacPrintLeavesTheYearOfATitleWithoutMediaEmpty()
+        WithDesk(Sub(cn)
+                     Dim fm As New Form : fm.Show()
+                     Dim o As Sys100 = OpacSearch(fm, "グリ"), res As Object = F(o, "Sys100Res")
+                     Raise(Find(CType(res, Control), "Bt_ResOut"), "OnClick", EventArgs.Empty)
+                     Using fs As New FileStream(Path.Combine(Root, "UserData", "listSearchList.xls"), FileMode.Open, FileAccess.Read)
+                         Dim sh = New HSSFWorkbook(fs).GetSheetAt(0)
+                         Dim cells = Enumerable.Range(0, sh.LastRowNum + 1).Where(Function(r) sh.GetRow(r) IsNot Nothing).SelectMany(Function(r) sh.GetRow(r).Cells).Select(Function(c) c.ToString()).ToList()
+                         Assert.Contains("ぐりとぐらのえんそく", cells) : Assert.Single(cells.Where(Function(c) c = "1967"))
+                     End Using
+                 End Sub, "UPDATE j23_book2 SET j23_pdate='1967' WHERE j23_code=1", "UPDATE j23_book2 SET j23_m15_code=9 WHERE j23_code=3")
+    End Sub
+
 End Class
