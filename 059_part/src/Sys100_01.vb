@@ -206,10 +206,13 @@ Partial Public Class Sys100_01
     Private Sub Init2()
 
         Dim W_Conn As New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-        W_Conn.Open()
-        m18_counter35 = SystemVarStruct.Read_m18_authoperate_int16(W_Conn, SystemVarStruct.menu_m18_code, "m18_counter35")
-        W_Conn.Close()
-        W_Conn.Dispose()
+        Try
+            W_Conn.Open()
+            m18_counter35 = SystemVarStruct.Read_m18_authoperate_int16(W_Conn, SystemVarStruct.menu_m18_code, "m18_counter35")
+        Finally
+            W_Conn.Close()
+            W_Conn.Dispose()
+        End Try
 
         ' Only the low byte of the setting picks the layout, e.g. 257 gives type 1; every value
         ' but 1 keeps the designer layout.
