@@ -54,16 +54,27 @@ Public Class Gen
         Else
             Throw New SqlError(102, "Unsupported query form " & qe.GetType().Name)
         End If
-        If qe.OrderByClause IsNot Nothing Then sql &= OrderBy(qe.OrderByClause)
+        If qe.OrderByClause IsNot Nothing Then sql &= OrderBy(qe.OrderByClause, First(qe))
         Return sql
+    End Function
+    ' The first select list of a UNION: its ORDER BY may repeat one of those expressions, which
+    ' SQL Server matches to that column and SQLite only takes by the column's position.
+    Private Shared Function First(qe As QueryExpression) As List(Of String)
+        While TypeOf qe IsNot QuerySpecification
+            If TypeOf qe Is BinaryQueryExpression Then qe = CType(qe, BinaryQueryExpression).FirstQueryExpression Else qe = CType(qe, QueryParenthesisExpression).QueryExpression
+        End While
+        Return CType(qe, QuerySpecification).SelectElements.Select(Function(e) If(TypeOf e Is SelectScalarExpression, Text(CType(e, SelectScalarExpression).Expression), "")).ToList()
+    End Function
+    Private Shared Function Text(f As TSqlFragment) As String
+        Return String.Concat(Enumerable.Range(f.FirstTokenIndex, f.LastTokenIndex - f.FirstTokenIndex + 1).Select(Function(i) f.ScriptTokenStream(i).Text.Trim())).ToUpperInvariant()
     End Function
     Private Function Part(qe As QueryExpression, cols As List(Of Col)) As String
         Dim s = Query(qe, cols)
         If TypeOf qe Is QueryParenthesisExpression Then Return "SELECT * FROM (" & s & ")"
         Return s
     End Function
-    Private Function OrderBy(o As OrderByClause) As String
-        Return " ORDER BY " & String.Join(", ", o.OrderByElements.Select(Function(x) Expr(x.Expression, Nothing) & If(x.SortOrder = SortOrder.Descending, " DESC", "")))
+    Private Function OrderBy(o As OrderByClause, Optional firstList As List(Of String) = Nothing) As String
+        Return " ORDER BY " & String.Join(", ", o.OrderByElements.Select(Function(x) If(firstList IsNot Nothing AndAlso TypeOf x.Expression IsNot ColumnReferenceExpression AndAlso firstList.Contains(Text(x.Expression)), CStr(firstList.IndexOf(Text(x.Expression)) + 1), Expr(x.Expression, Nothing)) & If(x.SortOrder = SortOrder.Descending, " DESC", "")))
     End Function
 
     Private Function Spec(qs As QuerySpecification, cols As List(Of Col)) As String
