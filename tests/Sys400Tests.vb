@@ -384,6 +384,18 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' Ordering by year, class and number re-sorts the history list as well as the lending list.
+    <Fact> Public Sub HistoryFollowsClassOrder405()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_05
+                   OnScreen(s, Sub()
+                                   CType(C(s, "TabControl1"), TabControl).SelectedIndex = 1
+                                   CType(C(s, "cb_Order_YCN"), CheckBox).Checked = True
+                                   Dim codes = CType(F(s, "lst2_m22_code"), Label()).Skip(1).Select(Function(x) x.Text).Where(Function(x) x <> "").ToList()
+                                   Assert.Equal(codes.OrderBy(Function(x) x), codes)
+                               End Sub)
+               End Sub)
+    End Sub
     <Fact> Public Sub LoanOfRemovedUserShowsNoName405()
         WithDb(Sub(cn)
                    Using cm As New SqlCommand("DELETE FROM m22_user WHERE m22_code='U3'", cn) : cm.ExecuteNonQuery() : End Using
