@@ -312,4 +312,22 @@ Public Class HelperProgramsTests
         End Try
     End Sub
 
+    ' JboxLunch (061): at its backup check the launcher counts today's backup in ..\UserData\AutoBackup
+    ' as made when it is the first of its month, so it starts no second backup. (The form is not
+    ' constructed, as above; the check reads the folder beside the test host.)
+    <Fact> Public Sub LauncherCountsTodaysFirstBackupOfMonth()
+        Dim dir As String = Path.Combine(Path.GetDirectoryName(Application.StartupPath), "UserData", "AutoBackup")
+        Dim made As Boolean = Not Directory.Exists(dir)
+        Dim jzp As String = Path.Combine(dir, "JboxV5R2_" & Today.ToString("yyyyMMdd") & "090000.jzp")
+        Directory.CreateDirectory(dir) : File.WriteAllText(jzp, "")
+        Try
+            Dim f As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(GetType(JboxLunch.JboxLunch))
+            Const bf As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            GetType(JboxLunch.JboxLunch).GetMethod("Check_Backup", bf).Invoke(f, Nothing)
+            Assert.False(GetType(JboxLunch.JboxLunch).GetField("BackupTodayFlag", bf).GetValue(f))
+        Finally
+            If made Then Directory.Delete(dir, True) Else File.Delete(jzp)
+        End Try
+    End Sub
+
 End Class
