@@ -550,14 +550,16 @@ Public Class JboxLunch
                                 End If
                                 str2 = ck2_date
                             End If
+                        Else
+                            str2 = ck2_date
                         End If
                         str1 = month_del1
                     End If
 
                 End If
             Next
-            ' str2 holds the last date kept after the first file of its month. No backup is
-            ' launched when that date is today.
+            ' str2 holds the date of the last file kept. No backup is launched when that date is
+            ' today.
             If str2 >= ymd7 Then
                 BackupTodayFlag = False
             End If
