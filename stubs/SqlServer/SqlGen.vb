@@ -74,7 +74,11 @@ Public Class Gen
         Return s
     End Function
     Private Function OrderBy(o As OrderByClause, Optional firstList As List(Of String) = Nothing) As String
-        Return " ORDER BY " & String.Join(", ", o.OrderByElements.Select(Function(x) If(firstList IsNot Nothing AndAlso TypeOf x.Expression IsNot ColumnReferenceExpression AndAlso firstList.Contains(Text(x.Expression)), CStr(firstList.IndexOf(Text(x.Expression)) + 1), Expr(x.Expression, Nothing)) & If(x.SortOrder = SortOrder.Descending, " DESC", "")))
+        Return " ORDER BY " & String.Join(", ", o.OrderByElements.Select(Function(x) Term(x.Expression, firstList) & If(x.SortOrder = SortOrder.Descending, " DESC", "")))
+    End Function
+    Private Function Term(e As ScalarExpression, firstList As List(Of String)) As String
+        Dim i = If(firstList Is Nothing OrElse TypeOf e Is ColumnReferenceExpression, -1, firstList.IndexOf(Text(e)))
+        Return If(i >= 0, CStr(i + 1), Expr(e, Nothing))
     End Function
 
     Private Function Spec(qs As QuerySpecification, cols As List(Of Col)) As String
