@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.IO
 Imports Xunit
 
-' The separate programs (../shared/JOBS.md), each run as its users run it: mono, from a bin folder
+' The separate programs, each run as its users run it: mono, from a bin folder
 ' laid out like run/, on input made here (BackupCopyTests.CopyPrograms/StartProgram/RunProgram).
 Public Class HelperProgramsTests
 
