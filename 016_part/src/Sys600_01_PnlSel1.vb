@@ -164,7 +164,7 @@ Public Class Sys600_01_PnlSel1
             LbC2.Text = ""
 
             ' Only the delete path sets LbVd.Tag, and it sets it to -1.
-            Me.LbVd.Tag = CInt(-1)
+            Me.LbVd.Tag = -1
         Else
             MsgBox("蔵書が存在するので削除できません。")
         End If
