@@ -125,7 +125,7 @@ Public Class Sys600_04
             ' throws.
             m05_codeI = CInt(m05_codeSint16.Value)  'コード
             m05_nm = rd.GetSqlString(1)             '名称
-            m05_nmS = CStr(m05_nm.Value)            '名称
+            m05_nmS = m05_nm.Value            '名称
             m05_valid = rd.GetSqlInt16(2)           '有効区分
 
             Call UkeireLblSet(m05_codeI, m05_nmS, 1, CInt(m05_valid.Value))
@@ -143,7 +143,7 @@ Public Class Sys600_04
             If m05_codeSint16.Value >= 0 Then '未定義の値でなければ
                 m05_codeI = CInt(m05_codeSint16.Value)    'コード
                 m30_c1 = rd.GetSqlInt32(1)          '数
-                Call PresentLblSetC1(m05_codeI, CInt(m30_c1.Value))
+                Call PresentLblSetC1(m05_codeI, m30_c1.Value)
             End If
         Loop
         rd.Close()
@@ -158,7 +158,7 @@ Public Class Sys600_04
             If m05_codeSint16.Value >= 0 Then '未定義の値でなければ
                 m05_codeI = CInt(m05_codeSint16.Value)    'コード
                 m30_c2 = rd.GetSqlInt32(1)          '数
-                Call PresentLblSetC2(m05_codeI, CInt(m30_c2.Value))
+                Call PresentLblSetC2(m05_codeI, m30_c2.Value)
             End If
         Loop
         rd.Close()
