@@ -251,7 +251,7 @@ Public Class Sys600_04_Pnl
 
         Dim Pg As Integer
         Dim ItmNum As Integer
-        Pg = CInt(PnNum \ 50)
+        Pg = PnNum \ 50
         ' Only the remainder by 50 indexes the arrays, so Tag 53 opens row 3.
         ItmNum = PnNum Mod 50
 
