@@ -19,48 +19,36 @@ Public Module JboxV5R2_Book
     End Function
 
     Public Function BookTotal_remakeAll(ByRef SQL_Con As SqlClient.SqlConnection) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_total_remakeAll(SQL_Con)
-        Return ret
+        Return BookReserve_d03_total_remakeAll(SQL_Con)
     End Function
 
     Public Function BookTotal_remake( _
     ByRef SQL_Con As SqlClient.SqlConnection, _
     ByVal i_j23_code As Integer, _
     ByVal i_m23_code As String) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_total_remake(SQL_Con, i_j23_code, i_m23_code)
-        Return ret
+        Return BookReserve_d03_total_remake(SQL_Con, i_j23_code, i_m23_code)
     End Function
 
     Public Function BookOrder_remakeAll(ByRef SQL_Con As SqlClient.SqlConnection) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_order_remakeAll(SQL_Con)
-        Return ret
+        Return BookReserve_d03_order_remakeAll(SQL_Con)
     End Function
 
     Public Function BookOrder_remake( _
     ByRef SQL_Con As SqlClient.SqlConnection, _
     ByVal i_j23_code As Integer, _
     ByVal i_m23_code As String) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_order_remake(SQL_Con, i_j23_code, i_m23_code)
-        Return ret
+        Return BookReserve_d03_order_remake(SQL_Con, i_j23_code, i_m23_code)
     End Function
 
     Public Function BookValidflg_remakeAll(ByRef SQL_Con As SqlClient.SqlConnection) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_validflg_remakeAll(SQL_Con)
-        Return ret
+        Return BookReserve_d03_validflg_remakeAll(SQL_Con)
     End Function
 
     Public Function BookValidflg_remake( _
     ByRef SQL_Con As SqlClient.SqlConnection, _
     ByVal i_j23_code As Integer, _
     ByVal i_m23_code As String) As Boolean
-        Dim ret As Boolean
-        ret = BookReserve_d03_validflg_remake(SQL_Con, i_j23_code, i_m23_code)
-        Return ret
+        Return BookReserve_d03_validflg_remake(SQL_Con, i_j23_code, i_m23_code)
     End Function
 
     ''' <summary>
