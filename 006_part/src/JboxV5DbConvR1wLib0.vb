@@ -63,9 +63,7 @@ Module JboxV5DbConvR1wLib0
             i += 100
         End While
 
-        Dim res As String = StrConv(TmpStr2, md).TrimEnd(TrimEndChar)                 'TmpStr2の文字列変換を実行し，後ろの空白を削除
-
-        Return res
+        Return StrConv(TmpStr2, md).TrimEnd(TrimEndChar)                 'TmpStr2の文字列変換を実行し，後ろの空白を削除
 
     End Function
 
