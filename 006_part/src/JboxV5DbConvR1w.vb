@@ -417,37 +417,37 @@ Partial Public Class JboxV5DbConvR1w
             Dim val13 As String = "978" & val10
             Dim j As Integer
 
-            Dim w_después As Integer
+            Dim w As Integer
             Dim c1 As String
             Dim c2 As String
             Dim wi As Integer
 
-            w_después = 0
+            w = 0
 
             For j = 0 To 8
                 ' ISBN-10 weighting: the nine digits take weights 10 down to 2. For 030640615 the
                 ' sum is 130, 130 Mod 11 = 9, and 11 - 9 gives check digit 2.
-                w_después = w_después + (10 - j) * CInt(val10.Substring(j, 1))
+                w = w + (10 - j) * CInt(val10.Substring(j, 1))
             Next j
 
             ' Mod binds tighter than minus, so this is 11 - (sum Mod 11), which ranges 1 to 11. 10
             ' is written as X, and 11 (remainder 0) as 0.
-            c1 = (11 - w_después Mod 11).ToString
+            c1 = (11 - w Mod 11).ToString
 
             If c1 = "10" Then c1 = "X" ' isbn10
             If c1 = "11" Then c1 = "0" ' isbn13
 
-            w_después = 0
+            w = 0
             wi = 3
             ' ISBN-13 weighting runs from the rightmost of the twelve digits, with weights
             ' 3,1,3,1… For 978030640615 the sum is 93, and 10 - 3 gives check digit 7.
             For j = 11 To 0 Step -1
-                w_después = w_después + wi * CInt(val13.Substring(j, 1))
+                w = w + wi * CInt(val13.Substring(j, 1))
                 If wi = 3 Then wi = 1 Else wi = 3
             Next j
 
             ' The range is 1 to 10, so only 10 needs folding to 0.
-            c2 = (10 - w_después Mod 10).ToString
+            c2 = (10 - w Mod 10).ToString
 
             If c2 = "10" Then c2 = "0" ' isbn13
 
@@ -478,30 +478,30 @@ Partial Public Class JboxV5DbConvR1w
                 Dim val13 As String = "978" & val10
                 Dim j As Integer
 
-                Dim w_después As Integer
+                Dim w As Integer
                 Dim c1 As String
                 Dim c2 As String
                 Dim wi As Integer
 
-                w_después = 0
+                w = 0
 
                 For j = 0 To 8
-                    w_después = w_después + (10 - j) * CInt(val10.Substring(j, 1))
+                    w = w + (10 - j) * CInt(val10.Substring(j, 1))
                 Next j
 
-                c1 = (11 - w_después Mod 11).ToString
+                c1 = (11 - w Mod 11).ToString
 
                 If c1 = "10" Then c1 = "X" ' isbn10
                 If c1 = "11" Then c1 = "0" ' isbn13
 
-                w_después = 0
+                w = 0
                 wi = 3
                 For j = 11 To 0 Step -1
-                    w_después = w_después + wi * CInt(val13.Substring(j, 1))
+                    w = w + wi * CInt(val13.Substring(j, 1))
                     If wi = 3 Then wi = 1 Else wi = 3
                 Next j
 
-                c2 = (10 - w_después Mod 10).ToString
+                c2 = (10 - w Mod 10).ToString
 
                 If c2 = "10" Then c2 = "0" ' isbn13
 
@@ -519,17 +519,17 @@ Partial Public Class JboxV5DbConvR1w
                     Dim val13 As String = "979" & val10
                     Dim j As Integer
 
-                    Dim w_después As Integer = 0
+                    Dim w As Integer = 0
                     Dim c2 As String
                     Dim wi As Integer
 
                     wi = 3
                     For j = 11 To 0 Step -1
-                        w_después = w_después + wi * CInt(val13.Substring(j, 1))
+                        w = w + wi * CInt(val13.Substring(j, 1))
                         If wi = 3 Then wi = 1 Else wi = 3
                     Next j
 
-                    c2 = (10 - w_después Mod 10).ToString
+                    c2 = (10 - w Mod 10).ToString
 
                     If c2 = "10" Then c2 = "0" ' isbn13
 
