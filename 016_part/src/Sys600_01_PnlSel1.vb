@@ -192,7 +192,7 @@ Public Class Sys600_01_PnlSel1
             ' The cut happens after StrToZenkaku, so it counts converted characters. For example, 45
             ' characters keep the first 40.
             If NameStr.Length > 40 Then
-                MsgBox("名称は最大４０文字までです。" + Chr(13) + Chr(10) + "４０文字を超える部分はカットされます。")
+                MsgBox("名称は最大４０文字までです。" + vbCrLf + "４０文字を超える部分はカットされます。")
                 NameStr = NameStr.Substring(0, 40)
                 i_m03_name.Text = NameStr
             End If
