@@ -211,9 +211,7 @@ Public Class Sys700_06
         ' The last sync time is the file's creation time, not its content; a missing file shows
         ' dashes.
         If File.Exists(SyncTime_File) Then
-            Dim oCreateTime As DateTime
-            oCreateTime = File.GetCreationTime(SyncTime_File)
-            l_LastSync.Text = oCreateTime.ToString("yyyy/MM/dd HH:mm:ss")
+            l_LastSync.Text = File.GetCreationTime(SyncTime_File).ToString("yyyy/MM/dd HH:mm:ss")
         Else
             l_LastSync.Text = "----------"
         End If
