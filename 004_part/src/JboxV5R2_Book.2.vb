@@ -1639,8 +1639,7 @@ Public Module JboxV5R2_Book
 
     Public Sub Remake_j23_book5_by_m30_code(ByRef SQL_Con As SqlClient.SqlConnection, ByVal m30_code As String)
         ' The title is looked up from the copy code before the summary is rebuilt.
-        Dim j23_code As Integer = Get_j23_code_by_m30_code(SQL_Con, m30_code)
-        Remake_j23_book5_by_j23_code_wh(SQL_Con, j23_code.ToString)
+        Remake_j23_book5_by_j23_code_wh(SQL_Con, Get_j23_code_by_m30_code(SQL_Con, m30_code).ToString)
     End Sub
 
     ''' <summary>
