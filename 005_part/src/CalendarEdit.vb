@@ -775,10 +775,9 @@ Public Class CalendarEdit
 
             '月初の曜日
             Dim SDate As New DateTime(YYS, MMS, 1)
-            Dim TempD As DateTime = SDate
             ' Weekday with vbSunday gives 1 for Sunday, so WS runs from 0 (Sunday) to 6
             ' (Saturday), matching the header columns and m10_weekday.
-            WS = Weekday(TempD, vbSunday) - 1
+            WS = Weekday(SDate, vbSunday) - 1
             'Currentsetday
             For i = 1 To DayS
                 DS = YYS.ToString & "/" & MMS.ToString & "/" & i.ToString
@@ -886,8 +885,7 @@ Public Class CalendarEdit
 
             '月初の曜日
             Dim SDate As New DateTime(YY, MM, 1)
-            Dim TempD As DateTime = SDate
-            WS = Weekday(TempD, vbSunday) - 1
+            WS = Weekday(SDate, vbSunday) - 1
             'Currentsetday
             For D = 0 To days_max - 1
                 ' Days fill cells WS to WS+DayS−1, and TD is the day number. Example: a 31-day
