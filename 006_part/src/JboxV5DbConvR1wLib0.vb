@@ -17,9 +17,7 @@ Module JboxV5DbConvR1wLib0
     Public Sub CvStrConvCheck()
 
         Dim Str1 As String = "全角半角henkanテスト"
-        Dim Str2 As String = StrConv(Str1, vbWide)
-
-        If Str1.Length > Str2.Length Then
+        If Str1.Length > StrConv(Str1, vbWide).Length Then
             CvStrConvMode = False
         End If
 
