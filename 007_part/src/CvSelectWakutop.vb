@@ -44,8 +44,7 @@ Public Class CvSelectWakutop
         For Each f In System.IO.Directory.GetFiles(Pth)
             ' Only paths ending in _h.gif get a thumbnail, and case is ignored, so _H.GIF matches
             ' too.
-            Dim m As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(f, "_h.gif$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
-            If m.Success = False Then Continue For
+            If System.Text.RegularExpressions.Regex.Match(f, "_h.gif$", System.Text.RegularExpressions.RegexOptions.IgnoreCase).Success = False Then Continue For
             Dim img As Image
             ' A file that cannot be read as an image is skipped without a message.
             Try
