@@ -312,15 +312,13 @@ Public Class SelectBarColor
     '背景色クリック時
     Private Sub BackColor_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim clk_lbl As Label = CType(sender, Label)
-        Dim ClickCode As Integer = CInt(clk_lbl.Tag)
-        SelectBackColor(ClickCode)
+        SelectBackColor(CInt(clk_lbl.Tag))
     End Sub
 
     '文字色クリック時
     Private Sub MojiColor_Click(ByVal sender As Object, ByVal e As EventArgs)
         Dim clk_lbl As Label = CType(sender, Label)
-        Dim ClickCode As Integer = CInt(clk_lbl.Tag)
-        SelectMojiColor(ClickCode)
+        SelectMojiColor(CInt(clk_lbl.Tag))
     End Sub
 
     '色パーツマウス移動時
