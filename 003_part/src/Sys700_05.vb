@@ -634,7 +634,7 @@ Public Class Sys700_05
         Sql_Cons_in = DbConnectionStringServer(NowServer, "", True, 10)
 
         If CheckTryDb(NowServer, "") Then
-            Result = MsgBox("既に「練習モードＤＢ」が存在します。初期化しますか？", 4 + 256, "練習モードＤＢ初期化")
+            Result = MsgBox("既に「練習モードＤＢ」が存在します。初期化しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "練習モードＤＢ初期化")
             If Result = MsgBoxResult.Yes Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Me.Enabled = False
@@ -678,7 +678,7 @@ Public Class Sys700_05
         Sql_Cons_in = DbConnectionStringServer(NowServer, "", True, 10)
 
         If CheckTryDb(NowServer, "") Then
-            Result = MsgBox("既に「練習モードＤＢ」が存在します。実行すると以前の練習データが削除されます、実行しますか？", 4 + 256, "練習モードＤＢ初期化")
+            Result = MsgBox("既に「練習モードＤＢ」が存在します。実行すると以前の練習データが削除されます、実行しますか？", MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "練習モードＤＢ初期化")
             If Result = MsgBoxResult.Yes Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
                 Me.Enabled = False
