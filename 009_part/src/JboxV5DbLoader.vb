@@ -45,7 +45,7 @@ Public Class JboxV5DbLoader
                 ExecCode = 0
             Else
                 ExecCode = -1
-                Call MsgBox("プログラムの起動パラメータが違います。", 0 + 0, "データベース変換")
+                Call MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
             End If
         ElseIf args.Length = 3 Then
             If args(1) = "RestoreV5R1" Then
@@ -56,11 +56,11 @@ Public Class JboxV5DbLoader
                 End Try
             Else
                 ExecCode = -1
-                Call MsgBox("プログラムの起動パラメータが違います。", 0 + 0, "データベース変換")
+                Call MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
             End If
         Else
             ExecCode = -1
-            Call MsgBox("このプログラムは単体で起動できません。", 0 + 0, "データベース変換")
+            Call MsgBox("このプログラムは単体で起動できません。", MsgBoxStyle.OkOnly, "データベース変換")
         End If
     End Sub
 
@@ -91,7 +91,7 @@ Public Class JboxV5DbLoader
         ' Closing is refused while the code is 0, which is both the in-progress and the success
         ' value.
         If ExecCode = 0 Then
-            Call MsgBox("データベース読込中は中断できません。", 0 + 0, "データベース変換")
+            Call MsgBox("データベース読込中は中断できません。", MsgBoxStyle.OkOnly, "データベース変換")
             e.Cancel = True
         End If
     End Sub
@@ -295,7 +295,7 @@ Public Class JboxV5DbLoader
 
         ' A missing data or log entry means the file is not a usable backup, and the result is 17.
         If LogicalNameMDF.Equals(String.Empty) OrElse LogicalNameLDF.Equals(String.Empty) Then
-            Call MsgBox("リストア対象のファイルではありません", 0 + 0, "データベース読込")
+            Call MsgBox("リストア対象のファイルではありません", MsgBoxStyle.OkOnly, "データベース読込")
             Rc = 17
         Else
             ' Each logical file is moved next to jboxv2, e.g. DbPath "C:\Data" gives
@@ -396,7 +396,7 @@ Public Class JboxV5DbLoader
             If Rc = 0 Then Rc = JboxV1_SetupUser("データベースの読込（２）")         'データベース設定（２）
 
         Else
-            Call MsgBox("データベースが見つかりません。", 0 + 0, "データベース読込")
+            Call MsgBox("データベースが見つかりません。", MsgBoxStyle.OkOnly, "データベース読込")
             Rc = 2
 
         End If
