@@ -71,7 +71,7 @@ Public Class Sys600_06_PnlSel1
         ' The length is checked after the full-width conversion, so nine means nine converted
         ' characters; a 12-character name is stored as its first 9.
         If (str_kori_hankaku.Length > 9) Then
-            MsgBox("メディア区分名称は９文字以下です。文字が９文字に切り詰められました。", 0 + 0, "メディア区分設定")
+            MsgBox("メディア区分名称は９文字以下です。文字が９文字に切り詰められました。", MsgBoxStyle.OkOnly, "メディア区分設定")
             str_kori_hankaku = Mid(str_kori_hankaku, 1, 9)
         End If
         'm15_media データの存在チェック
