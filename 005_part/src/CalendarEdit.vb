@@ -32,9 +32,9 @@ Public Class CalendarEdit
     ''' month.
     ''' </summary>
     Private Const days_max2 As Integer = 35
-    Friend DayLabel(42) As Label
-    Friend DayLabelSp(42) As Label
-    Private DayColor(42) As Integer
+    Friend DayLabel(days_max) As Label
+    Friend DayLabelSp(days_max) As Label
+    Private DayColor(days_max) As Integer
     Private aWeekDayName() As String = {"日", "月", "火", "水", "木", "金", "土"}
     Private aDateMargin As Integer = 6
     Private WeekColor() As Color = {Color.FromArgb(0, 0, 0), Color.FromArgb(204, 0, 0), Color.FromArgb(0, 0, 255), Color.FromArgb(192, 192, 192)}
@@ -43,9 +43,9 @@ Public Class CalendarEdit
 
     Private lhSp As Integer = 12
     'DBより取得
-    Private m10_closeflag(42) As Integer
-    Private m10_lendflag(42) As Integer
-    Private m10_m11b_code(42) As Integer
+    Private m10_closeflag(days_max) As Integer
+    Private m10_lendflag(days_max) As Integer
+    Private m10_m11b_code(days_max) As Integer
 
     '日にち選択
     Private DayMode As Integer = 3
