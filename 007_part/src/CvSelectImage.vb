@@ -11,9 +11,9 @@ Public Class CvSelectImage
 	Const ImgYokoN As Integer = 4
 
 	'クラス内共用変数
-	Dim ImgWk(4096) As System.Windows.Forms.Panel
-	Dim ImgDt(4096) As System.Windows.Forms.Label
-	Dim ImgNm(4096) As System.Windows.Forms.Label
+	Dim ImgWk(ImgMax) As System.Windows.Forms.Panel
+	Dim ImgDt(ImgMax) As System.Windows.Forms.Label
+	Dim ImgNm(ImgMax) As System.Windows.Forms.Label
 	Dim ImgN As Integer = 0
 
 	Public SelectName As String = ""
