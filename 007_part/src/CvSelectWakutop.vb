@@ -63,10 +63,10 @@ Public Class CvSelectWakutop
                     ImgNm(ImgN) = New Label
 
                     'サイズ、位置
-                    ImgWk(ImgN).Size = New Size(ThumW, 70)
+                    ImgWk(ImgN).Size = New Size(ThumW, (ThumH + ThumNH))
                     ' Two columns 394 px apart (392 wide plus a 2 px gap) and rows 72 px apart;
                     ' e.g. ImgN 3 goes to (395, 73).
-                    ImgWk(ImgN).Location = New Point(1 + (392 + 2) * (ImgN Mod ImgYokoN), 1 + (72) * (ImgN \ ImgYokoN))
+                    ImgWk(ImgN).Location = New Point(1 + (ThumW + 2) * (ImgN Mod ImgYokoN), 1 + (ThumH + ThumNH + 2) * (ImgN \ ImgYokoN))
                     ImgWk(ImgN).BackColor = Color.White
 
                     ImgDt(ImgN).Size = New Size(ThumW, ThumH)
