@@ -2,21 +2,21 @@ Public Class Sys600_07
 
     Dim NdcDataNmax As Integer = 10
     Dim NdcCount As Integer = 0
-    Dim NdcCode(0 To 100) As String                 ' m07_ndcbig.m07_code
-    Dim NdcNmae(0 To 100) As String                 ' m07_ndcbig.m07_name
-    Dim NdcCnt(0 To 100) As Integer                 ' 該当分類されている資料数
-    Dim NdcColor(0 To 100) As Integer               ' m09_color.m09_code
-    Dim NdcClrNm(0 To 100) As String                ' m09_color.m09_name
-    Dim NdcClrVl(0 To 100) As System.Drawing.Color  ' m09_color.m09_***value
-    Dim NdcClrVc(0 To 100) As System.Drawing.Color
+    Dim NdcCode(0 To NdcMax) As String              ' m07_ndcbig.m07_code
+    Dim NdcNmae(0 To NdcMax) As String              ' m07_ndcbig.m07_name
+    Dim NdcCnt(0 To NdcMax) As Integer              ' 該当分類されている資料数
+    Dim NdcColor(0 To NdcMax) As Integer            ' m09_color.m09_code
+    Dim NdcClrNm(0 To NdcMax) As String             ' m09_color.m09_name
+    Dim NdcClrVl(0 To NdcMax) As System.Drawing.Color  ' m09_color.m09_***value
+    Dim NdcClrVc(0 To NdcMax) As System.Drawing.Color
 
     Const NdcMax As Integer = 100
     Dim ClrCount As Integer = 0
-    Dim ClrCd(0 To 512) As Integer                  ' m09_color.m09_code
-    Dim ClrNm(0 To 512) As String                   ' m09_color.m09_name
-    Dim ClrVl(0 To 512) As System.Drawing.Color     ' m09_color.m09_***value
+    Dim ClrCd(0 To ClrMax) As Integer               ' m09_color.m09_code
+    Dim ClrNm(0 To ClrMax) As String                ' m09_color.m09_name
+    Dim ClrVl(0 To ClrMax) As System.Drawing.Color  ' m09_color.m09_***value
     Const ClrMax As Integer = 512
-    Dim ClrVc(0 To 512) As System.Drawing.Color
+    Dim ClrVc(0 To ClrMax) As System.Drawing.Color
 
     Dim LblCd() As Label
     Dim LblNm() As Label
