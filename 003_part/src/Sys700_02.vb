@@ -194,7 +194,7 @@ Partial Public Class Sys700_02
         Sql_Reader2 = Cmd2.ExecuteReader()
         Do Until Sql_Reader2.Read() = False
             m40_code = Sql_Reader2.GetSqlInt16(0).Value
-            If 0 < m40_code And m40_code < 8 Then
+            If 0 < m40_code And m40_code < m18_menu_Max Then
                 m18_menu_cd(m40_code) = m40_code
                 m18_menu_ms(m40_code) = Sql_Reader2.GetSqlString(1).Value
             End If
@@ -207,8 +207,8 @@ Partial Public Class Sys700_02
         Do Until Sql_Reader2.Read() = False
             m40_code = Sql_Reader2.GetSqlInt16(0).Value
             m41_code = Sql_Reader2.GetSqlInt16(1).Value
-            If 0 < m40_code And m40_code < 8 Then
-                If 0 < m41_code And m41_code <= 16 Then
+            If 0 < m40_code And m40_code < m18_menu_Max Then
+                If 0 < m41_code And m41_code <= m18_prog_Max Then
                     m18_prog_cd(m40_code, m41_code) = m41_code
                     m18_prog_ms(m40_code, m41_code) = Sql_Reader2.GetSqlString(2).Value
                     If m41_code > m18_prog_MaxN Then
@@ -261,7 +261,7 @@ Partial Public Class Sys700_02
             AddHandler m18_menu_cb(i).MouseMove, AddressOf UsrData_MouseMove
             AddHandler m18_menu_cb(i).MouseLeave, AddressOf UsrData_MouseLeave
 
-            For j = 1 To 16
+            For j = 1 To m18_prog_Max
                 h = 40 + OperationTabH2 * (j - 1)
 
                 m18_prog_cb(i, j) = New CheckBox
@@ -448,7 +448,7 @@ Partial Public Class Sys700_02
 
         For i = 1 To 7
             m18_menu_fb(i) = 0
-            For j = 1 To 16
+            For j = 1 To m18_prog_Max
                 m18_prog_fb(i, j) = 0
             Next
         Next
@@ -486,8 +486,8 @@ Partial Public Class Sys700_02
             validflg = Sql_Reader2.GetSqlInt16(2).Value
             ' Rights for menus outside 1..7 or programs outside 1..16 are dropped, the same bounds
             ' UsrDataReadProg uses.
-            If 0 < m40_code And m40_code < 8 Then
-                If 0 < m41_code And m41_code <= 16 Then
+            If 0 < m40_code And m40_code < m18_menu_Max Then
+                If 0 < m41_code And m41_code <= m18_prog_Max Then
                     m18_prog_fb(m40_code, m41_code) = validflg
                 End If
             End If
@@ -496,7 +496,7 @@ Partial Public Class Sys700_02
 
         For i = 1 To 7
             m18_menu_cb(i).Checked = IIf(m18_menu_fb(i) > 0, True, False)
-            For j = 1 To 16
+            For j = 1 To m18_prog_Max
                 m18_prog_cb(i, j).Checked = IIf(m18_prog_fb(i, j) > 0, True, False)
             Next
         Next
@@ -737,7 +737,7 @@ Partial Public Class Sys700_02
                 Else
                     If m18_menu_fb(i) > 0 Then ValueCheck = True
                 End If
-                For j = 1 To 16
+                For j = 1 To m18_prog_Max
                     If m18_prog_cb(i, j).Checked Then
                         If m18_prog_fb(i, j) <= 0 Then ValueCheck = True
                     Else
@@ -1029,7 +1029,7 @@ Partial Public Class Sys700_02
         Cmd2.Dispose()
 
         For i = 1 To 7
-            For j = 1 To 16
+            For j = 1 To m18_prog_Max
                 If m18_prog_cb(i, j).Checked Then
                     SelectString = "INSERT INTO m42_opemenu (m42_m18_code,m42_m40_code,m42_m41_code,m42_validflg)VALUES(" + cd.ToString + "," + i.ToString + "," + j.ToString + ",1)"
                     Cmd2 = New SqlClient.SqlCommand(SelectString, SQL_Con)
