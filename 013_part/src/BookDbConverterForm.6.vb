@@ -301,7 +301,7 @@ Inherits System.Windows.Forms.Form
                     '管理番号と書名が一致している
                     Me.j23_code = Me.PendingCount
                 Else
-                    If CStr(Mid(Me.m30_j23_ksno_code & "  ", 1, 2)) = "NN" Then
+                    If Mid(Me.m30_j23_ksno_code & "  ", 1, 2) = "NN" Then
                         ConvGo_m30_j23_book_movZZ(SqlConW)
                         ConvGo_m30_j23_book_newZZ(SqlConW)
                     Else
@@ -310,7 +310,7 @@ Inherits System.Windows.Forms.Form
                 End If 'and j23_bname 
             Else
                 'if not exists j23_code_local
-                If CStr(Mid(Me.m30_j23_ksno_code & "  ", 1, 2)) = "NN" And Me.m30_j23_ksno_code.Length = 20 Then
+                If Mid(Me.m30_j23_ksno_code & "  ", 1, 2) = "NN" And Me.m30_j23_ksno_code.Length = 20 Then
                     ConvGo_m30_j23_book_newNN(SqlConW)
                 Else
                     ConvGo_m30_j23_book_newZZ(SqlConW)
