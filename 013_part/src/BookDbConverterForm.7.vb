@@ -302,7 +302,7 @@ Partial Public Class BookDbConverterForm
 
             Dim oReader As OleDb.OleDbDataReader = AcCom.ExecuteReader()
             oReader.Read()
-            maxno2 = CInt(oReader.GetInt32(0))
+            maxno2 = oReader.GetInt32(0)
             oReader.Close()
             AcCom.Dispose()
 
@@ -411,7 +411,7 @@ Partial Public Class BookDbConverterForm
 
             oReader = AcCom.ExecuteReader()
             oReader.Read()
-            maxno2 = CInt(oReader.GetInt32(0))
+            maxno2 = oReader.GetInt32(0)
             oReader.Close()
             AcCom.Dispose()
 
@@ -529,7 +529,7 @@ Partial Public Class BookDbConverterForm
 
             oReader = AcCom.ExecuteReader()
             oReader.Read()
-            maxno2 = CInt(oReader.GetInt32(0))
+            maxno2 = oReader.GetInt32(0)
             oReader.Close()
             AcCom.Dispose()
 
