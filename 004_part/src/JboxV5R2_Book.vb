@@ -1607,8 +1607,7 @@ Public Module JboxV5R2_Book
     'j23_book5に書き込む
     Sub Remake_j23_book5_by_m30_code(ByRef SQL_Con As SqlConnection, _
                                       ByVal m30_code As String)
-        Dim j23_code As Integer = Get_j23_code_by_m30_code(SQL_Con, m30_code)
-        Call Remake_j23_book5_by_j23_code_wh(SQL_Con, j23_code.ToString)
+        Call Remake_j23_book5_by_j23_code_wh(SQL_Con, Get_j23_code_by_m30_code(SQL_Con, m30_code).ToString)
     End Sub
     '┏-------------------------------------------------------*
     '┃　機能：
