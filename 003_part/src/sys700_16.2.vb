@@ -71,8 +71,7 @@ Public Class Sys700_16
             com = New SqlClient.SqlCommand("sp_databases", con)
             dr = com.ExecuteReader()
             Do While dr.Read()
-                Dim w As String = dr.GetSqlString(dr.GetOrdinal("database_name")).Value.Trim.ToUpper
-                If w = dbName Then FlgRet = True
+                If dr.GetSqlString(dr.GetOrdinal("database_name")).Value.Trim.ToUpper = dbName Then FlgRet = True
             Loop
             dr.Close() : dr = Nothing : com.Dispose() : com = Nothing
             con.Close() : con.Dispose() : con = Nothing
