@@ -150,7 +150,7 @@ Partial Public Class BookDbConverterForm
                 ExecCode = 0
             Else
                 ExecCode = -1
-                MsgBox("プログラムの起動パラメータが違います。", 0 + 0, "データベース変換")
+                MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
             End If
         ElseIf CmdArg.Length = 6 Then
             If CmdArg(1) = "ConvertV45" Then
@@ -164,11 +164,11 @@ Partial Public Class BookDbConverterForm
                 End If
             Else
                 ExecCode = -1
-                MsgBox("プログラムの起動パラメータが違います。", 0 + 0, "データベース変換")
+                MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
             End If
         Else
             ExecCode = -1
-            MsgBox("このプログラムは単体で起動できません。", 0 + 0, "データベース変換")
+            MsgBox("このプログラムは単体で起動できません。", MsgBoxStyle.OkOnly, "データベース変換")
         End If
 
     End Sub
