@@ -1345,15 +1345,15 @@ Public Class JboxV5DbConvR1
                   m17_day2.ToString & "," & _
                   m17_day0.ToString & "," & _
                   m17_day5.ToString & "," & _
-                  CInt(1).ToString & "," & _
+                  1.ToString & "," & _
                   m17_day1.ToString & "," & _
                   m17_day0.ToString & "," & _
-                  CInt(0).ToString & "," & _
-                  CInt(0).ToString & "," & _
+                  0.ToString & "," & _
+                  0.ToString & "," & _
                   m17_day4.ToString & "," & _
                   m17_day3.ToString & "," & _
-                  CInt(0).ToString & "," & _
-                  CInt(0).ToString & ",'" & _
+                  0.ToString & "," & _
+                  0.ToString & ",'" & _
                   m17_instime.ToString("yyyy/MM/dd HH:mm:ss") & "','" & _
                   m17_updtime.ToString("yyyy/MM/dd HH:mm:ss") & "')"
 
@@ -2676,8 +2676,8 @@ Public Class JboxV5DbConvR1
                     "," + m30_m03_code.ToString + _
                     "," + m30_m04_code.ToString + _
                     "," + m30_m37_code.ToString + _
-                    "," + CInt(0).ToString + _
-                    "," + CInt(0).ToString + _
+                    "," + 0.ToString + _
+                    "," + 0.ToString + _
                     "," + m30_price.ToString + _
                     "," + m30_price2.ToString + _
                     ",'" + SqlStr(m30_furnishings) + _
