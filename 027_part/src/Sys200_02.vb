@@ -898,7 +898,7 @@ Public Class Sys200_02
                         Else
                             retOK = False
                             ' 負荷音
-                            If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, CType((SND_ASYNC Or &H1), Int32))
+                            If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, SND_ASYNC Or &H1)
                             Call Popup_NotLending(Sound_Ng)
                         End If
                         ' This is reached for every known item code, whether it was returned or
@@ -941,18 +941,18 @@ Public Class Sys200_02
                     If ToFrm2 Then
                         retOK = False
                         ' 負荷音
-                        If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, CType((SND_ASYNC Or &H1), Int32))
+                        If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, SND_ASYNC Or &H1)
                         Call Popup_NotBook(Sound_Ng)
                         ToFrm2 = False
                     End If
                     ' The OK sound plays only when no branch above set retOK to False.
                     If retOK AndAlso Sound_Ok.Length > 3 Then
-                        PlaySound(Sound_ph & Sound_Ok, 0, CType((SND_ASYNC Or &H1), Int32))
+                        PlaySound(Sound_ph & Sound_Ok, 0, SND_ASYNC Or &H1)
                     End If
                 End If
             Catch ex As Exception
                 ' 負荷音
-                If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, CType((SND_ASYNC Or &H1), Int32))
+                If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, SND_ASYNC Or &H1)
                 Call ErrorLogWrite(ex.Message, ex.Source, ex.StackTrace)
                 MessageBox.Show("返却処理中に通信エラーが発生しました。" & vbCrLf & _
                     "もう一度「同じ返却」を行なってください。", "通信エラー", _
@@ -962,7 +962,7 @@ Public Class Sys200_02
             SqlLog.SQL_Con_Dispose(con)
         Catch ex As Exception
             ' 負荷音
-            If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, CType((SND_ASYNC Or &H1), Int32))
+            If Sound_Ng.Length > 3 Then PlaySound(Sound_ph & Sound_Ng, 0, SND_ASYNC Or &H1)
             Call ErrorLogWrite(ex.Message, ex.Source, ex.StackTrace)
             MessageBox.Show("返却処理中に通信エラーが発生しました。" & vbCrLf & _
                 "もう一度「同じ返却」を行なってください。", "通信エラー", _
@@ -1061,7 +1061,7 @@ Public Class Sys200_02
         If ex.KeyChar = Chr(13) Then
             ' SE
             If Sound_In.Length > 3 Then
-                PlaySound(Sound_ph & Sound_In, 0, CType((SND_ASYNC Or &H1), Int32))
+                PlaySound(Sound_ph & Sound_In, 0, SND_ASYNC Or &H1)
             End If
             '
             ex.Handled = True
@@ -1235,7 +1235,7 @@ Public Class Sys200_02
                 If snd.Length < 3 Then
                     MessageBox.Show("この資料コードは利用されていません。", "返却", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Else
-                    PlaySound(Sound_ph & snd, 0, CType((SND_ASYNC Or &H1), Int32))
+                    PlaySound(Sound_ph & snd, 0, SND_ASYNC Or &H1)
                     pup = New Sys200_02_TypC_NotBook(True)
                     pup.ShowDialog()
                     pup.Dispose()
