@@ -152,7 +152,7 @@ Partial Public Class MARC_SearchSel
         ' Tag is the 1-based row on screen, and DataDispD is the 0-based index of the first record
         ' shown. With DataDispD 20, row 3 selects bf_ksno(22). Blank rows at or past HitCount_w do
         ' nothing when clicked.
-        cc = DataDispD + CInt(cc) - 1
+        cc = DataDispD + cc - 1
         If cc < HitCount_w Then
             SelectKSNO = bf_ksno(cc)
             Me.Close()
@@ -175,13 +175,13 @@ Partial Public Class MARC_SearchSel
                     ' The buffers hold indexes 0 to HitMaxLimit (201 entries). Later rows are not
                     ' stored, but HitCount_w still counts them.
                     If HitCount_w <= HitMaxLimit Then
-                        bf_ksno(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_code")
-                        bf_bname(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_bname")
-                        bf_nname(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_nname")
+                        bf_ksno(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_code")
+                        bf_bname(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_bname")
+                        bf_nname(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_nname")
                         bf_writer(HitCount_w) = GetDatasetData2(dt2, bf_ksno(HitCount_w), "m24_m25_name")
-                        bf_pname(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_pname")
-                        bf_pdate(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_pdate")
-                        bf_price(HitCount_w) = GetDatasetData(dt1, CInt(HitCount_w), "m23_price")
+                        bf_pname(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_pname")
+                        bf_pdate(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_pdate")
+                        bf_price(HitCount_w) = GetDatasetData(dt1, HitCount_w, "m23_price")
                     End If
                 Next HitCount_w
                 disp_Marc_list()
@@ -209,7 +209,7 @@ Partial Public Class MARC_SearchSel
             ' stays full. With 45 hits, Value stops at 25 and the list shows records 25 to 44.
             ScrlBar1.LargeChange = List_MAX
             ScrlBar1.Minimum = 0
-            ScrlBar1.Maximum = CInt(HitCount_w - 1)
+            ScrlBar1.Maximum = HitCount_w - 1
             ScrlBar1.Value = DataDispD
         Else
             ScrlBar1.Enabled = False
@@ -221,7 +221,7 @@ Partial Public Class MARC_SearchSel
         Dim di As Integer
         Dim dd As Integer
         For dd = 1 To List_MAX
-            di = (DataDispD + CInt(dd) - 1)
+            di = (DataDispD + dd - 1)
             If di <= HitMaxLimit Then
                 DatLb(dd, 1).Text = bf_bname(di)
                 DatLb(dd, 2).Text = bf_nname(di)
