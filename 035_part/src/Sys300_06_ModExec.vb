@@ -1698,7 +1698,7 @@ Public Class Sys300_06_ModExec
 
         For i = 0 To ElemList.Length - 1
             iw1 = i Mod SelectLineNN
-            iw2 = CInt(i \ SelectLineNN)
+            iw2 = i \ SelectLineNN
             ElemRadio(i) = New RadioButton
             ElemRadio(i).Location = New Point(16 + SelectLineWX * iw2, 16 + 24 * iw1)
             ElemRadio(i).Size = New Size(SelectLineWX, 24)
