@@ -141,7 +141,7 @@ Partial Public Class Sys300_06
             ' The search key may be shortened internally. The box is rewritten so that the text on
             ' screen matches what is actually searched.
             If SrchNameB <> i_j23_bname.Text Then
-                MsgBox("「署名・副書名」の検索文字列の文字を内部検索用に変更しました。", 0, "検索条件")
+                MsgBox("「署名・副書名」の検索文字列の文字を内部検索用に変更しました。", MsgBoxStyle.OkOnly, "検索条件")
                 i_j23_bname.Text = SrchNameB
             End If
             SrchNameB = Replace(SrchNameB, "'", "''")
@@ -293,7 +293,7 @@ Partial Public Class Sys300_06
                 zousyo_modlist_add(str_m30_code)
                 DispDataList()
             Else
-                MsgBox("利用されていない蔵書番号です。", 0, "蔵書一括変更")
+                MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, "蔵書一括変更")
             End If
 
             conn.Close()
@@ -307,13 +307,13 @@ Partial Public Class Sys300_06
                     zousyo_modlist_add(str_m30_code)
                     DispDataList()
                 Else
-                    MsgBox("利用されていない蔵書番号です。", 0, "蔵書一括変更")
+                    MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, "蔵書一括変更")
                 End If
 
                 conn.Close()
                 conn.Dispose()
             Else
-                MsgBox("蔵書番号ではありません。", 0, "蔵書一括変更")
+                MsgBox("蔵書番号ではありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
             End If
         End If
     End Sub
@@ -652,7 +652,7 @@ Partial Public Class Sys300_06
             Me.Enabled = True
             win_mod.Dispose()
         Else
-            MsgBox("変更対象の蔵書がありません。", 0, "蔵書一括変更")
+            MsgBox("変更対象の蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書一括変更")
 
         End If
     End Sub
