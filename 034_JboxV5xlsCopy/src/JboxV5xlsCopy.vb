@@ -47,7 +47,7 @@ Public Class JboxV5xlsCopy
     '*********************************************************
     'ロード時の処理
     '*********************************************************
-    Private Sub JboxV5xlsCopy_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub JboxV5xlsCopy_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         '(テンプレートを更新しています。)をメッセージ表示
         Show()
         ' DoEvents lets the form paint its notice before the blocking file moves; without it the
