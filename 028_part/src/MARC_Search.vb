@@ -711,7 +711,7 @@ Public Class MARC_Search
 
             ' When fewer than 200 matches are reported but fewer rows were stored, the stored
             ' count is shown instead.
-            If 200 > HitCount And HitCount > HitCount_w Then
+            If HitMaxLimit > HitCount And HitCount > HitCount_w Then
                 HitCount = HitCount_w
             End If
 
@@ -730,7 +730,7 @@ Public Class MARC_Search
     Private Sub SearchI_Disp()
         If SearchInternet() Then
 
-            If 200 > HitCount And HitCount > HitCount_w Then
+            If HitMaxLimit > HitCount And HitCount > HitCount_w Then
                 HitCount = HitCount_w
             End If
 
