@@ -1058,7 +1058,7 @@ Public Class Sys200_02
         Dim fcode As String = ""
         Dim tcode As String = ""
         ' 文字判定
-        If ex.KeyChar = Chr(13) Then
+        If ex.KeyChar = vbCr Then
             ' SE
             If Sound_In.Length > 3 Then
                 PlaySound(Sound_ph & Sound_In, 0, SND_ASYNC Or &H1)
