@@ -983,7 +983,7 @@ Public Class Sys500_04
         If "-"c = e.KeyChar Then
             e.Handled = False
         End If
-        If e.KeyChar = ChrW(8) Then
+        If e.KeyChar = vbBack Then
             e.Handled = False
         End If
     End Sub
@@ -1012,7 +1012,7 @@ Public Class Sys500_04
         If "0"c <= e.KeyChar And e.KeyChar <= "9"c Then
             e.Handled = False
         End If
-        If e.KeyChar = ChrW(8) Then
+        If e.KeyChar = vbBack Then
             e.Handled = False
         End If
     End Sub
