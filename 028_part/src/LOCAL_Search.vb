@@ -472,7 +472,7 @@ Public Class LOCAL_Search
 
     Private Sub i_m30_code_KeyPress(ByVal sender As Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) _
     Handles i_m30_code.KeyPress
-        If ex.KeyChar <> ChrW(&HD) Then
+        If ex.KeyChar <> vbCr Then
             Exit Sub
         End If
         If Me.i_m30_code.Text.Length > 3 Then
