@@ -760,7 +760,7 @@ Public Class Sys200_02
         Dim SvMode As String = Nothing
 
         ' Handled stops the Enter key from being processed further by the text box.
-        If ex.KeyChar = Chr(13) Then
+        If ex.KeyChar = vbCr Then
             ex.Handled = True
             '
             If i_m30_code.Text = "0100" Then

@@ -183,7 +183,7 @@ Public Class Sys200_Popup2
     Private Sub keyin_keyPress(ByVal sender As Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles Keyin.KeyPress
 
         ' Enter answers no unless Keyin holds exactly "1100". Enter sets only Tag, not ResV.
-        If ex.KeyChar = Chr(13) Then
+        If ex.KeyChar = vbCr Then
             ex.Handled = True
             Me.Tag = 2
             If Keyin.Text.Length >= 4 Then
