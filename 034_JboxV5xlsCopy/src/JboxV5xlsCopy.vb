@@ -45,7 +45,7 @@ Public Class JboxV5xlsCopy
     End Sub
 
     '*********************************************************
-    'ロード時の処理
+    '表示時の処理
     '*********************************************************
     Private Sub JboxV5xlsCopy_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         '(テンプレートを更新しています。)をメッセージ表示
