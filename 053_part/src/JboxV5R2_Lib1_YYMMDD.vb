@@ -264,7 +264,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
                 msg = "月の入力がありません。"
             Else
                 If ("01" <= mnVa) And (mnVa <= "09") Then
-                    mnVa = CStr(mnVa.Substring(1, 1))
+                    mnVa = mnVa.Substring(1, 1)
                 End If
                 mnI = CType(mnVa, Integer)
                 If (mnI < 1) Or (12 < mnI) Then
@@ -276,7 +276,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
                         msg = "日の入力がありません。"
                     Else
                         If ("01" <= dyVa) And (dyVa <= "09") Then
-                            dyVa = CStr(dyVa.Substring(1, 1))
+                            dyVa = dyVa.Substring(1, 1)
                         End If
                         Dim dayI As Integer = CType(dyVa, Integer)
                         If (dayI < 1) Or (dyIv < dayI) Then
