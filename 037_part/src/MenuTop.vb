@@ -77,7 +77,7 @@ Public Class MenuTop
             Tmenu(w_i).Tag = w_i
             Tmenu(w_i).Font = New Font("ＭＳ ゴシック", 15.75!, FontStyle.Bold, _
                      GraphicsUnit.Point, CType(128, Byte))
-            Tmenu(w_i).ForeColor = System.Drawing.Color.FromArgb(CType(CType(64, Byte), Integer), CType(CType(64, Byte), Integer), CType(CType(0, Byte), Integer))
+            Tmenu(w_i).ForeColor = System.Drawing.Color.FromArgb(64, 64, 0)
             Tmenu(w_i).Location = New System.Drawing.Point(w_x, w_y)
             Tmenu(w_i).Name = ""
             Tmenu(w_i).Text = ""
