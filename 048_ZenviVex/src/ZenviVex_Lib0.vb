@@ -34,8 +34,7 @@ Module ZenviVex_Lib0
                     t1 = str & "                                                                                                    "
                     Cvc += 100
                 End While
-                Dim t2 As String = Microsoft.VisualBasic.Strings.StrConv(t1, md, 0).TrimEnd(TrimEndChar)
-                Return t2
+                Return Microsoft.VisualBasic.Strings.StrConv(t1, md, 0).TrimEnd(TrimEndChar)
             End If
         End If
     End Function
