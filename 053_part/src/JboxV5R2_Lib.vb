@@ -5694,8 +5694,7 @@ Public Module JboxV5R2_Lib
     Public Function ConvSearchString(ByVal in_str As String) As String
         ' Tabs become full-width spaces first. Trim also removes full-width spaces, since .NET
         ' counts U+3000 as white space, so leading and trailing tabs go too.
-        Dim w_str As String = StrConv(in_str, vbWide).Replace(vbTab, "　").Trim
-        Return w_str
+        Return StrConv(in_str, vbWide).Replace(vbTab, "　").Trim
     End Function
 
     Public Function ConvSrchKey(ByVal in_str As String) As String
