@@ -41,7 +41,6 @@ Public Module Search_lib
     Public Function JboxSearch_title_kanji(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
         keyw = JboxSearch_keywordlist(keyword)
         sqlwh = JboxSearch_where_(keyw)
@@ -58,13 +57,11 @@ Public Module Search_lib
                         Replace(sqlwh, "@F@", "j23_nnamekey"), ")", "OR(", _
                         Replace(sqlwh, "@F@", "j23_notekey"), ")", "OR(", _
                         Replace(sqlwh, "@F@", "j23_cnotekey"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
     Public Function JboxSearch_title_kana(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
         keyw = JboxSearch_keywordlist(keyword)
         sqlwh = JboxSearch_where_(keyw)
         Select Case whmd
@@ -84,14 +81,12 @@ Public Module Search_lib
                         "OR(", Replace(sqlwh, "@F@", "j23_fnamekey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_fnameykey"), ")", _
                         "OR(", Replace(sqlwh, "@F@", "j23_nnamekey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_nnameykey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_nname2key"), ")", "OR(", Replace(sqlwh, "@F@", "j23_nnamey2key"), ")", _
                         "OR(", Replace(sqlwh, "@F@", "j23_notekey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_cnotekey"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
     '  Jbox ì‹Ò–¼ŒŸõ¥‚è
     Public Function JboxSearch_writer_kanji(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
         keyw = JboxSearch_keywordlist(keyword)
         sqlwh = JboxSearch_where_(keyw)
@@ -107,13 +102,11 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
-        where = Replace(sqlwh, "@F@", "m24_m25_namekey")
-        Return where
+        Return Replace(sqlwh, "@F@", "m24_m25_namekey")
     End Function
     Public Function JboxSearch_writer_kana(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
         keyw = JboxSearch_keywordlist(keyword)
         sqlwh = JboxSearch_where_(keyw)
@@ -130,14 +123,12 @@ Public Module Search_lib
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "m24_m25_namekey"), ")", "OR(", Replace(sqlwh, "@F@", "m24_m25_nameykey"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
     '  ŽÀŒûƒL[ƒ[ƒh–¼ŒŸõ
     Public Function JboxSearch_keyword_kanji(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
 
         keyw = JboxSearch_keywordlist(keyword)
@@ -154,13 +145,11 @@ Public Module Search_lib
                 sqlwh = Replace(sqlwh, "@A@", "%")
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
-        where = Replace(sqlwh, "@F@", "m20_namekey")
-        Return where
+        Return Replace(sqlwh, "@F@", "m20_namekey")
     End Function
     Public Function JboxSearch_keyword_kana(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
 
         keyw = JboxSearch_keywordlist(keyword)
@@ -178,14 +167,12 @@ Public Module Search_lib
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "m20_namekey"), ")", "OR(", Replace(sqlwh, "@F@", "m20_nameykey"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
     '  Jbox o”Å”‚è
     Public Function JboxSearch_publish_kanji(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
 
         keyw = JboxSearch_keywordlist(keyword)
@@ -203,13 +190,11 @@ Public Module Search_lib
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "j23_pname"), ")", "OR(", Replace(sqlwh, "@F@", "j23_sname"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
     Public Function JboxSearch_publish_kana(ByVal keyword As String, ByVal whmd As Integer) As String
         Dim keyw As String()
         Dim sqlwh As String
-        Dim where As String
 
 
         keyw = JboxSearch_keywordlist(keyword)
@@ -227,8 +212,7 @@ Public Module Search_lib
         End Select
         sqlwh = Replace(sqlwh, "@C@", "AND")
         keyw = New String() {"  (", Replace(sqlwh, "@F@", "j23_pnamey"), ")", "OR(", Replace(sqlwh, "@F@", "j23_snamey"), ")"}
-        where = String.Concat(keyw)
-        Return where
+        Return String.Concat(keyw)
     End Function
 
     Public Function JboxSearch_title(ByVal knj As Integer, ByVal kywd As String, ByVal whmd As Integer) As String
