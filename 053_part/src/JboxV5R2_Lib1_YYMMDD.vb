@@ -301,7 +301,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
         Dim swkTxtBox As TextBox = CType(sender, System.Windows.Forms.TextBox)
         ' Backspace is done in KeyDown, and KeyDown's Handled does not stop this KeyPress, so it
         ' is swallowed here too.
-        If ex.KeyChar = ChrW(8) Then
+        If ex.KeyChar = vbBack Then
             'バックスペースはKeyDownで処理するため無視する
             ex.Handled = True
         ElseIf ex.KeyChar < "0"c Or ex.KeyChar > "9"c Then
@@ -319,10 +319,10 @@ Public Module JboxV5R2_Lib1_YYMMDD
     Private Sub TextBox_KeyDown(ByVal sender As Object, ByVal ex As KeyEventArgs)
         Dim swkTxtBox As TextBox = CType(sender, TextBox)
         ' Delete sends no KeyPress character, so both editing keys are taken here.
-        If ex.KeyValue = 8 Then
+        If ex.KeyValue = Keys.Back Then
             Call TextBS1(swkTxtBox, swkTxtBox.SelectionStart, swkTxtBox.Text)
             ex.Handled = True
-        ElseIf ex.KeyValue = &H2E Then
+        ElseIf ex.KeyValue = Keys.Delete Then
             ' DEL
             Call TextDL1(swkTxtBox, swkTxtBox.SelectionStart, swkTxtBox.Text)
             ex.Handled = True
