@@ -134,10 +134,10 @@ Partial Public Class JboxStartup
         Check_JboxV5R2_RunningF = False
 
         Dim i As Integer
-        Dim ProjessesList As String()
-        ProjessesList = GetProcessesList()
-        For i = 0 To ProjessesList.Length - 1
-            If CheckexecProcName.Equals(ProjessesList(i)) Then
+        Dim ProcessesList As String()
+        ProcessesList = GetProcessesList()
+        For i = 0 To ProcessesList.Length - 1
+            If CheckexecProcName.Equals(ProcessesList(i)) Then
                 Check_JboxV5R2_RunningF = True
             End If
         Next
@@ -150,15 +150,15 @@ Partial Public Class JboxStartup
     Private Function Check_JboxV5R2_RunningWildF(ByVal CheckexecProcNameWild As String) As Boolean
         Check_JboxV5R2_RunningWildF = False
 
-        Dim ProjessesList As String()
+        Dim ProcessesList As String()
         Dim st As String = ""
 
-        ProjessesList = GetProcessesList()
+        ProcessesList = GetProcessesList()
         Dim i As Integer
-        For i = 0 To ProjessesList.Length - 1
-            st = st + ProjessesList(i) + vbCrLf
-            If InStr(ProjessesList(i).ToUpper, JboxV5R2_Startup_ProcName.ToUpper) < 1 Then
-                If InStr(ProjessesList(i).ToUpper, CheckexecProcNameWild.ToUpper) > 0 Then
+        For i = 0 To ProcessesList.Length - 1
+            st = st + ProcessesList(i) + vbCrLf
+            If InStr(ProcessesList(i).ToUpper, JboxV5R2_Startup_ProcName.ToUpper) < 1 Then
+                If InStr(ProcessesList(i).ToUpper, CheckexecProcNameWild.ToUpper) > 0 Then
                     Check_JboxV5R2_RunningWildF = True
                 End If
             End If
