@@ -156,10 +156,10 @@ Public Class JboxStartup
     Private Function Check_JboxV5Rx_Verup(ByVal VerFile As String, ByRef CabBase As String, ByRef CabFile As String, ByVal CabTop As String, ByVal PathCab As String, ByVal PathExt As String) As Boolean
         ''2002.09.27
         Dim CurrentDir As DirectoryInfo
-        Dim SouthDir As String = ""
+        Dim Stf As String = ""
         Dim GetFilesArray As FileInfo()
         Dim GetFilea As FileInfo
-        Dim KertDir As String
+        Dim PathExtFD As String
         Dim VerFile1 As StreamReader
         Dim VerFileF As String
         Dim VerFileC As String
@@ -241,9 +241,9 @@ Public Class JboxStartup
     Private Sub Update_JboxV5Rx_Verup(ByVal VerSdir As String, ByVal VerFile As String, ByVal CabTop As String, ByVal PathCab As String, ByVal PathExt As String)
         ''2003.08.18
         Dim CurrentDir As DirectoryInfo
-        Dim SouthDir As String = ""
+        Dim Stf As String = ""
         Dim GetFilesArray As FileInfo()
-        Dim KertDir As String
+        Dim PathExtFD As String
         Dim VerFileD As String
         Dim VerDirP As String
         Dim PathE As String
@@ -266,19 +266,19 @@ Public Class JboxStartup
         ' Files at the top of PathD are installed first. Then any subfolder named after the
         ' archive base is installed and removed. Directory.Delete without recursion succeeds only
         ' once that folder is empty.
-        Call InstallCopys(PathD, SouthDir)
+        Call InstallCopys(PathD, Stf)
         CurrentDir = New DirectoryInfo(PathD)
         GetFilesArray = CurrentDir.GetFiles()
-        KertDir = PathD & "\" & System.IO.Path.GetFileNameWithoutExtension(VerFile)
-        If Directory.Exists(KertDir) = True Then
-            Call InstallCopys(KertDir, SouthDir)
-            Directory.Delete(KertDir)
+        PathExtFD = PathD & "\" & System.IO.Path.GetFileNameWithoutExtension(VerFile)
+        If Directory.Exists(PathExtFD) = True Then
+            Call InstallCopys(PathExtFD, Stf)
+            Directory.Delete(PathExtFD)
         End If
 
-        ' SouthDir is set only by a ".ee_" file. If several exist, the last one installed is the
+        ' Stf is set only by a ".ee_" file. If several exist, the last one installed is the
         ' one started here.
-        If SouthDir.Length > 0 Then
-            Process.Start(SouthDir)
+        If Stf.Length > 0 Then
+            Process.Start(Stf)
         End If
     End Sub
 
