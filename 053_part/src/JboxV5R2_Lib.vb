@@ -1671,8 +1671,7 @@ Public Module JboxV5R2_Lib
 
     Public Sub Set_m05_code(ByRef i_m05_code As ComboBox, ByVal m05_code As Integer)
         '場所情報のコード
-        Dim s As String = Get_m05_name(m05_code)
-        i_m05_code.Text = s
+        i_m05_code.Text = Get_m05_name(m05_code)
     End Sub
 
     ''' <summary>
@@ -2467,14 +2466,12 @@ Public Module JboxV5R2_Lib
 
 
     Public Sub Set_m04_code(ByRef i_m04_code As ComboBox, ByVal m04_code As Integer)
-        Dim s As String = Get_m04_name(m04_code)
-        i_m04_code.Text = s
+        i_m04_code.Text = Get_m04_name(m04_code)
     End Sub
 
     Public Sub Set_m37_code(ByRef i_m37_code As ComboBox, ByVal m37_code As Integer)
 
-        Dim s As String = Get_m37_name(m37_code)
-        i_m37_code.Text = s
+        i_m37_code.Text = Get_m37_name(m37_code)
 
     End Sub
 
