@@ -1490,9 +1490,7 @@ Public Module JboxV5R2_Lib
                 SqlReader_t = sqlcmd.ExecuteReader()
 
                 If SqlReader_t.Read() Then
-                    Dim ti_tran As SqlTypes.SqlInt32 = SqlReader_t.GetSqlInt32(0)
-                    Dim tc As Integer = ti_tran.Value
-                    If tc = 0 Then
+                    If SqlReader_t.GetSqlInt32(0).Value = 0 Then
                         new_code = qrc
                     End If
                 Else
@@ -1578,9 +1576,7 @@ Public Module JboxV5R2_Lib
                 sqlcmd = New SqlClient.SqlCommand(qrys, SQL_Con)
                 SqlReader_t = sqlcmd.ExecuteReader()
                 If SqlReader_t.Read() Then
-                    Dim ti_tran As SqlTypes.SqlInt32 = SqlReader_t.GetSqlInt32(0)
-                    Dim tc As Integer = ti_tran.Value
-                    If tc = 0 Then
+                    If SqlReader_t.GetSqlInt32(0).Value = 0 Then
                         new_code = qrc
                     End If
                 Else
@@ -1912,9 +1908,7 @@ Public Module JboxV5R2_Lib
                 SqlReader_t = sqlcmd.ExecuteReader()
 
                 If SqlReader_t.Read() Then
-                    Dim ti_tran As SqlTypes.SqlInt32 = SqlReader_t.GetSqlInt32(0)
-                    Dim tc As Integer = ti_tran.Value
-                    If tc = 0 Then
+                    If SqlReader_t.GetSqlInt32(0).Value = 0 Then
                         new_code = qrc
                     End If
                 Else
@@ -2317,13 +2311,9 @@ Public Module JboxV5R2_Lib
 
                 sqlcmd = New SqlClient.SqlCommand(qrys, SQL_Con)
                 SqlReader_t = sqlcmd.ExecuteReader()
-                Dim q_ti_tran As SqlTypes.SqlInt32
-                Dim q_tc As Integer
 
                 If SqlReader_t.Read() Then
-                    q_ti_tran = SqlReader_t.GetSqlInt32(0)
-                    q_tc = q_ti_tran.Value
-                    If q_tc = 0 Then
+                    If SqlReader_t.GetSqlInt32(0).Value = 0 Then
                         new_code = qrc
                     End If
                 Else
