@@ -622,8 +622,7 @@ Public Class MenuTop
         Try
             SQL_Con = New SqlConnection(DB_Sql_Cons)
             SQL_Con.Open()
-            Dim w_m13_code As String = Read_m13_library_SystemValue_string(SQL_Con, "m13_code")
-            m13_code = w_m13_code
+            m13_code = Read_m13_library_SystemValue_string(SQL_Con, "m13_code")
             SaveRunnningID(m13_code)
             SQL_Cmd = New SqlCommand(w_s, SQL_Con)
             SQL_DataReader = SQL_Cmd.ExecuteReader()
