@@ -62,8 +62,7 @@ Module JboxV5Verup_Lib3
                     NET_marcUri = dr.GetSqlString(0).Value
                     NET_syncUri = dr.GetSqlString(1).Value
                     NET_libsearchUri = "http://vendor.example/check.html"
-                    Dim myByte As SqlTypes.SqlInt16 = dr.GetSqlInt16(2)
-                    NET_syncFlg = myByte.Value
+                    NET_syncFlg = dr.GetSqlInt16(2).Value
                     NET_proxyAddr = dr.GetSqlString(3).Value
                     NET_proxyPort = dr.GetSqlString(4).Value
                     NET_proxyId = dr.GetSqlString(5).Value
