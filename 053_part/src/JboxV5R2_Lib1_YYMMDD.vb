@@ -87,8 +87,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
 
     Public Sub TextboxDateSetStr(ByRef Txtbx As TextBox, ByVal in_date As String)
         Try
-            Dim wkDate1 As DateTime = CDate(in_date)
-            TextboxDateSetDay(Txtbx, wkDate1)
+            TextboxDateSetDay(Txtbx, CDate(in_date))
         Catch ex As Exception
             TextboxDateSetDay(Txtbx, #1/1/1799#)
         End Try
