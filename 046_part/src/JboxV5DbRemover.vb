@@ -51,7 +51,7 @@ Public Class JboxV5DbRemover
 				ExecMode = 0
 			Else
 				ExecCode = -1
-				MsgBox("プログラムの起動パラメータが違います。", 0, "データベース変換")
+				MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
 			End If
 		ElseIf arg.Length = 3 Then
 			If arg(1) = "JboxV5DbRemove" Then
@@ -64,14 +64,14 @@ Public Class JboxV5DbRemover
 				End Try
 			Else
 				ExecCode = -1
-				MsgBox("プログラムの起動パラメータが違います。", 0, "データベース変換")
+				MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
 			End If
 		ElseIf arg.Length = 4 Then
 			If arg(1) = "JboxV5DbRemove" Then
 				' Compared in upper case, so "JBOXV2" in any casing is refused too.
 				If arg(2).ToUpper = "jboxv2".ToUpper Then
 					ExecCode = -1
-					MsgBox("JboxV2のデータベースは消せません。", 0, "データベース変換")
+					MsgBox("JboxV2のデータベースは消せません。", MsgBoxStyle.OkOnly, "データベース変換")
 				Else
 					DbName = arg(2)
 					SvName = arg(3)
@@ -80,11 +80,11 @@ Public Class JboxV5DbRemover
 				End If
 			Else
 				ExecCode = -1
-				MsgBox("プログラムの起動パラメータが違います。", 0, "データベース変換")
+				MsgBox("プログラムの起動パラメータが違います。", MsgBoxStyle.OkOnly, "データベース変換")
 			End If
 		Else
 			ExecCode = -1
-			MsgBox("このプログラムは単体で起動できません。", 0, "データベース変換")
+			MsgBox("このプログラムは単体で起動できません。", MsgBoxStyle.OkOnly, "データベース変換")
 		End If
 
 	End Sub
@@ -314,7 +314,7 @@ Public Class JboxV5DbRemover
 				If ret = 0 Then ret = JboxV1_DeleteDbFile("jbox", DbPath, "データベースの準備（３）")
 
 			Else
-				MsgBox("データベースが見つかりません。", 0, "データベース読込（１）")
+				MsgBox("データベースが見つかりません。", MsgBoxStyle.OkOnly, "データベース読込（１）")
 				' Becomes exit code 2 and is written to the result file.
 				ret = 2
 			End If
@@ -336,7 +336,7 @@ Public Class JboxV5DbRemover
 		' While the code is still 0 the user cannot close the window; after a failure code it can
 		' close.
 		If ExecCode = 0 Then
-			MsgBox("データベース準備中は中断できません。", 0, "データベース変換")
+			MsgBox("データベース準備中は中断できません。", MsgBoxStyle.OkOnly, "データベース変換")
 			e.Cancel = True
 		End If
 	End Sub
