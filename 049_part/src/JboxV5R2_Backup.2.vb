@@ -328,7 +328,7 @@ Public Module JboxV5R2_Backup
             I = New IO.FileStream(fn, IO.FileMode.Open)
 
         Catch ex As Exception
-            MsgBox("バックアップファイルが読めません。", 0, "データリストア")
+            MsgBox("バックアップファイルが読めません。", MsgBoxStyle.OkOnly, "データリストア")
             err_flag = True
         End Try
 
@@ -344,7 +344,7 @@ Public Module JboxV5R2_Backup
                 readSize = zr.Read(strby, 0, msz)  ' ●
 
                 If ze Is Nothing Then
-                    MsgBox("バックアップデータが壊れています。", 0, "データリストア")
+                    MsgBox("バックアップデータが壊れています。", MsgBoxStyle.OkOnly, "データリストア")
                 Else
                     mt = Regex.Match(ze.Name, "^" & JboxV2R2_DbDef.TblSqlDefVerBase & "(\d+)$")
                     If mt.Success Then
@@ -493,7 +493,7 @@ Public Module JboxV5R2_Backup
         ' starts unaborted.
         If BackupBreak Then
             ClearDbData()
-            MsgBox("データのリストアを中断しました。再リストアしなければ「情報ＢＯＸ」が利用できません", 0, "リストア中断")
+            MsgBox("データのリストアを中断しました。再リストアしなければ「情報ＢＯＸ」が利用できません", MsgBoxStyle.OkOnly, "リストア中断")
             BackupBreak = False
             Return False
         End If
