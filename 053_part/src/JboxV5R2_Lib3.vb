@@ -293,9 +293,7 @@ Public Module JboxV5R2_Lib3
 
     End Function
     Public Function drop_d03_list(ByRef SQL_Con As SqlConnection, ByVal m30_code As String, ByVal m22_code As String) As Integer
-        Dim ret As Integer
-        ret = 0
-        Return ret
+        Return 0
     End Function
 
     Public Function get_reserve_all(ByRef SQL_Con As SqlConnection, _
