@@ -1968,9 +1968,7 @@ Public Module JboxV5R2_Lib
 
     Public Sub Set_m03_code(ByRef i_m03_code As ComboBox, ByVal m03_code As Integer)
         '資源のコード
-        Dim s As String
-        s = Get_m03_name(m03_code)
-        i_m03_code.Text = s
+        i_m03_code.Text = Get_m03_name(m03_code)
     End Sub
 
     ''' <summary>
@@ -2155,9 +2153,7 @@ Public Module JboxV5R2_Lib
 
 
     Public Sub Set_m06_code(ByRef i_m06_code As ComboBox, ByVal m06_code As Integer)
-        Dim s As String
-        s = Get_m06_name(m06_code)
-        i_m06_code.Text = s
+        i_m06_code.Text = Get_m06_name(m06_code)
 
     End Sub
 
