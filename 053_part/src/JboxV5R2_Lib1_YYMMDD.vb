@@ -180,9 +180,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
     End Function
 
     Public Function TextboxDateGetStrMin(ByVal Txtbx As TextBox) As String
-        Dim wkdate1 As Date
-        wkdate1 = TextboxDateGetMin(Txtbx)
-        TextboxDateGetStrMin = wkdate1.ToString("yyyy/MM/dd")
+        TextboxDateGetStrMin = TextboxDateGetMin(Txtbx).ToString("yyyy/MM/dd")
     End Function
 
     ' 2000/01/01形式で処理
@@ -203,9 +201,7 @@ Public Module JboxV5R2_Lib1_YYMMDD
     End Function
 
     Public Function TextboxDateGetStrMax(ByVal Txtbx As TextBox) As String
-        Dim wkdate1 As Date
-        wkdate1 = TextboxDateGetMax(Txtbx)
-        TextboxDateGetStrMax = wkdate1.ToString("yyyy/MM/dd")
+        TextboxDateGetStrMax = TextboxDateGetMax(Txtbx).ToString("yyyy/MM/dd")
     End Function
 
     ' 文字取得   2000/01/01形式で処理
