@@ -285,9 +285,7 @@ Module ZenviVex_Lib3
                     NET_marcUri = rdr.GetSqlString(0).Value
                     NET_syncUri = rdr.GetSqlString(1).Value
                     NET_libsearchUri = "http://bookportal.example/check.html"
-                    Dim Flag_sync_sw As System.Data.SqlTypes.SqlInt16
-                    Flag_sync_sw = rdr.GetSqlInt16(2)
-                    NET_syncFlg = Flag_sync_sw.Value
+                    NET_syncFlg = rdr.GetSqlInt16(2).Value
                     NET_proxyAddr = rdr.GetSqlString(3).Value
                     NET_proxyPort = rdr.GetSqlString(4).Value
                     NET_proxyId = rdr.GetSqlString(5).Value
