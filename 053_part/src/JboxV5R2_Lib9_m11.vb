@@ -176,12 +176,8 @@ Public Module JboxV5R2_Lib9_m11
                 For i = 1 To ret_media_count
                     If SQL_Reader.Read() Then
                         With SQL_Reader
-                            Dim ret_S As SqlTypes.SqlString
-                            Dim ret_I16 As SqlTypes.SqlInt16
-                            ret_I16 = .GetSqlInt16(0)
-                            ret_media_m15_code(i) = ret_I16.Value
-                            ret_S = .GetSqlString(1)
-                            ret_media_m15_name(i) = ret_S.Value
+                            ret_media_m15_code(i) = .GetSqlInt16(0).Value
+                            ret_media_m15_name(i) = .GetSqlString(1).Value
                         End With
                     End If
                 Next
