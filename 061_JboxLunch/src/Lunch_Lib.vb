@@ -103,15 +103,15 @@ Module Lunch_Lib
         Dim strPath As String
         strPath = Application.StartupPath
         Dim di As New DirectoryInfo(strPath)
-        For Each fraft As FileInfo In di.GetFiles()
-            If String.Compare(fraft.Extension, ".exe", True) = 0 Then
-                s_exe = s_exe & GetFileVersion(strPath, fraft.Name)
+        For Each fi As FileInfo In di.GetFiles()
+            If String.Compare(fi.Extension, ".exe", True) = 0 Then
+                s_exe = s_exe & GetFileVersion(strPath, fi.Name)
             End If
-            If String.Compare(fraft.Extension, ".dll", True) = 0 Then
-                s_dll = s_dll & GetFileVersion(strPath, fraft.Name)
+            If String.Compare(fi.Extension, ".dll", True) = 0 Then
+                s_dll = s_dll & GetFileVersion(strPath, fi.Name)
             End If
-            If String.Compare(fraft.Extension, ".ocx", True) = 0 Then
-                s_ocx = s_ocx & GetFileVersion(strPath, fraft.Name)
+            If String.Compare(fi.Extension, ".ocx", True) = 0 Then
+                s_ocx = s_ocx & GetFileVersion(strPath, fi.Name)
             End If
         Next
 
