@@ -988,7 +988,7 @@ Partial Public Class Sys300_03
             XlsReportCtrlWrk.Start.File()
             XlsReportCtrlWrk.Option.ExcelMode = False
             XlsReportCtrlWrk.Page.Begin(Check_1_Sh, "1")
-            XlsReportCtrlWrk.Page.Attr.Margin(CInt(CvIMEv1.Cnv_Number(i_left.Text)), 0, CInt(CvIMEv1.Cnv_Number(i_top.Text)), 0, 0, 0)
+            XlsReportCtrlWrk.Page.Attr.Margin(CvIMEv1.Cnv_Number(i_left.Text), 0, CvIMEv1.Cnv_Number(i_top.Text), 0, 0, 0)
             XlsReportCtrlWrk.Page.Attr.Footer("", "Page &P / &N", "")
             '-----------------------------------------------------------------------------------------------------------------------------
             For i9 = 0 To ZousyoNoCount - 1
