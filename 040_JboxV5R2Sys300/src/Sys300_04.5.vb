@@ -183,7 +183,7 @@ Partial Public Class Sys300_04
         XlsReportCtrlWrk.Option.ExcelMode = False
         XlsReportCtrlWrk.Page.Begin(Check_Sh, "1")
         ' The margins are checked to be 99 or less by the click handler before this runs.
-        XlsReportCtrlWrk.Page.Attr.Margin(CType(CvIMEv1.Cnv_Number(i_left1.Text), Integer), 0, CType(CvIMEv1.Cnv_Number(i_top1.Text), Integer), 0, 0, 0)
+        XlsReportCtrlWrk.Page.Attr.Margin(CvIMEv1.Cnv_Number(i_left1.Text), 0, CvIMEv1.Cnv_Number(i_top1.Text), 0, 0, 0)
 
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
         Dim SQL_Command As SqlCommand
@@ -302,7 +302,7 @@ Partial Public Class Sys300_04
         XlsReportCtrlWrk.Start.File()
         XlsReportCtrlWrk.Option.ExcelMode = False
         XlsReportCtrlWrk.Page.Begin(Check_Card_Sh, "1")
-        XlsReportCtrlWrk.Page.Attr.Margin(CType(CvIMEv1.Cnv_Number(i_left2.Text), Integer), 0, CType(CvIMEv1.Cnv_Number(i_top2.Text), Integer), 0, 0, 0)
+        XlsReportCtrlWrk.Page.Attr.Margin(CvIMEv1.Cnv_Number(i_left2.Text), 0, CvIMEv1.Cnv_Number(i_top2.Text), 0, 0, 0)
 
         Dim SQL_Con As New SqlConnection(DB_Sql_Cons)
         SQL_Con.Open()
@@ -506,11 +506,11 @@ Partial Public Class Sys300_04
         End If
         ' Only the upper bound of 99 is enforced here. The KeyPress handlers already limit typing
         ' to digits.
-        If CType(CvIMEv1.Cnv_Number(i_left1.Text), Integer) > 99 Then
+        If CvIMEv1.Cnv_Number(i_left1.Text) > 99 Then
             MsgBox("左余白は「９９」以下の値のみ設定できます。", MsgBoxStyle.OkOnly, "余白入力")
             Exit Sub
         End If
-        If CType(CvIMEv1.Cnv_Number(i_top1.Text), Integer) > 99 Then
+        If CvIMEv1.Cnv_Number(i_top1.Text) > 99 Then
             MsgBox("上余白は「９９」以下の値のみ設定できます。", MsgBoxStyle.OkOnly, "余白入力")
             Exit Sub
         End If
@@ -531,11 +531,11 @@ Partial Public Class Sys300_04
             MsgBox("印刷対象がありません")
             Exit Sub
         End If
-        If CType(CvIMEv1.Cnv_Number(i_left2.Text), Integer) > 99 Then
+        If CvIMEv1.Cnv_Number(i_left2.Text) > 99 Then
             MsgBox("左余白は「９９」以下の値のみ設定できます。", MsgBoxStyle.OkOnly, "余白入力")
             Exit Sub
         End If
-        If CType(CvIMEv1.Cnv_Number(i_top2.Text), Integer) > 99 Then
+        If CvIMEv1.Cnv_Number(i_top2.Text) > 99 Then
             MsgBox("上余白は「９９」以下の値のみ設定できます。", MsgBoxStyle.OkOnly, "余白入力")
             Exit Sub
         End If
