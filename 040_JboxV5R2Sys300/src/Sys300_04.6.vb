@@ -41,12 +41,12 @@ Partial Public Class Sys300_04
 
         ' Margins above 99 are rejected; no lower bound is checked here. The same conversion is
         ' repeated when the values are passed on.
-        If CInt(Cnv_Number(i_left1.Text)) > 99 Then
+        If Cnv_Number(i_left1.Text) > 99 Then
             MsgBox("左余白は「９９」以下の値のみ設定できます。", , "余白入力")
             Return
         End If
 
-        If CInt(Cnv_Number(i_top1.Text)) > 99 Then
+        If Cnv_Number(i_top1.Text) > 99 Then
             MsgBox("上余白は「９９」以下の値のみ設定できます。", , "余白入力")
             Return
         End If
@@ -55,8 +55,8 @@ Partial Public Class Sys300_04
 
         fm.XlsPathTemplate_Check_Fn = XlsPathTemplate & Check_Fn
         fm.Check_Sh_w = Check_Sh
-        fm.i_left1_v = CInt(Cnv_Number(i_left1.Text))
-        fm.i_top1_v = CInt(Cnv_Number(i_top1.Text))
+        fm.i_left1_v = Cnv_Number(i_left1.Text)
+        fm.i_top1_v = Cnv_Number(i_top1.Text)
         fm.PageRows_w = PageRows
         ' SelectedIndex is zero-based; the dialog adds 1 to get the starting row and column.
         fm.Cm1TateNum_v = Cm1TateNum.SelectedIndex
