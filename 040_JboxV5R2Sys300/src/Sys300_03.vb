@@ -627,7 +627,7 @@ Partial Public Class Sys300_03
         ' entry.
         If VB.StrComp(ex.KeyChar, Chr(13)) = 0 Then
 
-            code_start = CStr(i_m30_code_start_b.Text)
+            code_start = i_m30_code_start_b.Text
             If JboxV5R2_Lib.cal_Zousyono(code_start, code_next, True) = True Then
                 i_m30_code_start_b.Text = code_next
             End If
