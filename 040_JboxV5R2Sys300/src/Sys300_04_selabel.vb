@@ -243,7 +243,7 @@ Public Class Sys300_04_selabel
 
             ' k is the row and j the column. With PrintRate and WidthRate at 1 the image is 45.5 /
             ' 2 = 22.75 wide and 54.6 / 2 / 1.025 ≈ 26.63 high.
-            XlsReportCtrlWrk.Cell("**img", (j - 1) * ColSize_v, (k - 1) * RowSize_v).Canvas.Draw(g_sbl, 0, 1, CDbl(45.5 * PrintRate_v * WidthRate_v / 2), 54.6 * PrintRate_v / 2 / 1.025)
+            XlsReportCtrlWrk.Cell("**img", (j - 1) * ColSize_v, (k - 1) * RowSize_v).Canvas.Draw(g_sbl, 0, 1, 45.5 * PrintRate_v * WidthRate_v / 2, 54.6 * PrintRate_v / 2 / 1.025)
 
             ' Advance only while labels remain, so a sheet filled exactly by the last label adds
             ' no empty page.
