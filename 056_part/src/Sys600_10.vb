@@ -734,10 +734,8 @@ Handles i_m38_step.SelectedIndexChanged
 #Region "DB_更新、削除"
 
     Private Function selabel_step_code_str(ByVal m38_step_SelectedIndex As Integer) As String
-        Dim ret As String = ""
         If m38_step_SelectedIndex < 0 Then m38_step_SelectedIndex = 0
-        ret = selabel_step_code(m38_step_SelectedIndex).ToString
-        Return ret
+        Return selabel_step_code(m38_step_SelectedIndex).ToString
     End Function
 
     Private Sub Make_m38_label(ByVal CodeNew As Integer)
