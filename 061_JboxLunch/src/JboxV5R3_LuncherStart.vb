@@ -1,6 +1,6 @@
 ''' <summary>
 ''' Cover shown by JboxLunch while it loads (Form1_Load makes it visible and hides it before the
-''' main program is started). Missing from the repo; written from that caller.
+''' main program is started).
 ''' </summary>
 Public Class JboxV5R3_LuncherStart
 
