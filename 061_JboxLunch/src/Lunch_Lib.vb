@@ -137,7 +137,7 @@ Module Lunch_Lib
     Public Function Server_IO_applicationGetPost(ByVal UriStr As String, ByRef GetStr As String, ByRef PostStr As String) As String
         '############  HTTP POST URIまたはHTTP GET URI  読み込み
 
-        Dim gif As String = ""
+        Dim responseText As String = ""
         Dim myResponse As WebResponse = Nothing
         Dim myRequestStream As Stream = Nothing
         Dim myReader As StreamReader = Nothing
@@ -193,14 +193,14 @@ Module Lunch_Lib
 
             '## レスポンスから文字列を取得
             myReader = New StreamReader(myResponseStream, NET_enc)
-            gif = myReader.ReadToEnd()
+            responseText = myReader.ReadToEnd()
             '## 後処理
             myReader.Close()
             myResponseStream.Close()
         Catch ex As Exception
             ' A server body with this same text can't be told apart from a failure; check
             ' InetErrFlag.
-            gif = "<BODY>Ng"
+            responseText = "<BODY>Ng"
             InetErrFlag = True
 
         Finally
@@ -211,7 +211,7 @@ Module Lunch_Lib
             Catch
             End Try
         End Try
-        Return gif
+        Return responseText
     End Function
 
 End Module
