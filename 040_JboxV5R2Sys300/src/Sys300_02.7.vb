@@ -356,7 +356,7 @@ Partial Public Class Sys300_02
 
         Dim LendDayD2 As Date
 
-        Dim DummyS As String
+        Dim ReturnDayStr As String
 
         Dim Attn As String
 
@@ -367,7 +367,7 @@ Partial Public Class Sys300_02
         ReturnDayTime = ""
         PlanDay = ""
         DelayDay = ""
-        DummyS = ""
+        ReturnDayStr = ""
 
         w_j23_code = 0
         w_m15_code = 0
@@ -409,18 +409,18 @@ Partial Public Class Sys300_02
 
         If LendDayTime.Length > 0 Then
 
-            DummyS = CvStrConv(w_d02_returnday, VbStrConv.Narrow)
-            y = System.Text.RegularExpressions.Regex.Match(DummyS, "(\d+)[ /\-]+(\d+)[ /\-]+(\d+)[ /\-]+(\d+)[ :\-]+(\d+)[ :\-]+(\d+)")
+            ReturnDayStr = CvStrConv(w_d02_returnday, VbStrConv.Narrow)
+            y = System.Text.RegularExpressions.Regex.Match(ReturnDayStr, "(\d+)[ /\-]+(\d+)[ /\-]+(\d+)[ /\-]+(\d+)[ :\-]+(\d+)[ :\-]+(\d+)")
             If y.Success Then
                 ReturnDayTime = y.Groups(1).ToString + "/" + y.Groups(2).ToString + "/" + y.Groups(3).ToString + " " + y.Groups(4).ToString + ":" + y.Groups(5).ToString + ":" + y.Groups(6).ToString
             Else
-                y = System.Text.RegularExpressions.Regex.Match(DummyS, "(\d+)[ /\-]+(\d+)[ /\-]+(\d+)")
+                y = System.Text.RegularExpressions.Regex.Match(ReturnDayStr, "(\d+)[ /\-]+(\d+)[ /\-]+(\d+)")
                 If y.Success Then
                     ReturnDayTime = y.Groups(1).ToString + "/" + y.Groups(2).ToString + "/" + y.Groups(3).ToString + " " + "00:00:00"
                 Else
                     ' NEXT_DAY means the item came back one day after the lend. It only applies
                     ' once the lend date has parsed.
-                    y = System.Text.RegularExpressions.Regex.Match(DummyS, "NEXT_DAY")
+                    y = System.Text.RegularExpressions.Regex.Match(ReturnDayStr, "NEXT_DAY")
                     If y.Success Then
                         LendDayD2 = CDate(LendDayTime)
                         LendDayD2 = LendDayD2.AddDays(1)
