@@ -239,8 +239,7 @@ Public Class Sys700_13
         ' Starting at -1 means a missing result file, an unreadable one or a non-numeric first
         ' line all count as failure, because the Catch leaves the value unchanged.
         Dim ExitCode As Integer = -1
-        Dim ProcessRemoveDb As String = SystemVarStruct.ApplicationPath & "JboxV5DbRemover.exe"
-        p = Process.Start(ProcessRemoveDb, "JboxV5DbRemove")
+        p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbRemover.exe", "JboxV5DbRemove")
         p.WaitForExit()
         Try
             SR = New StreamReader(RsPath & "\" & RsFileRm)
@@ -263,8 +262,7 @@ Public Class Sys700_13
         Dim p As Process
         Dim SR As IO.StreamReader = Nothing
         Dim ExitCode As Integer = -1
-        Dim ProcessMakeDb As String = SystemVarStruct.ApplicationPath & "IxreZo.exe"
-        p = Process.Start(ProcessMakeDb, "JboxV5DbMake")
+        p = Process.Start(SystemVarStruct.ApplicationPath & "IxreZo.exe", "JboxV5DbMake")
         p.WaitForExit()
         Try
             SR = New StreamReader(RsPath & "\" & RsFilemk)
@@ -290,12 +288,10 @@ Public Class Sys700_13
         ' Both loaders get the same argument and report through the same result file. Only the
         ' executable depends on the SQL Server version.
         If SQLversion2008 Then
-            Dim ProcessMakeDb As String = SystemVarStruct.ApplicationPath & "JboxV5DbLoader_For_SQL2008.exe"
-            p = Process.Start(ProcessMakeDb, "RestoreV5R1")
+            p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbLoader_For_SQL2008.exe", "RestoreV5R1")
             p.WaitForExit()
         Else
-            Dim ProcessMakeDb As String = SystemVarStruct.ApplicationPath & "JboxV5DbLoader_For_SQL2000.exe"
-            p = Process.Start(ProcessMakeDb, "RestoreV5R1")
+            p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbLoader_For_SQL2000.exe", "RestoreV5R1")
             p.WaitForExit()
         End If
         Try
@@ -324,11 +320,9 @@ Public Class Sys700_13
         ' The authors-only option picks a different converter and argument. Both converters report
         ' through JboxV1Conv.res.
         If cb_WriterOnly.Checked Then
-            Dim ConvBatchSetting As String = SystemVarStruct.ApplicationPath & "JboxV5DbConvR1w.exe"
-            p = Process.Start(ConvBatchSetting, "ConvertV5R1w")
+            p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbConvR1w.exe", "ConvertV5R1w")
         Else
-            Dim ConvBatchSetting As String = SystemVarStruct.ApplicationPath & "JboxV5DbConvR1.exe"
-            p = Process.Start(ConvBatchSetting, "ConvertV5R1")
+            p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbConvR1.exe", "ConvertV5R1")
         End If
         p.WaitForExit()
         Try
@@ -356,9 +350,8 @@ Public Class Sys700_13
         Dim p As Process
         Dim SR As IO.StreamReader = Nothing
         Dim ExitCode As Integer = -1
-        Dim ConvBatchSetting As String = SystemVarStruct.ApplicationPath & "JboxV5DbCompId.exe"
         ' This tool is started without arguments and reports four lines instead of an exit code.
-        p = Process.Start(ConvBatchSetting)
+        p = Process.Start(SystemVarStruct.ApplicationPath & "JboxV5DbCompId.exe")
         Dim res As System.Windows.Forms.DialogResult
 
         Dim V1schid As String = ""
