@@ -88,8 +88,7 @@ Partial Public Class Sys300_01
             db_j23_ksno_code = sr.GetSqlString(1).Value
             db_j23_isbn10 = sr.GetSqlString(24).Value
             db_j23_isbn13 = sr.GetSqlString(25).Value
-            Dim tmp1 As SqlTypes.SqlInt32 = sr.GetSqlInt32(0)
-            db_j23_code = tmp1.Value
+            db_j23_code = sr.GetSqlInt32(0).Value
             db_j23_bname = sr.GetSqlString(3).Value
             db_j23_bnamey = sr.GetSqlString(4).Value
             db_j23_bnamey2 = sr.GetSqlString(5).Value
@@ -117,8 +116,7 @@ Partial Public Class Sys300_01
             db_j23_pdate = sr.GetSqlString(34).Value
             db_j23_page = sr.GetSqlString(35).Value
 
-            Dim tmp9 As SqlTypes.SqlInt16 = sr.GetSqlInt16(36)
-            db_j23_m15_code = tmp9.ToString()
+            db_j23_m15_code = sr.GetSqlInt16(36).ToString()
 
             db_j23_size = sr.GetSqlString(37).Value
             db_j23_volume = sr.GetSqlString(38).Value
