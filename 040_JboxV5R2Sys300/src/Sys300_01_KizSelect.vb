@@ -82,12 +82,10 @@ Public Class Sys300_01_KizSelect
             End If
 
             ' GetSqlInt16 needs m37_code to be a smallint column.
-            Dim NumH As SqlInt16 = SQL_Reader.GetSqlInt16(0)
-            code = NumH.ToString()
+            code = SQL_Reader.GetSqlInt16(0).ToString()
 
-            Dim StrH As SqlString = SQL_Reader.GetSqlString(1)
             ' A NULL name throws here.
-            name = StrH.Value
+            name = SQL_Reader.GetSqlString(1).Value
 
 
             LbName(n).Tag = n
