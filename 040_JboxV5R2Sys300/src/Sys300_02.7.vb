@@ -462,8 +462,7 @@ Partial Public Class Sys300_02
             ' If the item or the user is not found, the codes stay 0, and the loan is still
             ' written with those zeros.
             If Reader.Read Then
-                Dim W_READ_AS_STRING As SqlTypes.SqlString = Reader.GetSqlString(0)
-                w_m23_code = W_READ_AS_STRING.Value
+                w_m23_code = Reader.GetSqlString(0).Value
 
                 w_j23_code = Reader.GetInt32(1)
                 w_m15_code = Reader.GetInt16(2)
