@@ -191,8 +191,7 @@ Public Class Sys300_08
 
             ' SearchData is reused on every tick, so it is cleared before each search.
             SearchData.Clear()
-            Dim ret As Boolean = SearchIMarcData_KSNO(Ksno)
-            If ret = True Then
+            If SearchIMarcData_KSNO(Ksno) = True Then
                 SearchIMarcData_ConvKeyword(Sys300_Work.MARC_Dataset.Tables("m20_keyword"))
 
                 downloadKeyword_SetToVar(SQL_Con, Ksno, SearchData)
