@@ -78,16 +78,12 @@ Module Lunch_Lib
     ''' </summary>
     Private Function GetFileVersion(ByVal Exec_Path As String, ByVal FileName As String) As String
         '############  ファイルのバージョン取得
-        Dim vInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(Exec_Path & "\" & FileName)
-
-        Return FileName & " : " & vInfo.FileVersion & ControlChars.CrLf
+        Return FileName & " : " & FileVersionInfo.GetVersionInfo(Exec_Path & "\" & FileName).FileVersion & ControlChars.CrLf
 
     End Function
     Public Function NowFileVersion(ByVal Exec_Path As String, ByVal FileName As String) As String
         '############  ファイルのバージョン取得
-        Dim vInfo As FileVersionInfo = FileVersionInfo.GetVersionInfo(Exec_Path & "\" & FileName)
-
-        Return "現在のバージョン：" & vInfo.FileVersion & ControlChars.CrLf
+        Return "現在のバージョン：" & FileVersionInfo.GetVersionInfo(Exec_Path & "\" & FileName).FileVersion & ControlChars.CrLf
 
     End Function
 
