@@ -377,25 +377,25 @@ Partial Public Class Sys300_01
                 get_dbw_j23_code(dbw_j23_code, dbw_m30_code)
                 zousyo_add_alloc_new(dbw_m30_code, dbw_j23_code)
                 If cb_res_msgbox.Checked = True Then
-                    MsgBox("蔵書登録", 0, "登録完了確認")
+                    MsgBox("蔵書登録", MsgBoxStyle.OkOnly, "登録完了確認")
                 End If
                 Standby_ISBN_Data()
             Case 1
                 get_dbw_j23_code(dbw_j23_code, dbw_m30_code)
                 zousyo_add_alloc_old(dbw_m30_code, dbw_j23_code)
                 If cb_res_msgbox.Checked = True Then
-                    MsgBox("蔵書割付完了", 0, "登録完了確認")
+                    MsgBox("蔵書割付完了", MsgBoxStyle.OkOnly, "登録完了確認")
                 End If
                 Standby_ISBN_Data()
             Case 2
                 get_dbw_j23_code(dbw_j23_code, dbw_m30_code)
                 If cb_same_m30_ok.Checked = True Then
                     zousyo_add_alloc_old(dbw_m30_code, dbw_j23_code)
-                    If cb_res_msgbox.Checked = True Then MsgBox("蔵書割付完了", 0, "登録完了確認")
+                    If cb_res_msgbox.Checked = True Then MsgBox("蔵書割付完了", MsgBoxStyle.OkOnly, "登録完了確認")
                 Else
                     If zousyo_reallocc_Confirmation(dbw_j23_code) = True Then
                         zousyo_add_alloc_old(dbw_m30_code, dbw_j23_code)
-                        If cb_res_msgbox.Checked = True Then MsgBox("蔵書割付完了", 0, "登録完了確認")
+                        If cb_res_msgbox.Checked = True Then MsgBox("蔵書割付完了", MsgBoxStyle.OkOnly, "登録完了確認")
                     End If
                 End If
                 ' The screen is reset even when the reassignment was declined, in which case
