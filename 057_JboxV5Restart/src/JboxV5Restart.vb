@@ -51,7 +51,7 @@ Partial Public Class JboxV5Restart
 
 	End Function
 
-	Private Sub JboxV5Restart_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+	Private Sub JboxV5Restart_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Shown
 		Dim Cmd() As String = System.Environment.GetCommandLineArgs()
 		Dim i As Integer
 
