@@ -596,7 +596,7 @@ Partial Public Class Sys300_01
     ''' Despite its name, this handles KeyPress and acts only on a carriage return. The normalised
     ''' price is mirrored into the bibliographic price box.
     ''' </summary>
-    Private Sub i_kakaku_TextChanged(ByVal sender As Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles i_kakaku.KeyPress
+    Private Sub i_kakaku_KeyPress(ByVal sender As Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles i_kakaku.KeyPress
         If CStr(ex.KeyChar) = vbCr Then                '' CRが押されたとき
             Dim st_kakaku As String
             st_kakaku = input_kakaku(i_kakaku.Text)

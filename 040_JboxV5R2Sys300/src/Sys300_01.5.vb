@@ -531,7 +531,7 @@ Partial Public Class Sys300_01
     ''' Despite its name, this handles KeyPress. Enter normalises the price through input_kakaku and
     ''' moves to the barcode box.
     ''' </summary>
-    Private Sub i_kakaku_TextChanged(ByVal sender As System.Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles i_kakaku.KeyPress
+    Private Sub i_kakaku_KeyPress(ByVal sender As System.Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles i_kakaku.KeyPress
 
         If ex.KeyChar = vbCr Then
 
