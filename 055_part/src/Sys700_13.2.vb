@@ -109,7 +109,7 @@ Public Class Sys700_13
     ''' Despite its name, this handles TextChanged: the convert button and logout note appear only
     ''' while a file name is set.
     ''' </summary>
-    Private Sub JboxV5R1_Filename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxV5R1_Filename.TextChanged
+    Private Sub JboxV5R1_Filename_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxV5R1_Filename.TextChanged
         If Me.JboxV5R1_Filename.Text.Length > 0 Then
             bt_ConvStart2.Visible = True
             lb_ConvStart2.Visible = True

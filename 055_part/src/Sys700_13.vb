@@ -96,7 +96,7 @@ Public Class Sys700_13
     ''' The convert button and its warning are shown only while a file name is present. This runs on
     ''' TextChanged.
     ''' </summary>
-    Private Sub JboxV5R1_Filename_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxV5R1_Filename.TextChanged
+    Private Sub JboxV5R1_Filename_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxV5R1_Filename.TextChanged
         If JboxV5R1_Filename.Text.Length > 0 Then
             bt_ConvStart2.Visible = True
             lb_ConvStart2.Visible = True
