@@ -797,7 +797,7 @@ Public Class JboxLunch
 #End Region
 
 #Region " テスト・補助処理 "
-    Private Sub JboxLuncher_MouseDown(ByVal sender As Object, ByVal e As System.EventArgs) Handles JboxLuncher.DoubleClick
+    Private Sub JboxLuncher_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles JboxLuncher.DoubleClick
     End Sub
 
     ''' <summary>

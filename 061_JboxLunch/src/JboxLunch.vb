@@ -990,7 +990,7 @@ Public Class JboxLunch
         ViewVersions_w.Dispose()
     End Sub
 
-    Private Sub JboxLuncher_MouseDown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxLuncher.DoubleClick
+    Private Sub JboxLuncher_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles JboxLuncher.DoubleClick
     End Sub
 
     Private Sub Bt_TimerUP1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Bt_TimerUP1.Click
