@@ -501,23 +501,23 @@ Public Class Sys400_01_ListAll
             End If
             ' Columns 0 and 14 are not wrapped in ISNULL, and .Value on a NULL SqlDateTime throws.
             ' Gets_Date blanks dates before 1800.
-            XlsReportCtrlWrk.Cell("**受入日付", 0, CInt(wOt * 2)).Value = Gets_Date(wDR.GetSqlDateTime(0).Value.ToString("yyyy/MM/dd"))
-            XlsReportCtrlWrk.Cell("**蔵書番号", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(1).Value
-            XlsReportCtrlWrk.Cell("**書名　巻次", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(2).Value
-            XlsReportCtrlWrk.Cell("**各巻書名・独立著作", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(3).Value
-            XlsReportCtrlWrk.Cell("**出版社", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(4).Value
-            XlsReportCtrlWrk.Cell("**著者名", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(5).Value
-            XlsReportCtrlWrk.Cell("**サイズ/頁", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(6).Value + "/" + wDR.GetSqlString(7).Value
-            XlsReportCtrlWrk.Cell("**出版年", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(8).Value
-            XlsReportCtrlWrk.Cell("**価格", 0, CInt(wOt * 2)).Value = wDR.GetSqlInt32(10).Value
-            XlsReportCtrlWrk.Cell("**請求記号", 0, CInt(wOt * 2)).Value = wDR.GetSqlString(11).Value
-            XlsReportCtrlWrk.Cell("**資料種別", 0, CInt(wOt * 2)).Value = Gets_m15_name(wDR.GetSqlInt16(9).Value)
-            XlsReportCtrlWrk.Cell("**所蔵場所", 0, CInt(wOt * 2)).Value = Get_m05_name(wDR.GetSqlInt16(12).Value)
+            XlsReportCtrlWrk.Cell("**受入日付", 0, wOt * 2).Value = Gets_Date(wDR.GetSqlDateTime(0).Value.ToString("yyyy/MM/dd"))
+            XlsReportCtrlWrk.Cell("**蔵書番号", 0, wOt * 2).Value = wDR.GetSqlString(1).Value
+            XlsReportCtrlWrk.Cell("**書名　巻次", 0, wOt * 2).Value = wDR.GetSqlString(2).Value
+            XlsReportCtrlWrk.Cell("**各巻書名・独立著作", 0, wOt * 2).Value = wDR.GetSqlString(3).Value
+            XlsReportCtrlWrk.Cell("**出版社", 0, wOt * 2).Value = wDR.GetSqlString(4).Value
+            XlsReportCtrlWrk.Cell("**著者名", 0, wOt * 2).Value = wDR.GetSqlString(5).Value
+            XlsReportCtrlWrk.Cell("**サイズ/頁", 0, wOt * 2).Value = wDR.GetSqlString(6).Value + "/" + wDR.GetSqlString(7).Value
+            XlsReportCtrlWrk.Cell("**出版年", 0, wOt * 2).Value = wDR.GetSqlString(8).Value
+            XlsReportCtrlWrk.Cell("**価格", 0, wOt * 2).Value = wDR.GetSqlInt32(10).Value
+            XlsReportCtrlWrk.Cell("**請求記号", 0, wOt * 2).Value = wDR.GetSqlString(11).Value
+            XlsReportCtrlWrk.Cell("**資料種別", 0, wOt * 2).Value = Gets_m15_name(wDR.GetSqlInt16(9).Value)
+            XlsReportCtrlWrk.Cell("**所蔵場所", 0, wOt * 2).Value = Get_m05_name(wDR.GetSqlInt16(12).Value)
             ' The shelf name is looked up from the place code (column 12) together with the shelf
             ' code (column 13).
-            XlsReportCtrlWrk.Cell("**排架場所", 0, CInt(wOt * 2)).Value = Get_m31_name(wDR.GetSqlInt16(12).Value, wDR.GetSqlInt16(13).Value)
-            XlsReportCtrlWrk.Cell("**最終点検日", 0, CInt(wOt * 2)).Value = Gets_Date(wDR.GetSqlDateTime(14).Value.ToString("yyyy/MM/dd"))
-            XlsReportCtrlWrk.Cell("**点検方法", 0, CInt(wOt * 2)).Value = Gets_DateType(wDR.GetSqlInt32(15).Value)
+            XlsReportCtrlWrk.Cell("**排架場所", 0, wOt * 2).Value = Get_m31_name(wDR.GetSqlInt16(12).Value, wDR.GetSqlInt16(13).Value)
+            XlsReportCtrlWrk.Cell("**最終点検日", 0, wOt * 2).Value = Gets_Date(wDR.GetSqlDateTime(14).Value.ToString("yyyy/MM/dd"))
+            XlsReportCtrlWrk.Cell("**点検方法", 0, wOt * 2).Value = Gets_DateType(wDR.GetSqlInt32(15).Value)
         Loop
         wDR.Close()
         wCmd.Dispose()
@@ -616,13 +616,13 @@ Public Class Sys400_01_ListAll
                 wno_registration_mrk = ""
             End If
 
-            XlsReportCtrlWrk.Cell("**点検日時", 0, CInt(wOt)).Value = Gets_Date(wDR.GetSqlDateTime(0).Value.ToString("yyyy/MM/dd HH:mm:ss"))
-            XlsReportCtrlWrk.Cell("**蔵書番号", 0, CInt(wOt)).Value = wDR.GetSqlString(1).Value
-            XlsReportCtrlWrk.Cell("**読込ＩＳＢＮ", 0, CInt(wOt)).Value = wbeforecode + wDR.GetSqlString(2).Value
-            XlsReportCtrlWrk.Cell("**書名", 0, CInt(wOt)).Value = wDR.GetSqlString(4).Value
-            XlsReportCtrlWrk.Cell("**場所", 0, CInt(wOt)).Value = wno_registration_bc + wDR.GetSqlString(5).Value
-            XlsReportCtrlWrk.Cell("**排架場所", 0, CInt(wOt)).Value = wno_registration_mrk + wDR.GetSqlString(6).Value
-            XlsReportCtrlWrk.Cell("**状態", 0, CInt(wOt)).Value = wDR.GetSqlString(7).Value
+            XlsReportCtrlWrk.Cell("**点検日時", 0, wOt).Value = Gets_Date(wDR.GetSqlDateTime(0).Value.ToString("yyyy/MM/dd HH:mm:ss"))
+            XlsReportCtrlWrk.Cell("**蔵書番号", 0, wOt).Value = wDR.GetSqlString(1).Value
+            XlsReportCtrlWrk.Cell("**読込ＩＳＢＮ", 0, wOt).Value = wbeforecode + wDR.GetSqlString(2).Value
+            XlsReportCtrlWrk.Cell("**書名", 0, wOt).Value = wDR.GetSqlString(4).Value
+            XlsReportCtrlWrk.Cell("**場所", 0, wOt).Value = wno_registration_bc + wDR.GetSqlString(5).Value
+            XlsReportCtrlWrk.Cell("**排架場所", 0, wOt).Value = wno_registration_mrk + wDR.GetSqlString(6).Value
+            XlsReportCtrlWrk.Cell("**状態", 0, wOt).Value = wDR.GetSqlString(7).Value
         Loop
         wDR.Close()
         wCmd.Dispose()
