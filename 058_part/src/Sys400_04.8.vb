@@ -604,7 +604,7 @@ Partial Public Class Sys400_04
                 XlsReportCtrlWrk.Cell("**価格", 0, No).Value = Sv_m30_price
             End If
             If OutFlg = True Then
-                XlsReportCtrlWrk.Cell("**細分類", 0, No).Value = CStr("9" & vbCrLf & "（閲覧用図書）")
+                XlsReportCtrlWrk.Cell("**細分類", 0, No).Value = "9" & vbCrLf & "（閲覧用図書）"
             End If
             If OutFlg = True Then
                 XlsReportCtrlWrk.Cell("**備品番号", 0, No).Value = SQL_Dr.GetSqlString(26).Value
