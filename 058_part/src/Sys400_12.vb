@@ -123,7 +123,7 @@ Public Class Sys400_12
                         d_m22_m02_code(m_cnt2) = srd.GetSqlInt16(2).Value
                         d_m22_number(m_cnt2) = srd.GetSqlInt16(3).Value
                         d_m22_name(m_cnt2) = srd.GetSqlString(4).Value
-                        d_reserveday(m_cnt2) = CType(srd.GetSqlDateTime(5).Value, Date).ToString("yyyy/MM/dd")
+                        d_reserveday(m_cnt2) = srd.GetSqlDateTime(5).Value.ToString("yyyy/MM/dd")
                         m_cnt2 += 1
                     End If
                 Loop
@@ -305,7 +305,7 @@ Public Class Sys400_12
             ' Only EndScroll redraws. The other event types leave the page unchanged until the
             ' thumb is released.
             Case ScrollEventType.EndScroll
-                DataDispD = CType(VScrlBar_DataList.Value, Integer)
+                DataDispD = VScrlBar_DataList.Value
                 DataList_DispPage()
                 Exit Select
         End Select
