@@ -644,9 +644,7 @@ exitSetLabel:
     End Function
 
     Private Function JboxSearch1_type1_2(ByVal fld As String, ByVal keyS As String, ByVal keyE As String) As String
-        Dim sWhere As String
-        sWhere = "( " + fld + " BETWEEN '" + Replace(keyS, "'", "''") + "' AND '" + Replace(keyE, "'", "''") + "' )"
-        Return sWhere
+        Return "( " + fld + " BETWEEN '" + Replace(keyS, "'", "''") + "' AND '" + Replace(keyE, "'", "''") + "' )"
     End Function
 
     Private Function JboxSearch1_type1(ByVal fld As String, ByVal keyS As String, ByVal whmd As Integer, ByVal keyE As String) As String
