@@ -1139,8 +1139,6 @@ Public Class Sys400_03
     Private VScrlBar_DataListtActive As Boolean = False
 
     Private Sub VScrlBar_DataList_Scroll(ByVal sender As System.Object, ByVal e As System.Windows.Forms.ScrollEventArgs) Handles VScrlBar_DataList.Scroll
-        Dim pageval As Integer
-
         If VScrlBar_DataListtActive = True Then
             Return
         Else
@@ -1159,8 +1157,7 @@ Public Class Sys400_03
 
             Case ScrollEventType.ThumbPosition
             Case ScrollEventType.EndScroll
-                pageval = VScrlBar_DataList.Value
-                DataDispD = pageval
+                DataDispD = VScrlBar_DataList.Value
                 Call DataList_DispPage()
 
         End Select
