@@ -173,7 +173,7 @@ Public Class Sys100_02
 
     Private Sub i_isbn_KeyPress(ByVal sender As Object, ByVal ex As System.Windows.Forms.KeyPressEventArgs) Handles i_isbn.KeyPress
         '--------------------------------------------------
-        If ex.KeyChar = Chr(13) Then
+        If ex.KeyChar = vbCr Then
             ' Marks Enter as handled so the text box does not process it further.
             ex.Handled = True 'MSに無効にするとイベント
 
