@@ -920,7 +920,7 @@ Public Class Sys400_01
             Me.Enabled = True
 
         Else
-            MsgBox("対象となる蔵書がありません。", 0, "蔵書点検")
+            MsgBox("対象となる蔵書がありません。", MsgBoxStyle.OkOnly, "蔵書点検")
         End If
 
     End Sub
