@@ -63,7 +63,7 @@ Partial Public Class Sys400_11
                     Me.BookList2_1.zousyo_modlist_add(w_zousyo)
                     Call Me.BookList2_1.DispDataList()
                 Else
-                    MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
+                    MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, WinTitle)
                 End If
             Finally
                 SQLConn.Close()
@@ -78,14 +78,14 @@ Partial Public Class Sys400_11
                     Me.BookList2_1.zousyo_modlist_add(w_zousyo)
                     Call Me.BookList2_1.DispDataList()
                 Else
-                    MsgBox("利用されていない蔵書番号です。", 0, WinTitle)
+                    MsgBox("利用されていない蔵書番号です。", MsgBoxStyle.OkOnly, WinTitle)
                 End If
             Finally
                 SQLConn.Close()
                 SQLConn.Dispose()
             End Try
         Else
-            MsgBox("蔵書番号ではありません。", 0, WinTitle)
+            MsgBox("蔵書番号ではありません。", MsgBoxStyle.OkOnly, WinTitle)
         End If
     End Sub
 
@@ -261,9 +261,9 @@ Partial Public Class Sys400_11
 
             Me.Enabled = True
             Cursor.Current = Cursors.Default
-            MsgBox("除籍しました。", 0, "除籍処理")
+            MsgBox("除籍しました。", MsgBoxStyle.OkOnly, "除籍処理")
         Else
-            MsgBox("除籍日の入力が正しくありません。", 0, "除籍処理")
+            MsgBox("除籍日の入力が正しくありません。", MsgBoxStyle.OkOnly, "除籍処理")
         End If
     End Sub
 
