@@ -435,7 +435,7 @@ Public Class Sys400_11_rireki
         ' copies.
         If cb_j23_book.Checked = True And StrToInteger(BookData1_1.l_fukuhon.Text) > 1 Then
             '複本ありの場合
-            MsgBox("複本があります。複本も除籍する場合は各蔵書毎に処理して下さい。" & vbCrLf & "一度にまとめて除籍は出来ません。", 0, "除籍処理")
+            MsgBox("複本があります。複本も除籍する場合は各蔵書毎に処理して下さい。" & vbCrLf & "一度にまとめて除籍は出来ません。", MsgBoxStyle.OkOnly, "除籍処理")
         End If
 
         ' The reason code is looked up from the combo's text, so the combo must have been filled
@@ -459,7 +459,7 @@ Public Class Sys400_11_rireki
     End Sub
     Private Sub bt_jyoseki_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_jyoseki.Click
         m30_code_jyoseki(m30_code)
-        MsgBox("除籍しました。", 0, "除籍処理")
+        MsgBox("除籍しました。", MsgBoxStyle.OkOnly, "除籍処理")
         Me.Close()
     End Sub
 End Class
