@@ -510,11 +510,11 @@ Partial Public Class Sys400_09
         Dim change_Year As Boolean
         Dim change_Month As Boolean
         Dim NDC_Cnt As Integer = 0
-        Dim LastMajibaraName As String = ""
-        Dim DefsetDay As Integer = -1
-        Dim SexDay As Integer
+        Dim cNdc As String = ""
+        Dim NdcPos As Integer = -1
+        Dim cSex As Integer
         Dim DayOnly1 As DateTime
-        Dim CardNum As Integer
+        Dim cDay As Integer
         Dim cMonth As Integer
         Dim cYear As Integer
         Dim cGrade As Integer = -1
@@ -523,11 +523,11 @@ Partial Public Class Sys400_09
         Dim SqlCalGrdeInt As SqlInt16
         Dim SqlCalSexInt As SqlInt16
 
-        SexDay = 0
+        cSex = 0
         DayOnly1 = Today
         cYear = -1
         cMonth = -1
-        CardNum = -1
+        cDay = -1
         LastGrade = -1
         LastClass = -1
         CalEndDate = Today
@@ -606,22 +606,22 @@ Partial Public Class Sys400_09
             DayOnly1 = mySqlReader.GetSqlDateTime(1).Value
             cYear = DayOnly1.Year
             cMonth = DayOnly1.Month
-            CardNum = DayOnly1.Day
+            cDay = DayOnly1.Day
             SqlCalGrdeInt = mySqlReader.GetSqlInt16(2)
             cGrade = SqlCalGrdeInt.Value
             SqlCalGrdeInt = mySqlReader.GetSqlInt16(3)
             cClass = SqlCalGrdeInt.Value
             SqlCalSexInt = mySqlReader.GetSqlInt16(4)
-            SexDay = SqlCalSexInt.Value
+            cSex = SqlCalSexInt.Value
 
             SqlCalDataSTR = mySqlReader.GetSqlString(5)
-            LastMajibaraName = SqlCalDataSTR.Value
+            cNdc = SqlCalDataSTR.Value
             ' Only the first character of the classification is used. Padding keeps Mid defined
             ' for an empty value. A space is not in the list, so such a row, like any unknown
             ' code, is placed at SexDay_NDCn.
-            DefsetDay = InStr("0123456789E", Mid(LastMajibaraName & "  ", 1, 1))
-            If DefsetDay = 0 Then
-                DefsetDay = SexDay_NDCn
+            NdcPos = InStr("0123456789E", Mid(cNdc & "  ", 1, 1))
+            If NdcPos = 0 Then
+                NdcPos = SexDay_NDCn
             End If
 
             '印刷帳票の設計
@@ -650,17 +650,17 @@ Partial Public Class Sys400_09
 
             If cGrade >= 0 And cClass >= 0 And cYear >= 0 And cMonth >= 0 Then
                 '現行の処理
-                If SexDay = 1 Then
+                If cSex = 1 Then
                     ' The row is the day of month minus one, so day 1 is row 0. Sex 1 fills the
                     ' block at column offset 0 and sex 2 the block at 13. Every row, whatever its
                     ' sex value, also adds to the total block at 26. Example: the 5th, class "3"
-                    ' (DefsetDay 4), sex 2 adds to row 4, column 17 and column 30.
-                    CellPos_AddValue(SexDay_CntX, SexDay_CntY, CardNum - 1, 0 + DefsetDay, NDC_Cnt)
+                    ' (NdcPos 4), sex 2 adds to row 4, column 17 and column 30.
+                    CellPos_AddValue(SexDay_CntX, SexDay_CntY, cDay - 1, 0 + NdcPos, NDC_Cnt)
                 End If
-                If SexDay = 2 Then
-                    CellPos_AddValue(SexDay_CntX, SexDay_CntY, CardNum - 1, 13 + DefsetDay, NDC_Cnt)
+                If cSex = 2 Then
+                    CellPos_AddValue(SexDay_CntX, SexDay_CntY, cDay - 1, 13 + NdcPos, NDC_Cnt)
                 End If
-                CellPos_AddValue(SexDay_CntX, SexDay_CntY, CardNum - 1, 26 + DefsetDay, NDC_Cnt)
+                CellPos_AddValue(SexDay_CntX, SexDay_CntY, cDay - 1, 26 + NdcPos, NDC_Cnt)
             End If
 
             ' CalEndDate holds the date of the latest row, so when a block closes it is the last
