@@ -260,7 +260,7 @@ Partial Public Class Sys400_09
         Dim LastUser As String = ""
         Dim LastHRName As String = ""
         Dim num11 As Integer
-        Dim majibaraname As String
+        Dim cNdc As String
         Dim chg_c_Class As Boolean = False
         Dim chg_c_HR As Boolean = False
         Dim chg_c_User As Boolean = False
@@ -426,7 +426,7 @@ Partial Public Class Sys400_09
             cHR = mySqlReader.GetSqlInt16(2).Value
             LastUser = mySqlReader.GetSqlString(6).Value
             LastHRName = mySqlReader.GetSqlString(3).Value
-            majibaraname = mySqlReader.GetSqlString(4).Value
+            cNdc = mySqlReader.GetSqlString(4).Value
             num11 = mySqlReader.GetSqlInt32(5).Value
 
             ' This uses the same mapping as the class report. The '~' rows from the all-users
