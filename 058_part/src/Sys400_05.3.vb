@@ -295,8 +295,7 @@ Partial Public Class Sys400_05
     ''' </summary>
     Private Sub Init2()
 
-        Dim CultrualTemp As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
-        Dim Culture As Globalization.Calendar = CultrualTemp.Calendar
+        Dim Culture As Globalization.Calendar = Globalization.CultureInfo.InvariantCulture.Calendar
 
         Dim Cn As SqlConnection = New SqlConnection(DB_Sql_Cons)
         Cn.Open()
