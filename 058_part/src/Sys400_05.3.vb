@@ -295,7 +295,7 @@ Partial Public Class Sys400_05
     ''' </summary>
     Private Sub Init2()
 
-        Dim Culture As Globalization.Calendar = Globalization.CultureInfo.InvariantCulture.Calendar
+        Dim cal As Globalization.Calendar = Globalization.CultureInfo.InvariantCulture.Calendar
 
         Dim Cn As SqlConnection = New SqlConnection(DB_Sql_Cons)
         Cn.Open()
@@ -312,7 +312,7 @@ Partial Public Class Sys400_05
 
         ' AddMonths on the invariant culture's Gregorian calendar moves the day back to the last
         ' valid day of the earlier month, so a 31st following a 30-day month becomes the 30th.
-        l_DateTimeS.Value = Culture.AddMonths(Today, -1)
+        l_DateTimeS.Value = cal.AddMonths(Today, -1)
         l_DateTimeE.Value = Today
 
         ReadDispData1(Cn)
