@@ -316,7 +316,7 @@ Public Class Sys400_12
     '   一覧表の作成
     '------------------------------------------------------------------------
     Private Sub MakeDispListarea()
-        Dim fallLabel As System.Windows.Forms.Label
+        Dim cellLabel As System.Windows.Forms.Label
 
         Dim i, op_x, op_y As Integer
 
@@ -327,78 +327,78 @@ Public Class Sys400_12
             ' height 15, row 1 is at y=1, row 2 at y=17, and row 30 at y=465.
             op_y = 1 + ((l_m23_ksno.Height + 1) * (i - 1))
 
-            fallLabel = New Label
-            lst_m23_ksno(i) = fallLabel
-            fallLabel.Size = l_m23_ksno.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_m23_ksno(i) = cellLabel
+            cellLabel.Size = l_m23_ksno.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             ' Column x positions follow the header labels. 1 + 142 + 1 = 144 matches l_rname's x.
             op_x += 1 + l_m23_ksno.Width
 
             'lst_rname
-            fallLabel = New Label
-            lst_rname(i) = fallLabel
-            fallLabel.Size = l_rname.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_rname(i) = cellLabel
+            cellLabel.Size = l_rname.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_rname.Width
 
             'lst_m30_code
-            fallLabel = New Label
-            lst_m30_code(i) = fallLabel
-            fallLabel.Size = l_m30_code.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_m30_code(i) = cellLabel
+            cellLabel.Size = l_m30_code.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_m30_code.Width
 
             'lst_bt_can
-            fallLabel = New Label
-            lst_bt_can(i) = fallLabel
-            fallLabel.Size = l_bt_can.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_bt_can(i) = cellLabel
+            cellLabel.Size = l_bt_can.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_bt_can.Width
             ' Only the cancel column reacts to clicks.
-            AddHandler fallLabel.Click, AddressOf bt_can_Click
+            AddHandler cellLabel.Click, AddressOf bt_can_Click
 
             'lst_m22_code
-            fallLabel = New Label
-            lst_m22_code(i) = fallLabel
-            fallLabel.Size = l_m22_code.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_m22_code(i) = cellLabel
+            cellLabel.Size = l_m22_code.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_m22_code.Width
 
             'lst_m22_name
-            fallLabel = New Label
-            lst_m22_name(i) = fallLabel
-            fallLabel.Size = l_m22_name.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_m22_name(i) = cellLabel
+            cellLabel.Size = l_m22_name.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_m22_name.Width
 
             'lst_m22_class
-            fallLabel = New Label
-            lst_m22_class(i) = fallLabel
-            fallLabel.Size = l_m22_class.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_m22_class(i) = cellLabel
+            cellLabel.Size = l_m22_class.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_m22_class.Width
 
             'lst_reserveday
-            fallLabel = New Label
-            lst_reserveday(i) = fallLabel
-            fallLabel.Size = l_reserveday.Size
-            fallLabel.Location = New Point(op_x, op_y)
-            fallLabel.BackColor = BackColor_Line(0)
-            Me.pnl_DataList.Controls.Add(fallLabel)
+            cellLabel = New Label
+            lst_reserveday(i) = cellLabel
+            cellLabel.Size = l_reserveday.Size
+            cellLabel.Location = New Point(op_x, op_y)
+            cellLabel.BackColor = BackColor_Line(0)
+            Me.pnl_DataList.Controls.Add(cellLabel)
             op_x += 1 + l_reserveday.Width
 
             i += 1
