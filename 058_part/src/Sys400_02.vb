@@ -224,17 +224,17 @@ Public Class Sys400_02
               " WHERE d01_valid=0 AND d01_d02_code <= 0 AND d01_planday<='" & l_DateTime.Value.ToString("yyyy/MM/dd 23:59:59") & "' "
 
         ' 学年クラスが指定されている
-        Dim fun As Int32
+        Dim code As Int32
         ' Index 0 of each combo adds no filter. Any later entry adds an equality filter on the
         ' code looked up from its text.
         If cb_grade.SelectedIndex > 0 Then
-            fun = JboxV5R2_Lib.Get_m01_code(cb_grade.Text)
-            sql = sql & " AND d01_m01_code=" & fun.ToString()
+            code = JboxV5R2_Lib.Get_m01_code(cb_grade.Text)
+            sql = sql & " AND d01_m01_code=" & code.ToString()
         End If
 
         If cb_class.SelectedIndex > 0 Then
-            fun = JboxV5R2_Lib.Get_m02_code(cb_class.Text)
-            sql = sql & " AND d01_m02_code=" & fun.ToString()
+            code = JboxV5R2_Lib.Get_m02_code(cb_class.Text)
+            sql = sql & " AND d01_m02_code=" & code.ToString()
         End If
         ' The card query always sorts by grade, class and number, which keeps a borrower's loans
         ' adjacent for the card loop. The screen list follows cb_Order_YCN and otherwise sorts by
