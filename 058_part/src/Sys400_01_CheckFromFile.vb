@@ -32,7 +32,7 @@ Public Class Sys400_01_CheckFromFile
 
     Private ResListData(ResListDataMax) As String
 
-    Private TermTab() As String = New String() {Chr(9)}
+    Private TermTab() As String = New String() {ControlChars.Tab}
 
     Private VScrlBar_ResListActive As Boolean = False
 
@@ -80,7 +80,7 @@ Public Class Sys400_01_CheckFromFile
             If pi < ResListDataN Then
 
                 Dim s As String = ResListData(pi)
-                fw = s.Split(Chr(9))
+                fw = s.Split(ControlChars.Tab)
 
                 ' A result line must have exactly 9 tab-separated fields. The order is code, date,
                 ' ISBN, an unshown field, title, location, shelf, status, then the colour flags.
