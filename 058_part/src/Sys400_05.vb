@@ -155,7 +155,6 @@ Partial Public Class Sys400_05
     Private Function MakeSql_DispData2(ByVal m22_flg As Boolean) As String
         Dim Order1 As String
         Dim Order2 As String
-        Dim sqlall As String
 
         Dim swa1 As String
         Dim swa2 As String
@@ -224,9 +223,7 @@ Partial Public Class Sys400_05
         ' linked code, and so on. Result column names come from the first SELECT, so the ORDER BY
         ' names d01_ columns even for return rows. UNION also drops rows that are identical across
         ' all columns.
-        sqlall = "(" & swa1 & WH1 & ") UNION (" & swa2 & WH0 & ")" & Order1
-
-        Return sqlall
+        Return "(" & swa1 & WH1 & ") UNION (" & swa2 & WH0 & ")" & Order1
     End Function
 
     ''' <summary>
