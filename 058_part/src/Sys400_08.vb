@@ -180,30 +180,17 @@ Public Class Sys400_08
         'データの読込み
         DataCountN1 = 0
 
-        Dim s_m01_code As SqlTypes.SqlInt16
-        Dim s_m02_code As SqlTypes.SqlInt16
-        Dim s_m22_number As SqlTypes.SqlInt16
-        Dim s_code As SqlTypes.SqlString
-        Dim s_name As SqlTypes.SqlString
-        Dim s_value As SqlTypes.SqlInt64
-
         While SQL_DR.Read()
             ' Rows beyond DataCountMax1 are skipped, but the loop keeps reading so the reader is
             ' drained before Close.
             If DataCountN1 < DataCountMax1 Then
                 DataCountN1 = DataCountN1 + 1
-                s_m01_code = SQL_DR.GetSqlInt16(3)
-                d1_m01_code(DataCountN1) = s_m01_code.Value
-                s_m02_code = SQL_DR.GetSqlInt16(4)
-                d1_m02_code(DataCountN1) = s_m02_code.Value
-                s_m22_number = SQL_DR.GetSqlInt16(5)
-                d1_m22_number(DataCountN1) = s_m22_number.Value
-                s_code = SQL_DR.GetSqlString(7)
-                d1_m22_code(DataCountN1) = s_code.Value
-                s_name = SQL_DR.GetSqlString(8)
-                d1_m22_name(DataCountN1) = s_name.Value
-                s_value = SQL_DR.GetSqlInt64(9)
-                d1_lend(DataCountN1) = s_value.Value
+                d1_m01_code(DataCountN1) = SQL_DR.GetSqlInt16(3).Value
+                d1_m02_code(DataCountN1) = SQL_DR.GetSqlInt16(4).Value
+                d1_m22_number(DataCountN1) = SQL_DR.GetSqlInt16(5).Value
+                d1_m22_code(DataCountN1) = SQL_DR.GetSqlString(7).Value
+                d1_m22_name(DataCountN1) = SQL_DR.GetSqlString(8).Value
+                d1_lend(DataCountN1) = SQL_DR.GetSqlInt64(9).Value
             End If
         End While
         SQL_DR.Close()
