@@ -519,9 +519,6 @@ Partial Public Class Sys400_09
         Dim cYear As Integer
         Dim cGrade As Integer = -1
         Dim cClass As Integer = -1
-        Dim SqlCalDataSTR As SqlString
-        Dim SqlCalGrdeInt As SqlInt16
-        Dim SqlCalSexInt As SqlInt16
 
         cSex = 0
         DayOnly1 = Today
@@ -607,15 +604,11 @@ Partial Public Class Sys400_09
             cYear = DayOnly1.Year
             cMonth = DayOnly1.Month
             cDay = DayOnly1.Day
-            SqlCalGrdeInt = mySqlReader.GetSqlInt16(2)
-            cGrade = SqlCalGrdeInt.Value
-            SqlCalGrdeInt = mySqlReader.GetSqlInt16(3)
-            cClass = SqlCalGrdeInt.Value
-            SqlCalSexInt = mySqlReader.GetSqlInt16(4)
-            cSex = SqlCalSexInt.Value
+            cGrade = mySqlReader.GetSqlInt16(2).Value
+            cClass = mySqlReader.GetSqlInt16(3).Value
+            cSex = mySqlReader.GetSqlInt16(4).Value
 
-            SqlCalDataSTR = mySqlReader.GetSqlString(5)
-            cNdc = SqlCalDataSTR.Value
+            cNdc = mySqlReader.GetSqlString(5).Value
             ' Only the first character of the classification is used. Padding keeps Mid defined
             ' for an empty value. A space is not in the list, so such a row, like any unknown
             ' code, is placed at SexDay_NDCn.
