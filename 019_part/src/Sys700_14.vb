@@ -63,7 +63,7 @@ Public Class Sys700_14
         ofd.Dispose()
     End Sub
 
-    Private Sub JboxV5R1_Filename_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles JboxV45_Path.TextChanged
+    Private Sub JboxV45_Path_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles JboxV45_Path.TextChanged
         If JboxV45_Path.Text.Length > 0 Then
             bt_ConvStart2.Visible = True
             lb_ConvStart2.Visible = True
