@@ -893,7 +893,7 @@ Partial Class Sys400_03
         Dim cmd As SqlClient.SqlCommand
         Dim ListCNT As Integer
         Dim ListSTS As Integer
-        Dim ListGout As Integer = -1    '学年の記憶
+        Dim ListGakunen As Integer = -1    '学年の記憶
         Dim ListKumi As Integer = -1    '組の記憶
         Dim j_ListGout As Integer = 0    '学年
         Dim j_ListKumi As Integer = 0    '組
@@ -972,9 +972,9 @@ Partial Class Sys400_03
                 ' year-class-number order and the per-class break are checked. The -1 starting
                 ' values always differ from the first row, but NewPage is already set then.
                 If cb_Order_YCN.Checked And cb_NewPage.Checked Then
-                    If ListGout <> .GetSqlInt16(6).Value Then
+                    If ListGakunen <> .GetSqlInt16(6).Value Then
                         NewPage = True
-                        ListGout = .GetSqlInt16(6).Value
+                        ListGakunen = .GetSqlInt16(6).Value
                     End If
                     If ListKumi <> .GetSqlInt16(7).Value Then
                         NewPage = True
