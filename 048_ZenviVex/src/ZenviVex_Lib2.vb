@@ -71,8 +71,8 @@ Module ZenviVex_Lib2
 
             'PostDataの書き込み
             Using reqStream1 As System.IO.Stream = httpWebReq.GetRequestStream()
-            Dim reqBloba1() As Byte = NET_enc.GetBytes(PostStr)
-            reqStream1.Write(reqBloba1, 0, reqBloba1.Length)
+            Dim postData() As Byte = NET_enc.GetBytes(PostStr)
+            reqStream1.Write(postData, 0, postData.Length)
             reqStream1.Close()
             End Using
 
