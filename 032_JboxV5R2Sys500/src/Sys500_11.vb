@@ -622,7 +622,7 @@ Public Class Sys500_11
         '       m22_graduationflg       = 0         未進級者
         '       m22_m01_code            < 90        クラス対象外、教職員等を除く
         If cb_UpdateDay.SelectedIndex = 0 Then
-            MsgBox("進級年度の指定が必要です。", vbOKOnly, "進級確認")
+            MsgBox("進級年度の指定が必要です。", MsgBoxStyle.OkOnly, "進級確認")
             Exit Sub
         End If
 
@@ -904,7 +904,7 @@ Public Class Sys500_11
                   & "このデータは「一時転出」「無効データ」に修正されました。", 0, "進級処理")
             Return True
         Else
-            MsgBox("転出結果ファイル出力にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+            MsgBox("転出結果ファイル出力にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             Return False
         End If
     End Function
@@ -955,10 +955,10 @@ Public Class Sys500_11
             If frm.MakeExecFile_d01(SQL_Con, m22_code, m22_name, Me.TensyutuFilePath, Me.TensyutuFileName, Me.TensyutuFileExt) Then
                 tensyutu_m22_data_remove0(SQL_Con, m22_code, m22_name)
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub
@@ -1010,10 +1010,10 @@ Public Class Sys500_11
             If frm.MakeExecFile_d03(SQL_Con, m22_code, m22_name, Me.TensyutuFilePath, Me.TensyutuFileTori, Me.TensyutuFileExt) Then
                 tensyutu_m22_data_remove0(SQL_Con, m22_code, m22_name)
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub
@@ -1088,13 +1088,13 @@ Public Class Sys500_11
                 If frm.MakeExecFile_d03(SQL_Con, m22_code, m22_name, Me.TensyutuFilePath, Me.TensyutuFileTori, Me.TensyutuFileExt) Then
                     tensyutu_m22_data_remove0(SQL_Con, m22_code, m22_name)
                 Else
-                    MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                    MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
                 End If
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub
@@ -1139,7 +1139,7 @@ Public Class Sys500_11
             MsgBox("転出処理をしました。" & vbCrLf _
                   & "このデータは「一時転出」「無効データ」に修正されました。", 0, "進級処理")
         Else
-            MsgBox("転出結果ファイル出力中ににエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+            MsgBox("転出結果ファイル出力中ににエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
         End If
 
     End Sub
@@ -1195,10 +1195,10 @@ Public Class Sys500_11
             If frm.MakeExecFile_d01_all(SQL_Con, Me.TensyutuFilePath, Me.TensyutuFileName, Me.TensyutuFileExt) Then
                 tensyutu_m22_data_remove0_all(SQL_Con, wd_m22_code, wd_m22_name, wm22_user_count)
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub
@@ -1250,10 +1250,10 @@ Public Class Sys500_11
             If frm.MakeExecFile_d03_all(SQL_Con, Me.TensyutuFilePath, Me.TensyutuFileTori, Me.TensyutuFileExt) Then
                 tensyutu_m22_data_remove0_all(SQL_Con, wd_m22_code, wd_m22_name, wm22_user_count)
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub
@@ -1326,13 +1326,13 @@ Public Class Sys500_11
                 If frm.MakeExecFile_d03_all(SQL_Con, Me.TensyutuFilePath, Me.TensyutuFileTori, Me.TensyutuFileExt) Then
                     tensyutu_m22_data_remove0_all(SQL_Con, wd_m22_code, wd_m22_name, wm22_user_count)
                 Else
-                    MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                    MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
                 End If
             Else
-                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", vbOKOnly, "進級処理")
+                MsgBox("処理中にエラーが発生しました。情報ＢＯＸの再起動をお願いします。", MsgBoxStyle.OkOnly, "進級処理")
             End If
         Else
-            MsgBox("転出処理を中止しました。", vbOKOnly, "進級処理")
+            MsgBox("転出処理を中止しました。", MsgBoxStyle.OkOnly, "進級処理")
         End If
         frm.Dispose()
     End Sub

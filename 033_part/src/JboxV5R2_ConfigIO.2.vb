@@ -174,7 +174,7 @@ Public Module JboxV5R2_ConfigIO
             SaveConfig2()
         Catch ex As Exception
             Result = False
-            MsgBox("設定ファイル「" & ConfigFileNameLogin & "」の更新に失敗しました。", vbOKOnly, "設定ファイル更新")
+            MsgBox("設定ファイル「" & ConfigFileNameLogin & "」の更新に失敗しました。", MsgBoxStyle.OkOnly, "設定ファイル更新")
         End Try
         Return (Result)
     End Function
@@ -187,7 +187,7 @@ Public Module JboxV5R2_ConfigIO
                 SaveConfig2()
             Catch ex As Exception
                 Result = False
-                MsgBox("設定ファイル「" & ConfigFileNameLogin & "」のバージョンアップに失敗しました。", vbOKOnly, "設定ファイル更新")
+                MsgBox("設定ファイル「" & ConfigFileNameLogin & "」のバージョンアップに失敗しました。", MsgBoxStyle.OkOnly, "設定ファイル更新")
             End Try
         Else
             Result = False
@@ -201,7 +201,7 @@ Public Module JboxV5R2_ConfigIO
             SaveConfig2()
         Catch ex As Exception
             Result = False
-            MsgBox("設定ファイル「" & ConfigFileNameLogin & "」の作成に失敗しました。", vbOKOnly, "設定ファイル更新")
+            MsgBox("設定ファイル「" & ConfigFileNameLogin & "」の作成に失敗しました。", MsgBoxStyle.OkOnly, "設定ファイル更新")
         End Try
         Return (Result)
     End Function
@@ -527,7 +527,7 @@ Jump1:
 
             End Using
         Catch ex As Exception
-            MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", vbOKOnly, "設定ファイル更新")
+            MsgBox("設定ファイル「" & ConfigFileNameLunch & "」の更新に失敗しました。", MsgBoxStyle.OkOnly, "設定ファイル更新")
         End Try
     End Sub
 
