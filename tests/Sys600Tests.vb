@@ -361,6 +361,19 @@ Public Class Sys600Tests
                End Sub)
     End Sub
 
+    ' [611] Dragging the scroll thumb back to the top shows the first award again.
+    <Fact> Public Sub ReadingAwardThumbAtTopShowsFirst611()
+        WithDb(Sub(cn)
+                   Exec(cn, "INSERT INTO m19_commend (m19_code) VALUES " & String.Join(",", Enumerable.Range(1, 30).Select(Function(i) "(" & i & ")")))
+                   Dim s As New Sys600_11
+                   OnForm(s, Sub()
+                                 Dim bar As Control = Find(s, "VScrollBarPatternData")
+                                 GetType(ScrollBar).GetMethod("OnScroll", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(bar, {New ScrollEventArgs(ScrollEventType.ThumbPosition, 0)})
+                                 Assert.Equal("1", CType(Field(s, "LblCd"), Label())(1).Text)
+                             End Sub)
+               End Sub)
+    End Sub
+
     ' Mono: [611]'s 「コード　　　自動割付」 wraps in the width Mono leaves beside the box (width - 15) into lines
     ' that fit its height; [701]'s bar colour dialog opens at its designed size.
     <Fact> Public Sub MonoCaptionAndDialogSizes611()

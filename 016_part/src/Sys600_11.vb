@@ -437,11 +437,9 @@ Public Class Sys600_11
             Case ScrollEventType.SmallIncrement
                 PatDataDisp(PatDataStart + 1)
             Case ScrollEventType.ThumbPosition
-                ' Maps the thumb back to a start index. Maximum - Minimum is PatCount - 1, which
-                ' is positive whenever the bar is visible. With 20 entries and the thumb at 9:
-                ' CInt(20 * 9 / 19) + 1 = CInt(9.47) + 1 = 10; PatDataDisp then clamps the start
-                ' into range.
-                wki = CInt((PatCount * VScrollBarPatternData.Value) / (VScrollBarPatternData.Maximum - VScrollBarPatternData.Minimum)) + 1
+                ' The bar's Value is the zero-based start index (see ScrollCheck): with 20 entries
+                ' and the thumb at 9 the list starts at entry 9.
+                wki = VScrollBarPatternData.Value
                 PatDataDisp(wki)
             Case ScrollEventType.EndScroll
         End Select
