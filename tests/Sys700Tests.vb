@@ -253,6 +253,14 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [709] The clear routine empties the table it is named, not a fixed one.
+    <Fact> Public Sub ClearRoutineEmptiesTheNamedTable709()
+        WithDb(Sub(srv, cn)
+                   Calls(New Sys700_09, "Sys709Menu_kxx_Clear", cn, "d02_return", "")
+                   Assert.Equal("", Value(cn, "SELECT d02_code FROM d02_return"))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub SystemInformation717()
         Dim s As New Sys700_17
         Assert.Equal(Environment.OSVersion.ToString(), C(s, "lv1").Text)

@@ -58,7 +58,7 @@ Public Class Sys700_09
         ' create it. Errors from either are ignored.
         If SQL_Exist = True Then
             Try
-                SQL_Com = New SqlCommand("DELETE FROM k23_book", SQL_Con)
+                SQL_Com = New SqlCommand("DELETE FROM " & Tbl, SQL_Con)
                 SQL_Com.ExecuteNonQuery()
             Catch ex As Exception
 
