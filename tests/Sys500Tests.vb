@@ -549,6 +549,18 @@ Public Class Sys500Tests
                End Sub)
     End Sub
 
+    ' [503]'s group panel writes the edited name and tally choice of an existing group (modify left the row as it was).
+    <Fact> Public Sub GroupPanelStoresEdit503()
+        WithDb(Sub(cn)
+                   Using p As New Sys500_03_PnlU(2, New TabPage)
+                       Find(p, "d_m14_code").Text = "2" : Find(p, "i_m14_name").Text = "教員"
+                       CType(Find(p, "c_m14_sumflg1"), RadioButton).Checked = True
+                       Click(Find(p, "Button1"))
+                   End Using
+                   Assert.Equal("教員|1", Value(cn, "SELECT m14_name+'|'+CAST(m14_sumflg AS varchar) FROM m14_authuser WHERE m14_code=2"))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub UserGroups512()
         WithDb(Sub(cn)
                    Exec(cn, "INSERT INTO m22_user (m22_code,m22_m14_code,m22_name) VALUES ('0001',1,N'あい')")

@@ -83,26 +83,33 @@ Partial Public Class Sys500_03_PnlU
         cmd.Parameters.AddWithValue("@m14_code", d_m14_code.Text)
         '実行
         DR = cmd.ExecuteReader
-        ' An existing row is left untouched; only a missing code is inserted.
+        ' An existing row is updated; a missing code is inserted. Either way the name and the
+        ' tally flag are written.
         If DR.Read Then
             'アリマス
             DR.Close()
+            sql = "UPDATE m14_authuser SET m14_name=@m14_name,m14_sumflg=@m14_sumflg WHERE m14_code=@m14_code"
         Else
             'ナッシング
             DR.Close()
-            sql = "INSERT INTO m14_authuser (m14_code)" & _
-                   "VALUES(@m14_code)"
-            '発行
-            cmd = New SqlClient.SqlCommand(sql, Conn)
-            cmd.Parameters.AddWithValue("@m14_code", d_m14_code.Text)
-            '実行
-            cmd.ExecuteNonQuery()
-            cmd.Dispose()
-
+            sql = "INSERT INTO m14_authuser (m14_code,m14_name,m14_sumflg)" & _
+                   "VALUES(@m14_code,@m14_name,@m14_sumflg)"
         End If
+        '発行
+        cmd = New SqlClient.SqlCommand(sql, Conn)
+        cmd.Parameters.AddWithValue("@m14_code", d_m14_code.Text)
+        cmd.Parameters.AddWithValue("@m14_name", i_m14_name.Text)
+        cmd.Parameters.AddWithValue("@m14_sumflg", i_m14_sumflg)
+        '実行
+        cmd.ExecuteNonQuery()
+        cmd.Dispose()
+
         Conn.Close()
         Conn.Dispose()
 
+        ' The saved values become the baseline, so modify is disabled until the next edit.
+        b_m14_name = i_m14_name.Text
+        b_m14_sumflg0 = i_m14_sumflg
         CheckMod()
     End Sub
 
