@@ -200,7 +200,7 @@ Public Module JboxV5R2_VerUp
         Catch ex As Exception
             VersionErr = "アクセス不可"
             VersionFIL = ""
-            VersionSIZ = -1
+            VersionSIZ = 0
         End Try
     End Sub
 
