@@ -261,6 +261,11 @@ Public Module JboxV5R2_VerUp
 
                     Client.DownloadFile(VersionURI_Download & "?DL=" & VersionCAB & "&ID=" & UserID & "&PC=" & UserPC & "&UN=" & UserNM & "&UA=" & UserAD, _
                         FilePath & "ww")
+                    'チェックで得たサイズに満たない受信は途中で切れたもの：置かずに失敗とする
+                    If New System.IO.FileInfo(FilePath & "ww").Length < VersionSIZ Then
+                        System.IO.File.Delete(FilePath & "ww")
+                        Throw New System.IO.IOException(FilePath)
+                    End If
 
                     If GoDownload = True AndAlso System.IO.File.Exists(FilePath) Then
                         System.IO.File.Delete(FilePath)
