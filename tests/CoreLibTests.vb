@@ -86,6 +86,31 @@ Public Class CoreLibTests
         End Try
     End Sub
 
+    ' A download that comes in shorter than the size the check gave is not put in JboxV51 for install.
+    <Fact> Public Sub VersionUpShortDownloadIsNotPutInPlace()
+        Dim web As String = Path.Combine(Path.GetTempPath(), "vu" & Guid.NewGuid().ToString("N"))
+        Dim dir As String = Path.Combine(Application.StartupPath, "JboxV51"), made As Boolean = Not Directory.Exists(dir)
+        Dim cab As String = Path.Combine(dir, "JboxV103.cab"), exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")
+        Dim madeExe As Boolean = Not File.Exists(exe)
+        If madeExe Then File.Copy(GetType(LoginWin).Assembly.Location, exe)
+        Directory.CreateDirectory(Path.Combine(web, "update")) : Directory.CreateDirectory(dir) : File.Delete(cab)
+        File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 300))
+        Try
+            Using ws As New WebStandIn(web)
+                JboxV5R2_Lib.NET_proxyAddr = "127.0.0.1" : JboxV5R2_Lib.NET_proxyPort = ws.Port.ToString() : JboxV5R2_Lib.NET_Protocol = "1.1"
+                JboxV5R2_Lib.NET_m13_code = "1234567890"
+                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
+                File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 200))   ' cut off on the way
+                JboxV5R2_Net.JboxV5R2_VerUp.JboxV5R2_VerUp_Download(True, False)
+            End Using
+            Assert.False(File.Exists(cab))
+        Finally
+            If made Then Directory.Delete(dir, True) Else File.Delete(cab)
+            If madeExe Then File.Delete(exe)
+            Directory.Delete(web, True)
+        End Try
+    End Sub
+
     ' A database made by the program's own table definitions; job gets an open connection.
     Private Shared Sub WithDb(ByVal job As Action(Of SqlStandIn, SqlConnection))
         Using srv As New SqlStandIn()

@@ -275,6 +275,11 @@ Public Module JboxV5R2_VerUp
                     binaryReader.Close()
                     writeStream.Close()
                     readStream.Close()
+                    'チェックで得たサイズに満たない受信は途中で切れたもの：置かずに失敗とする
+                    If New FileInfo(READ_NAME & "ww").Length < VersionSIZ Then
+                        File.Delete(READ_NAME & "ww")
+                        Throw New IOException(READ_NAME)
+                    End If
                     If GoDownload AndAlso File.Exists(READ_NAME) Then
                         File.Delete(READ_NAME)
                     End If
