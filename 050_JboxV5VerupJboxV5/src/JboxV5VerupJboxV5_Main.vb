@@ -140,6 +140,11 @@ Partial Public Class JboxV5VerupJboxV5
                             End Using
                         End Using
                     End Using
+                    '--チェックで得たサイズに満たない受信は途中で切れたもの：置かずに失敗とする
+                    If New FileInfo(myFn & "ww").Length < VersionSIZ Then
+                        File.Delete(myFn & "ww")
+                        Throw New IOException(myFn)
+                    End If
 
                     If File.Exists(myFn) Then
                         File.Delete(myFn)
