@@ -328,6 +328,23 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [301] A same-ISBN pick that the MARC service no longer holds by its catalogue number is no hit (an empty
+    ' MARC title was taken, ready to register).
+    <Fact> Public Sub RegistrationPickNotFound()
+        WithScreenDb(Sub(cn, web)
+                         File.WriteAllText(Path.Combine(web, "marc", "two.xml"), "<c><m23_book><m23_code>KS00000101</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ 上</m23_bname></m23_book>" _
+                             & "<m23_book><m23_code>KS00000102</m23_code><m23_isbn>9784101010014</m23_isbn><m23_bname>こころ 下</m23_bname></m23_book></c>")
+                         Using f As New Form
+                             Dim s As New Sys300_01 : f.Controls.Add(s) : f.Show()
+                             Answer(Of Form)(Sub() Enter(Find(s, "i_isbn"), "9784101010014"), Sub(d)
+                                                                                                  File.Delete(Path.Combine(web, "marc", "two.xml"))
+                                                                                                  Click(Find(d, "Pnl_Lst").Controls.OfType(Of Label)().First(Function(l) Equals(l.Tag, 1) AndAlso l.Text <> ""))
+                                                                                              End Sub, "MARC_SearchSel")
+                             Assert.False(Find(s, "l_IsData").Visible)
+                         End Using
+                     End Sub)
+    End Sub
+
     ' [301] F9's MARC title search, run again with the service out of reach, says so and clears the
     ' earlier hits (it said 0 hits and left them listed).
     <Fact> Public Sub MarcSearchServiceDown()

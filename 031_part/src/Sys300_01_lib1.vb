@@ -866,8 +866,8 @@ Public Module Sys300_01_lib1
 
         End If
 
-        ' A count of 0 still returns True, and only a negative count fails.
-        If CInt(Sys300_Work.MARC_Datatable.Rows(0).Item("hit_count").ToString()) < 0 Then
+        ' A count of 0 means the catalogue number was not found.
+        If CInt(Sys300_Work.MARC_Datatable.Rows(0).Item("hit_count").ToString()) < 1 Then
             Return False
         End If
 
