@@ -73,10 +73,11 @@ Public Class Sys300_07
         'update
         Dim SQL_str As String
 
-
+        Dim SQL_Tr As System.Data.SqlClient.SqlTransaction = SQL_Con.BeginTransaction()
+        Try
         SQL_str = "UPDATE d01_lend     SET d01_m30_code=@wo_m30_code " &
                   "WHERE d01_m30_code=@wi_m30_code"
-        Dim SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con)
+        Dim SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con, SQL_Tr)
         SQL_Com.Parameters.AddWithValue("@wo_m30_code", wo_m30_code)
         SQL_Com.Parameters.AddWithValue("@wi_m30_code", wi_m30_code)
         SQL_Com.ExecuteNonQuery()
@@ -84,7 +85,7 @@ Public Class Sys300_07
 
         SQL_str = "UPDATE d02_return   SET d02_m30_code=@wo_m30_code " &
                   "WHERE d02_m30_code=@wi_m30_code"
-        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con)
+        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con, SQL_Tr)
         SQL_Com.Parameters.AddWithValue("@wo_m30_code", wo_m30_code)
         SQL_Com.Parameters.AddWithValue("@wi_m30_code", wi_m30_code)
         SQL_Com.ExecuteNonQuery()
@@ -92,7 +93,7 @@ Public Class Sys300_07
 
         SQL_str = "UPDATE d03_reserve  SET d03_m30_code=@wo_m30_code " &
                   "WHERE d03_m30_code=@wi_m30_code"
-        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con)
+        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con, SQL_Tr)
         SQL_Com.Parameters.AddWithValue("@wo_m30_code", wo_m30_code)
         SQL_Com.Parameters.AddWithValue("@wi_m30_code", wi_m30_code)
         SQL_Com.ExecuteNonQuery()
@@ -100,21 +101,28 @@ Public Class Sys300_07
 
         SQL_str = "UPDATE d30_checklog SET d30_m30_code=@wo_m30_code " &
                   "WHERE d30_m30_code=@wi_m30_code"
-        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con)
+        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con, SQL_Tr)
         SQL_Com.Parameters.AddWithValue("@wo_m30_code", wo_m30_code)
         SQL_Com.Parameters.AddWithValue("@wi_m30_code", wi_m30_code)
         SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
 
         ' The item row is moved last, after the lending, return, reservation and check-log rows;
-        ' each UPDATE runs as its own statement on the open connection.
+        ' each UPDATE runs as its own statement in one transaction on the open connection, so a
+        ' failure part way leaves every table as it was.
         SQL_str = "UPDATE m30_collection SET m30_code    =@wo_m30_code " &
                    "WHERE m30_code    =@wi_m30_code"
-        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con)
+        SQL_Com = New System.Data.SqlClient.SqlCommand(SQL_str, SQL_Con, SQL_Tr)
         SQL_Com.Parameters.AddWithValue("@wo_m30_code", wo_m30_code)
         SQL_Com.Parameters.AddWithValue("@wi_m30_code", wi_m30_code)
         SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
+
+        SQL_Tr.Commit()
+        Catch
+            SQL_Tr.Rollback()
+            Throw
+        End Try
 
     End Sub
     '
