@@ -62,6 +62,28 @@ Public Class CoreLibTests
     ' [710]'s version-up test (JboxV5R2_VerUp.test_VerUp1/2: check, then download without installing)
     ' leaves the cab that the updater has already put in JboxV51 for JboxStartup to install.
     <Fact> Public Sub VersionUpDownloadTestKeepsPendingCab()
+        WithUpdateSite(Sub(web, cab)
+                           File.WriteAllText(cab, New String("n"c, 300))
+                           Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
+                           Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp2(New Label))
+                           Assert.Equal({"JboxV103.cab"}, Directory.GetFiles(Path.GetDirectoryName(cab)).Select(Function(f) Path.GetFileName(f)).ToArray())
+                           Assert.Equal(300, New FileInfo(cab).Length)
+                       End Sub)
+    End Sub
+
+    ' A download that comes in shorter than the size the check gave is not put in JboxV51 for install.
+    <Fact> Public Sub VersionUpShortDownloadIsNotPutInPlace()
+        WithUpdateSite(Sub(web, cab)
+                           File.Delete(cab)
+                           Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
+                           File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 200))   ' cut off on the way
+                           JboxV5R2_Net.JboxV5R2_VerUp.JboxV5R2_VerUp_Download(True, False)
+                           Assert.False(File.Exists(cab))
+                       End Sub)
+    End Sub
+
+    ' The update site serves a 300-byte JboxV103.cab; job gets the site folder and the cab's place in JboxV51.
+    Private Shared Sub WithUpdateSite(ByVal job As Action(Of String, String))
         Dim web As String = Path.Combine(Path.GetTempPath(), "vu" & Guid.NewGuid().ToString("N"))
         Dim dir As String = Path.Combine(Application.StartupPath, "JboxV51"), made As Boolean = Not Directory.Exists(dir)
         Dim cab As String = Path.Combine(dir, "JboxV103.cab"), exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")   ' the check sends its version
@@ -69,41 +91,12 @@ Public Class CoreLibTests
         If madeExe Then File.Copy(GetType(LoginWin).Assembly.Location, exe)
         Directory.CreateDirectory(Path.Combine(web, "update")) : Directory.CreateDirectory(dir)
         File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 300))
-        File.WriteAllText(cab, New String("n"c, 300))
         Try
             Using ws As New WebStandIn(web)
                 JboxV5R2_Lib.NET_proxyAddr = "127.0.0.1" : JboxV5R2_Lib.NET_proxyPort = ws.Port.ToString() : JboxV5R2_Lib.NET_Protocol = "1.1"
                 JboxV5R2_Lib.NET_m13_code = "1234567890"
-                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
-                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp2(New Label))
+                job(web, cab)
             End Using
-            Assert.Equal({"JboxV103.cab"}, Directory.GetFiles(dir).Select(Function(f) Path.GetFileName(f)).ToArray())
-            Assert.Equal(300, New FileInfo(cab).Length)
-        Finally
-            If made Then Directory.Delete(dir, True) Else File.Delete(cab)
-            If madeExe Then File.Delete(exe)
-            Directory.Delete(web, True)
-        End Try
-    End Sub
-
-    ' A download that comes in shorter than the size the check gave is not put in JboxV51 for install.
-    <Fact> Public Sub VersionUpShortDownloadIsNotPutInPlace()
-        Dim web As String = Path.Combine(Path.GetTempPath(), "vu" & Guid.NewGuid().ToString("N"))
-        Dim dir As String = Path.Combine(Application.StartupPath, "JboxV51"), made As Boolean = Not Directory.Exists(dir)
-        Dim cab As String = Path.Combine(dir, "JboxV103.cab"), exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")
-        Dim madeExe As Boolean = Not File.Exists(exe)
-        If madeExe Then File.Copy(GetType(LoginWin).Assembly.Location, exe)
-        Directory.CreateDirectory(Path.Combine(web, "update")) : Directory.CreateDirectory(dir) : File.Delete(cab)
-        File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 300))
-        Try
-            Using ws As New WebStandIn(web)
-                JboxV5R2_Lib.NET_proxyAddr = "127.0.0.1" : JboxV5R2_Lib.NET_proxyPort = ws.Port.ToString() : JboxV5R2_Lib.NET_Protocol = "1.1"
-                JboxV5R2_Lib.NET_m13_code = "1234567890"
-                Assert.True(JboxV5R2_Net.JboxV5R2_VerUp.test_VerUp1(New Label))
-                File.WriteAllText(Path.Combine(web, "update", "JboxV103.cab"), New String("n"c, 200))   ' cut off on the way
-                JboxV5R2_Net.JboxV5R2_VerUp.JboxV5R2_VerUp_Download(True, False)
-            End Using
-            Assert.False(File.Exists(cab))
         Finally
             If made Then Directory.Delete(dir, True) Else File.Delete(cab)
             If madeExe Then File.Delete(exe)
