@@ -530,6 +530,25 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' With only the receive day ticked, the target list gives a copy's receive day as its last date.
+    <Fact> Public Sub ReceiveDayAloneIsLastDate401()
+        WithDb(Sub(cn)
+                   Dim s As New Sys400_01
+                   OnScreen(s, Sub()
+                                   For Each n As String In {"cb_Check_lend", "cb_Check_lending", "cb_Check_return"}
+                                       CType(C(s, n), CheckBox).Checked = False
+                                   Next
+                                   CType(C(s, "cb_Check_receiveday"), CheckBox).Checked = True
+                                   Clear("list132.xls")
+                                   Dim l As New Sys400_01_ListAll(s, 1)
+                                   CType(C(l, "cb_sort1"), ComboBox).SelectedIndex = 2
+                                   Calls(l, "bt_print_go_Click", Nothing, EventArgs.Empty)
+                                   Dim b = Book("list132.xls")
+                                   Assert.Equal("000001 " & Day(600) & " 受入", b("B6") & " " & b("M6") & " " & b("N6"))
+                               End Sub)
+               End Sub)
+    End Sub
+
     ' A result list with a blank line (here its last) opens; the blank line is no row.
     <Fact> Public Sub ResultListWithBlankLineOpens401()
         WithDb(Sub(cn)

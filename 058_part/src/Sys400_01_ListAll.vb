@@ -321,7 +321,7 @@ Public Class Sys400_01_ListAll
                         "END"
                     End If
                 Else
-                    If (cb_Check_return.Checked) Then
+                    If (cb_Check_receiveday.Checked) Then
                         LastModDate = "CASE " & _
                             "WHEN ( m30_checkday > m30_receiveday ) THEN m30_checkday " & _
                             "ELSE m30_receiveday " & _
