@@ -665,7 +665,7 @@ Public Class Sys300Tests
     ' [308] (Sys300_06, built into the main program) Two copies chosen by number get a
     ' new-book date (SP1, 30 days after receipt) and a remark in one bulk change, then a class (NDC) for
     ' the copies and their title; then the invalid one is
-    ' deleted (its loans go, as do the valid one's).
+    ' deleted (its loans go; the valid one keeps its own).
     <Fact> Public Sub BulkChangeCopies()
         WithScreenDb(Sub(cn, web)
                          SeedTitle7(cn)
@@ -695,7 +695,7 @@ Public Class Sys300Tests
                              Assert.StartsWith("該当する「貸出履歴", msgs(2))
                              Assert.Equal("914|914|", Value(cn, "SELECT m30_ndc FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT j23_ndc FROM j23_book2 WHERE j23_code=7") & "|" & Value(cn, "SELECT j23_version FROM j23_book2 WHERE j23_code=7"))
                          End Using
-                         Assert.Equal("修理済|1|0|1", Value(cn, "SELECT m30_info FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection") _
+                         Assert.Equal("修理済|1|1|1", Value(cn, "SELECT m30_info FROM m30_collection WHERE m30_code='0000001'") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection") _
                                       & "|" & Value(cn, "SELECT COUNT(*) FROM d01_lend") & "|" & Value(cn, "SELECT COUNT(*) FROM m30_collection WHERE m30_newbookday='2024/05/01'"))
                      End Sub)
     End Sub

@@ -1773,17 +1773,17 @@ Public Class Sys300_06_ModExec
         SQL_Com.Dispose()
     End Sub
 
-    Private Sub DeleteValid_m30(ByRef SQL_Con As SqlClient.SqlConnection, ByVal wh As String)
+    Private Function DeleteValid_m30(ByRef SQL_Con As SqlClient.SqlConnection, ByVal wh As String) As Integer
         Dim sql As String
         Dim SQL_Com As SqlClient.SqlCommand
 
         ' The m30_valid=1 condition means a valid copy is never deleted here, whatever the
-        ' selection holds.
+        ' selection holds. Returns the number of rows deleted, 0 for a valid copy.
         sql = "DELETE FROM m30_collection WHERE m30_valid=1 AND m30_code ='" & SqlQ(wh) & "'"
         SQL_Com = New SqlClient.SqlCommand(sql, SQL_Con)
-        SQL_Com.ExecuteNonQuery()
+        DeleteValid_m30 = SQL_Com.ExecuteNonQuery()
         SQL_Com.Dispose()
-    End Sub
+    End Function
 
     Private Sub DeleteValid_d01(ByRef SQL_Con As SqlClient.SqlConnection, ByVal wh As String)
         Dim sql As String
@@ -1895,15 +1895,17 @@ Public Class Sys300_06_ModExec
         ' Each code is handled in a fixed order. The title lookup and its copy counts come first,
         ' while the m30 row still exists to be counted. Reservations are handled before returns
         ' because the detach branch finds them through this code's d02_return rows. The title rows
-        ' go last, using counts taken before this copy was removed.
+        ' go last, using counts taken before this copy was removed. A copy that is valid by now
+        ' (its m30 row was not deleted) keeps its history and title.
         For i = 1 To DataCountN
             wh = d_m30_code(i)
             Call DeleteValid_j23_getCode(SQL_Con, wh, w_j23_code, w_j23_code_n0, w_j23_code_n1)
-            Call DeleteValid_m30(SQL_Con, wh)
-            Call DeleteValid_d03(SQL_Con, wh, w_j23_code_n0)
-            Call DeleteValid_d02(SQL_Con, wh)
-            Call DeleteValid_d01(SQL_Con, wh)
-            Call DeleteValid_j23(SQL_Con, w_j23_code, w_j23_code_n0, w_j23_code_n1)
+            If DeleteValid_m30(SQL_Con, wh) > 0 Then
+                Call DeleteValid_d03(SQL_Con, wh, w_j23_code_n0)
+                Call DeleteValid_d02(SQL_Con, wh)
+                Call DeleteValid_d01(SQL_Con, wh)
+                Call DeleteValid_j23(SQL_Con, w_j23_code, w_j23_code_n0, w_j23_code_n1)
+            End If
         Next
         SQL_Con.Close()
         SQL_Con.Dispose()
