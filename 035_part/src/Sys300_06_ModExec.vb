@@ -959,7 +959,13 @@ Public Class Sys300_06_ModExec
     End Sub
 
     Private Sub ModGo_m30_ndc(ByVal v1 As String)
+        vw = Nothing
         If ModGoCheckStringHanUpper(v1, vw, 8, vw_erm) = False Then
+            ' A disallowed character leaves vw unset and stops the change; excess length only cuts.
+            If vw Is Nothing Then
+                MsgBox(vw_erm & vbCrLf & "修正は中止されました。", MsgBoxStyle.OkOnly, "NDC分類入力")
+                Exit Sub
+            End If
             MsgBox("８文字に入力文字を切り詰めました。", MsgBoxStyle.OkOnly, "文字長超過")
         End If
         Call ModGo_m30_sql("UPDATE m30_collection SET" & _
