@@ -700,6 +700,30 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [308] An NDC with a character the change refuses ("/"), typed after a remark: copy and title keep
+    ' their class (the remark was written there instead).
+    <Fact> Public Sub BulkChangeNdcRefused()
+        WithScreenDb(Sub(cn, web)
+                         SeedTitle7(cn)
+                         Exec(cn, "UPDATE m30_collection SET m30_ndc='913'") : Exec(cn, "UPDATE j23_book2 SET j23_ndc='913'")
+                         Using f As New Form
+                             Dim s As New Sys300_06 : f.Controls.Add(s) : f.Show()
+                             Enter(Find(s, "i_1_m30_code"), "0000001")
+                             Dim msg As String = ""
+                             Answer(Of Form)(Sub() CType(Find(s, "bt_ModExec"), Button).PerformClick(),
+                                             Sub(d)
+                                                 For Each it As String() In {({"備考", "修理済"}), ({"NDC分類", "913/6"})}
+                                                     Find(d, "GroupBox1").Controls.OfType(Of RadioButton)().First(Function(r) r.Text = it(0)).Checked = True
+                                                     Find(d, "i_srch_tx00").Text = it(1)
+                                                     msg = MsgOf(Sub() CType(Find(d, "bt_ModGo"), Button).PerformClick())
+                                                 Next
+                                             End Sub, "Sys300_06_ModExec")
+                             Assert.EndsWith("修正は中止されました。", msg)
+                         End Using
+                         Assert.Equal("913|913", Value(cn, "SELECT m30_ndc FROM m30_collection") & "|" & Value(cn, "SELECT j23_ndc FROM j23_book2 WHERE j23_code=7"))
+                     End Sub)
+    End Sub
+
     ' [308] The change dialog that 変更実行 opens is disposed once closed (left to the finalizer, Mono's
     ' Form.Dispose laid out its long-closed owner there and a GDI+ error ended the program).
     <Fact> Public Sub BulkChangeDialogDisposed()

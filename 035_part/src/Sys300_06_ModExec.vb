@@ -890,9 +890,13 @@ Public Class Sys300_06_ModExec
     End Sub
 
     Private Sub ModGo_j23_ndc(ByVal v1 As String)
+        vw = Nothing
         ModGoCheckStringHanUpper(v1, vw, 8, vw_erm)
-        Call ModGo_j23_sql("UPDATE j23_book2 SET" & _
-                           " j23_ndc   ='" & SqlQ(CvIMEv1.StrToHankaku2L(vw, 10)) & "'")
+        ' A disallowed character leaves vw unset; ModGo_m30_ndc, run first, has said so.
+        If vw IsNot Nothing Then
+            Call ModGo_j23_sql("UPDATE j23_book2 SET" & _
+                               " j23_ndc   ='" & SqlQ(CvIMEv1.StrToHankaku2L(vw, 10)) & "'")
+        End If
     End Sub
 
     Private Sub ModGo_j23_version(ByVal v1 As String)
