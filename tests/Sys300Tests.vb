@@ -230,6 +230,14 @@ Public Class Sys300Tests
         Assert.True(JboxV5R2_Lib.cal_Zousyono("*ABC-1", db, False)) : Assert.Equal("ABC-1", db)
     End Sub
 
+    ' [301] Authors whose reading list is shorter than the name list, the first reading empty: the names
+    ' are joined without a role and no reading is picked (it threw for the second name).
+    <Fact> Public Sub AuthorsWithFewerReadings()
+        Dim all As String = "", yomi As String = ""
+        Sys300_01_lib1.SearchAccessData_ConvWriter(Nothing, all, yomi, "A∥著//B", "A//B", "")
+        Assert.Equal("A　B　|", all & "|" & yomi)
+    End Sub
+
     ' [301] A title from the MARC service gets two copies (one priced by a GS1 price barcode), a title
     ' known only locally a third; an unknown ISBN, a bad copy code and a copy of another title are refused.
     <Fact> Public Sub RegisterCopiesByIsbn()

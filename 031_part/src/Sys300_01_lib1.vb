@@ -461,7 +461,7 @@ Public Module Sys300_01_lib1
                 End If
 
                 SearchData.j_m24_m36_code(i) = 0
-                If Writer1Yomi.Length = 0 Then
+                If Writer1Yomi.Length = 0 AndAlso w_wrtr2y_mlt_split.Length - 1 >= i Then
                     Writer1Yomi = w_wrtr2y_mlt_split(i)
                 End If
                 ' This branch never has a role, so m36Nm stays empty and authors are joined with a
