@@ -462,6 +462,19 @@ Public Class Sys700Tests
                           End Sub, "jboxV5R2_R2.29_NullDB.jzp")
                End Sub)
     End Sub
+    ' [716]'s copy into the practice database keeps a text with a backslash and a line break as it is.
+    <Fact> Public Sub PracticeCopyKeepsBackslashAndLineBreak716()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("master", "CREATE DATABASE jboxv2_try")
+                   JboxV5R2_MakeTableDB(srv.ConnectionString("jboxv2_try"), SoltatroV2R2_DbDef.TblSqlDef)
+                   srv.Exec("jboxv2", "UPDATE m13_library SET m13_address = N'C:\図書" & vbCrLf & "館'")
+                   DbRestoreCopyRealData_m13(DB_Sql_Cons, srv.ConnectionString("jboxv2_try"))
+                   Using t As New SqlConnection(srv.ConnectionString("jboxv2_try"))
+                       t.Open()
+                       Assert.Equal("C:\図書" & vbCrLf & "館", Value(t, "SELECT m13_address FROM m13_library"))
+                   End Using
+               End Sub)
+    End Sub
     <Fact> Public Sub InternetSettings710()
         WithDb(Sub(srv, cn)
                    srv.Exec("jboxv2", "INSERT INTO m57_uri (m57_marc_uri,m57_sync3_uri,m57_sync3_flag,m57_proxy_addr,m57_proxy_port,m57_Protocol) VALUES ('http://marc.example/marcsearch.php','',1,'','-8080','1.1')")

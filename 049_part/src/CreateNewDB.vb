@@ -279,7 +279,6 @@ Public Module CreateNewDB
             Next
             ' Mid from position 2 drops the leading comma, so ",a,b" becomes "a,b".
             sx = "INSERT INTO " & TblNm & " (" & Mid(Fld1, 2) & ") VALUES (" & Mid(ValBody, 2) & ")"
-            sx = sx.Replace("\", "\\").Replace(vbCr, "").Replace(vbLf, "\n")
             SqlCom1 = New SqlCommand(sx, SQL_Con1)
             SqlCom1.ExecuteNonQuery()
             SqlCom1.Dispose()
