@@ -143,7 +143,8 @@ Partial Public Class StartUp
 
                 f = True
             Catch ex As Exception
-                '無視する
+                ' Both passes failed, so the database is not set up: this is reported.
+                MsgBox("データベースの初期化に失敗しました。" & vbCrLf & ex.Message, MsgBoxStyle.OkOnly, "データベース初期化")
             Finally
                 conn.Close()
                 conn.Dispose()
