@@ -71,4 +71,26 @@ Public Class BackupCopyTests
         End Try
     End Sub
 
+    ' AutoBackup_DbMove Off: nothing goes to the target and it stays as it is; AutoBackup_DbMoveDel
+    ' Off: the newest backup goes, and the target's old files stay.
+    <Fact> Public Sub CopyAndDeleteModesOff()
+        Dim root As String = Path.Combine(Path.GetTempPath(), "bc" & Guid.NewGuid().ToString("N"))
+        Dim bin As String = Path.Combine(root, "bin"), src As String = Path.Combine(root, "UserData", "AutoBackup"), dst As String = Path.Combine(root, "copy")
+        Directory.CreateDirectory(bin) : Directory.CreateDirectory(src) : Directory.CreateDirectory(dst)
+        Try
+            CopyPrograms(bin, "JboxV5backupCopy.exe")
+            Dim m5 As Date = Today.AddMonths(-5), files = Function() Directory.GetFiles(dst).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(n) n, StringComparer.Ordinal).ToArray()
+            Dim old() As String = {Name(New Date(m5.Year, m5.Month, 3)), Name(New Date(m5.Year, m5.Month, 21))}
+            For Each n As String In old : File.WriteAllText(Path.Combine(dst, n), "") : Next
+            File.WriteAllText(Path.Combine(src, Name(Today)), "")
+            For Each m As String In {"AutoBackup_DbMove", "AutoBackup_DbMoveDel"}
+                File.WriteAllText(Path.Combine(bin, "JBOXLunch.conf"), m & vbTab & "Off" & vbCrLf & "AutoBackup_DbMove_Path" & vbTab & dst & vbCrLf)
+                RunProgram(bin, "JboxV5backupCopy.exe")
+                Assert.Equal(If(m = "AutoBackup_DbMove", old, {old(0), old(1), Name(Today)}), files())
+            Next
+        Finally
+            Directory.Delete(root, True)
+        End Try
+    End Sub
+
 End Class

@@ -112,7 +112,7 @@ Public Class JboxV5backupCopy
                 Dim LastDate_YYYYMMDD As String = "000000"
                 Dim LastDate_KuriageMM As String = "000000"
 
-                If (System.IO.Directory.Exists(Path_JboxV5R2_AutoBackup)) Then
+                If Mode_JboxV5R2_AutoBackupCopy = 1 AndAlso (System.IO.Directory.Exists(Path_JboxV5R2_AutoBackup)) Then
                     '自動バックアップ起動
                     di = New System.IO.DirectoryInfo(Path_JboxV5R2_AutoBackup)
                     fis = di.GetFiles
@@ -128,17 +128,17 @@ Public Class JboxV5backupCopy
                             YYYYMMDD = YYYYMM + mt.Groups(2).Value
 
                             ' A file whose month is more than seven months back is deleted
-                            ' outright.
+                            ' outright (here and below, only with the delete mode on).
                             If YYYYMM < RebackupDate_YYYYMM Then
                                 '指定日付より古ければ消す
-                                System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
+                                If Mode_JboxV5R2_AutoBackupCopyDel = 1 Then System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
                             Else
                                 '消せないとこを調べて消す
                                 If (LastDate_YYYYMMDD = YYYYMM) Then
                                     '同じ月
                                     If (YYYYMMDD < RebackupDate_YYYYMMDD) Then
                                         '指定日付より古――消す
-                                        System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
+                                        If Mode_JboxV5R2_AutoBackupCopyDel = 1 Then System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
                                     Else
                                         ' Reached only when the previous matching file had the
                                         ' same month, so the first file seen in each month is
@@ -146,7 +146,7 @@ Public Class JboxV5backupCopy
                                         ' already seen day is deleted.
                                         If (LastDate_KuriageMM = YYYYMMDD) Then
                                             '同日
-                                            System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
+                                            If Mode_JboxV5R2_AutoBackupCopyDel = 1 Then System.IO.File.Delete(Path_JboxV5R2_AutoBackup + "\" + fi.Name)
                                         Else
                                             ' The copy loop skips this name. File.Copy without
                                             ' overwrite would throw for it, and the outer Catch
@@ -170,7 +170,7 @@ Public Class JboxV5backupCopy
 
 
             '移行に必要なファイルを探す。
-            If System.IO.Directory.Exists(Path_JboxV5R2_AutoBackup) Then
+            If Mode_JboxV5R2_AutoBackupCopy = 1 AndAlso System.IO.Directory.Exists(Path_JboxV5R2_AutoBackup) Then
             di = New System.IO.DirectoryInfo(directoryPath)
             fis = di.GetFiles
 

@@ -112,12 +112,13 @@ Partial Class JboxV5backupCopy
                 Call Config_Load()
                 dFileNm = System.Windows.Forms.Application.StartupPath + "\..\UserData\AutoBackup"
 
-                If Path_JboxV5R2_AutoBackup.Length > 0 Then
-                    Pre_Fnmae = RemoveOldBackup(Path_JboxV5R2_AutoBackup)
+                If Mode_JboxV5R2_AutoBackupCopy = 1 And Path_JboxV5R2_AutoBackup.Length > 0 Then
+                    Pre_Fnmae = RemoveOldBackup(Path_JboxV5R2_AutoBackup, Mode_JboxV5R2_AutoBackupCopyDel)
                     AFileNmWrk = RemoveOldBackup(dFileNm)
                     ' Names share one prefix and fixed-width digits, so string order is time
                     ' order. An empty destination gives "" and always copies, while an empty
-                    ' source never copies. Both folders are thinned before this comparison.
+                    ' source never copies. Both folders are thinned before this comparison (the
+                    ' target only when its delete mode is on).
                     If Pre_Fnmae < AFileNmWrk Then
                         ' Copy does not overwrite, so an existing file throws and the exception is
                         ' swallowed below.
@@ -134,10 +135,10 @@ Partial Class JboxV5backupCopy
     End Sub
 
     ''' <summary>
-    ''' Thins the backups in RmvPath and returns the newest matching name, or "" when there is none
-    ''' or the listing fails.
+    ''' Thins the backups in RmvPath (unless DelMode is 0) and returns the newest matching name, or
+    ''' "" when there is none or the listing fails.
     ''' </summary>
-    Private Function RemoveOldBackup(ByVal RmvPath As String) As String
+    Private Function RemoveOldBackup(ByVal RmvPath As String, Optional ByVal DelMode As Integer = 1) As String
         Dim di As System.IO.DirectoryInfo
         Dim ar_fi() As System.IO.FileInfo
         Dim msg As String
@@ -189,6 +190,7 @@ Partial Class JboxV5backupCopy
                 ' loop starts with empty previous values.
                 RemoveOldBackup = aryNames(FileNmaeListCnt - 1)
             End If
+            If DelMode = 0 Then Exit Function
 
             YYMM_Pre13M = Today.AddMonths(-13).ToString("yyyyMM")
             YYMM_Pre2M = Today.AddMonths(-2).ToString("yyyyMM")
