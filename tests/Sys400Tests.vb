@@ -448,6 +448,24 @@ Public Class Sys400Tests
                End Sub)
     End Sub
 
+    ' Counted by the reader's current class, a chosen grade picks the readers now in it: U1, moved to 2年1組, is left out of 1年.
+    <Fact> Public Sub CurrentClassGradeFilter409()
+        WithDb(Sub(cn)
+                   Using c As New SqlCommand("UPDATE m22_user SET m22_m01_code=2 WHERE m22_code='U1'", cn) : c.ExecuteNonQuery() : End Using
+                   Dim s As New Sys400_09
+                   OnScreen(s, Sub()
+                                   CType(C(s, "l3_DateTimeS"), DateTimePicker).Value = Today.AddDays(-200)
+                                   CType(C(s, "l3_DateTimeE"), DateTimePicker).Value = Today
+                                   CType(C(s, "cb3_CountType"), CheckBox).Checked = True
+                                   CType(C(s, "cb3_grade"), ComboBox).SelectedIndex = 1
+                                   Clear("Xls341.xls")
+                                   Click(C(s, "bt3_SexDay"))
+                                   Dim b = Book("Xls341.xls")
+                                   Assert.Equal({"1年2組"}, b.Where(Function(x) x.Value = "集計範囲").Select(Function(x) b("C" & x.Key.Substring(1))).Distinct())
+                               End Sub, "Yes")
+               End Sub)
+    End Sub
+
     <Fact> Public Sub Classification410()
         WithDb(Sub(cn)
                    Using c As New SqlCommand("UPDATE m30_collection SET m30_remove=1,m30_removeday='" & Day(1) & "' WHERE m30_code='000002'", cn) : c.ExecuteNonQuery() : End Using

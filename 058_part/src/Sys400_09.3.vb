@@ -573,17 +573,17 @@ Partial Public Class Sys400_09
 
         If cb3_CountType.Checked = True Then
 
-            ' Checked uses the user's current class and sex with wh1 and wh1gc. Unchecked uses the
-            ' class and sex stored on the loan with wh2 and wh2gc. Rows are ordered by class and
+            ' Checked uses the user's current class and sex with wh2 and wh2gc. Unchecked uses the
+            ' class and sex stored on the loan with wh1 and wh1gc. Rows are ordered by class and
             ' then by loan day, so each month of a class arrives as one contiguous run.
             SQL = "SELECT COUNT(*), d01_lendday, m22_m01_code, m22_m02_code, m22_sex, d01_NDC1 FROM d01_lend LEFT JOIN m22_user ON d01_m22_code = m22_code " & _
-                " WHERE d01_valid=0 AND d01_sumflg=0 AND m22_code IS NOT NULL " & wh1 & " " & wh1gc & " " & _
+                " WHERE d01_valid=0 AND d01_sumflg=0 AND m22_code IS NOT NULL " & wh2 & " " & wh2gc & " " & _
                 " GROUP BY m22_m01_code, m22_m02_code, d01_lendday, m22_sex, d01_NDC1" & _
                 " ORDER BY m22_m01_code, m22_m02_code, d01_lendday, m22_sex, d01_NDC1"
         Else
 
             SQL = "SELECT COUNT(*), d01_lendday, d01_m01_code, d01_m02_code, d01_sex, d01_NDC1 FROM d01_lend LEFT JOIN m22_user ON d01_m22_code = m22_code " & _
-                " WHERE d01_valid=0 AND d01_sumflg=0 AND d01_m22_code IS NOT NULL " & wh2 & " " & wh2gc & " " & _
+                " WHERE d01_valid=0 AND d01_sumflg=0 AND d01_m22_code IS NOT NULL " & wh1 & " " & wh1gc & " " & _
                 " GROUP BY d01_m01_code, d01_m02_code, d01_lendday, d01_sex, d01_NDC1" & _
                 " ORDER BY d01_m01_code, d01_m02_code, d01_lendday, d01_sex, d01_NDC1"
         End If
@@ -732,15 +732,15 @@ Partial Public Class Sys400_09
             .Begin(g_strSheetNm, "1")
         End With
 
-        ' Checked uses the user's current class with wh1; unchecked uses the class on the loan
-        ' with wh2. The filter follows AND and must not be empty. The m22 conditions in WHERE drop
+        ' Checked uses the user's current class with wh2; unchecked uses the class on the loan
+        ' with wh1. The filter follows AND and must not be empty. The m22 conditions in WHERE drop
         ' loans with no m22_user row despite the LEFT JOIN.
         If cb4_CountType.Checked = True Then
             SQL = "SELECT (YEAR(d01_lendday) * 12 + MONTH(d01_lendday))," & _
                         "m22_m01_code,m22_m02_code,COUNT(*) FROM d01_lend " & _
                         "LEFT JOIN m22_user ON d01_m22_code = m22_code " & _
                         "WHERE d01_m22_code> '' AND d01_valid=0 AND d01_sumflg=0 AND" & _
-                        " m22_validflg= 0 AND m22_graduationflg= 0 AND " & wh1 & " " & _
+                        " m22_validflg= 0 AND m22_graduationflg= 0 AND " & wh2 & " " & _
                         "GROUP BY m22_m01_code,m22_m02_code," & _
                             "(YEAR(d01_lendday) * 12 + MONTH(d01_lendday)) " & _
                         "ORDER BY m22_m01_code,m22_m02_code," & _
@@ -750,7 +750,7 @@ Partial Public Class Sys400_09
                         "d01_m01_code,d01_m02_code,COUNT(*) FROM d01_lend " & _
                         "LEFT JOIN m22_user ON d01_m22_code = m22_code " & _
                         "WHERE d01_m22_code> '' AND d01_valid=0 AND d01_sumflg=0 AND" & _
-                        " m22_validflg= 0 AND m22_graduationflg= 0 AND " & wh2 & " " & _
+                        " m22_validflg= 0 AND m22_graduationflg= 0 AND " & wh1 & " " & _
                         "GROUP BY d01_m01_code,d01_m02_code," & _
                             "(YEAR(d01_lendday) * 12 + MONTH(d01_lendday)) " & _
                         "ORDER BY d01_m01_code,d01_m02_code," & _
