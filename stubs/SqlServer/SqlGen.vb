@@ -438,6 +438,8 @@ Public Class Gen
             Case "scope_identity", "ident_current" : t = New SqlT("decimal", 17, 38, 0) : Return "last_insert_rowid()"
             Case "user_name", "suser_sname", "suser_name", "system_user", "current_user", "host_name", "app_name"
                 t = New SqlT("nvarchar", 128) : Return Str(If(name.StartsWith("s"), "sa", "dbo"))
+            Case "suser_sid", "user_id" ' logins and users are not kept (their statements only succeed), so none is found
+                t = New SqlT("int") : Return "NULL"
             Case "year", "month", "day"
                 t = New SqlT("int") : Return "tdatepart('" & name & "', " & Expr(ps(0), Nothing) & ")"
             Case "datepart"
