@@ -603,7 +603,7 @@ Public Class MenuTop
                 If SQL_DataReader.IsClosed = False Then SQL_DataReader.Close()
             End If
             If Not SQL_Cmd Is Nothing Then SQL_Cmd.Dispose()
-            SQL_Con.Close() : SQL_Con.Dispose()
+            If Not SQL_Con Is Nothing Then SQL_Con.Close() : SQL_Con.Dispose()
         End Try
     End Sub
 
