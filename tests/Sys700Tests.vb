@@ -287,7 +287,7 @@ Public Class Sys700Tests
                               OnScreen(s, Sub()
                                               ' The server answers as a V5R2.0 database; the search lists it.
                                               Assert.Equal({"サーバー接続テストが成功しました。"}, Dialogs(Sub() Click(C(s, "bt_ServerConnect"))))
-                                              ' (It searches when it is activated; no window manager here does that.)
+                                              ' (It searches once it is shown and closes itself; the search is called here should it still be open.)
                                               Dialogs(Sub() Click(C(s, "bt_ServerSearch")), Sub(d) Calls(d, "Sys700_05_SearchServer_Check"))
                                               Assert.Contains(ConfigVar.dbServer, CType(C(s, "cb_ServerName"), ComboBox).Items.Cast(Of Object).Select(Function(x) CStr(x)))
                                               ' Auto-login as 司書 with a wrong, then the right password; menu after login and border style.

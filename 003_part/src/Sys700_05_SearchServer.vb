@@ -135,7 +135,7 @@ Public Class Sys700_05_SearchServer
     ''' <summary>
     ''' The search runs once the dialog is shown, and the dialog closes itself when it finishes.
     ''' </summary>
-    Private Sub Sys700_05_SearchServer_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
+    Private Sub Sys700_05_SearchServer_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Sys700_05_SearchServer_Check()
     End Sub
 End Class
