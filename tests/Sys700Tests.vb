@@ -261,6 +261,15 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [709] The copy check with the server gone says so and gives its menus back.
+    <Fact> Public Sub CopyCheckServerDown709()
+        DB_Sql_Cons = DbConnectionStringServer("127.0.0.1,1", "", False, 1)
+        SystemVarStruct.DB_ServerConnectable = True
+        Dim s As New Sys700_09
+        OnScreen(s, Sub() Assert.Equal({"E709010:データベース接続に失敗しました", "A"}, Dialogs(Sub() Click(C(s, "Sys709Menu07")))))
+        Assert.True(C(s, "Sys709Menu07").Enabled)
+    End Sub
+
     <Fact> Public Sub SystemInformation717()
         Dim s As New Sys700_17
         Assert.Equal(Environment.OSVersion.ToString(), C(s, "lv1").Text)

@@ -101,15 +101,15 @@ Public Class Sys700_09
         Sys709Menu07.Enabled = False
         Sys709Menu08.Enabled = False
         If (SystemVarStruct.DB_ServerConnectable) Then
-            ' Two connections are used because the reader on SQL_CONNb stays open while each
-            ' INSERT runs on SQL_CONNw.
-            SQL_CONNb = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_CONNb.Open()
-            '
-            SQL_CONNw = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
-            SQL_CONNw.Open()
-
             Try
+                ' Two connections are used because the reader on SQL_CONNb stays open while each
+                ' INSERT runs on SQL_CONNw.
+                SQL_CONNb = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+                SQL_CONNb.Open()
+                '
+                SQL_CONNw = New SqlConnection(JboxV5R2_ConfigIO.DB_Sql_Cons)
+                SQL_CONNw.Open()
+
                 ' *******************************************************
                 ' *******************************************************
                 ' *******************************************************
