@@ -261,6 +261,19 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [709] The copy check: a row with empty columns is copied with them left NULL.
+    <Fact> Public Sub CopyCheckKeepsNulls709()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "CREATE TABLE m23_book (m23_code VARCHAR(40), m23_bname NVARCHAR(200) NULL, m23_page INT NULL)",
+                            "CREATE TABLE k23_book (m23_code VARCHAR(40), m23_bname NVARCHAR(200) NULL, m23_page INT NULL)",
+                            "INSERT INTO m23_book (m23_code) VALUES ('B1')")
+                   SystemVarStruct.DB_ServerConnectable = True
+                   Dim s As New Sys700_09
+                   OnScreen(s, Sub() Assert.Equal({"修正中", "A"}, Dialogs(Sub() Click(C(s, "Sys709Menu07")))))
+                   Assert.Equal("B1||", Value(cn, "SELECT * FROM k23_book"))
+               End Sub)
+    End Sub
+
     ' [709] The copy check with the server gone says so and gives its menus back.
     <Fact> Public Sub CopyCheckServerDown709()
         DB_Sql_Cons = DbConnectionStringServer("127.0.0.1,1", "", False, 1)

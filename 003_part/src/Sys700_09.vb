@@ -148,7 +148,9 @@ Public Class Sys700_09
                     For Columns = 0 To SQL_DReader1.FieldCount - 1
                         If wSQL.Length > 0 Then wSQL = wSQL & ","
                         wType = SQL_DReader1.GetDataTypeName(Columns)
-                        If wType = "char" Then
+                        If SQL_DReader1.IsDBNull(Columns) Then
+                            wSQL = wSQL & "NULL"
+                        ElseIf wType = "char" Then
                             wSQL = wSQL & "'" & SQL_DReader1.GetSqlString(Columns).Value.Replace("'", "''") & "'"
                         ElseIf wType = "varchar" Then
                             wSQL = wSQL & "'" & SQL_DReader1.GetSqlString(Columns).Value.Replace("'", "''") & "'"
