@@ -361,6 +361,18 @@ Public Class Sys600Tests
                End Sub)
     End Sub
 
+    ' [603] A tab panel of 60 rows opens row 55 for a click on row 55.
+    <Fact> Public Sub DonorPanelRowPastFifty603()
+        Dim row55 As Label = CType(Field(New Sys600_03_Pnl(448, 60), "LabelCD"), Label())(55)
+        row55.Text = "55 " : row55.Tag = 55
+        Dim shown As String = ""
+        Dialogs(Sub() Click(row55), Sub(d)
+                                        shown = Find(d, "d_m37_code").Text
+                                        d.Close()
+                                    End Sub)
+        Assert.Equal("55 ", shown)
+    End Sub
+
     ' [611] Dragging the scroll thumb back to the top shows the first award again.
     <Fact> Public Sub ReadingAwardThumbAtTopShowsFirst611()
         WithDb(Sub(cn)

@@ -254,9 +254,10 @@ Public Class Sys600_03_Pnl
         Dim t As Integer = CInt(l.Tag)
 
         If t >= 0 Then
-            Dim c As Integer = t \ 50
-            ' The remainder picks the row whose labels go to the dialog; a tag of 57 gives R = 7.
-            Dim R As Integer = t Mod 50
+            Dim c As Integer = t \ Sys600_03_Pnl_MaxLb
+            ' The remainder picks the row whose labels go to the dialog; with 50 rows a tag of 57
+            ' gives R = 7.
+            Dim R As Integer = t Mod Sys600_03_Pnl_MaxLb
 
             ' 選択し表データ評価 項目一覧Form を出力
             Dim wwww As New Sys600_03_PnlSel1(LabelCD(R), LabelNm(R), LabelC1(R), LabelC2(R), LabelVd(R), LabelCdData3.BackColor)
