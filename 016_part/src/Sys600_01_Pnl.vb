@@ -293,10 +293,9 @@ Public Class Sys600_01_Pnl
         Dim wkInt As Integer = CType(wkLbl.Tag, Integer)
         If wkInt >= 0 Then
 
-            ' Tag is split as wkInt \ 50 and wkInt Mod 50; for example, 123 gives 2 and row slot
-            ' 23.
-            Dim wksu As Integer = wkInt \ 50
-            Dim tblno As Integer = wkInt Mod 50
+            ' Tag is split by the panel's row count; with 50 rows, 123 gives 2 and row slot 23.
+            Dim wksu As Integer = wkInt \ Sys600_01_Pnl_MaxLb
+            Dim tblno As Integer = wkInt Mod Sys600_01_Pnl_MaxLb
 
             ' LabelCdData3 is hidden and only supplies a colour to the dialog.
             Dim f1 As Sys600_01_PnlSel1 = New Sys600_01_PnlSel1(LabelCD(tblno), LabelNm(tblno), LabelKb(tblno), LabelC1(tblno), LabelC2(tblno), LabelVd(tblno), LabelCdData3.BackColor)

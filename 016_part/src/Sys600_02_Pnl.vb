@@ -234,10 +234,10 @@ Public Class Sys600_02_Pnl
         Dim pnewLB As Sys600_02_PnlSel1
         setnum = CInt(lbl.Tag)
         If 0 <= setnum Then
-            ' The tag splits into a page and an index by a fixed 50, regardless of
-            ' Sys600_02_Pnl_MaxLb. A tag of 73 gives index 23, which must stay inside the arrays.
-            pgnum = setnum \ 50
-            idxnum = setnum Mod 50
+            ' The tag splits into a page and an index by Sys600_02_Pnl_MaxLb; with 50 rows a tag
+            ' of 73 gives index 23.
+            pgnum = setnum \ Sys600_02_Pnl_MaxLb
+            idxnum = setnum Mod Sys600_02_Pnl_MaxLb
             ' The dialog receives this row's own label instances, and the hidden LabelCdData3
             ' supplies its colour.
             pnewLB = New Sys600_02_PnlSel1(LabelCD(idxnum), LabelNm(idxnum), LabelC1(idxnum), LabelC2(idxnum), LabelVd(idxnum), LabelCdData3.BackColor)
