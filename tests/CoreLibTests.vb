@@ -166,6 +166,19 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub StartupCopiesBookNamesPastOneThatFails()
+        ' Book 1's reading is NULL (a column an older database let be NULL), so its copy fails; the
+        ' step goes on to book 2 and ends.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "ALTER TABLE j23_book1 ALTER COLUMN j23_bnamey NVARCHAR(200) NULL",
+                            "INSERT INTO j23_book1 (j23_code,j23_bname,j23_bnamey) VALUES (1,'本一',NULL)", "INSERT INTO j23_book1 (j23_code,j23_bname) VALUES (2,'本二')")
+                   Dim t As New Threading.Thread(Sub() InitStep("mod_00303_j23_book1", cn, New Label, "")) With {.IsBackground = True}
+                   t.Start()
+                   Assert.True(t.Join(20000))
+                   Assert.Equal("本二", Value(cn, "SELECT j23_rname FROM j23_book1 WHERE j23_code=2"))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub ItemOfADoneReservationIsNotKeptForTheNext()
         ' U1's reservation of title 5 was served (returned copy 000001 kept, then lent to U1);
         ' U2's reservation of the same title has no copy kept yet.

@@ -384,10 +384,11 @@ Partial Public Module JboxV5R2_Init
         Do
 
             ' Picks one book at a time whose j23_rname is empty and whose j23_bname is longer than
-            ' one character. Once j23_rname holds a copy of j23_bname, that row no longer matches,
-            ' which is what ends the loop. LEN ignores trailing spaces.
-            sql = "SELECT TOP 1 j23_code FROM j23_book1 WHERE len(j23_rname) < 1 and len(j23_bname)>1"
+            ' one character, in code order after the book last picked, so a book whose copy fails
+            ' is passed over and the loop ends after the last book. LEN ignores trailing spaces.
+            sql = "SELECT TOP 1 j23_code FROM j23_book1 WHERE len(j23_rname) < 1 and len(j23_bname)>1 and j23_code>@j23_code ORDER BY j23_code"
             SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+            SQL_Command.Parameters.AddWithValue("@j23_code", j23_code)
             SQL_DataReader = SQL_Command.ExecuteReader
 
             If SQL_DataReader.Read Then
