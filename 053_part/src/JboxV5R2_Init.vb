@@ -349,14 +349,14 @@ Partial Public Module JboxV5R2_Init
                 ststus_msg.Text = msg
                 System.Windows.Forms.Application.DoEvents()
 
-                ' The version key is written before the ALTER, so if the ALTER fails the step is
-                ' still recorded and is not retried on the next start.
-                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
+                sql = "ALTER TABLE j23_book5 ADD j23_bk_n_newbook SMALLINT NOT NULL DEFAULT 0"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
                 SQL_Command.ExecuteNonQuery()
                 SQL_Command.Dispose()
 
-                sql = "ALTER TABLE j23_book5 ADD j23_bk_n_newbook SMALLINT NOT NULL DEFAULT 0"
+                ' The version key is written only after the ALTER succeeds, so if the ALTER fails
+                ' the step is not recorded and is retried on the next start.
+                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
                 SQL_Command.ExecuteNonQuery()
                 SQL_Command.Dispose()
