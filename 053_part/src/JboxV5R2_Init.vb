@@ -452,13 +452,6 @@ Partial Public Module JboxV5R2_Init
             System.Windows.Forms.Application.DoEvents()
 
             Try
-                ' The key is inserted before the two ALTERs; if either fails the step stays
-                ' recorded and is not retried, and a failed first ALTER skips the second.
-                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
-                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
-                SQL_Command.ExecuteNonQuery()
-                SQL_Command.Dispose()
-
                 ' Existing rows get 1799/1/1 through the DEFAULT. That date is within the DATETIME
                 ' range, which starts in 1753.
                 sql = "ALTER TABLE j23_book5 ADD j23_bk_ndate1 DATETIME NOT NULL DEFAULT '1799/1/1'"
@@ -467,6 +460,13 @@ Partial Public Module JboxV5R2_Init
                 SQL_Command.Dispose()
 
                 sql = "ALTER TABLE j23_book5 ADD j23_bk_ndate2 DATETIME NOT NULL DEFAULT '1799/1/1'"
+                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                SQL_Command.ExecuteNonQuery()
+                SQL_Command.Dispose()
+
+                ' The key is inserted after the two ALTERs, so if either fails the step is not
+                ' recorded and is retried on the next start; a failed first ALTER skips the second.
+                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
                 SQL_Command.ExecuteNonQuery()
                 SQL_Command.Dispose()
@@ -620,19 +620,19 @@ Partial Public Module JboxV5R2_Init
                 ststus_msg.Text = msg
                 System.Windows.Forms.Application.DoEvents()
 
-                ' The key is inserted before the ALTERs, so a failure in either ALTER still marks
-                ' this step as done.
-                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
-                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
-                SQL_Command.ExecuteNonQuery()
-                SQL_Command.Dispose()
-
                 sql = "ALTER TABLE j23_book1 ADD j23_keywordrealloc SMALLINT NOT NULL DEFAULT 0"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
                 SQL_Command.ExecuteNonQuery()
                 SQL_Command.Dispose()
 
                 sql = "ALTER TABLE j23_book1 ADD j23_keywordreallocd DATETIME NOT NULL DEFAULT '1799/1/1'"
+                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                SQL_Command.ExecuteNonQuery()
+                SQL_Command.Dispose()
+
+                ' The key is inserted after the ALTERs, so a failure in either ALTER leaves this
+                ' step unrecorded and it runs again on the next start.
+                sql = "INSERT INTO s00_version (k) VALUES ('" & Version & "')"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
                 SQL_Command.ExecuteNonQuery()
                 SQL_Command.Dispose()
