@@ -179,6 +179,16 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub StartupLeavesConvertedBooksToThemselves()
+        ' The one book already has its j23_book6 row: the step ends without starting the conversion.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO j23_book1 (j23_code,j23_bname) VALUES (5,'本')", "INSERT INTO j23_book6 (j23_code) VALUES (5)")
+                   Dim l As New Label
+                   InitStep("mod_00306_j23_book6", cn, l, "確認中")
+                   Assert.Equal("更新中", l.Text)
+               End Sub)
+    End Sub
+
     <Fact> Public Sub ItemOfADoneReservationIsNotKeptForTheNext()
         ' U1's reservation of title 5 was served (returned copy 000001 kept, then lent to U1);
         ' U2's reservation of the same title has no copy kept yet.

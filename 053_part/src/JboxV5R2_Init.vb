@@ -720,7 +720,8 @@ Partial Public Module JboxV5R2_Init
         ststus_msg.Text = msg & "(7)"
         System.Windows.Forms.Application.DoEvents()
 
-        sql = "SELECT COUNT(j23_book1.j23_code) FROM j23_book1 LEFT JOIN j23_book6 ON j23_book6.j23_code=j23_book1.j23_code"
+        ' Finds books that have no j23_book6 row yet.
+        sql = "SELECT COUNT(j23_book1.j23_code) FROM j23_book1 LEFT JOIN j23_book6 ON j23_book6.j23_code=j23_book1.j23_code WHERE j23_book6.j23_code IS NULL"
         SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
         SQL_DataReader = SQL_Command.ExecuteReader
         SQL_DataReader.Read()
