@@ -189,6 +189,17 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub RestrictedResourceCheckRefusesAnUnknownName()
+        ' The import's restricted check (cb_m03_code_Check) takes only names found in m03_resource.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "INSERT INTO m03_resource (m03_code,m03_name) VALUES (1,'図書')")
+                   JboxV5R2_Lib.Read_m03_code(cn)
+                   Dim d As String = "", v As Integer
+                   Assert.True(JboxV5R2_Lib.DtCnvChck_m03_code_1("図書", d, v)) : Assert.Equal(1, v)
+                   Assert.False(JboxV5R2_Lib.DtCnvChck_m03_code_1("雑誌", d, v))
+               End Sub)
+    End Sub
+
     <Fact> Public Sub ItemOfADoneReservationIsNotKeptForTheNext()
         ' U1's reservation of title 5 was served (returned copy 000001 kept, then lent to U1);
         ' U2's reservation of the same title has no copy kept yet.

@@ -508,7 +508,7 @@ Public Class Sys300Tests
                          Exec(cn, "INSERT INTO m01_grade (m01_code,m01_name) VALUES (0,'一般')")
                          JboxV5R2_ConfigIO.ConfigVarInit()
                          Dim fn As String = Path.Combine(web, "books.txt")
-                         Dim good As String = ";デフォルト場所" & vbTab & "図書室" & vbTab & "絵本棚" & vbCrLf & ";デフォルト受入先" & vbTab & "購入" & vbCrLf & TsvTitle("2024/04/01", "0000101", "うみのはなし") & vbCrLf & vbTab & "m20_keyword" & vbTab & "うみ" & vbTab & "ウミ" & vbCrLf _
+                         Dim good As String = ";抑制：未知の財源" & vbCrLf & ";デフォルト場所" & vbTab & "図書室" & vbTab & "絵本棚" & vbCrLf & ";デフォルト受入先" & vbTab & "購入" & vbCrLf & TsvTitle("2024/04/01", "0000101", "うみのはなし") & vbCrLf & vbTab & "m20_keyword" & vbTab & "うみ" & vbTab & "ウミ" & vbCrLf _
                              & vbTab & "1" & vbTab & "0000101" & vbTab & "U1" & vbTab & "2024/05/01" & vbTab & "2024/05/10" & vbTab & "2024/05/15" & vbCrLf
                          File.WriteAllText(fn, good & TsvTitle("2024/13/45", "0000102", "やまのはなし") & vbCrLf)
                          Using f As New Form

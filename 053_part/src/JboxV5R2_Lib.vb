@@ -4617,7 +4617,7 @@ Public Module JboxV5R2_Lib
                     Return False
                 End If
             Else
-                v = Get_m03_code(in_str)
+                v = Get_m03_code2(in_str)
                 If v >= 0 Then
                     Return True
                 End If
