@@ -235,6 +235,11 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub SexCodeOfUnsetTexts()
+        ' "0" and the half-width "-" give the unset code 0, as "－" does.
+        Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("0")) : Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("-"))
+    End Sub
+
     <Fact> Public Sub KanjiTitleSearchStartsWith()
         ' The search screen's 「で始まる」 (mode 1) against 「を含む」 (mode 0).
         Assert.DoesNotContain("'%", Search_lib.JboxSearch_title_kanji("ABC", 1))

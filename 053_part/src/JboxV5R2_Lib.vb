@@ -926,9 +926,9 @@ Public Module JboxV5R2_Lib
         ElseIf m22_sex = "女" Then
             Return 2
         ElseIf m22_sex = "-" Then
-            Return 1
+            Return 0
         ElseIf m22_sex = "0" Then
-            Return 1
+            Return 0
         ElseIf m22_sex = "1" Then
             Return 1
         ElseIf m22_sex = "2" Then
