@@ -79,21 +79,13 @@ Public Class SqlServerTests
 
     ' With no server to reach, both passes fail and SqlSetup01 says so in a message box.
     <Fact> Public Sub SqlSetup01ReportsNoServer()
-        Dim t As Type = GetType(SqlSetup01.StartUp), said As String = Nothing
+        Dim t As Type = GetType(SqlSetup01.StartUp)
         Dim job As Object = Runtime.Serialization.FormatterServices.GetUninitializedObject(t)
         For Each f As String In {"DbConnectionString1", "DbConnectionString2"}
             t.GetField(f, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(job, "user id=sa;password=sa;server=127.0.0.1,1;database=master;connection timeout=1")
         Next
-        Using tm As New Timer With {.Interval = 200}
-            AddHandler tm.Tick, Sub()
-                                    For Each d As Form In Application.OpenForms.Cast(Of Form).Where(Function(w) w.GetType().Name = "MessageBoxForm").ToList()
-                                        said = CStr(d.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d)) : d.Close()
-                                    Next
-                                End Sub
-            tm.Start()
-            t.GetMethod("Init2", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(job, Nothing)
-        End Using
-        Assert.StartsWith("データベースの初期化に失敗しました。", said)
+        Dim said = Sys700Tests.Dialogs(Sub() t.GetMethod("Init2", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(job, Nothing))
+        Assert.StartsWith("データベースの初期化に失敗しました。", said.Single())
     End Sub
 
     ' Calls a private member of a job's form made without its window (its steps need no screen).

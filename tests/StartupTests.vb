@@ -91,16 +91,13 @@ Public Class StartupTests
         Dim exe As String = Path.Combine(Application.StartupPath, "JboxV5R2.exe")   ' its version label reads it
         File.Copy(GetType(LoginWin).Assembly.Location, exe, True)
         DB_Sql_Cons = DbConnectionStringServer("127.0.0.1,1", "", False, 1)
-        Dim tm As New Timer With {.Interval = 200}
-        AddHandler tm.Tick, Sub() Application.OpenForms.Cast(Of Form).Where(Function(d) d.Modal).ToList().ForEach(Sub(d) d.Close())
         Try
             Using f As New Form, m As New MenuTop
-                tm.Start()
-                m.FMenuGet(f, New Panel, New Label)
+                Sys700Tests.Dialogs(Sub() m.FMenuGet(f, New Panel, New Label))
                 Assert.True(f.Enabled)
             End Using
         Finally
-            tm.Dispose() : File.Delete(exe)
+            File.Delete(exe)
         End Try
     End Sub
 

@@ -85,7 +85,7 @@ Public Class Sys700Tests
 
     ' Runs act; each message box it opens is answered with the first of answers left ("OK" when none)
     ' and its text is kept in the list returned; another dialog goes to dialog (form) first.
-    Private Shared Function Dialogs(ByVal act As Action, Optional ByVal dialog As Action(Of Form) = Nothing, Optional ByVal answers As String = "") As List(Of String)
+    Friend Shared Function Dialogs(ByVal act As Action, Optional ByVal dialog As Action(Of Form) = Nothing, Optional ByVal answers As String = "") As List(Of String)
         Dim seen As New Dictionary(Of Form, String), said As New List(Of String), left As New Queue(Of String)(answers.Split({" "c}, StringSplitOptions.RemoveEmptyEntries))
         Dim tm As New Timer With {.Interval = 200}
         AddHandler tm.Tick, Sub()
