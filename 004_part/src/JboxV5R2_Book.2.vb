@@ -1336,13 +1336,14 @@ Public Module JboxV5R2_Book
         Next_d02_code = 1000
 
         ' The reads and the insert run inside one explicit transaction on this connection, and the
-        ' commit is sent as its own command.
+        ' commit is sent as its own command. The lock hint holds the read until the commit, so a
+        ' second terminal waits instead of taking the same code.
         S = "BEGIN TRANSACTION"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
 
-        S = "SELECT TOP 1 d02_code FROM d02_return ORDER BY d02_code DESC"
+        S = "SELECT TOP 1 d02_code FROM d02_return WITH (UPDLOCK, HOLDLOCK) ORDER BY d02_code DESC"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ASDR = ACMD.ExecuteReader
 
@@ -1400,7 +1401,7 @@ Public Module JboxV5R2_Book
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
 
-        S = "SELECT TOP 1 d01_code FROM d01_lend ORDER BY d01_code DESC"
+        S = "SELECT TOP 1 d01_code FROM d01_lend WITH (UPDLOCK, HOLDLOCK) ORDER BY d01_code DESC"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ASDR = ACMD.ExecuteReader
 
