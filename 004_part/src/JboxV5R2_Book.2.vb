@@ -1337,12 +1337,14 @@ Public Module JboxV5R2_Book
 
         ' The reads and the insert run inside one explicit transaction on this connection, and the
         ' commit is sent as its own command. The lock hint holds the read until the commit, so a
-        ' second terminal waits instead of taking the same code.
+        ' second terminal waits instead of taking the same code. A failure rolls the transaction
+        ' back and is thrown on.
         S = "BEGIN TRANSACTION"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
 
+        Try
         S = "SELECT TOP 1 d02_code FROM d02_return WITH (UPDLOCK, HOLDLOCK) ORDER BY d02_code DESC"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ASDR = ACMD.ExecuteReader
@@ -1379,6 +1381,15 @@ Public Module JboxV5R2_Book
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
+        Catch
+            If (ASDR IsNot Nothing) AndAlso (Not ASDR.IsClosed) Then
+                ASDR.Close()
+            End If
+            ACMD = New SqlClient.SqlCommand("IF @@TRANCOUNT > 0 ROLLBACK TRANSACTION", SQL_Con)
+            ACMD.ExecuteNonQuery()
+            ACMD.Dispose()
+            Throw
+        End Try
 
         Return True
     End Function
@@ -1401,6 +1412,7 @@ Public Module JboxV5R2_Book
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
 
+        Try
         S = "SELECT TOP 1 d01_code FROM d01_lend WITH (UPDLOCK, HOLDLOCK) ORDER BY d01_code DESC"
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ASDR = ACMD.ExecuteReader
@@ -1436,6 +1448,15 @@ Public Module JboxV5R2_Book
         ACMD = New SqlClient.SqlCommand(S, SQL_Con)
         ACMD.ExecuteNonQuery()
         ACMD.Dispose()
+        Catch
+            If (ASDR IsNot Nothing) AndAlso (Not ASDR.IsClosed) Then
+                ASDR.Close()
+            End If
+            ACMD = New SqlClient.SqlCommand("IF @@TRANCOUNT > 0 ROLLBACK TRANSACTION", SQL_Con)
+            ACMD.ExecuteNonQuery()
+            ACMD.Dispose()
+            Throw
+        End Try
 
         Return True
     End Function
