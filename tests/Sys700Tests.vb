@@ -274,6 +274,18 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [709] The copy check ends both its sessions when done (no pooling, so the server sees it).
+    <Fact> Public Sub CopyCheckClosesConnections709()
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "CREATE TABLE m23_book (m23_code VARCHAR(40))", "CREATE TABLE k23_book (m23_code VARCHAR(40))")
+                   SystemVarStruct.DB_ServerConnectable = True : DB_Sql_Cons &= ";pooling=false"
+                   Dim s As New Sys700_09, n As String = Value(cn, "SELECT count(*) FROM master..sysprocesses")
+                   OnScreen(s, Sub() Dialogs(Sub() Click(C(s, "Sys709Menu07"))))
+                   Threading.Thread.Sleep(500)
+                   Assert.Equal(n, Value(cn, "SELECT count(*) FROM master..sysprocesses"))
+               End Sub)
+    End Sub
+
     ' [709] The copy check with the server gone says so and gives its menus back.
     <Fact> Public Sub CopyCheckServerDown709()
         DB_Sql_Cons = DbConnectionStringServer("127.0.0.1,1", "", False, 1)

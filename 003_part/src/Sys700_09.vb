@@ -196,6 +196,8 @@ Public Class Sys700_09
                     End Try
                 End While
             End If
+            If SQL_CONNb IsNot Nothing Then SQL_CONNb.Close()
+            If SQL_CONNw IsNot Nothing Then SQL_CONNw.Close()
         End If
         MsgBox("A")
         Sys709Menu07.Enabled = True
