@@ -261,6 +261,11 @@ Public Class Sys700Tests
                End Sub)
     End Sub
 
+    ' [709] The clear routine gives False when the table it is to create cannot be made.
+    <Fact> Public Sub ClearRoutineReportsFailedCreate709()
+        WithDb(Sub(srv, cn) Assert.False(CBool(Calls(New Sys700_09, "Sys709Menu_kxx_Clear", cn, "k23_book", "CREATE TABLE d02_return (x INT)"))))
+    End Sub
+
     ' [709] The copy check: a row with empty columns is copied with them left NULL.
     <Fact> Public Sub CopyCheckKeepsNulls709()
         WithDb(Sub(srv, cn)

@@ -55,13 +55,13 @@ Public Class Sys700_09
         End Try
 
         ' If the table exists its rows are deleted; otherwise DefTbl is run as a statement to
-        ' create it. Errors from either are ignored.
+        ' create it. A failure of either gives False.
         If SQL_Exist = True Then
             Try
                 SQL_Com = New SqlCommand("DELETE FROM " & Tbl, SQL_Con)
                 SQL_Com.ExecuteNonQuery()
             Catch ex As Exception
-
+                rtn = False
             Finally
                 SQL_Com.Dispose()
             End Try
@@ -71,12 +71,11 @@ Public Class Sys700_09
                 SQL_Com = New SqlCommand(DefTbl, SQL_Con)
                 SQL_Com.ExecuteNonQuery()
             Catch ex As Exception
-
+                rtn = False
             Finally
                 SQL_Com.Dispose()
             End Try
         End If
-        ' rtn is never changed, so the result is True on every path.
         Return rtn
 
     End Function
