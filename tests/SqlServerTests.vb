@@ -117,6 +117,20 @@ Public Class SqlServerTests
         End Using
     End Sub
 
+    ' JboxV5DbRemover: a drop refused because jbox is in use gives a failure code; no jbox at all
+    ' (nothing to drop) still gives 0.
+    <Fact> Public Sub DbRemoverReportsRefusedDrop()
+        Using srv As New SqlStandIn()
+            srv.Exec("master", "CREATE DATABASE jboxv2", "CREATE DATABASE jbox")
+            Dim job As Object = NewJob(GetType(JboxV5DbRemover), "Sql_Cons_sa1", srv.ConnectionString("jboxv2"))
+            Using held As New SqlConnection(srv.ConnectionString("jbox") & ";pooling=false")
+                held.Open()
+                Assert.NotEqual(0, Calls(job, "JboxV1_DropDB", "jbox", ""))
+            End Using
+            Assert.Equal(0, Calls(job, "JboxV1_DropDB", "jbox1", ""))
+        End Using
+    End Sub
+
     ' JboxV5DbLoader (009) restores jbox from StartupPath\JboxV1Temp.dat through SQLDMO, after its
     ' KILL batch ends the sessions still on jbox. Its connection strings name (local); the test
     ' points them (and SQLDMO's "(local)") at the stand-in's port.

@@ -231,7 +231,7 @@ Public Class JboxV5DbRemover
 		Dim sql As String
 		Dim cmd As SqlCommand
 		Dim rder As SqlDataReader
-		Const ret As Integer = 0
+		Dim ret As Integer = 0
 
 		l_status.Text = msg
 		Application.DoEvents()
@@ -248,7 +248,11 @@ Public Class JboxV5DbRemover
 			cmd.ExecuteNonQuery()
 			cmd.Dispose()
 
+		Catch ex As SqlException When ex.Number = 3701
+			' The database is not there (3701): nothing to drop, so this still counts as done.
 		Catch ex As Exception
+			' Any other failure (e.g. still in use) is returned, and the caller reports it.
+			ret = 3
 		Finally
 			'ＳＱＬ接続を閉じます。
 			con.Close()
