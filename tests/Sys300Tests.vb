@@ -439,6 +439,27 @@ Public Class Sys300Tests
                      End Sub)
     End Sub
 
+    ' [310] A queued NN title the MARC service does not hold leaves the queue, still counted as not done, and the next is fetched.
+    <Fact> Public Sub KeywordRedownloadPassesAnUnknownTitle()
+        WithScreenDb(Sub(cn, web)
+                         Exec(cn, "INSERT INTO j23_book1 (j23_code,j23_ksno_code) VALUES (6,'NN00000006')")
+                         SeedTitle7(cn)
+                         File.WriteAllText(Path.Combine(web, "marc", "nn.xml"), "<c><m23_book><m23_code>NN00000007</m23_code></m23_book>" _
+                             & "<m20_keyword><ksno>NN00000007</ksno><m20_name>空</m20_name><m20_namey>ソラ</m20_namey></m20_keyword></c>")
+                         Using f As New Form
+                             Dim s As New Sys300_08 : f.Controls.Add(s) : f.Show()
+                             CType(Find(s, "bt_KeywordDownload"), Button).PerformClick()
+                             Dim t As DateTime = Now.AddSeconds(15)
+                             While Now < t AndAlso Value(cn, "SELECT j23_keywordrealloc FROM j23_book1 WHERE j23_code=7") <> "0"
+                                 Application.DoEvents() : Threading.Thread.Sleep(50)
+                             End While
+                             Click(Find(s, "Sys308Menu08"))
+                         End Using
+                         Assert.Equal("空|0|1", Value(cn, "SELECT m20_name FROM m20_keyword WHERE m20_j23_code=7") & "|" & Value(cn, "SELECT j23_keywordrealloc FROM j23_book1 WHERE j23_code=6") _
+                             & "|" & Value(cn, "SELECT COUNT(*) FROM j23_book1 WHERE j23_keywordreallocd < '1800/01/01'"))
+                     End Sub)
+    End Sub
+
     ' Picks file fn in the open-file dialog job shows.
     Private Shared Sub ChooseFile(ByVal job As Action, ByVal fn As String)
         Answer(Of Form)(job, Sub(d)

@@ -157,6 +157,13 @@ Public Class Sys300_08
             If ksnoString.Length > 0 Then
                 If downloadKeyword(SQL_Con, ksnoString) = True Then
                     downloadKeywordOk(SQL_Con, ksnoString)
+                Else
+                    ' A record that cannot be fetched leaves the queue with its time unchanged, so it
+                    ' is not counted as finished and the next waiting record is taken on the next tick.
+                    Dim sqlcom As New SqlCommand("UPDATE j23_book1 SET j23_keywordrealloc = 0 WHERE j23_ksno_code=@ksno", SQL_Con)
+                    sqlcom.Parameters.AddWithValue("@ksno", ksnoString)
+                    sqlcom.ExecuteNonQuery()
+                    sqlcom.Dispose()
                 End If
             End If
 
@@ -296,8 +303,8 @@ Public Class Sys300_08
         SQL_Con.Open()
 
         Dim sql As String
-        ' Only finished records (flag 0) are queued again. Records already waiting are left as
-        ' they are.
+        ' Only finished or passed-over records (flag 0) are queued again. Records already waiting
+        ' are left as they are.
         If Me.cb_forceDownload.Checked = True Then
             sql = "UPDATE j23_book1 " & _
                 "SET j23_keywordrealloc=1 WHERE j23_ksno_code LIKE 'NN%' AND j23_keywordrealloc = 0"
