@@ -182,6 +182,18 @@ Public Class LendingTests
                  End Sub)
     End Sub
 
+    ' OPAC: a condition on キーワード finds the title with that keyword, not the one whose author has that name.
+    <Fact> Public Sub OpacKeywordConditionSearchesKeywords()
+        WithDesk(Sub(cn)
+                     Dim fm As New Form : fm.Show()
+                     Dim o As Sys100 = OpacSearch(fm, "グリ"), res As Object = F(o, "Sys100Res")
+                     Dim whr As Object = res.GetType().GetMethod("JboxSearch1X", BF).Invoke(res, {"キーワード", 0, "あおむし", 0, ""})
+                     res.GetType().GetMethod("JboxSearch", BF).Invoke(res, {whr, 0}) : CType(res, Sys100_Res).SelectDisp(0)
+                     Assert.Equal("はらぺこあおむし", CType(F(CType(F(res, "Res1_typ1_value"), Array).GetValue(1), "lb_b1"), Label).Text)
+                 End Sub, "INSERT INTO m20_keyword (m20_j23_code,m20_name,m20_namey) VALUES (2,N'あおむし',N'アオムシ')",
+                 "INSERT INTO m24_bookwriter (m24_j23_code,m24_line,m24_m25_name,m24_m25_namey) VALUES (1,1,N'あおむし',N'アオムシ')")
+    End Sub
+
     <Fact> Public Sub ReservedTitleIsKeptForTheReserverAndHandedOver()
         WithDesk(Sub(cn)
                      Dim d As Sys200 = Desk(2)

@@ -705,9 +705,9 @@ exitSetLabel:
             Case "著者名1"
                 Where = JboxSearch1_type1("m24_bookwriter.m24_m25_namey", TxkeyS, Smd, TxkeyE)
             Case "キーワード0"
-                Where = JboxSearch1_type1("m24_bookwriter.m24_m25_name", TxkeyS, Smd, TxkeyE)
+                Where = JboxSearch1_type1("m20_keyword.m20_name", TxkeyS, Smd, TxkeyE)
             Case "キーワード1"
-                Where = JboxSearch1_type1("m24_bookwriter.m24_m25_namey", TxkeyS, Smd, TxkeyE)
+                Where = JboxSearch1_type1("m20_keyword.m20_namey", TxkeyS, Smd, TxkeyE)
             Case "個人名件名0"
                 Where = JboxSearch1_type1("j23_book2.j23_keyword", TxkeyS, Smd, TxkeyE)
             Case "個人名件名1"
