@@ -235,6 +235,12 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub ImportChecksFailABlankCell()
+        ' The import's checks of a blank media cell.
+        Dim d As String = "", v As Integer = 5
+        Assert.False(JboxV5R2_Lib.DtCnvChck_Is_m15_code(" ", d, v)) : Assert.Equal(0, v)
+    End Sub
+
     <Fact> Public Sub SexCodeOfUnsetTexts()
         ' "0" and the half-width "-" give the unset code 0, as "－" does.
         Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("0")) : Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("-"))

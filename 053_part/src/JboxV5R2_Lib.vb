@@ -4184,7 +4184,7 @@ Public Module JboxV5R2_Lib
 
     ''' <summary>
     ''' All-digit text is taken as a code and other text as a name. The code must be cached and
-    ''' above 0.
+    ''' above 0. An empty string fails.
     ''' </summary>
     Public Function DtCnvChck_Is_m15_code(ByRef in_str As String, ByRef d As String, ByRef v As Integer) As Boolean
 
@@ -4193,9 +4193,11 @@ Public Module JboxV5R2_Lib
             in_str = in_str.Trim
             d = in_str
             If Regex.Replace(in_str, "[0-9]", "").Length = 0 Then
-                v = CInt(in_str)
-                If IsCode_m15_code(v) > 0 Then
-                    Return True
+                If in_str.Length > 0 Then
+                    v = CInt(in_str)
+                    If IsCode_m15_code(v) > 0 Then
+                        Return True
+                    End If
                 End If
             Else
                 v = Get_m15_code(in_str)
