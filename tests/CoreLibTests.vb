@@ -236,9 +236,12 @@ Public Class CoreLibTests
     End Sub
 
     <Fact> Public Sub ImportChecksFailABlankCell()
-        ' The import's checks of a blank media cell.
+        ' The import's checks of a blank media cell, and of a shelf cell of spaces (the import reads
+        ' an empty one as 不明).
         Dim d As String = "", v As Integer = 5
         Assert.False(JboxV5R2_Lib.DtCnvChck_Is_m15_code(" ", d, v)) : Assert.Equal(0, v)
+        Assert.False(JboxV5R2_Lib.DtCnvChck_m31_code_1(" ", d, v, 1))
+        Assert.False(JboxV5R2_Lib.DtCnvChck_m31_code_2("　", d, v, 1)) : Assert.Equal(0, v)
     End Sub
 
     <Fact> Public Sub SexCodeOfUnsetTexts()

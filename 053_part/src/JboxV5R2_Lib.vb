@@ -4949,7 +4949,8 @@ Public Module JboxV5R2_Lib
 
 
     ''' <summary>
-    ''' Shelf code or name within location v_m05. Nothing is valid, with v = 0.
+    ''' Shelf code or name within location v_m05. Nothing is valid, with v = 0; an empty string
+    ''' fails.
     ''' </summary>
     Public Function DtCnvChck_m31_code_1(ByRef in_str As String, ByRef d As String, ByRef v As Integer, ByRef v_m05 As Integer) As Boolean
 
@@ -4958,9 +4959,11 @@ Public Module JboxV5R2_Lib
             d = in_str
 
             If Regex.Replace(in_str, "[0-9]", "").Length = 0 Then
-                v = CInt(in_str)
-                If IsCode_m31_code(v_m05, v) > 0 Then
-                    Return True
+                If in_str.Length > 0 Then
+                    v = CInt(in_str)
+                    If IsCode_m31_code(v_m05, v) > 0 Then
+                        Return True
+                    End If
                 End If
             Else
                 v = Get_m31_code2(v_m05, in_str)
@@ -4990,9 +4993,11 @@ Public Module JboxV5R2_Lib
             d = in_str
 
             If Regex.Replace(in_str, "[0-9]", "").Length = 0 Then
-                v = CInt(in_str)
-                If IsCode_m31_code(v_m05, v) > 0 Then
-                    Return True
+                If in_str.Length > 0 Then
+                    v = CInt(in_str)
+                    If IsCode_m31_code(v_m05, v) > 0 Then
+                        Return True
+                    End If
                 End If
             Else
                 v = Get_m31_code2(v_m05, in_str)
