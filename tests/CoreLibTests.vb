@@ -244,6 +244,15 @@ Public Class CoreLibTests
         Assert.False(JboxV5R2_Lib.DtCnvChck_m31_code_2("　", d, v, 1)) : Assert.Equal(0, v)
     End Sub
 
+    <Fact> Public Sub CheckDigitScheme4CountsTheFirstCharacter()
+        ' A label printed with scheme 4 passes the copy-code check; a leading letter gives "X".
+        SystemVarStruct.m13_equipflg01 = 7 : SystemVarStruct.m13_equipflg12 = 4 : SystemVarStruct.m13_equipflg13 = 0
+        Dim prn As String = "", dsp As String = "", db As String = ""
+        JboxV5R2_Lib.MakeBookCheckDigit("1234567", prn, dsp, 1, 7, 4, 0)
+        Assert.True(JboxV5R2_Lib.cal_Zousyono(prn, db, False)) : Assert.Equal("1234567", db)
+        JboxV5R2_Lib.MakeUserCheckDigit("A23456", dsp, prn, 4, 0) : Assert.Equal("A23456X", prn)
+    End Sub
+
     <Fact> Public Sub SexCodeOfUnsetTexts()
         ' "0" and the half-width "-" give the unset code 0, as "－" does.
         Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("0")) : Assert.Equal(0, JboxV5R2_Lib.code_m22_sex("-"))

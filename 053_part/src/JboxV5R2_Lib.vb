@@ -3416,7 +3416,7 @@ Public Module JboxV5R2_Lib
         gk = 0
 
         Dim ninode As String
-        For i = 0 To inLen - 2
+        For i = 0 To inLen - 1
             ninode = Mid(inStr, inLen - i, 1)
             If ninode >= "0" AndAlso ninode <= "9" Then
             Else
