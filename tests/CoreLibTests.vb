@@ -189,6 +189,15 @@ Public Class CoreLibTests
                End Sub)
     End Sub
 
+    <Fact> Public Sub StartupAddsTheSecondColumnAfterAStartThatAddedOnlyTheFirst()
+        ' An earlier start added the step's first column and failed on the second.
+        WithDb(Sub(srv, cn)
+                   srv.Exec("jboxv2", "ALTER TABLE j23_book6 DROP COLUMN j23_writerykeylist")
+                   InitStep("mod_00301_j23_books", cn, New Label, "")
+                   Value(cn, "SELECT TOP 1 j23_writerykeylist FROM j23_book6")
+               End Sub)
+    End Sub
+
     <Fact> Public Sub RestrictedResourceCheckRefusesAnUnknownName()
         ' The import's restricted check (cb_m03_code_Check) takes only names found in m03_resource.
         WithDb(Sub(srv, cn)

@@ -261,6 +261,7 @@ Partial Public Module JboxV5R2_Init
         Dim i As Integer
         Dim sql As String
         Dim match As Boolean = False
+        Dim match2 As Boolean = False
 
         sql = "DELETE FROM j23_book6 WHERE j23_code=0"
         SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
@@ -289,24 +290,30 @@ Partial Public Module JboxV5R2_Init
                 If CvIMEv1.CvStrConv(SQL_DataReader.GetName(i), vbUpperCase) = CvIMEv1.CvStrConv("j23_writerkeylist", vbUpperCase) Then
                     match = True
                 End If
+                If CvIMEv1.CvStrConv(SQL_DataReader.GetName(i), vbUpperCase) = CvIMEv1.CvStrConv("j23_writerykeylist", vbUpperCase) Then
+                    match2 = True
+                End If
             Next
         End If
         SQL_DataReader.Close()
         SQL_Command.Dispose()
 
-        If match = False Then
+        If match = False Or match2 = False Then
 
             ' Both columns are added inside one Try; if the first ALTER fails the second is
-            ' skipped, and the error is discarded.
+            ' skipped, and the error is discarded. The first is added only when the scan did not
+            ' find it, so a start after one that added only the first still adds the second.
             Try
                 ststus_msg.Text = msg
                 ' DoEvents lets the label repaint before the ALTERs block the UI thread.
                 System.Windows.Forms.Application.DoEvents()
 
-                sql = "ALTER TABLE j23_book6 ADD j23_writerkeylist   NVARCHAR(1000)  NOT NULL DEFAULT ''"
-                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
-                SQL_Command.ExecuteNonQuery()
-                SQL_Command.Dispose()
+                If match = False Then
+                    sql = "ALTER TABLE j23_book6 ADD j23_writerkeylist   NVARCHAR(1000)  NOT NULL DEFAULT ''"
+                    SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                    SQL_Command.ExecuteNonQuery()
+                    SQL_Command.Dispose()
+                End If
 
                 sql = "ALTER TABLE j23_book6 ADD j23_writerykeylist  NVARCHAR(1000)  NOT NULL DEFAULT ''"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
