@@ -460,11 +460,19 @@ Partial Public Module JboxV5R2_Init
 
             Try
                 ' Existing rows get 1799/1/1 through the DEFAULT. That date is within the DATETIME
-                ' range, which starts in 1753.
-                sql = "ALTER TABLE j23_book5 ADD j23_bk_ndate1 DATETIME NOT NULL DEFAULT '1799/1/1'"
-                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
-                SQL_Command.ExecuteNonQuery()
-                SQL_Command.Dispose()
+                ' range, which starts in 1753. j23_bk_ndate1 is added only when the SELECT finds it
+                ' missing, so a retry after a start that added only it goes on to j23_bk_ndate2.
+                Try
+                    sql = "SELECT TOP 1 j23_bk_ndate1 FROM j23_book5"
+                    SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                    SQL_Command.ExecuteNonQuery()
+                    SQL_Command.Dispose()
+                Catch er As Exception
+                    sql = "ALTER TABLE j23_book5 ADD j23_bk_ndate1 DATETIME NOT NULL DEFAULT '1799/1/1'"
+                    SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                    SQL_Command.ExecuteNonQuery()
+                    SQL_Command.Dispose()
+                End Try
 
                 sql = "ALTER TABLE j23_book5 ADD j23_bk_ndate2 DATETIME NOT NULL DEFAULT '1799/1/1'"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
