@@ -192,11 +192,14 @@ Public Class CoreLibTests
     <Fact> Public Sub StartupAddsTheSecondColumnAfterAStartThatAddedOnlyTheFirst()
         ' An earlier start added the step's first column and failed on the second.
         WithDb(Sub(srv, cn)
-                   srv.Exec("jboxv2", "ALTER TABLE j23_book6 DROP COLUMN j23_writerykeylist", "ALTER TABLE j23_book5 DROP COLUMN j23_bk_ndate2")
+                   srv.Exec("jboxv2", "ALTER TABLE j23_book6 DROP COLUMN j23_writerykeylist", "ALTER TABLE j23_book5 DROP COLUMN j23_bk_ndate2",
+                            "ALTER TABLE j23_book1 DROP COLUMN j23_keywordreallocd")
                    InitStep("mod_00301_j23_books", cn, New Label, "")
                    InitStep("mod_00303_j23_bk_ndate_1", cn, New Label, "")
+                   InitStep("mod_00305_j23_book1_keywordrealloc", cn, New Label, "")
                    Value(cn, "SELECT TOP 1 j23_writerykeylist FROM j23_book6")
                    Value(cn, "SELECT TOP 1 j23_bk_ndate2 FROM j23_book5")
+                   Value(cn, "SELECT TOP 1 j23_keywordreallocd FROM j23_book1")
                End Sub)
     End Sub
 

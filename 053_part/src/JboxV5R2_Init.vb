@@ -635,10 +635,19 @@ Partial Public Module JboxV5R2_Init
                 ststus_msg.Text = msg
                 System.Windows.Forms.Application.DoEvents()
 
-                sql = "ALTER TABLE j23_book1 ADD j23_keywordrealloc SMALLINT NOT NULL DEFAULT 0"
-                SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
-                SQL_Command.ExecuteNonQuery()
-                SQL_Command.Dispose()
+                ' j23_keywordrealloc is added only when the SELECT finds it missing, so a retry
+                ' after a start that added only it goes on to j23_keywordreallocd.
+                Try
+                    sql = "SELECT TOP 1 j23_keywordrealloc FROM j23_book1"
+                    SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                    SQL_Command.ExecuteNonQuery()
+                    SQL_Command.Dispose()
+                Catch er As Exception
+                    sql = "ALTER TABLE j23_book1 ADD j23_keywordrealloc SMALLINT NOT NULL DEFAULT 0"
+                    SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
+                    SQL_Command.ExecuteNonQuery()
+                    SQL_Command.Dispose()
+                End Try
 
                 sql = "ALTER TABLE j23_book1 ADD j23_keywordreallocd DATETIME NOT NULL DEFAULT '1799/1/1'"
                 SQL_Command = New System.Data.SqlClient.SqlCommand(sql, SQL_Con)
